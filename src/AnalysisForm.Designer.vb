@@ -1,0 +1,50 @@
+Partial Friend NotInheritable Class AnalysisForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents MainGroup As System.Windows.Forms.GroupBox
+    Public WithEvents PathTextBox As System.Windows.Forms.TextBox
+    Public WithEvents HelpToolTip As System.Windows.Forms.ToolTip
+    Public WithEvents PrimaryButton As System.Windows.Forms.Button
+    Public WithEvents SecondaryButton As System.Windows.Forms.Button
+    Public WithEvents ExportButton As System.Windows.Forms.Button
+    Friend WithEvents ChartControl As Gigasoft.ProEssentials.Pego
+    Friend WithEvents ChartControl3D As Gigasoft.ProEssentials.Pe3do
+    Friend WithEvents SecondChartControl As Gigasoft.ProEssentials.Pesgo
+    Public WithEvents IconImageList As System.Windows.Forms.ImageList
+    Public WithEvents PrintOptionsDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents ColorPickerDialog As System.Windows.Forms.ColorDialog
+    Public WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Public WithEvents ChartTypeComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents OpenDataDialog As System.Windows.Forms.OpenFileDialog
+    Public WithEvents SaveImageDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents FontPickerDialog As System.Windows.Forms.FontDialog
+    Public WithEvents NotesTextBox As System.Windows.Forms.RichTextBox
+    Public WithEvents LegendComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents LegendGroup As System.Windows.Forms.GroupBox
+    Public WithEvents AxisComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents AxisGroup As System.Windows.Forms.GroupBox
+    Public WithEvents SeriesComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents SeriesGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents LeftPanel As System.Windows.Forms.Panel
+    Friend WithEvents CenterPanel As System.Windows.Forms.Panel
+    Friend WithEvents RightPanel As System.Windows.Forms.Panel
+    Public WithEvents ThemeComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ResetButton As System.Windows.Forms.Button
+    Public WithEvents ThemeGroup As System.Windows.Forms.GroupBox
+    Public WithEvents PaletteComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MarkerComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents LineStyleComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ApplyButton As System.Windows.Forms.Button
+    Public WithEvents CloseButton As System.Windows.Forms.Button
+    Public WithEvents PreviewPictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents ItemsListView As System.Windows.Forms.ListView
+    Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BottomPanel As System.Windows.Forms.Panel
+    Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents GridComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ExitButton As System.Windows.Forms.Button
+End Class

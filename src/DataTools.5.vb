@@ -1,0 +1,19 @@
+Partial Module DataTools
+
+    Partial Public NotInheritable Class ArrayComparer(Of T)
+        Implements IEqualityComparer(Of T())
+
+        Public Overloads Function Equals(ByVal x As T(), ByVal y As T()) As Boolean Implements IEqualityComparer(Of T()).Equals
+            ' Only x's length is walked; this assert checks equal lengths in debug builds only.
+            Debug.Assert(x.Length = y.Length)
+            For i As Integer = 0 To x.Length - 1
+                If Not _elementComparer.Equals(x(i), y(i)) Then
+                    Return False
+                End If
+            Next
+            Return True
+        End Function
+
+    End Class
+
+End Module

@@ -1,0 +1,53 @@
+Partial Class ExportForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ToolTipHelper As System.Windows.Forms.ToolTip
+    Public WithEvents ActionButton1 As System.Windows.Forms.Button
+    Public WithEvents ActionButton2 As System.Windows.Forms.Button
+    Public WithEvents ActionButton3 As System.Windows.Forms.Button
+    Public WithEvents ItemListBox As System.Windows.Forms.ListBox
+    Public WithEvents ActionButton4 As System.Windows.Forms.Button
+    Public WithEvents SaveDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents FontPicker As System.Windows.Forms.FontDialog
+    Public WithEvents ColorPicker As System.Windows.Forms.ColorDialog
+    Public WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
+    Public WithEvents PrintDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents ResultsListView As System.Windows.Forms.ListView
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents TitleLabel As System.Windows.Forms.Label
+    Public WithEvents ValueLabel1 As System.Windows.Forms.Label
+    Public WithEvents ValueLabel2 As System.Windows.Forms.Label
+    Public WithEvents ValueLabel3 As System.Windows.Forms.Label
+    Public WithEvents ValueLabel4 As System.Windows.Forms.Label
+    Public WithEvents OptionRadio1 As System.Windows.Forms.RadioButton
+    Public WithEvents OptionRadio2 As System.Windows.Forms.RadioButton
+    Public WithEvents ActionButton5 As System.Windows.Forms.Button
+    Public WithEvents ActionButton6 As System.Windows.Forms.Button
+    Public WithEvents ActionButton7 As System.Windows.Forms.Button
+    Public WithEvents OptionRadio3 As System.Windows.Forms.RadioButton
+    Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents OptionRadio4 As System.Windows.Forms.RadioButton
+    Public WithEvents OptionRadio5 As System.Windows.Forms.RadioButton
+    Public WithEvents CaptionLabel1 As System.Windows.Forms.Label
+    Public WithEvents CaptionLabel2 As System.Windows.Forms.Label
+    Public WithEvents CaptionLabel3 As System.Windows.Forms.Label
+    Public WithEvents CaptionLabel4 As System.Windows.Forms.Label
+    Public WithEvents CaptionLabel5 As System.Windows.Forms.Label
+    Friend WithEvents ImageBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents PreviewGroup As System.Windows.Forms.GroupBox
+    Public WithEvents NoteLabel As System.Windows.Forms.Label
+    Public WithEvents ActionButton8 As System.Windows.Forms.Button
+    Friend WithEvents ZoomTrackBar As System.Windows.Forms.TrackBar
+    Public WithEvents ZoomLabel As System.Windows.Forms.Label
+    Public WithEvents ZoomValueLabel As System.Windows.Forms.Label
+    Friend WithEvents ImageBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageBox9 As System.Windows.Forms.PictureBox
+    Public WithEvents FooterLabel As System.Windows.Forms.Label
+    Public WithEvents OptionRadio6 As System.Windows.Forms.RadioButton
+End Class

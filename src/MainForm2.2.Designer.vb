@@ -1,0 +1,54 @@
+Partial Friend NotInheritable Class MainForm2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents panelKwic As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents dataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents panelKey As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents dataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents groupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents richSeg As System.Windows.Forms.RichTextBox
+    Friend WithEvents richVar As System.Windows.Forms.RichTextBox
+    Friend WithEvents toolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents variableLabel As System.Windows.Forms.Label
+    Public WithEvents itemsCountLabel As System.Windows.Forms.Label
+    Public WithEvents contextsCountLabel As System.Windows.Forms.Label
+    Friend WithEvents pulsePanel As System.Windows.Forms.Panel
+    Public WithEvents htmlButton As System.Windows.Forms.Button
+    Public WithEvents helpButton As System.Windows.Forms.Button
+    Public WithEvents saveTableButton As System.Windows.Forms.Button
+    Friend WithEvents groupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents subsetRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents corpusRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents groupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lemmasRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents wordsRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents groupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents okMinButton As System.Windows.Forms.Button
+    Public WithEvents maxOccLabel As System.Windows.Forms.Label
+    Public WithEvents minOccLabel As System.Windows.Forms.Label
+    Friend WithEvents maxOccNumeric As System.Windows.Forms.NumericUpDown
+    Friend WithEvents minOccNumeric As System.Windows.Forms.NumericUpDown
+    Public WithEvents corpusTextBox As System.Windows.Forms.TextBox
+    Public WithEvents waitLabel As System.Windows.Forms.Label
+    Public WithEvents corpusButton As System.Windows.Forms.Button
+    Friend WithEvents disGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents ngramDisRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents wordsDisRadio As System.Windows.Forms.RadioButton
+    Public WithEvents saveCorpusButton As System.Windows.Forms.Button
+    Public WithEvents helpDisButton As System.Windows.Forms.Button
+    Public WithEvents corpusDisButton As System.Windows.Forms.Button
+    Public WithEvents autoUseButton As System.Windows.Forms.Button
+    Friend WithEvents disPanel As System.Windows.Forms.Panel
+    Friend WithEvents replaceLabel As System.Windows.Forms.Label
+    Friend WithEvents replaceAllButton As System.Windows.Forms.Button
+    Friend WithEvents replaceButton As System.Windows.Forms.Button
+    Friend WithEvents replacementTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents findNextButton As System.Windows.Forms.Button
+    Friend WithEvents findButton As System.Windows.Forms.Button
+    Friend WithEvents matchCaseCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents searchTermTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents searchLabel As System.Windows.Forms.Label
+    Public WithEvents saveTableDisButton As System.Windows.Forms.Button
+    Friend WithEvents multiwordGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents applyButton As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,72 @@
+Partial Friend NotInheritable Class MainForm3
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents StopWordOptionComboBox As ComboBox
+    Friend WithEvents OptionsGroupBox As GroupBox
+    Public WithEvents TwitterGroupBox As GroupBox
+    Public WithEvents TwitterOptionOneRadio As RadioButton
+    Public WithEvents TwitterOptionTwoRadio As RadioButton
+    Public WithEvents TwitterLabelOne As Label
+    Public WithEvents TwitterLabelTwo As Label
+    Public WithEvents AutomaticGroupBox As GroupBox
+    Public WithEvents ChiLabel As Label
+    Public WithEvents CriterionLabel As Label
+    Friend WithEvents FactorUpDown As NumericUpDown
+    Public WithEvents Limit500Label As Label
+    Public WithEvents OccurrenceLabel As Label
+    Public WithEvents OptionKeyTwoRadio As RadioButton
+    Public WithEvents OptionKeyOneRadio As RadioButton
+    Public WithEvents TfLabel As Label
+    Public WithEvents OptionKeyZeroRadio As RadioButton
+    Public WithEvents LowerThresholdLabel As Label
+    Public WithEvents ShowMoreButton As Button
+
+
+    ''' <summary>
+    ''' Sets ElabSettings(10) to 2 before Close, so closing through here always leaves it at 2, even
+    ''' when ImportCode is 999 and FormClosing only resets that code to 0.
+    ''' </summary>
+    Private Sub CloseWithCleanup(sender As Object, e As EventArgs)
+
+        DataTools.ElabSettings(10) = 2
+
+        _currentFilePath = DataTools.ResultPath
+        Dim fileName As String
+        If fileName <> String.Empty Then
+            Kill(_currentFilePath)
+        End If
+        Me.Close()
+
+    End Sub
+
+    ''' <summary>
+    ''' Releases the form once it has closed, so this instance cannot be shown again.
+    ''' </summary>
+    Private Sub HandleFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Me.Dispose()
+    End Sub
+
+    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        Dim fileName As String
+        ' An ImportCode of 999 is consumed here and reset to 0, so it affects only this one
+        ' closing, and ElabSettings(10) keeps its value.
+        If DataTools.ImportCode = 999 Then
+            DataTools.ImportCode = 0
+        Else
+            DataTools.ElabSettings(10) = 2
+        End If
+
+        _currentFilePath = DataTools.ResultPath
+        If fileName <> String.Empty Then
+            Kill(_currentFilePath)
+        End If
+    End Sub
+
+    Private Sub HandleKeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+
+
+
+    End Sub
+
+
+End Class

@@ -1,0 +1,100 @@
+Option Strict Off
+
+Partial Friend NotInheritable Class MainForm3
+    Inherits Form
+
+
+    Private Sub ApplyControlStates(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+        ' Above 30000 in CorpusCounts(1), Option9 is forced on and Options 10 and 11 are disabled.
+        If DataTools.CorpusCounts(1) > 30000 Then
+            Option9.Enabled = True : Option9.Checked = True : Option10.Enabled = False : Option11.Enabled = False
+        End If
+        If ModeSelector.Text = StringTable.GetString(-1927962076) Then
+            Option7.Checked = True
+        End If
+    End Sub
+
+    Private Sub FitAndCenterForm(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
+        If _centerRequested Then
+            Dim iw As Integer = Screen.PrimaryScreen.Bounds.Width
+            Dim aec As Integer = Screen.PrimaryScreen.Bounds.Height
+            Dim ah As New FormScaler
+            ah.ScaleControls(Me, aec, iw)
+            Me.CenterToScreen()
+        Else
+            If Not DataTools.ExpandedLayout And ModeSelector.Text <> StringTable.GetString(-1927962076) Then
+                ' The form ends 40 pixels below Button3. Above 450 pixels the show-more button is
+                ' hidden.
+                Me.Height = Button3.Top + Button3.Height + 40
+                If Me.Height > 450 Then ShowMoreButton.Visible = False
+                Me.Refresh()
+            Else
+                ShowMoreButton.Visible = False
+                Dim iw As Integer = Screen.PrimaryScreen.Bounds.Width
+                Dim aec As Integer = Screen.PrimaryScreen.Bounds.Height
+                Dim ah As New FormScaler
+                ah.ScaleControls(Me, aec, iw)
+                Me.CenterToScreen()
+            End If
+        End If
+    End Sub
+
+    Private Sub RefreshStatusText(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+        If StopWordOptionComboBox.Text = StringTable.GetString(-1927962076) Then
+            Group5.Text = UCase(DataTools.Messages(662))
+            Label28.Text = StringTable.GetString(-1928097250)
+        Else
+            DataTools.LanguageCodes(20) = StopWordOptionComboBox.Text
+        End If
+        ' Both flags are reset first so a result from an earlier load cannot leak into the
+        ' captions below.
+        DataTools.PrimaryListLoaded = False : DataTools.SecondaryListLoaded = False
+        Call LoadPrimaryList()
+        If DataTools.PrimaryListLoaded = True Then DataTools.SecondaryListLoaded = False
+        Call LoadSecondaryList()
+        ' After both loads at most one flag is still True. If both lists load, the secondary list
+        ' wins and the primary flag is cleared.
+        If DataTools.SecondaryListLoaded = True Then DataTools.PrimaryListLoaded = False
+        If ModeSelector.Text = StringTable.GetString(-1927962076) Then
+            If DataTools.SecondaryListLoaded = True Then
+                Group5.Text = StringTable.GetString(-1928096828) : Label28.Text = StringTable.GetString(-1928096821)
+            ElseIf DataTools.PrimaryListLoaded = True Then
+                Group5.Text = UCase(DataTools.Messages(662)) : Label28.Text = StringTable.GetString(-1928096821)
+            Else
+                Group5.Text = UCase(DataTools.Messages(662)) : Label28.Text = StringTable.GetString(-1928097250)
+            End If
+        Else
+            Group5.Text = UCase(DataTools.Messages(662))
+        End If
+    End Sub
+
+    Private Sub PaintSteelBorder(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.PaintEventArgs)
+        Dim dj As System.Drawing.Graphics = eventArgs.Graphics
+        Dim iy As New System.Drawing.Pen(System.Drawing.Color.LightSteelBlue, 3)
+        ' Sizes come from ClipRectangle, not the control bounds, so a partial repaint draws the
+        ' frame to the invalidated area.
+        dj.DrawLine(iy, 0, 5, 0, eventArgs.ClipRectangle.Height - 2)
+        dj.DrawLine(iy, 0, 5, 10, 5)
+        ' The top edge is left open between x=10 and x=62 (10*6+2).
+        dj.DrawLine(iy, 10 * 6 + 2, 5, eventArgs.ClipRectangle.Width - 2, 5)
+        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, 5, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2)
+        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2, 0, eventArgs.ClipRectangle.Height - 2)
+    End Sub
+
+    Private Sub PaintSteelBorderAlt(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.PaintEventArgs)
+        Dim dj As System.Drawing.Graphics = eventArgs.Graphics
+        Dim iy As New System.Drawing.Pen(System.Drawing.Color.LightSteelBlue, 3)
+        dj.DrawLine(iy, 0, 5, 0, eventArgs.ClipRectangle.Height - 2)
+        dj.DrawLine(iy, 0, 5, 10, 5)
+        dj.DrawLine(iy, 10 * 6 + 2, 5, eventArgs.ClipRectangle.Width - 2, 5)
+        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, 5, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2)
+        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2, 0, eventArgs.ClipRectangle.Height - 2)
+    End Sub
+
+    Private Sub HandleReloadRequested(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+        ' The flag is set before the call so FitAndCenterForm takes the scaling branch. Nothing
+        ' here clears it, so every later Resize also rescales and recentres.
+        ShowMoreButton.Visible = False : _centerRequested = True
+        Call FitAndCenterForm(Me, New System.EventArgs)
+    End Sub
+End Class

@@ -1,0 +1,55 @@
+Partial Friend NotInheritable Class MainForm8
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents labMainMenu As System.Windows.Forms.Button
+    Public WithEvents pictureRZ As System.Windows.Forms.PictureBox
+    Public WithEvents attendere As System.Windows.Forms.Label
+    Public WithEvents labVersione As System.Windows.Forms.Label
+    Public WithEvents label5 As System.Windows.Forms.Label
+    Public WithEvents imageTL1 As System.Windows.Forms.PictureBox
+    Public WithEvents pathStrip As System.Windows.Forms.Button
+    Public WithEvents settingsStrip As System.Windows.Forms.Button
+    Public WithEvents frameTT2 As System.Windows.Forms.PictureBox
+    Public WithEvents frameTT3 As System.Windows.Forms.Panel
+    Public WithEvents myInterface As System.Windows.Forms.ComboBox
+    Public WithEvents myNinterface As System.Windows.Forms.Label
+    Public WithEvents imageLST As System.Windows.Forms.PictureBox
+    Public WithEvents imageINT As System.Windows.Forms.PictureBox
+    Public WithEvents labULN As System.Windows.Forms.Label
+    Public WithEvents textWork As System.Windows.Forms.Label
+    Public WithEvents labWork As System.Windows.Forms.Label
+    Public WithEvents mnutualista As System.Windows.Forms.Label
+    Public WithEvents mettereAnalisi2 As System.Windows.Forms.Label
+    Public WithEvents mnuBase As System.Windows.Forms.Label
+    Public WithEvents frecciabase As System.Windows.Forms.PictureBox
+    Public WithEvents frecciavanzate As System.Windows.Forms.PictureBox
+    Public WithEvents rimuovi As System.Windows.Forms.Label
+    Public WithEvents imageRm As System.Windows.Forms.PictureBox
+    Public WithEvents labImpostazioni As System.Windows.Forms.Label
+    Public WithEvents warning As System.Windows.Forms.PictureBox
+    Public WithEvents labAvvioMenu As System.Windows.Forms.Label
+    Friend WithEvents groupMenu As System.Windows.Forms.GroupBox
+    Public WithEvents labMenu6 As System.Windows.Forms.Button
+    Public WithEvents labMenu5 As System.Windows.Forms.Button
+    Public WithEvents labMenu1 As System.Windows.Forms.Button
+    Friend WithEvents panelMenuItems As System.Windows.Forms.Panel
+    Public WithEvents mnuItem5 As System.Windows.Forms.Label
+    Public WithEvents mnuItem4 As System.Windows.Forms.Label
+    Public WithEvents mnuItem3 As System.Windows.Forms.Label
+    Public WithEvents mnuItem2 As System.Windows.Forms.Label
+    Public WithEvents mnuItem1 As System.Windows.Forms.Label
+    Friend WithEvents barrasfondoA As System.Windows.Forms.Panel
+    Friend WithEvents contextMenu1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents detachSelectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents openSelectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents provvCorpus As System.Windows.Forms.Label
+    Friend WithEvents panNormalizza As System.Windows.Forms.Panel
+    Public WithEvents riepUnita As System.Windows.Forms.TextBox
+    Public WithEvents riepRecord As System.Windows.Forms.TextBox
+    Public WithEvents riepSegmenti As System.Windows.Forms.TextBox
+    Public WithEvents riepLemmi As System.Windows.Forms.TextBox
+    Public WithEvents riepForme As System.Windows.Forms.TextBox
+    Public WithEvents riepBase As System.Windows.Forms.TextBox
+    Public WithEvents picture1 As System.Windows.Forms.PictureBox
+
+End Class
