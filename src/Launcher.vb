@@ -2,7 +2,16 @@ Option Strict Off
 Option Explicit On
 Friend NotInheritable Class Launcher
 
+    <STAThread()>
+    Shared Sub Main(ByVal args As String())
+        Run(args)
+    End Sub
+
+    ' Runs the main window first, as the same instance that FormHost hands out.
     Private Shared Sub Run(ByVal args As String())
+        Application.EnableVisualStyles()
+        Application.SetCompatibleTextRenderingDefault(False)
+        Application.Run(FormHost.fbc.fdg)
     End Sub
 
 End Class
