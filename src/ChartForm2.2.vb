@@ -106,9 +106,9 @@ Partial Friend NotInheritable Class ChartForm2
     ''' </summary>
     Private Sub OnFormClosedRestore(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.Dispose()
-        FormHost.Forms.MainForm.Visible = True
-        FormHost.Forms.MainForm.ShowInTaskbar = True
-        FormHost.Forms.MainForm.WindowState = FormWindowState.Maximized
+        FormHost.Forms.MainWindow.Visible = True
+        FormHost.Forms.MainWindow.ShowInTaskbar = True
+        FormHost.Forms.MainWindow.WindowState = FormWindowState.Maximized
         DataTools.blnPreProcessingExit = True
     End Sub
 
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class ChartForm2
 
         DataTools.blnFormattazioneFinale = DataTools.blnFormattazioneFinale
 
-        Me.Icon = FormHost.Forms.MainForm.Icon
+        Me.Icon = FormHost.Forms.MainWindow.Icon
 
         DataTools.blnFormattazionePronta = True
         If DataTools.blnFormattazioneFinale = True Then
@@ -349,7 +349,7 @@ Partial Friend NotInheritable Class ChartForm2
         DataTools.blnPreProcessingExit = True
         ' The main window stays minimized while this view is open; it is restored when this form
         ' closes.
-        FormHost.Forms.MainForm.WindowState = FormWindowState.Minimized
+        FormHost.Forms.MainWindow.WindowState = FormWindowState.Minimized
 
         Me.Visible = True
         Me.WindowState = FormWindowState.Maximized

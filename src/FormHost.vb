@@ -78,3 +78,185 @@ Friend Module FormHost
     End Function
 
 End Module
+
+Namespace My
+
+    Partial Friend Module MyProject
+
+        ' The other names under which the code reaches the forms of My.Forms.
+        Partial Friend NotInheritable Class MyForms
+
+            ' The main window.
+            Public ReadOnly Property fdg As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
+            Public ReadOnly Property MainWindow As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
+            Public ReadOnly Property StartForm As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
+            Public ReadOnly Property MeForm As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
+            Public ReadOnly Property ToolsWindow As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
+            Public Function GetMainForm() As MainForm8
+                Return MainForm8
+            End Function
+
+            Public Function GetStartForm() As MainForm8
+                Return MainForm8
+            End Function
+
+            ' The shared wait, progress and choice window.
+            Public ReadOnly Property fdb As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property ProgressWindow As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property WaitForm As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property frmm001 As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property Form1 As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property FindingsByVariablesForm As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property StartupDialog As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public Function GetWaitForm() As ProgressForm
+                Return ProgressForm
+            End Function
+
+            Public Function GetProgressForm() As ProgressForm
+                Return ProgressForm
+            End Function
+
+            Public Function GetChoiceDialog() As ProgressForm
+                Return ProgressForm
+            End Function
+
+            ' The asset (mode) dialog.
+            Public Function ModeDialog() As AssetForm
+                Return AssetForm
+            End Function
+
+            Public ReadOnly Property AssetWindow As AssetForm
+                Get
+                    Return AssetForm
+                End Get
+            End Property
+
+            Public ReadOnly Property PreprocessingForm As AssetForm
+                Get
+                    Return AssetForm
+                End Get
+            End Property
+
+            ' The annotation details dialog.
+            Public Function NotesForm() As AnnotationDetailsDialog
+                Return AnnotationDetailsDialog
+            End Function
+
+            Public Function GetConcordanceDialog() As AnnotationDetailsDialog
+                Return AnnotationDetailsDialog
+            End Function
+
+            ' Existing forms under other names.
+            Public ReadOnly Property ParametersForm As SettingsDialog2
+                Get
+                    Return SettingsDialog2
+                End Get
+            End Property
+
+            Public ReadOnly Property SettingsForm As TopicPickerForm
+                Get
+                    Return TopicPickerForm
+                End Get
+            End Property
+
+            Public Function GetSettingsDialog() As MainForm4
+                Return MainForm4
+            End Function
+
+            Public Function ThresholdSelection() As SelectionDialog
+                Return SelectionDialog
+            End Function
+
+            Public ReadOnly Property MultiFilterForm As GalleFen.FormTabTables
+                Get
+                    Return FormTabTables
+                End Get
+            End Property
+
+            Public ReadOnly Property DialogAutoSample As GalleFen.FormTabTables
+                Get
+                    Return FormTabTables
+                End Get
+            End Property
+
+            Public ReadOnly Property CorpusForm As MainForm9
+                Get
+                    Return MainForm9
+                End Get
+            End Property
+
+            Public Function ColumnSelector() As ChartForm
+                Return ChartForm
+            End Function
+
+            Public ReadOnly Property MapForm As ChartForm2
+                Get
+                    Return ChartForm2
+                End Get
+            End Property
+
+        End Class
+
+    End Module
+
+End Namespace
