@@ -90,9 +90,6 @@ Namespace Gigasoft.ProEssentials
 
     ''' <summary>Calls on a chart reached by its handle.</summary>
     Public NotInheritable Class Api
-        Private Sub New()
-        End Sub
-
         ''' <summary>The 3D chart keeps no polygons (nothing is drawn), so rebuilding them is
         ''' repainting the chart.</summary>
         Public Shared Sub PEreconstruct3dpolygons(hObject As IntPtr)

@@ -298,10 +298,10 @@ Namespace Gigasoft.ProEssentials
 
     Public Class PeString
         Public ReadOnly Property DataPointLabels As New PeValues(Of String)
-        Public Property MainTitle As String = ""
+        Public Property MainTitle As String
         Public ReadOnly Property PointLabels As New PeValues(Of String)
         Public Property RYAxisLabel As String
-        Public Property SubTitle As String = ""
+        Public Property SubTitle As String
         Public ReadOnly Property SubsetLabels As New PeValues(Of String)
         Public Property TextShadows As TextShadows
         Public Property TXAxisLabel As String
