@@ -3,7 +3,7 @@ Partial Class AnalysisForm
 
 #Region "Event handlers"
 
-    Private Sub ResetItemChecks(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ResetItemChecks(ByVal sender As Object, ByVal e As EventArgs) Handles SelCompareBox.SelectedIndexChanged
         If Not ExitButton().Enabled And DataTools.FileExtensions(1) = String.Empty And DataTools.FileExtensions(2) = String.Empty Then
             DataTools.FileExtensions(1) = String.Empty
             DataTools.FileExtensions(2) = String.Empty
@@ -25,7 +25,7 @@ Partial Class AnalysisForm
         DataTools.CheckHandlingEnabled = True
     End Sub
 
-    Private Sub HandleItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs)
+    Private Sub HandleItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs) Handles SListView1.ItemChecked
         If DataTools.CheckHandlingEnabled = False Then
             DataTools.CheckHandlingEnabled = True
         Else
@@ -138,7 +138,7 @@ Partial Class AnalysisForm
 
         End If
     End Sub
-    Private Sub HandleColumnHeaderDraw(ByVal sender As Object, ByVal e As DrawListViewColumnHeaderEventArgs)
+    Private Sub HandleColumnHeaderDraw(ByVal sender As Object, ByVal e As DrawListViewColumnHeaderEventArgs) Handles SListView1.DrawColumnHeader
 
         ' PURPOSE: : draw column header and add colors and styles.
 
@@ -160,7 +160,7 @@ Partial Class AnalysisForm
         End If
 
     End Sub
-    Private Sub HandleItemDraw(ByVal sender As Object, ByVal e As DrawListViewItemEventArgs)
+    Private Sub HandleItemDraw(ByVal sender As Object, ByVal e As DrawListViewItemEventArgs) Handles SListView1.DrawItem
         e.DrawDefault = True
     End Sub
 

@@ -8,7 +8,7 @@ Partial Class AnalysisForm
     ''' grouped text segments with marked words. It optionally repeats this for the second setting
     ''' in the same file and opens the file at the end.
     ''' </summary>
-    Private Sub ExportReportClick(sender As Object, e As EventArgs)
+    Private Sub ExportReportClick(sender As Object, e As EventArgs) Handles ExitButton.Click
         Dim nome As String
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 

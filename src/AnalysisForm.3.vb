@@ -3,31 +3,178 @@ Option Explicit On
 Partial Friend NotInheritable Class AnalysisForm
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents analysisButton As System.Windows.Forms.Button
-    Public WithEvents dictionaryExportButton As System.Windows.Forms.Button
+    Public WithEvents ExportDizioButton As System.Windows.Forms.Button
     Public WithEvents frame4Box As System.Windows.Forms.GroupBox
-    Public WithEvents compareSelector As System.Windows.Forms.ComboBox
+    Public WithEvents SelCompareBox As System.Windows.Forms.ComboBox
     Public WithEvents frame5Box As System.Windows.Forms.GroupBox
-    Public WithEvents indexSelector As System.Windows.Forms.ComboBox
+    Public WithEvents SelIndiciBox As System.Windows.Forms.ComboBox
 
     Public WithEvents groupBox1 As System.Windows.Forms.GroupBox
     Public WithEvents sListView1 As System.Windows.Forms.ListView
-    Friend WithEvents showValuesItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents exportXlsItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents exportCsvItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents clickOptionsItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowValuesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportXlsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportCsvMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClickRowsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents clusterButton As System.Windows.Forms.Button
     Public WithEvents overTreeButton As System.Windows.Forms.Button
     Public WithEvents corTreeButton As System.Windows.Forms.Button
-    Friend WithEvents heatMapItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HeatMapMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents groupSpec As System.Windows.Forms.GroupBox
     Public WithEvents vTestButton As System.Windows.Forms.Button
     Public WithEvents chiButton As System.Windows.Forms.Button
     Public WithEvents analisi1Button As System.Windows.Forms.Button
-    Friend WithEvents toolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents reduceItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents enlargeItem As System.Windows.Forms.ToolStripMenuItem
-    Protected WithEvents toolStripTextBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ReduceMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnlargeMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+    ' The accessors the handlers call, each returning the control InitializeComponent creates.
+    Friend ReadOnly Property GetSListView1 As System.Windows.Forms.ListView
+        Get
+            Return SListView1
+        End Get
+    End Property
+    Friend ReadOnly Property GetContextMenu1 As System.Windows.Forms.ContextMenuStrip
+        Get
+            Return ContextMenu1
+        End Get
+    End Property
+    Friend ReadOnly Property GetAnalisi1Button As System.Windows.Forms.Button
+        Get
+            Return Analisi1Button
+        End Get
+    End Property
+    Friend ReadOnly Property GetToolStrip1 As System.Windows.Forms.ToolStrip
+        Get
+            Return ToolStrip1
+        End Get
+    End Property
+    Friend ReadOnly Property GetToolStripButton1 As System.Windows.Forms.ToolStripButton
+        Get
+            Return ToolStripButton1
+        End Get
+    End Property
+    Friend ReadOnly Property GetToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+        Get
+            Return ToolStripTextBox1
+        End Get
+    End Property
+    Friend ReadOnly Property GetVtestButton As System.Windows.Forms.Button
+        Get
+            Return VtestButton
+        End Get
+    End Property
+    Friend ReadOnly Property GetChiButton As System.Windows.Forms.Button
+        Get
+            Return ChiButton
+        End Get
+    End Property
+    Friend ReadOnly Property GetOverTreeButton As System.Windows.Forms.Button
+        Get
+            Return OverTreeButton
+        End Get
+    End Property
+    Friend ReadOnly Property GetFrame4Box As System.Windows.Forms.GroupBox
+        Get
+            Return Frame4Box
+        End Get
+    End Property
+    Friend ReadOnly Property GetFrame5Box As System.Windows.Forms.GroupBox
+        Get
+            Return Frame5Box
+        End Get
+    End Property
+    Friend ReadOnly Property GetSelIndiciBox As System.Windows.Forms.ComboBox
+        Get
+            Return SelIndiciBox
+        End Get
+    End Property
+    Friend ReadOnly Property GetSelCompareBox As System.Windows.Forms.ComboBox
+        Get
+            Return SelCompareBox
+        End Get
+    End Property
+    Friend ReadOnly Property GetExportDizioButton As System.Windows.Forms.Button
+        Get
+            Return ExportDizioButton
+        End Get
+    End Property
+    ' The analysis button of the categories panel, which HandleItemChecked enables and titles.
+    Friend ReadOnly Property GetCalculateButton As System.Windows.Forms.Button
+        Get
+            Return ExitButton
+        End Get
+    End Property
+    ' The index selector under the name ReportBuilder reaches it by (FormHost.MainForm.OptionsForm
+    ' .RadioButton1): its text picks 3.84 or 1.96 as here.
+    Friend ReadOnly Property RadioButton1 As System.Windows.Forms.ComboBox
+        Get
+            Return SelIndiciBox
+        End Get
+    End Property
+    ' The names the handlers use for controls InitializeComponent creates under other names.
+    ' The tools panel, in whose place ApplyLayout puts BottomPanel in display mode 2.
+    Friend ReadOnly Property OptionsPanel As System.Windows.Forms.Panel
+        Get
+            Return CenterPanel
+        End Get
+    End Property
+    ' The mode combo of the chart group: disabled with the axis, series and legend combos while the
+    ' list is rebuilt (as ScaleComboBox) and enabled with them once the results grid is built.
+    Friend ReadOnly Property ModeComboBox As System.Windows.Forms.ComboBox
+        Get
+            Return ChartTypeComboBox
+        End Get
+    End Property
+    Friend ReadOnly Property ScaleComboBox As System.Windows.Forms.ComboBox
+        Get
+            Return ChartTypeComboBox
+        End Get
+    End Property
+    ' The frame of the second dimension, shown with AxisGroup.
+    Friend ReadOnly Property ScaleGroup As System.Windows.Forms.GroupBox
+        Get
+            Return SeriesGroup
+        End Get
+    End Property
+    ' The extra analysis button: disabled while the list is rebuilt, enabled with the results when
+    ' DataTools.ExtraEnabled.
+    Friend ReadOnly Property DrawButton As System.Windows.Forms.Button
+        Get
+            Return ClusterButton
+        End Get
+    End Property
+    Friend ReadOnly Property ExtraOptionsButton As System.Windows.Forms.Button
+        Get
+            Return ClusterButton
+        End Get
+    End Property
+    ' The tree button of the tools panel: disabled while the list is rebuilt, enabled when
+    ' LoadReportData ends; OverTreeButton is its twin in the categories panel.
+    Friend ReadOnly Property FilterButton As System.Windows.Forms.Button
+        Get
+            Return CorTreeButton
+        End Get
+    End Property
+    Friend ReadOnly Property ReportButton As System.Windows.Forms.Button
+        Get
+            Return CorTreeButton
+        End Get
+    End Property
+    Friend ReadOnly Property DeleteFilterButton As System.Windows.Forms.Button
+        Get
+            Return OverTreeButton
+        End Get
+    End Property
+    ' The chart button of the bottom button row, enabled once a map is drawn (LoadAndPlot, BuildChart).
+    Friend ReadOnly Property ChartOptionsButton As System.Windows.Forms.Button
+        Get
+            Return butt_all
+        End Get
+    End Property
+    Friend ReadOnly Property ToolStripButton5 As System.Windows.Forms.Button
+        Get
+            Return butt_all
+        End Get
+    End Property
 
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get

@@ -60,15 +60,16 @@ Partial Friend NotInheritable Class AnalysisForm
     ''' <summary>
     ''' Evita che l'utente possa scrollare
     ''' </summary>
-    Private Sub SuppressMouseWheel(e As Object, [as] As System.Windows.Forms.MouseEventArgs)
+    Private Sub SuppressMouseWheel(e As Object, [as] As System.Windows.Forms.MouseEventArgs) Handles ThemeComboBox.MouseWheel, ChartTypeComboBox.MouseWheel, LegendComboBox.MouseWheel, AxisComboBox.MouseWheel, SeriesComboBox.MouseWheel, PaletteComboBox.MouseWheel, MarkerComboBox.MouseWheel, LineStyleComboBox.MouseWheel
 
-        DirectCast([as], HandledMouseEventArgs).Handled = True
+        ' Mono passes a plain MouseEventArgs, which has nothing to mark.
+        If TypeOf [as] Is HandledMouseEventArgs Then DirectCast([as], HandledMouseEventArgs).Handled = True
 
     End Sub
 
     '                                  CODE 10 - CREATE THE LISTBOX WITH ALL ACTIVE VARIABLES 
     '                                  ________________________________________________________
-    Private Sub RefreshResults(e As Object, [as] As EventArgs)
+    Private Sub RefreshResults(e As Object, [as] As EventArgs) Handles Me.Load
 
         If DataTools.AutoStart = False Or DataTools.DisplayMode = 2 Then Exit Sub
 

@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class AnalysisForm
             DataGrid.DataSource = dt_par
             DataGrid.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
             DataGrid.Columns(0).Frozen = True
-            RefreshView(Me, New EventArgs())
+            UpdateDisplay(Me, New EventArgs())
         End If
 
         DataGrid.Columns(0).Width = CInt(DataGrid.Width * 1.5 / 5)
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Next
         DataGrid.Refresh()
         DataGrid.Visible = True
-        RefreshView(Me, New EventArgs())
+        UpdateDisplay(Me, New EventArgs())
 
         If DataTools.LanguageCodes(1) = StringTable.GetString(-1927999265) Then
             DataTools.DropTable(StringTable.GetString(-1928001596))
@@ -302,6 +302,14 @@ Partial Friend NotInheritable Class AnalysisForm
         GetAnalisi1Button.Enabled = True
         ReportButton.Enabled = True
         Cursor.Current = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Stops the load after the warning its caller has just shown (too few columns, too many
+    ''' rows): _abortRequested tells LoadReportData and the handlers that called it to go no further.
+    ''' </summary>
+    Private Sub ConfirmAbort()
+        _abortRequested = True
     End Sub
 
 End Class

@@ -1,7 +1,7 @@
 Partial Friend NotInheritable Class AnalysisForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnRunClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRunClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
 
         DataTools.ShowFrequencyMatrix = True
 
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
     End Sub
 
-    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChartTypeComboBox.SelectedIndexChanged
 
         If ModeComboBox.Text = DataTools.Messages(1495) Then
             DataTools.IsBusy = False
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class AnalysisForm
         OnActionSelected(LegendComboBox, New System.EventArgs())
     End Sub
 
-    Private Sub OnActionSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnActionSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles LegendComboBox.SelectedIndexChanged
 
         DataTools.ShowFrequencyMatrix = True
         DataGrid.Visible = False
@@ -426,6 +426,15 @@ Partial Friend NotInheritable Class AnalysisForm
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         DataTools.CrossTabMode = 1
 
+    End Sub
+
+    ''' <summary>
+    ''' ErrorCode 75 is the alternate map that the chart menus of the other map windows set; the
+    ''' queries of this window's variant are not in the first commit, so the map is drawn as
+    ''' LoadAndPlot draws it.
+    ''' </summary>
+    Private Sub RunGroupedAnalysis()
+        LoadAndPlot()
     End Sub
 
     Private Sub ApplyTextChanges()

@@ -5,8 +5,6 @@ Imports Gigasoft.ProEssentials.Enums
 Partial Friend NotInheritable Class AnalysisForm
     Inherits Form
 
-    Friend WithEvents ChartOptionsButton As Button
-
     Public Sub LoadAndPlot()
         NotesTextBox.Visible = False
 
@@ -127,7 +125,7 @@ Partial Friend NotInheritable Class AnalysisForm
             DataTools.CurrentCommand = StringTable.GetString(-1927939075)
         End If
         Dim queryResult As String = String.Empty
-        DataTools.QueryText(DataTools.CurrentCommand, queryResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, queryResult)
         Dim languageId As String = Strings.Left(queryResult, 3)
         DataTools.CurrentCommand = StringTable.GetString(-1927939203)
         DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
@@ -291,6 +289,13 @@ Partial Friend NotInheritable Class AnalysisForm
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The notice LoadAndPlot shows once per window over a crowded map (more than 20 points). The
+    ''' first commit keeps none of its text, so nothing is shown.
+    ''' </summary>
+    Private Sub ShowExtraPrompt()
     End Sub
 
 End Class

@@ -1,3 +1,5 @@
+Imports cn = DataTools
+Imports dx = ChartConfigurator
 Imports Gigasoft.ProEssentials.Enums
 
 Partial Friend NotInheritable Class AnalysisForm

@@ -6,7 +6,7 @@ Imports DataTools
 Partial Friend NotInheritable Class AnalysisForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnDataGridCellClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnDataGridCellClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGrid.CellClick
         ' While _isBusy is True every click is ignored, including the synthetic one from
         ' ClearAndResetView.
         If _isBusy = True Then Exit Sub
@@ -36,28 +36,28 @@ Partial Friend NotInheritable Class AnalysisForm
                 LanguageCodes(12) = GetString(-1927992223)
                 Dim filterText As String = Str(DataGrid.Rows(e.RowIndex).Cells(1).Value)
                 ' FilterFlag is True unless the cell text contains either marker, and it decides
-                ' what goes into FilterArgs(2).
+                ' what goes into SelectedOptions(2).
                 FilterFlag = True
                 If filterText.Contains(GetString(-1927843413)) Then FilterFlag = False
                 If filterText.Contains(GetString(-1927843405)) Then FilterFlag = False
                 If FilterFlag = True Then
-                    FilterArgs(2) = UCase(Messages(785))
+                    SelectedOptions(2) = UCase(Messages(785))
                 Else
-                    FilterArgs(2) = UCase(GetSelIndiciBox.Text)     ' filtra l'item del comboText che è selezionato
+                    SelectedOptions(2) = UCase(GetSelIndiciBox.Text)     ' filtra l'item del comboText che è selezionato
                 End If
             End If
 
-            FilterColumnCount = 0       ' inizializza indice colonne GridFiltri
-            ReDim FilterValues(DataGrid.ColumnCount)   ' e array che contiene filtri colonne ObserView
+            SelectedCount = 0       ' inizializza indice colonne GridFiltri
+            ReDim ResultValues(DataGrid.ColumnCount)   ' e array che contiene filtri colonne ObserView
             ReDim ResultRows(DataGrid.ColumnCount)     ' e array che contiene nomi colonne ObserView
             ' Both arrays run from 0 to ColumnCount, but only 1 to ColumnCount-1 are filled.
-            ' FilterColumnCount ends at ColumnCount-1.
+            ' SelectedCount ends at ColumnCount-1.
             For _rowIndex = 1 To DataGrid.ColumnCount - 1
                 ResultRows(_rowIndex) = DataGrid.Columns(_rowIndex).Name   ' nomi colonne ObserView
-                FilterColumnCount += 1                                     ' + 1 in numero colonne GridFiltri
+                SelectedCount += 1                                     ' + 1 in numero colonne GridFiltri
             Next
             For _columnIndex = 1 To DataGrid.ColumnCount - 1
-                FilterValues(_columnIndex) = DataGrid.Rows(e.RowIndex).Cells(_columnIndex).Value      ' filtri su colonne ObserView
+                ResultValues(_columnIndex) = DataGrid.Rows(e.RowIndex).Cells(_columnIndex).Value      ' filtri su colonne ObserView
             Next
 
             ' ----  visualizza form di controllo / modifica filtri
@@ -65,12 +65,12 @@ Partial Friend NotInheritable Class AnalysisForm
             chartsForm.ShowDialog()
 
             ' This runs after the modal dialog closes, so the dialog sees the filled arrays. It
-            ' clears 1 to FilterColumnCount, the same range filled above.
-            For _rowIndex = 1 To FilterColumnCount    ' elimina filtri su colonne
+            ' clears 1 to SelectedCount, the same range filled above.
+            For _rowIndex = 1 To SelectedCount    ' elimina filtri su colonne
                 ResultRows(_rowIndex) = String.Empty
-                FilterValues(_rowIndex) = String.Empty
+                ResultValues(_rowIndex) = String.Empty
             Next
-            FilterColumnCount = 0
+            SelectedCount = 0
         Else
 
             ' cursore su cella di colonna 1 in poi di GridFiltri
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class AnalysisForm
         End If
     End Sub
 
-    Private Sub SaveGridToFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveGridToFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         If NotesTextBox.Visible = True Then
             _dialogResult = MsgBox(Messages(1206), MsgBoxStyle.Question + MsgBoxStyle.YesNo)      ' salva traduzione ?
             If _dialogResult = vbYes Then
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class AnalysisForm
         End If
     End Sub
 
-    Private Sub OnExportMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub OnExportMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked
         Dim clickedText As String = e.ClickedItem.ToString()
         ItemContextMenu.Hide()
 
@@ -144,32 +144,33 @@ Partial Friend NotInheritable Class AnalysisForm
         Dim textType As String
         Select Case clickedText
             Case Messages(1735)            ' (csv) esporta in Excel
-                ExportGridToCsv(grid, csvType)
+                dum(grid, csvType)
             Case Messages(1734)            ' (txt) esporta in txt
                 textType = GetString(-1927943838)
-                ExportGridToText(grid, textType)
+                dul(grid, textType)
         End Select
     End Sub
 
     ''' <summary>
     ''' Attach this only to MouseWheel, where WinForms passes HandledMouseEventArgs. Setting Handled
-    ''' stops the combo from changing its selection; with other event args the cast throws.
+    ''' stops the combo from changing its selection.
     ''' </summary>
-    Private Sub MarkMouseEventHandled(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MarkMouseEventHandled(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridComboBox.MouseWheel, SelIndiciBox.MouseWheel, SelCompareBox.MouseWheel
         ' questo serve per inattivare mouse-wheel su ComboBox
-        DirectCast(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+        ' Mono passes a plain MouseEventArgs, which has nothing to mark.
+        If TypeOf e Is System.Windows.Forms.HandledMouseEventArgs Then DirectCast(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 
     '/*-------------------------------------- GRIGLIA FILTRI ------------------------------------------------------*/
 
-    Private Sub ClearAndResetView(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearAndResetView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridComboBox.SelectedIndexChanged
         ' Returns while another handler has HandlersEnabled set False.
         If HandlersEnabled = False Then Exit Sub
 
         '       relativo comboNet
         '--------------------------------
-        ComboIndexes(1) = 0               ' indice comboNet
-        SamplingMode = 0
+        ComboboxStates(1) = 0               ' indice comboNet
+        AnalysisStage = 0
         FileExtensions(1) = String.Empty
         FileExtensions(2) = String.Empty
         '----------------------------------------
@@ -311,16 +312,16 @@ Partial Friend NotInheritable Class AnalysisForm
 
     End Sub
 
-    Private Sub OnCellMouseDownNoop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub OnCellMouseDownNoop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGrid.CellMouseDown
     End Sub
 
     Private Sub HandleDetailRequest()   ' gestisce AUTOCAMP. PER DL ( ha priorità sull'autocampionamento per paragrafo di ca18)
 
         ' Mode 1 with FileExtensions(1) set switches to mode 3 and reloads. With it empty, nothing
         ' happens.
-        If SamplingMode = 1 Then                          ' scelta fra PAROLE e DL
+        If AnalysisStage = 1 Then                          ' scelta fra PAROLE e DL
             If FileExtensions(1) = String.Empty Then Exit Sub
-            SamplingMode = 3
+            AnalysisStage = 3
             PreviewPictureBox.Visible = False
             Progress = 57
             LoadReportData()
@@ -329,7 +330,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Else
             ' LanguageCodes(12) holds this value only while the modal dialog is open.
             LanguageCodes(12) = GetString(-1927992223)
-            FilterArgs(1) = StatusLabel.Text
+            SelectedOptions(1) = StatusLabel.Text
             FormHost.Forms.DialogAutoSample.ShowDialog()
             LanguageCodes(12) = String.Empty
         End If
@@ -337,7 +338,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
     End Sub
 
-    Private Sub OnViewMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub OnViewMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenu1.ItemClicked
         GetContextMenu1.Hide()
         Dim menuText As String = GetContextMenu1.Items.Item(0).Text   ' testo associato al menù contestuale in griglia topWords
 
@@ -360,7 +361,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Select Case clickedText
             Case GetString(-1927998578) & Messages(744) & GetString(-1927847559)
                 GetContextMenu1.Items(1).Text = GetString(-1927998578) & Messages(953) & GetString(-1927847559)
-                AlternateView = False
+                dth = False
                 Call UpdateDisplay(Me, New EventArgs)
 
             Case GetString(-1927998578) & Messages(953) & GetString(-1927847559)
@@ -369,7 +370,7 @@ Partial Friend NotInheritable Class AnalysisForm
                     MsgBox(GetString(-1927942188) & Messages(1743) & GetString(-1927942172))
                 Else
                     GetContextMenu1.Items(1).Text = GetString(-1927998578) & Messages(744) & GetString(-1927847559)
-                    AlternateView = True
+                    dth = True
                     Call UpdateDisplay(Me, New EventArgs)
                 End If
 
@@ -448,20 +449,38 @@ Partial Friend NotInheritable Class AnalysisForm
                 If _isBusy = True Then
                     csvType = GetString(-1927942937)
                 End If
-                Call ExportGridToCsv(grid, csvType)
+                Call dum(grid, csvType)
             Case Messages(1734)                      ' "Esporta in txt"
                 textType = GetString(-1927943838)
-                Call ExportGridToText(grid, textType)
+                Call dul(grid, textType)
         End Select
 
     End Sub
 
-    Private Sub DisableGridItems(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ''' <summary>
+    ''' Draws the grid again in the view the grid menu chose: with DataTools.dth (the alternate view)
+    ''' the cells are coloured by z-score, without it they take the grid's own colour again.
+    ''' </summary>
+    Private Sub UpdateDisplay(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If DataGrid.Rows.Count < 2 Or DataGrid.Columns.Count < 2 Then Exit Sub
+        If dth Then
+            ColorGridByZScore(DataGrid)
+        Else
+            For Each row As DataGridViewRow In DataGrid.Rows
+                For _columnIndex = 1 To DataGrid.Columns.Count - 1
+                    row.Cells(_columnIndex).Style.BackColor = Color.Empty
+                Next
+            Next
+        End If
+        DataGrid.Refresh()
+    End Sub
+
+    Private Sub DisableGridItems(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelIndiciBox.SelectedIndexChanged
         If HandlersEnabled = False Then Exit Sub
 
         FileExtensions(1) = String.Empty
         FileExtensions(2) = String.Empty
-        SamplingMode = 0
+        AnalysisStage = 0
 
         '------------------------------
         For Each item As Object In GetSListView1.Items
@@ -475,7 +494,7 @@ Partial Friend NotInheritable Class AnalysisForm
         ExitButton.Enabled = False
     End Sub
 
-    Private Sub ExportSummaryFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportSummaryFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportDizioButton.Click
         Dim tableName As String = GetString(-1927998909)
         Dim found As Short = 0
         If TableExists(tableName) Then found = 1

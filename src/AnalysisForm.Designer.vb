@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class AnalysisForm
     Public WithEvents HelpToolTip As System.Windows.Forms.ToolTip
     Public WithEvents PrimaryButton As System.Windows.Forms.Button
     Public WithEvents SecondaryButton As System.Windows.Forms.Button
-    Public WithEvents ExportButton As System.Windows.Forms.Button
+    Public WithEvents butt_all As System.Windows.Forms.Button
     Friend WithEvents ChartControl As Gigasoft.ProEssentials.Pego
     Friend WithEvents ChartControl3D As Gigasoft.ProEssentials.Pe3do
     Friend WithEvents SecondChartControl As Gigasoft.ProEssentials.Pesgo

@@ -30,8 +30,8 @@ Partial Friend NotInheritable Class AnalysisForm
             ' When disposing is False the call comes from the finalizer, so managed components
             ' must not be touched. components stays Nothing when the form holds no component that
             ' needs a container.
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
+            If disposing AndAlso _components IsNot Nothing Then
+                _components.Dispose()
             End If
         Finally
             ' Calling this in Finally lets the base form release its window handle even when a
@@ -41,80 +41,16 @@ Partial Friend NotInheritable Class AnalysisForm
     End Sub
 
     'Richiesto da Progettazione Windows Form
-    Private components As System.ComponentModel.IContainer
+    Private _components As System.ComponentModel.IContainer
 
     ''' <summary>
     ''' When a WithEvents field is assigned, its Handles methods are attached to that control.
     ''' Setting the field to another control or to Nothing moves those handlers or detaches them.
     ''' </summary>
-    Friend WithEvents LabLista As System.Windows.Forms.GroupBox
-    Friend WithEvents RifCorpus As System.Windows.Forms.TextBox
-    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents TastoUscita As System.Windows.Forms.Button
-    Friend WithEvents TastoHelp As System.Windows.Forms.Button
-    Friend WithEvents TastoEsporta As System.Windows.Forms.Button
-    Friend WithEvents Pego1 As Gigasoft.ProEssentials.Pego
-    Friend WithEvents Pe3do1 As Gigasoft.ProEssentials.Pe3do
-    Friend WithEvents Pesgo1 As Gigasoft.ProEssentials.Pesgo
-    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents SalvaConNomePrint As System.Windows.Forms.PrintDialog
-    Friend WithEvents SalvaConNomeColor As System.Windows.Forms.ColorDialog
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    Friend WithEvents TDisegna As System.Windows.Forms.ComboBox
-    Friend WithEvents SalvaConNomeOpen As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents SalvaConNomeSave As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents SalvaConNomeFont As System.Windows.Forms.FontDialog
-    Friend WithEvents TabellaAnaco As System.Windows.Forms.RichTextBox
-    Friend WithEvents SelGraf As System.Windows.Forms.ComboBox
-    Friend WithEvents FrameGrafici As System.Windows.Forms.GroupBox
-    Friend WithEvents ComboPrimo As System.Windows.Forms.ComboBox
-    Friend WithEvents FrameX As System.Windows.Forms.GroupBox
-    Friend WithEvents ComboSecondo As System.Windows.Forms.ComboBox
-    Friend WithEvents FrameY As System.Windows.Forms.GroupBox
-    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
-    Friend WithEvents PanelOutput As System.Windows.Forms.Panel
-    Friend WithEvents PanelTools As System.Windows.Forms.Panel
-    Friend WithEvents PanelPuls As System.Windows.Forms.Panel
-    Friend WithEvents ListaVariabili As System.Windows.Forms.ComboBox
-    Friend WithEvents ConfermaAnalisi As System.Windows.Forms.Button
-    Friend WithEvents FrameVTest As System.Windows.Forms.GroupBox
-    Friend WithEvents ComboFattore As System.Windows.Forms.ComboBox
-    Friend WithEvents TastoEntrambe As System.Windows.Forms.ComboBox
-    Friend WithEvents FrameFattore As System.Windows.Forms.ComboBox
-    Friend WithEvents TastoSalva As System.Windows.Forms.Button
-    Friend WithEvents GrAutovalori As System.Windows.Forms.Button
-    Friend WithEvents Marca As System.Windows.Forms.PictureBox
-    Friend WithEvents LabVarScelta As System.Windows.Forms.Label
-    Friend WithEvents ListView1 As System.Windows.Forms.ListView
-    Friend WithEvents ContextMenu3 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SPanel As System.Windows.Forms.Panel
-    Friend WithEvents SFrame1 As System.Windows.Forms.GroupBox
-    Friend WithEvents SListaVariabili As System.Windows.Forms.ComboBox
-    Friend WithEvents BotAnalisi As System.Windows.Forms.Button
-    Friend WithEvents ExportDizio As System.Windows.Forms.Button
-    Friend WithEvents Frame4 As System.Windows.Forms.GroupBox
-    Friend WithEvents SelCompare As System.Windows.Forms.ComboBox
-    Friend WithEvents Frame5 As System.Windows.Forms.GroupBox
-    Friend WithEvents SelIndici As System.Windows.Forms.ComboBox
     Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ShowValuesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExportTableInxlsFormatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExportTableIncsvFormatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ClickRowsAndCellsForFurtherOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents btnCluster As System.Windows.Forms.Button
-    Friend WithEvents OverTree As System.Windows.Forms.Button
-    Friend WithEvents CorTree As System.Windows.Forms.Button
-    Friend WithEvents HeatMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents btnVtest As System.Windows.Forms.Button
-    Friend WithEvents btnCHI As System.Windows.Forms.Button
-    Friend WithEvents btnAnalisi1 As System.Windows.Forms.Button
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents ReduceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents EnlargeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
 

@@ -10,7 +10,7 @@ Friend Class CellGrid
         Dim Sima1 As Integer
         ' Type 515 gets ImportCode extra cells, any other type one numbered cell per word; slot 0
         ' stays empty.
-        Dim Singleton As Boolean = (AnalysisType <> 515)
+        Dim Singleton As Boolean = (OperationMode <> 515)
         If Singleton Then
             ReDim MatriceParallela(2 * NUMPAROLESPECIFICHE)
         Else

@@ -6,7 +6,7 @@ Partial Module ChartConfigurator
    ''' Returns Nothing. Results go back through the ByRef arguments: itemCount, positions,
    ''' categories, countMatrix and maxCount.
    ''' </summary>
-   Public Function ExportTransitionTables(ByRef reduced As Boolean, ByRef labels() As String, ByRef itemNames() As String, ByRef positions() As Single, ByRef categories() As Single, ByRef categoryCount As Short,
+   Public Function DrawMultiDendrograms(ByRef reduced As Boolean, ByRef labels() As String, ByRef itemNames() As String, ByRef positions() As Single, ByRef categories() As Single, ByRef categoryCount As Short,
                         ByRef itemCount As Integer, ByRef matrix(,) As Double, ByRef maxCount As Integer, ByRef countMatrix(,) As Integer, ByRef auxiliary() As Integer, ByRef auxiliaryCube(,,) As Integer) As Object
 
       Dim total As Double = 0.0

@@ -25,9 +25,9 @@ Partial Friend NotInheritable Class ChartForm
             If DataTools.IsBusy Then
                 ' Val turns non-numeric text into 0, and Trim removes the leading space Str puts
                 ' before non-negative numbers. For example, "12abc" becomes "12".
-                DataTools.CurrentCommand = StringTable.GetString(-1928017882) & Trim(Str(Val(TextBox3.Text))) & StringTable.GetString(-1928017420) & Trim(Str(Val(TextBox4.Text))) & StringTable.GetString(-1928017517) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928017478) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928016280)
+                DataTools.CurrentCommand = StringTable.GetString(-1928017882) & Trim(Str(Val(TopLevelComboBox.Text))) & StringTable.GetString(-1928017420) & Trim(Str(Val(LowLevelComboBox.Text))) & StringTable.GetString(-1928017517) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928017478) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928016280)
             Else
-                DataTools.CurrentCommand = StringTable.GetString(-1928016340) & Trim(Str(Val(TextBox3.Text))) & StringTable.GetString(-1928015875) & Trim(Str(Val(TextBox4.Text))) & StringTable.GetString(-1928017517) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928015961) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928016280)
+                DataTools.CurrentCommand = StringTable.GetString(-1928016340) & Trim(Str(Val(TopLevelComboBox.Text))) & StringTable.GetString(-1928015875) & Trim(Str(Val(LowLevelComboBox.Text))) & StringTable.GetString(-1928017517) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928015961) & Trim(Str(DataTools.TableNumber)) & StringTable.GetString(-1928016280)
             End If
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -83,9 +83,9 @@ Partial Friend NotInheritable Class ChartForm
             Next
         Else
             If DataTools.IsBusy Then
-                DataTools.CurrentCommand = StringTable.GetString(-1928016558) & Trim(Str(Val(TextBox3.Text))) & StringTable.GetString(-1928017420) & Trim(Str(Val(TextBox4.Text))) & StringTable.GetString(-1928016619)
+                DataTools.CurrentCommand = StringTable.GetString(-1928016558) & Trim(Str(Val(TopLevelComboBox.Text))) & StringTable.GetString(-1928017420) & Trim(Str(Val(LowLevelComboBox.Text))) & StringTable.GetString(-1928016619)
             Else
-                DataTools.CurrentCommand = StringTable.GetString(-1928023512) & Trim(Str(Val(TextBox3.Text))) & StringTable.GetString(-1928015875) & Trim(Str(Val(TextBox4.Text))) & StringTable.GetString(-1928023058)
+                DataTools.CurrentCommand = StringTable.GetString(-1928023512) & Trim(Str(Val(TopLevelComboBox.Text))) & StringTable.GetString(-1928015875) & Trim(Str(Val(LowLevelComboBox.Text))) & StringTable.GetString(-1928023058)
             End If
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class ChartForm
 
         With PesgoViewer.PeString
             ' CDbl, unlike the Val used for the query, throws on text that is not a number.
-            .SubTitle = StringTable.GetString(-1927848409) + Str(CDbl(TextBox3.Text)) + StringTable.GetString(-1927848393) + Str(CDbl(TextBox4.Text)) + StringTable.GetString(-1927846139)
+            .SubTitle = StringTable.GetString(-1927848409) + Str(CDbl(TopLevelComboBox.Text)) + StringTable.GetString(-1927848393) + Str(CDbl(LowLevelComboBox.Text)) + StringTable.GetString(-1927846139)
         End With
 
         With PesgoViewer.PeFont
@@ -420,18 +420,18 @@ Partial Friend NotInheritable Class ChartForm
         PictureBox4.Visible = False
 
         ' Grandezza prima colonna
-        DataGrid1.Columns(0).Width = CInt(DataGrid1.Width * 30 / 100)
+        DataGridView01.Columns(0).Width = CInt(DataGridView01.Width * 30 / 100)
 
-        For _currentIndex = 1 To DataGrid1.ColumnCount - 1
-            DataGrid1.Columns(_currentIndex).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        For _currentIndex = 1 To DataGridView01.ColumnCount - 1
+            DataGridView01.Columns(_currentIndex).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         Next
 
         ' imposto tutte lettere maiuscole colonna tipologia riga
-        For _currentIndex = 0 To DataGrid1.Rows.Count - 1
+        For _currentIndex = 0 To DataGridView01.Rows.Count - 1
             ' Each row's first cell must hold a value, because ToString is called on it directly.
-            DataGrid1.Rows(_currentIndex).Cells(0).Value = DataGrid1.Rows(_currentIndex).Cells(0).Value.ToString.ToUpper
+            DataGridView01.Rows(_currentIndex).Cells(0).Value = DataGridView01.Rows(_currentIndex).Cells(0).Value.ToString.ToUpper
         Next
-        DataGrid1.Refresh()
+        DataGridView01.Refresh()
 
         Label_Totali.Visible = True
         Label_Totali.Refresh()
@@ -464,11 +464,11 @@ Partial Friend NotInheritable Class ChartForm
             PictureBox4.Refresh()
         End If
 
-        PeCartesiano.Visible = True
+        PesgoViewer.Visible = True
         PictureBox2.Visible = True
         PictureBox5.Visible = True
 
-        PeCartesiano.Refresh()
+        PesgoViewer.Refresh()
         PictureBox2.Refresh()
         PictureBox5.Refresh()
 

@@ -251,39 +251,39 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.Flags(13) = 3
                 End If
 
-                ResetResults()
+                GenerateReport()
 
                 ViewPanel.Enabled = False : PegoViewer.Visible = False
-                T_R_FIN.Visible = False : PesgoViewer.Visible = False : Pe3doViewer.Visible = False
+                PepsoViewer.Visible = False : PesgoViewer.Visible = False : Pe3doViewer.Visible = False
 
                 RefreshDisplay()
-                ' EventsEnabled stays False while CH_TES is refilled and CS_NAM is checked, and it
+                ' EventsEnabled stays False while ClassificationComboBox is refilled and TopValuesRadio is checked, and it
                 ' is set back to True only afterwards.
                 DataTools.EventsEnabled = False
-                CH_TES.Items.Clear()
+                ClassificationComboBox.Items.Clear()
 
-                CH_TES.Items.Add(DataTools.Messages(266))
-                CH_TES.Items.Add(DataTools.Messages(1223))
-                CH_TES.Items.Add(DataTools.Messages(672))
-                CH_TES.Items.Add(DataTools.Messages(1248))
+                ClassificationComboBox.Items.Add(DataTools.Messages(266))
+                ClassificationComboBox.Items.Add(DataTools.Messages(1223))
+                ClassificationComboBox.Items.Add(DataTools.Messages(672))
+                ClassificationComboBox.Items.Add(DataTools.Messages(1248))
 
                 CIT = StringTable.Lookup(-1928048966) : DataTools.DropTableIfExists(CIT)
 
                 If Not DataTools.UseLegacyConfig Then
 
                     DataTools.CurrentCommand = StringTable.Lookup(-1928037924) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalarCount(DataTools.CurrentCommand, DataTools.ScalarResult) : KRT = DataTools.ScalarResult
-                    If KRT <= 3000 And Not DataTools.LanguageCodes(1) = StringTable.Lookup(-1928049069) Then CH_TES.Items.Add(DataTools.Messages(308))
+                    If KRT <= 3000 And Not DataTools.LanguageCodes(1) = StringTable.Lookup(-1928049069) Then ClassificationComboBox.Items.Add(DataTools.Messages(308))
 
                 Else
 
                     DataTools.CurrentCommand = StringTable.Lookup(-1928049054) : DataTools.CountResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.CountResult)
-                    If DataTools.CountResult <= 3000 Then CH_TES.Items.Add(DataTools.Messages(1360))
+                    If DataTools.CountResult <= 3000 Then ClassificationComboBox.Items.Add(DataTools.Messages(1360))
 
                 End If
 
-                CH_TES.Text = (DataTools.Messages(266))
-                OUT_FS.ForeColor = Color.White : CS_NAM.ForeColor = Color.Yellow
-                CS_NAM.Checked = True
+                ClassificationComboBox.Text = (DataTools.Messages(266))
+                ClusterRadio.ForeColor = Color.White : TopValuesRadio.ForeColor = Color.Yellow
+                TopValuesRadio.Checked = True
 
                 DataTools.EventsEnabled = True
 

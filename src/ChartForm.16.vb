@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class ChartForm
         ComboBox05.Enabled = True
         Leggimi.Visible = False
         PegoViewer.Visible = False
-        RaggruppaUCI.Visible = False
+        PepsoViewer.Visible = False
         PesgoViewer.Visible = True
         Pe3doViewer.Visible = False
 
@@ -56,16 +56,16 @@ Partial Friend NotInheritable Class ChartForm
 
         ' Val returns 0 for text that is not a number, so such input fails this range check. Valid
         ' axes run from 1 to the total rows.
-        If Val(Trim(AscissaX.Text)) < 1 Or Val(Trim(AscissaX.Text)) > TotRighe Then
+        If Val(Trim(TopLevelComboBox.Text)) < 1 Or Val(Trim(TopLevelComboBox.Text)) > TotRighe Then
             MsgBox(DataTools.Messages(835), MsgBoxStyle.OkOnly)
-            AscissaX.Focus()
+            TopLevelComboBox.Focus()
             ' File number 2 is closed on every early exit.
             FileClose(2)
             Exit Sub
         End If
-        If Val(Trim(AscissaY.Text)) < 1 Or Val(Trim(AscissaY.Text)) > TotRighe Then
+        If Val(Trim(LowLevelComboBox.Text)) < 1 Or Val(Trim(LowLevelComboBox.Text)) > TotRighe Then
             MsgBox(DataTools.Messages(919), MsgBoxStyle.OkOnly)
-            AscissaY.Focus()
+            LowLevelComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
@@ -81,13 +81,13 @@ Partial Friend NotInheritable Class ChartForm
 
         If DataTools.IsBusy Then
             If Contatore <> 1 Then
-                If ComboTipoTest.Text = DataTools.Messages(1223) Then
+                If ClassificationComboBox.Text = DataTools.Messages(1223) Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928036099)
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1928036231)
                 End If
             Else
-                If ComboTipoTest.Text = DataTools.Messages(1223) Then
+                If ClassificationComboBox.Text = DataTools.Messages(1223) Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928035843)
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1928035843)
@@ -95,13 +95,13 @@ Partial Friend NotInheritable Class ChartForm
             End If
         Else
             If Contatore <> 1 Then
-                If ComboTipoTest.Text = DataTools.Messages(1223) Then
+                If ClassificationComboBox.Text = DataTools.Messages(1223) Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928036034)
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1928034743)
                 End If
             Else
-                If ComboTipoTest.Text = DataTools.Messages(1223) Then
+                If ClassificationComboBox.Text = DataTools.Messages(1223) Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928034340)
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1928034340)
@@ -135,8 +135,8 @@ Partial Friend NotInheritable Class ChartForm
         '
         For Me._currentIndex = 0 To tBanane.Rows.Count - 1
             '
-            iRow = CInt(1 + Val(Trim(AscissaX.Text)))
-            co = CInt(1 + Val(Trim(AscissaY.Text)))
+            iRow = CInt(1 + Val(Trim(TopLevelComboBox.Text)))
+            co = CInt(1 + Val(Trim(LowLevelComboBox.Text)))
             '
             ArrayX(_currentIndex + 1) = CDbl(tBanane.Rows(_currentIndex).Item(iRow))
             ArrayY(_currentIndex + 1) = CDbl(tBanane.Rows(_currentIndex).Item(co))
@@ -308,10 +308,10 @@ Partial Friend NotInheritable Class ChartForm
         Leggimi.Visible = False
         Pe3doViewer.Visible = False
         PegoViewer.Visible = False
-        RaggruppaUCI.Visible = False
+        PepsoViewer.Visible = False
         PesgoViewer.Visible = True
         '
-        PesgoViewer.PeString.MainTitle = ComboTipoTest.Text
+        PesgoViewer.PeString.MainTitle = ClassificationComboBox.Text
         PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927861869) & DataTools.Messages(218) & StringTable.GetString(-1927847559)
         '
         PesgoViewer.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
@@ -320,10 +320,10 @@ Partial Friend NotInheritable Class ChartForm
 
         ' This replaces the subtitle set above with one that names both axes and their column
         ' labels.
-        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AscissaX.Text)) & StringTable.GetString(-1927855088) & _
-            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(CDbl(AscissaX.Text)))) & _
-            StringTable.GetString(-1927855064) & Str(CDbl(AscissaY.Text)) & StringTable.GetString(-1927855088) & _
-            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(CDbl(AscissaY.Text)))) & _
+        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(TopLevelComboBox.Text)) & StringTable.GetString(-1927855088) & _
+            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(CDbl(TopLevelComboBox.Text)))) & _
+            StringTable.GetString(-1927855064) & Str(CDbl(LowLevelComboBox.Text)) & StringTable.GetString(-1927855088) & _
+            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(CDbl(LowLevelComboBox.Text)))) & _
             StringTable.GetString(-1927854651)
         '
         u = 0
@@ -356,7 +356,7 @@ Partial Friend NotInheritable Class ChartForm
         PesgoViewer.PeFont.FontSize = CType(1, Gigasoft.ProEssentials.Enums.FontSize)
         PesgoViewer.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
         '
-        tito = Trim(AscissaX.Text) & StringTable.GetString(-1927855096) & Trim(AscissaY.Text)
+        tito = Trim(TopLevelComboBox.Text) & StringTable.GetString(-1927855096) & Trim(LowLevelComboBox.Text)
         '
         PesgoViewer.PeUserInterface.Cursor.PromptTracking = False
         '
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class ChartForm
         '
         PesgoViewer.PeUserInterface.Menu.CustomMenuText(0) = sc
         '
-        If ComboTipoTest.Text <> DataTools.Messages(1247) Then
+        If ClassificationComboBox.Text <> DataTools.Messages(1247) Then
             sc = StringTable.GetString(-1927859945) & DataTools.Messages(953) & StringTable.GetString(-1927854615) & DataTools.Messages(744)
             PesgoViewer.PeUserInterface.Menu.CustomMenuText(1) = sc
             Line = DataTools.Messages(1444) & StringTable.GetString(-1927854615) & DataTools.Messages(953) & StringTable.GetString(-1927854615) & DataTools.Messages(744)
@@ -384,8 +384,8 @@ Partial Friend NotInheritable Class ChartForm
         ' Custom menu items 1 and 2 get state 1 when the X axis is not below the Y axis, when the
         ' Y axis is the last one, or when there are 49 or more data rows, since NumeroRighe
         ' already includes the extra one.
-        If Val(Trim(AscissaX.Text)) >= Val(Trim(AscissaY.Text)) Or _
-            CDbl(AscissaY.Text) = DataTools.TotalRows Or _
+        If Val(Trim(TopLevelComboBox.Text)) >= Val(Trim(LowLevelComboBox.Text)) Or _
+            CDbl(LowLevelComboBox.Text) = DataTools.TotalRows Or _
             NumeroRighe >= 50 Then
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, Gigasoft.ProEssentials.Enums.CustomMenu)
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, Gigasoft.ProEssentials.Enums.CustomMenu)
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Pe3doViewer.Visible = False
         '
-        If ComboTipoTest.Text = DataTools.Messages(1223) And NumeroRighe > 20 Then
+        If ClassificationComboBox.Text = DataTools.Messages(1223) And NumeroRighe > 20 Then
             If Not _isInitialized Then
                 _isInitialized = True
                 SalvaGraficoWeb_UC()

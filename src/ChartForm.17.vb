@@ -24,17 +24,17 @@ Partial Friend NotInheritable Class ChartForm
         ' Rejects text below 1, above SegmentCount, or not an integer. For example, empty text
         ' gives Val 0 and "2.5" fails TryParse. Because Or does not short-circuit, all three tests
         ' always run.
-        If Val(Trim(EX_text_box_A2.Text)) < 1 Or Val(Trim(EX_text_box_A2.Text)) > vpf Or Not Integer.TryParse(Trim(EX_text_box_A2.Text), Nothing) Then
+        If Val(Trim(TopLevelComboBox.Text)) < 1 Or Val(Trim(TopLevelComboBox.Text)) > vpf Or Not Integer.TryParse(Trim(TopLevelComboBox.Text), Nothing) Then
             MsgBox(DataTools.Messages(835), MsgBoxStyle.OkOnly)
-            EX_text_box_A2.Focus()
+            TopLevelComboBox.Focus()
             ' File number 2 is closed on this early exit, as it is in the check below.
             FileClose(2)
             Exit Sub
         End If
 
-        If Val(Trim(EX_text_box_B2.Text)) < 1 Or Val(Trim(EX_text_box_B2.Text)) > vpf Or Not Integer.TryParse(Trim(EX_text_box_B2.Text), Nothing) Then
+        If Val(Trim(LowLevelComboBox.Text)) < 1 Or Val(Trim(LowLevelComboBox.Text)) > vpf Or Not Integer.TryParse(Trim(LowLevelComboBox.Text), Nothing) Then
             MsgBox(DataTools.Messages(919), MsgBoxStyle.OkOnly)
-            EX_text_box_B2.Focus()
+            LowLevelComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
@@ -58,11 +58,11 @@ Partial Friend NotInheritable Class ChartForm
 
         ' The two segment numbers are spliced into the command text. They are safe to splice only
         ' because both passed the integer range checks above.
-        Dim tm_months() As String = {StringTable.GetString(-1928032675), Trim(EX_text_box_A2.Text), StringTable.GetString(-1928032332), Trim(EX_text_box_B2.Text), StringTable.GetString(-1928032432)}
+        Dim tm_months() As String = {StringTable.GetString(-1928032675), Trim(TopLevelComboBox.Text), StringTable.GetString(-1928032332), Trim(LowLevelComboBox.Text), StringTable.GetString(-1928032432)}
         DataTools.CurrentCommand = String.Concat(tm_months)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        If Contesto_One_TH.Text = DataTools.Messages(1248) Then
+        If ClassificationComboBox.Text = DataTools.Messages(1248) Then
             If DataTools.IsBusy Then
                 If qtG = 1 Then
                     DataTools.CurrentCommand = StringTable.GetString(-1927854607)
@@ -104,38 +104,38 @@ Partial Friend NotInheritable Class ChartForm
         ' for the second step, on the qtG flag and the context text.
         If DataTools.IsBusy Then
             If id1 <> 1 Then
-                tm_months = {StringTable.GetString(-1927848711), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927848867), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), String.Empty}
+                tm_months = {StringTable.GetString(-1927848711), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927848867), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), String.Empty}
                 DataTools.CurrentCommand = String.Concat(tm_months)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
-                tm_months = {StringTable.GetString(-1927848566), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927848621)}
+                tm_months = {StringTable.GetString(-1927848566), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927848621)}
                 DataTools.CurrentCommand = String.Concat(tm_months)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                If qtG = 1 And Contesto_One_TH.Text = DataTools.Messages(1248) Then
-                    tm_months = {StringTable.GetString(-1927859600), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855479), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927859678), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927859219), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), String.Empty}
+                If qtG = 1 And ClassificationComboBox.Text = DataTools.Messages(1248) Then
+                    tm_months = {StringTable.GetString(-1927859600), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855479), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927859678), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927859219), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), String.Empty}
                     DataTools.CurrentCommand = String.Concat(tm_months)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                ElseIf Contesto_One_TH.Text = DataTools.Messages(1248) Then
-                    tm_months = {StringTable.GetString(-1927855394), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855479), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927855457), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927855525), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927848892), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927852395)}
+                ElseIf ClassificationComboBox.Text = DataTools.Messages(1248) Then
+                    tm_months = {StringTable.GetString(-1927855394), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855479), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927855457), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927855525), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927848892), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927852395)}
                     DataTools.CurrentCommand = String.Concat(tm_months)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 End If
             End If
         Else
             If id1 <> 1 Then
-                tm_months = {StringTable.GetString(-1927855141), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927855291), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), String.Empty}
+                tm_months = {StringTable.GetString(-1927855141), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927855291), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), String.Empty}
                 DataTools.CurrentCommand = String.Concat(tm_months)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
-                tm_months = {StringTable.GetString(-1927855879), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927856053)}
+                tm_months = {StringTable.GetString(-1927855879), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927856053)}
                 DataTools.CurrentCommand = String.Concat(tm_months)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                If qtG = 1 And Contesto_One_TH.Text = DataTools.Messages(1248) Then
-                    tm_months = {StringTable.GetString(-1927859600), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855479), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927860049), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927860109), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), String.Empty}
+                If qtG = 1 And ClassificationComboBox.Text = DataTools.Messages(1248) Then
+                    tm_months = {StringTable.GetString(-1927859600), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855479), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927860049), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927860109), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), String.Empty}
                     DataTools.CurrentCommand = String.Concat(tm_months)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                ElseIf Contesto_One_TH.Text = DataTools.Messages(1248) Then
-                    tm_months = {StringTable.GetString(-1927855394), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855479), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927852247), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927853029), Trim(EX_text_box_A2.Text), StringTable.GetString(-1927855199), Trim(EX_text_box_B2.Text), StringTable.GetString(-1927852549)}
+                ElseIf ClassificationComboBox.Text = DataTools.Messages(1248) Then
+                    tm_months = {StringTable.GetString(-1927855394), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855479), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927852247), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927853029), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927852549)}
                     DataTools.CurrentCommand = String.Concat(tm_months)
                 End If
             End If
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim bu(300) As Double
         PegoViewer.Visible = False
         Pe3doViewer.Visible = False
-        PE_Segment.Visible = False
+        PepsoViewer.Visible = False
         PesgoViewer.Visible = False
 
         DataTools.ClearTable(StringTable.GetString(-1928032387))
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class ChartForm
         nr = 0
         ' The cluster number is passed as 1-based text, while subsets are indexed from 0.
         For _currentIndex = 0 To DataTools.ClusterCount - 1
-            Dim v_tbl_norm() As String = {StringTable.GetString(-1928105427), Trim(EX_text_box_A2.Text), StringTable.GetString(-1928104978), Trim(EX_text_box_B2.Text), StringTable.GetString(-1928105081), CStr(_currentIndex + 1), StringTable.GetString(-1928105095), Trim(EX_text_box_A2.Text), StringTable.GetString(-1928104978), Trim(EX_text_box_B2.Text), StringTable.GetString(-1928105785)}
+            Dim v_tbl_norm() As String = {StringTable.GetString(-1928105427), Trim(TopLevelComboBox.Text), StringTable.GetString(-1928104978), Trim(LowLevelComboBox.Text), StringTable.GetString(-1928105081), CStr(_currentIndex + 1), StringTable.GetString(-1928105095), Trim(TopLevelComboBox.Text), StringTable.GetString(-1928104978), Trim(LowLevelComboBox.Text), StringTable.GetString(-1928105785)}
             DataTools.CurrentCommand = String.Concat(v_tbl_norm)
             Dim tbv2 As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
             Dim ctbv2 As Integer = tbv2.Rows.Count
@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class ChartForm
         PesgoViewer.PeGrid.Configure.AutoMinMaxPadding = 20
 
         Dim ctG As Integer
-        If Contesto_One_TH.Text = DataTools.Messages(1248) Then
+        If ClassificationComboBox.Text = DataTools.Messages(1248) Then
             DataTools.CurrentCommand = StringTable.GetString(-1928105763)
             Dim tG As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
             ctG = tG.Rows.Count
@@ -539,12 +539,12 @@ Partial Friend NotInheritable Class ChartForm
         PesgoViewer.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
         PesgoViewer.PeAnnotation.Graph.Moveable = True
 
-        Dim title_graph As String = Trim(EX_text_box_A2.Text) & StringTable.GetString(-1927855096) & Trim(EX_text_box_B2.Text)
+        Dim title_graph As String = Trim(TopLevelComboBox.Text) & StringTable.GetString(-1927855096) & Trim(LowLevelComboBox.Text)
         ' Only the legacy configuration sets the context as title, and the main title is assigned
         ' again below in all cases.
         If Not DataTools.UseLegacyConfig Then
         Else
-            PesgoViewer.PeString.MainTitle = Contesto_One_TH.Text
+            PesgoViewer.PeString.MainTitle = ClassificationComboBox.Text
         End If
 
         DataTools.CurrentCommand = StringTable.GetString(-1928105804)
@@ -557,7 +557,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' CDbl and CInt do not fail here because both boxes passed the integer checks. The
         ' converted numbers index SegmentLabels directly.
-        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(EX_text_box_A2.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.SegmentLabels(CInt(CDbl(EX_text_box_A2.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(EX_text_box_B2.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.SegmentLabels(CInt(CDbl(EX_text_box_B2.Text)))) & StringTable.GetString(-1927854651)
+        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(TopLevelComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.SegmentLabels(CInt(CDbl(TopLevelComboBox.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(LowLevelComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.SegmentLabels(CInt(CDbl(LowLevelComboBox.Text)))) & StringTable.GetString(-1927854651)
 
         PesgoViewer.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
 
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim menu_comp As String = StringTable.GetString(-1927859945) & DataTools.Messages(953) & StringTable.GetString(-1927854615) & DataTools.Messages(744)
         PesgoViewer.PeUserInterface.Menu.CustomMenuText(1) = menu_comp
 
-        If Contesto_One_TH.Text = DataTools.Messages(672) Then
+        If ClassificationComboBox.Text = DataTools.Messages(672) Then
             Dim menu_major As String = DataTools.Messages(1455) & StringTable.GetString(-1927854615) & DataTools.Messages(953) & StringTable.GetString(-1927854615) & DataTools.Messages(744)
             PesgoViewer.PeUserInterface.Menu.CustomMenuText(2) = menu_major
         End If
@@ -607,12 +607,12 @@ Partial Friend NotInheritable Class ChartForm
         ' These two custom menu entries get value 1 when the first segment is not below the second
         ' or the second is the last segment. The check below also sets them whenever the context
         ' is not message 672.
-        If Val(Trim(EX_text_box_A2.Text)) >= Val(Trim(EX_text_box_B2.Text)) Or CDbl(EX_text_box_B2.Text) = DataTools.SegmentCount Then
+        If Val(Trim(TopLevelComboBox.Text)) >= Val(Trim(LowLevelComboBox.Text)) Or CDbl(LowLevelComboBox.Text) = DataTools.SegmentCount Then
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, CustomMenu)
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, CustomMenu)
         End If
 
-        If Contesto_One_TH.Text <> DataTools.Messages(672) Then
+        If ClassificationComboBox.Text <> DataTools.Messages(672) Then
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, CustomMenu)
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, CustomMenu)
         End If

@@ -25,15 +25,15 @@ Partial Friend NotInheritable Class ChartForm
         Me.InfoPanel.Visible = False
         ' The first factor must be strictly below the second. For example, 2 and 2 or 3 and 2 both
         ' stop here.
-        If Val(Trim(Me.FirstFactorBox.Text)) >= Val(Trim(Me.SecondFactorBox.Text)) Then Exit Sub
+        If Val(Trim(Me.TopLevelComboBox.Text)) >= Val(Trim(Me.LowLevelComboBox.Text)) Then Exit Sub
         ' The vertical axis reads factor second+1, so the second factor cannot be the last one.
-        If Me.SecondFactorBox.Text = DataTools.FactorCount Then Exit Sub
+        If Me.LowLevelComboBox.Text = DataTools.FactorCount Then Exit Sub
         Dim NC As Integer = DataTools.FactorCount
-        If Val(Trim(Me.FirstFactorBox.Text)) < 1 Or Val(Trim(Me.FirstFactorBox.Text)) > NC Then
-            MsgBox(DataTools.Messages(835)) : Me.FirstFactorBox.Focus() : FileClose(2) : Exit Sub
+        If Val(Trim(Me.TopLevelComboBox.Text)) < 1 Or Val(Trim(Me.TopLevelComboBox.Text)) > NC Then
+            MsgBox(DataTools.Messages(835)) : Me.TopLevelComboBox.Focus() : FileClose(2) : Exit Sub
         End If
-        If Val(Trim(Me.SecondFactorBox.Text)) < 1 Or Val(Trim(Me.SecondFactorBox.Text)) > NC Then
-            MsgBox(DataTools.Messages(919)) : Me.SecondFactorBox.Focus() : FileClose(2) : Exit Sub
+        If Val(Trim(Me.LowLevelComboBox.Text)) < 1 Or Val(Trim(Me.LowLevelComboBox.Text)) > NC Then
+            MsgBox(DataTools.Messages(919)) : Me.LowLevelComboBox.Focus() : FileClose(2) : Exit Sub
         End If
         If DataTools.UseLegacyConfig = False Then DataTools.LanguageCodes(13) = StringTable.GetString(-1928055683)
 
@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Me.PegoViewer.Visible = False
         Me.Pe3doViewer.Visible = False
-        Me.AuxiliaryViewer.Visible = False
+        Me.PepsoViewer.Visible = False
         Me.PesgoViewer.Visible = False
         Me.InfoPanel.Visible = False
 
@@ -147,9 +147,9 @@ Partial Friend NotInheritable Class ChartForm
             .PeData.Subsets = DataTools.ClusterCount : .PeData.Points = DataTools.ScalarResult
             ' Factor f is read from column f+1. For factors 1 and 2, X uses column 2, Z uses
             ' column 3 and Y uses column 4, which is factor 3.
-            Dim a8 As Short = 1 + Val(Trim(Me.FirstFactorBox.Text))
-            Dim a10 As Short = 1 + Val(Trim(Me.SecondFactorBox.Text))
-            Dim a11 As Short = 2 + Val(Trim(Me.SecondFactorBox.Text))
+            Dim a8 As Short = 1 + Val(Trim(Me.TopLevelComboBox.Text))
+            Dim a10 As Short = 1 + Val(Trim(Me.LowLevelComboBox.Text))
+            Dim a11 As Short = 2 + Val(Trim(Me.LowLevelComboBox.Text))
             Dim NN As String = Nothing
 
 
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class ChartForm
             .PeFont.MainTitle.Font = StringTable.GetString(-1927844875)
             .PeFont.MainTitle.Bold = False
             ' The subtitle names all three plotted factors: first, second and second+1.
-            .PeString.SubTitle = StringTable.GetString(-1927848409) + Str(CDbl(Me.FirstFactorBox.Text)) + StringTable.GetString(-1927848393) + Str(CDbl(Me.SecondFactorBox.Text)) + StringTable.GetString(-1927858805) + Str(Val(Me.SecondFactorBox.Text) + 1)
+            .PeString.SubTitle = StringTable.GetString(-1927848409) + Str(CDbl(Me.TopLevelComboBox.Text)) + StringTable.GetString(-1927848393) + Str(CDbl(Me.LowLevelComboBox.Text)) + StringTable.GetString(-1927858805) + Str(Val(Me.LowLevelComboBox.Text) + 1)
 
             .PePlot.Method = CType(2, ThreeDGraphPlottingMethod)
 

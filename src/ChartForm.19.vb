@@ -11,30 +11,30 @@ Partial Friend NotInheritable Class ChartForm
         ' The second axis must be strictly greater than the first, or nothing is drawn and no
         ' message is shown. Val reads blank or non-numeric text as 0, so two empty boxes exit
         ' here.
-        If (Val(Trim(FirstAxisTextBox.Text)) >= Val(Trim(SecondAxisTextBox.Text))) Then
+        If (Val(Trim(TopLevelComboBox.Text)) >= Val(Trim(LowLevelComboBox.Text))) Then
             Exit Sub
         End If
         ' Axis n is read from column n+1, and the size value from the column after the second
         ' axis. That is why the second axis cannot be the last column.
-        If (SecondAxisTextBox.Text = DataTools.ColumnCount) Then Exit Sub
+        If (LowLevelComboBox.Text = DataTools.ColumnCount) Then Exit Sub
         Dim soloconteggi As Int16 = 0
         Dim s0 As String
         s0 = "conteggi"
         If DataTools.IsOptionEnabled(s0) = True Then soloconteggi = 1
 
-        Button31.Visible = False
+        ToolPanel.Visible = False
         PegoViewer.Visible = False
-        AuxChartViewer.Visible = False
+        PepsoViewer.Visible = False
         Dim maxcols As Integer = DataTools.ColumnCount
-        If (Val(Trim(FirstAxisTextBox.Text)) < 1.0# Or Val(Trim(FirstAxisTextBox.Text)) > maxcols) Then
+        If (Val(Trim(TopLevelComboBox.Text)) < 1.0# Or Val(Trim(TopLevelComboBox.Text)) > maxcols) Then
             MsgBox(DataTools.Messages(835))
-            FirstAxisTextBox.Focus()
+            TopLevelComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
-        If (Val(Trim(SecondAxisTextBox.Text)) < 1.0# Or Val(Trim(SecondAxisTextBox.Text)) > maxcols) Then
+        If (Val(Trim(LowLevelComboBox.Text)) < 1.0# Or Val(Trim(LowLevelComboBox.Text)) > maxcols) Then
             MsgBox(DataTools.Messages(919))
-            SecondAxisTextBox.Focus()
+            LowLevelComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class ChartForm
         ' IsBusy only chooses between the Ctb and Occ variants.
         If DataTools.IsBusy = True Then
             If prevFreqNum <> 1 Then
-                If AnalysisKindBox.Text = DataTools.Messages(1223) Then
+                If ClassificationComboBox.Text = DataTools.Messages(1223) Then
                     DataTools.CurrentCommand = "S1_CtbAbs"
                 Else
                     DataTools.CurrentCommand = "S3_CtbAbs"
@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
         Else
             If prevFreqNum <> 1 Then
-                If AnalysisKindBox.Text = DataTools.Messages(1223) Then
+                If ClassificationComboBox.Text = DataTools.Messages(1223) Then
                     DataTools.CurrentCommand = "S1_OccAbs"
                 Else
                     DataTools.CurrentCommand = "S3_OccAbs"
@@ -85,9 +85,9 @@ Partial Friend NotInheritable Class ChartForm
             For _currentIndex = 1 To somm.Rows.Count
                 ' Column 0 holds the word label. With axes 1 and 2, the values come from columns 2
                 ' and 3, and the size from column 4.
-                Dim x3d As Int16 = 1.0# + Val(Trim(FirstAxisTextBox.Text))
-                Dim y3d As Int16 = 1.0# + Val(Trim(SecondAxisTextBox.Text))
-                Dim vx3d As Int16 = 2.0# + Val(Trim(SecondAxisTextBox.Text))
+                Dim x3d As Int16 = 1.0# + Val(Trim(TopLevelComboBox.Text))
+                Dim y3d As Int16 = 1.0# + Val(Trim(LowLevelComboBox.Text))
+                Dim vx3d As Int16 = 2.0# + Val(Trim(LowLevelComboBox.Text))
 
                 ch3d(_currentIndex) = CDbl(somm.Rows(_currentIndex - 1)(x3d))
                 chv3d(_currentIndex) = CDbl(somm.Rows(_currentIndex - 1)(y3d))
@@ -136,10 +136,10 @@ Partial Friend NotInheritable Class ChartForm
 
             DataTools.PrepareChart(Pe3doViewer)
             ChartConfigurator.ConfigureChart(Pe3doViewer, nm3, ch3d, chv3d, seg3d, cnta, numCats)
-            Pe3doViewer.PeString.MainTitle = DataTools.Messages(1362) + UCase(AnalysisKindBox.Text) + DataTools.Messages(981)
+            Pe3doViewer.PeString.MainTitle = DataTools.Messages(1362) + UCase(ClassificationComboBox.Text) + DataTools.Messages(981)
             ' The third number shown is the second axis plus one, matching the size column read
             ' above.
-            Pe3doViewer.PeString.SubTitle = DataTools.Messages(1358) & Str(CDbl(FirstAxisTextBox.Text)) & DataTools.Messages(1360) & Str(CDbl(SecondAxisTextBox.Text)) & DataTools.Messages(1359) & Str(Val(SecondAxisTextBox.Text) + 1.0)
+            Pe3doViewer.PeString.SubTitle = DataTools.Messages(1358) & Str(CDbl(TopLevelComboBox.Text)) & DataTools.Messages(1360) & Str(CDbl(LowLevelComboBox.Text)) & DataTools.Messages(1359) & Str(Val(LowLevelComboBox.Text) + 1.0)
             Pe3doViewer.Visible = True
             PesgoViewer.Visible = False
             Pe3doViewer.PeUserInterface.AutoRotation = True
@@ -179,11 +179,11 @@ Partial Friend NotInheritable Class ChartForm
                 GroupBox03.Visible = False
                 Button14.Visible = True
                 Button14.Enabled = True
-                UpdateResultsView()
+                ShowResults()
                 DataTools.LanguageCodes(9) = String.Empty
             Else
                 If DataTools.LanguageCodes(9) = DataTools.Messages(319) Then
-                    UpdateResultsView()
+                    ShowResults()
                     DataTools.LanguageCodes(9) = String.Empty
                 End If
             End If
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class ChartForm
 
             Cursor.Current = Cursors.Default
             If DataTools.LanguageCodes(9) = DataTools.Messages(319) Then
-                UpdateResultsView()
+                ShowResults()
                 DataTools.LanguageCodes(9) = String.Empty
             End If
         End If

@@ -1,12 +1,8 @@
 Partial Friend NotInheritable Class ChartForm
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Handles both FormClosing and FormClosed, so one close raises it twice.
-    ''' </summary>
     Private Sub HandleActionClick(ByVal sender As System.Object,
-        ByVal e As System.EventArgs) Handles Me.FormClosing,
-        Me.FormClosed
+        ByVal e As System.EventArgs) Handles Button04.Click
 
         ' After results were stored, closing only warns and disables the buttons.
         If DataTools.StepStatus(13) = 3 Then
@@ -308,7 +304,7 @@ Partial Friend NotInheritable Class ChartForm
 
         FormHost.Forms.ProgressForm.Close()
 
-        kkVis()
+        RestoreLayout()
 
         Cursor.Current = Cursors.Default
 
@@ -356,9 +352,9 @@ Partial Friend NotInheritable Class ChartForm
                 Exit Sub
             End If
 
-            ' Status 3 is set together with storing. From then on, the close handler only warns
+            ' Status 3 is set together with storing. From then on, HandleActionClick (Button04) only warns
             ' and disables Button04 and Button10 instead of rerunning.
-            DataTools.StepStatus(13) = 3 : StoreResults()
+            DataTools.StepStatus(13) = 3 : GenerateReport()
 
             ' INITIALISE THE DYNAMIC MODE TO DRAW VARIABLE REPRESENTATION
             DrawButton.Enabled = False
@@ -370,12 +366,12 @@ Partial Friend NotInheritable Class ChartForm
             CType(PesgoViewer, Control).Visible = False
             CType(Pe3doViewer, Control).Visible = False
             DataTools.pbDynamicMap = False
-            ModeComboBox.Items.Clear()
+            ClassificationComboBox.Items.Clear()
 
-            ModeComboBox.Items.Add(DataTools.Messages(266))
-            ModeComboBox.Items.Add(DataTools.Messages(1223))
-            ModeComboBox.Items.Add(DataTools.Messages(672))
-            ModeComboBox.Items.Add(DataTools.Messages(1248))
+            ClassificationComboBox.Items.Add(DataTools.Messages(266))
+            ClassificationComboBox.Items.Add(DataTools.Messages(1223))
+            ClassificationComboBox.Items.Add(DataTools.Messages(672))
+            ClassificationComboBox.Items.Add(DataTools.Messages(1248))
 
             DataTools.ExecuteScript(StringTable.GetString(-1928048966))
 
@@ -389,7 +385,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' The extra mode is offered only for at most 3000 words and when the first
                 ' language code differs from the tested value.
                 If pnTotWordsDocs <= 3000 And DataTools.LanguageCodes(1) <> StringTable.GetString(-1928049069) Then
-                    ModeComboBox.Items.Add(DataTools.Messages(308))
+                    ClassificationComboBox.Items.Add(DataTools.Messages(308))
                 End If
             Else
                 DataTools.CurrentCommand = StringTable.GetString(-1928049054)
@@ -397,15 +393,15 @@ Partial Friend NotInheritable Class ChartForm
                 DataTools.ReadScalar(DataTools.CurrentCommand, DataTools.CountResult)
 
                 If DataTools.CountResult <= 3000 Then
-                    ModeComboBox.Items.Add(DataTools.Messages(1360))
+                    ClassificationComboBox.Items.Add(DataTools.Messages(1360))
                 End If
             End If
 
             ' Selects the first item added to the list by its text.
-            ModeComboBox.Text = DataTools.Messages(266)
-            StaticModeItem.ForeColor = Drawing.Color.White
-            DynamicModeItem.ForeColor = Drawing.Color.Yellow
-            DynamicModeItem.Checked = True
+            ClassificationComboBox.Text = DataTools.Messages(266)
+            ClusterRadio.ForeColor = Drawing.Color.White
+            TopValuesRadio.ForeColor = Drawing.Color.Yellow
+            TopValuesRadio.Checked = True
             DataTools.pbDynamicMap = True
 
 
@@ -527,11 +523,11 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub ResetSession()
 
         Cursor.Current = Cursors.WaitCursor
-        ' ImportCode and Progress are set before RunImportStep. ImportCode is cleared afterwards,
-        ' so the close handler does not see a stale 2 or 3.
+        ' ImportCode and Progress are set before the import wizard (OnFormLoad2) runs. ImportCode is cleared afterwards,
+        ' so HandleActionClick (Button04) does not see a stale 2 or 3.
         DataTools.ImportCode = 45
         DataTools.Progress = 1414
-        RunImportStep()
+        OnFormLoad2(Me, New System.EventArgs)
         DataTools.ImportCode = 0
         DataTools.Progress = 1414
         DataTools.ExecuteScript(StringTable.GetString(-1927998975))

@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class ChartForm
         drn = MsgBox(Messages(809) & StringTable.GetString(-1927843940) & Messages(341) & StringTable.GetString(-1927843940) & Messages(283), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2)
         If drn = MsgBoxResult.Yes Then
             If UseLegacyConfig = False Then DisplayMode = 0
-            ShowFrequencyTable()
+            LoadSelectedTable(Me, New System.EventArgs)
         Else
 
             DropTable(StringTable.GetString(-1927998975))
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class ChartForm
                         ris5(StringTable.GetString(-1927842226)) = StringTable.GetString(-1927923032) & k
                         CurrentCommand = StringTable.GetString(-1928103568) + k + StringTable.GetString(-1927843274)
                         txt5 = String.Empty
-                        QueryText(CurrentCommand, txt5)
+                        ExecuteScalar(CurrentCommand, txt5)
                         ris5(StringTable.GetString(-1928027181)) = txt5
                         tab5.Rows.Add(ris5)
                     Next
@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class ChartForm
                         ris6(StringTable.GetString(-1927842226)) = StringTable.GetString(-1927923032) & k
                         CurrentCommand = StringTable.GetString(-1928027154) + k + StringTable.GetString(-1927843274)
                         txt6 = String.Empty
-                        QueryText(CurrentCommand, txt6)
+                        ExecuteScalar(CurrentCommand, txt6)
                         ris6(StringTable.GetString(-1928027181)) = txt6
                         tab6.Rows.Add(ris6)
                     Next
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class ChartForm
                         ris7(StringTable.GetString(-1927842226)) = StringTable.GetString(-1927923032) & k
                         CurrentCommand = StringTable.GetString(-1928027961) + k + StringTable.GetString(-1927866227)
                         txt7 = String.Empty
-                        QueryText(CurrentCommand, txt7)
+                        ExecuteScalar(CurrentCommand, txt7)
                         ris7(StringTable.GetString(-1928027181)) = txt7
                         tab7.Rows.Add(ris7)
                     Next
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class ChartForm
             Evento = StringTable.GetString(-1927926439)
             Cod = StringTable.GetString(-1927843111)
             ' A pending action ends the routine here, before the result panel is switched.
-            If CheckPendingAction(Evento, Cod) = True Then Exit Sub
+            If DataTools.ColumnExists(Evento, Cod) = True Then Exit Sub
         End If
         Cursor.Current = Cursors.Default
         ' Results are shown when the panel was open, or when LanguageCodes(9) holds the marker.
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class ChartForm
         k = StringTable.GetString(-1927926454)
         DropTable(k)
 
-        SettingValues(13) = 3
+        DataTools.OptionValues(13) = 3
         Progress = 3
 
         ComboBox02.Text = Messages(266)
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class ChartForm
         If Nce > 1 Then
             CurrentCommand = StringTable.GetString(-1928102581)
             ScalarResult = 0
-            CountDistinct(CurrentCommand, ScalarResult)
+            DataTools.ExecuteScalar(CurrentCommand, ScalarResult)
             _currentIndex = CInt(ScalarResult)
             If _currentIndex < 251 Then
                 ComboBox02.Items.Add(Messages(1223))

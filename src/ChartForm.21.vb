@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' offers the raw table, the per-class counts and the item list. A cancelled dialog or an empty
     ''' file name skips only that one file.
     ''' </summary>
-    Private Sub ExportButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         Dim notReady As Integer
         Dim summaryBuilt, col, rebuilt As Integer
         Dim columnValue As Object
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class ChartForm
         Else
             ' A zero result means the results are not ready yet, so RunAnalysis2 runs before any
             ' table is read.
-            notReady = CInt(ResultsReady(notReady))
+            notReady = CInt(ResultsReady)
             If notReady = 0 Then
                 RunAnalysis2()
             End If
@@ -455,7 +455,7 @@ Partial Friend NotInheritable Class ChartForm
                 rebuilt = 0
                 ' Readiness is checked again right before the list query, in case the results are
                 ' still not ready at this point.
-                notReady = CInt(ResultsReady(notReady))
+                notReady = CInt(ResultsReady)
                 If notReady = 0 Then
                     RunAnalysis2()
                 End If

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' keeps whatever value it had at that point.
     ''' </summary>
     Private Sub OnFormLoad2(ByVal sender As Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles MyBase.Load
         '
         '  Wizard001 :  WORKSPACE 1, documents
         '

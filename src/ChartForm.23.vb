@@ -47,16 +47,16 @@ Partial Friend NotInheritable Class ChartForm
         End If
         ' Val returns 0 for non-numeric text, so blank or non-numeric input fails the lower bound
         ' of 1, as does any value above DataTools.MaxItemCount.
-        If Val(Trim(Me.TextBox02.Text)) < 1 Or Val(Trim(Me.TextBox02.Text)) > maxItems Then
+        If Val(Trim(Me.TopLevelComboBox.Text)) < 1 Or Val(Trim(Me.TopLevelComboBox.Text)) > maxItems Then
             MsgBox(DataTools.Messages(835), MsgBoxStyle.OkOnly)
-            Me.TextBox02.Focus()
+            Me.TopLevelComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
-        If Val(Trim(Me.TextBox03.Text)) < 1 Or Val(Trim(Me.TextBox03.Text)) > maxItems Then
+        If Val(Trim(Me.LowLevelComboBox.Text)) < 1 Or Val(Trim(Me.LowLevelComboBox.Text)) > maxItems Then
             MsgBox(DataTools.Messages(919), MsgBoxStyle.OkOnly)
 
-            Me.TextBox03.Focus()
+            Me.LowLevelComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class ChartForm
         FormHost.Forms.ProgressForm.Show()
         FormHost.Forms.ProgressForm.Refresh()
         'chiudere le charts !
-        Me.ColorGridViewer.Visible = False
+        Me.PepsoViewer.Visible = False
         Me.PesgoViewer.Visible = False
         Me.PegoViewer.Visible = False
         Me.Pe3doViewer.Visible = False
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class ChartForm
         ' and a zeroed matrix.
         ChartConfigurator.ExportReport(Me, RowLabels, _categories, _firstColumn, Coordinates, _firstNames, _lemmas, _progress, _isLoaded, _isBusy, DataTools.SelectedCount, GroupCount, resultIndex, _hasData, ItemCount, Values, _maxValue, _countMatrix, SelectionIds, SelectionCounts, _cube)
 
-        Me.Panel01.Visible = False
+        Me.OptionsPanel1.Visible = False
         If _hasData Then
             Me.Pe3doViewer.PePlot.PolyMode = PolyMode.ThreeDBar
             ' Subsets and points both equal SelectedCount, giving a square term-by-term grid.
@@ -131,12 +131,12 @@ Partial Friend NotInheritable Class ChartForm
             Me.ConfigureChart(Me.Pe3doViewer, Me.Timer01)
 
             Me.PegoViewer.Visible = False
-            Me.ColorGridViewer.Visible = False
+            Me.PepsoViewer.Visible = False
             Me.Pe3doViewer.Visible = True
             Me.PesgoViewer.Visible = False
         Else
             Me.PegoViewer.Visible = False
-            Me.ColorGridViewer.Visible = False
+            Me.PepsoViewer.Visible = False
             Me.Pe3doViewer.Visible = False
             Me.PesgoViewer.Visible = True
         End If
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub ResetChartView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResetChartView(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button18.Click
         _isBusy = False
         _hasResults = True
         _hasData = True
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class ChartForm
         Me.Button22.Enabled = True
 
         Button16.Enabled = True
-        Panel01.Visible = False
+        OptionsPanel1.Visible = False
         Dim pointIndex As Integer
         ' This is a one-shot flag. It is cleared before the full reinitialise so that the reset
         ' runs only once per setting.
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class ChartForm
             ' default entry.
             If Not Me.ComboBox02.Text = DataTools.Messages(266) Then
                 Me.ComboBox02.Text = DataTools.Messages(266)
-                ApplyDefaultColors()
+                ChartConfigurator.ApplyDefaultStyle(PesgoViewer)
             End If
 
             For _currentIndex = 0 To DataTools.SelectedCount - 1

@@ -10,7 +10,7 @@ Partial NotInheritable Class ChartForm
     ''' transition to the next item, and redraws whichever chart is visible. Arrays here are read
     ''' from index 1 to DataTools.dpb, and the chart is fed from index 0.
     ''' </summary>
-    Private Sub RefreshChart(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub RefreshChart(ByVal e As Object, ByVal [as] As System.EventArgs) Handles Timer01.Tick
         Dim zk As Integer
         Dim i As Short
         Dim ii As Integer

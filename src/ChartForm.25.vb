@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class ChartForm
 
 #Region "Doc_TextCoding_Correlazioni"
 
-    Private Sub HandleCommandClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleCommandClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClassificationComboBox.SelectedIndexChanged
         ' The flag is set before the IsReady check, so it stays True even when the handler exits
         ' early.
         CorrelationFlag = True
@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class ChartForm
         If UseLegacyConfig = False Then
             Timer01.Enabled = False
             LanguageCodes(7) = String.Empty
-            If ModeSettings(13) = 3 Then
+            If DataTools.OptionValues(13) = 3 Then
                 Button08.Enabled = False ' DOCs
                 Me.Button04.Enabled = False
                 Button10.Enabled = False
@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
         ' This closes the periods form in both legacy and current configurations, not only when
         ' the buttons above are disabled.
-        If ModeSettings(13) = 3 Then
+        If DataTools.OptionValues(13) = 3 Then
             FormHost.Instance.PeriodsForm.Close()
         End If
 
@@ -38,8 +38,8 @@ Partial Friend NotInheritable Class ChartForm
             Button21.Enabled = False
             Button22.Enabled = False
             Button18.Enabled = False
-            cmdFilterMacroRoots.Enabled = False
-            cmdFilterMacroRoots.Enabled = False
+            Button23.Enabled = False
+            Button23.Enabled = False
         End If
 
         Dim docsItem As String
@@ -53,15 +53,15 @@ Partial Friend NotInheritable Class ChartForm
 
         ' The choice is made by comparing the caption to localized message strings. The first
         ' match runs and exits, so a caption matching none of them does nothing past this point.
-        Dim Menuitem_HtmlTextCoding_Click As String = Com_cal.Text
+        Dim Menuitem_HtmlTextCoding_Click As String = ClassificationComboBox.Text
         If Menuitem_HtmlTextCoding_Click = Messages(266) Then ' Correspondence Analysis - W.Table
-            UseWordTable = True
+            DataTools.NeedsUpdate = True
             Dim xOK As Short = 0
             Dim aaas5 As String = GetString(-1927850622)
-            If IsStepDone(aaas5) Then xOK = 1
+            If DataTools.lnumeric(aaas5) Then xOK = 1
             aaas5 = GetString(-1927850512)
-            SetIndexKey(aaas5)
-            If xOK = 1 And UseWordTable = True Then
+            DataTools.CheckRegistrationValue(aaas5)
+            If xOK = 1 And DataTools.NeedsUpdate = True Then
                 CurrentCommand = GetString(-1927857291)
                 RunCommand(CurrentCommand)
             End If
@@ -69,24 +69,24 @@ Partial Friend NotInheritable Class ChartForm
 
             ' This runs whether or not the required step was found done; only RunCommand depends
             ' on it.
-            DocAsCases_Click()
+            BuildGraph()
             Exit Sub
 
         End If
         If Menuitem_HtmlTextCoding_Click = Messages(1223) Then ' Correspondence Analysis - Table
-            UseWordTable = False
+            DataTools.NeedsUpdate = False
             Dim xOK As Short = 0
             Dim aaas5 As String = GetString(-1927850594)
-            If IsStepDone(aaas5) Then xOK = 1
+            If DataTools.lnumeric(aaas5) Then xOK = 1
             aaas5 = GetString(-1927850512)
-            SetIndexKey(aaas5)
-            If xOK = 1 And UseWordTable = False Then
+            DataTools.CheckRegistrationValue(aaas5)
+            If xOK = 1 And DataTools.NeedsUpdate = False Then
                 CurrentCommand = GetString(-1927857354)
                 RunCommand(CurrentCommand)
             End If
 
 
-            DocAsCases_Click()
+            BuildGraph()
             Exit Sub
 
         End If
@@ -94,11 +94,11 @@ Partial Friend NotInheritable Class ChartForm
             ' This clears the flag set at the top, so the periods view opens without correlation.
             ' The Messages(672) branch below keeps it True.
             CorrelationFlag = False
-            TCorrPeriods_Click()
+            BuildChart2()
             Exit Sub
         End If
         If Menuitem_HtmlTextCoding_Click = Messages(672) Then
-            TCorrPeriods_Click()
+            BuildChart2()
             Exit Sub
         End If
         If Menuitem_HtmlTextCoding_Click = docsItem Then
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class ChartForm
                 ErrorCode = 9998
                 ErrorCode = 0
                 Button18.Enabled = False
-                cmdFilterMacroRoots.Enabled = False
+                Button23.Enabled = False
             End If
 
             PanelPreMenu.Visible = False
@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox02.SelectedIndexChanged
         Dim indexKey As String
 
         If IsReady = False Then Exit Sub
@@ -154,11 +154,11 @@ Partial Friend NotInheritable Class ChartForm
             Button20.Enabled = False
             Button17.Enabled = False
             Button16.Enabled = False
-            cmdFilterMacroRoots.Enabled = False
+            Button23.Enabled = False
             Button20.Enabled = False
             Button21.Enabled = False
             Button22.Enabled = False
-            cmdFilterMacroRoots.Enabled = False
+            Button23.Enabled = False
             If GroupBox03.Visible = True Then
                 ComboBox03.Text = GetString(-1927844832)
             End If
@@ -169,9 +169,9 @@ Partial Friend NotInheritable Class ChartForm
 
             indexKey = GetString(-1927850051) '{DocTextCoding}
 
-            SetIndexKey(indexKey)
+            DataTools.CheckRegistrationValue(indexKey)
             ' If both viewers are visible, both refreshes run, this one first.
-            HandleCommandClick(Com_cal, New System.EventArgs)
+            HandleCommandClick(ClassificationComboBox, New System.EventArgs)
         End If
 
 
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class ChartForm
 
             indexKey = GetString(-1927850051) '{DocTextCoding}
 
-            SetIndexKey(indexKey)
+            DataTools.CheckRegistrationValue(indexKey)
             ComboBox05_SelectedIndexChanged(ComboBox05, New System.EventArgs)
 
         End If
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnListChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnListChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox06.SelectedIndexChanged
         Dim indexKey As String
 
         If IsReady = False Then Exit Sub
@@ -201,11 +201,11 @@ Partial Friend NotInheritable Class ChartForm
             Button20.Enabled = False
             Button21.Enabled = False
             Button22.Enabled = False
-            cmdFilterMacroRoots.Enabled = False
+            Button23.Enabled = False
             If GroupBox03.Visible = True Then
                 ComboBox03.Text = GetString(-1927844832)
             End If
-            cmdFilterMacroRoots.Enabled = False
+            Button23.Enabled = False
 
         End If
 
@@ -213,8 +213,8 @@ Partial Friend NotInheritable Class ChartForm
 
             indexKey = GetString(-1927850051) '{DocTextCoding}
 
-            SetIndexKey(indexKey)
-            HandleCommandClick(Com_cal, New System.EventArgs)
+            DataTools.CheckRegistrationValue(indexKey)
+            HandleCommandClick(ClassificationComboBox, New System.EventArgs)
         End If
 
 
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class ChartForm
 
             indexKey = GetString(-1927850051) '{DocTextCoding}
 
-            SetIndexKey(indexKey)
+            DataTools.CheckRegistrationValue(indexKey)
             ComboBox05_SelectedIndexChanged(ComboBox05, New System.EventArgs)
 
         End If
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnDetailsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnDetailsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailsButton.Click
 
         If IsReady = False Then Exit Sub
 
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub SubmitSearchInput(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SubmitSearchInput(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxDocSottocorpora.SelectedIndexChanged
 
         If IsReady = False Then Exit Sub
 
@@ -246,26 +246,26 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim xOK As Short = 0
         Dim aaas5 As String = GetString(-1927842126)
-        If IsStepDone(aaas5) Then xOK = 1
+        If DataTools.lnumeric(aaas5) Then xOK = 1
 
         ' If the step is not done, the full command handler runs first so the filter dialog has
         ' data to work on.
         If xOK <> 1 Then
-            HandleCommandClick(Com_cal, New System.EventArgs)
+            HandleCommandClick(ClassificationComboBox, New System.EventArgs)
         End If
 
-        FilterParams(17) = SelectedWordColumn
+        DataTools.OptionValues(17) = SelectedWordColumn
 
-        If lblContPer.Text = GetString(-1927850076) Then
+        If ComboBox06.Text = GetString(-1927850076) Then
             ' The label caption decides the mode: 2 when it matches, 1 for any other text.
-            FilterParams(15) = 2 ' CHECK LEMMAS YES/NO 
+            DataTools.OptionValues(15) = 2 ' CHECK LEMMAS YES/NO 
         Else
-            FilterParams(15) = 1
+            DataTools.OptionValues(15) = 1
         End If
 
         MultiFilterActive = True
         ' Val returns 0 for non-numeric text.
-        FilterParams(16) = Val(ComboBoxDocSottocorpora.Text)
+        DataTools.OptionValues(16) = Val(ComboBoxDocSottocorpora.Text)
 
 
         ' This value and MultiFilterActive hold only while the modal dialog is open, and both are
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub ExportToFiles(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportToFiles(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button08.Click
         Dim dtpivot As String = Nothing
         '**********************
         CurrentCommand = GetString(-1928057485)
@@ -305,9 +305,9 @@ Partial Friend NotInheritable Class ChartForm
         Dim xOK As Short = 0
         ' The step state is read before RunCommand below, so the branch reflects the state before
         ' that command.
-        If IsStepDone(Paths(1)) Then xOK = 1
+        If DataTools.lnumeric(Paths(1)) Then xOK = 1
         Dim indexKey As String = GetString(-1928116343)
-        SetIndexKey(indexKey)
+        DataTools.CheckRegistrationValue(indexKey)
 
         'Documents X Words
         CurrentCommand = GetString(-1928114275)
@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class ChartForm
             indexKey = GetString(-1928116343)
             ' This saves even after a write error; the table holds the rows added before the
             ' failure.
-            SaveTableList(DB_Doc, indexKey)
+            DataTools.SaveTable(DB_Doc, indexKey)
         Else
 
             Dim DB_RipDoc As New System.Data.DataTable()
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnCloseClick()
+    Private Sub OnCloseClick() Handles Button11.Click
         ' State is saved before the form closes.
         SaveCurrentState()
         ErrorCode = 2222

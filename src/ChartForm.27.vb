@@ -3,20 +3,20 @@ Imports System.IO
 Partial Friend NotInheritable Class ChartForm
     Inherits Form
 
-    Private Sub OnDataRefreshRequested(sender As Object, e As System.EventArgs)
+    Private Sub OnDataRefreshRequested(sender As Object, e As System.EventArgs) Handles RadioButton02.CheckedChanged
         If DataTools.FormReady = False Then Exit Sub
 
         Call RefreshDataSelection()
 
     End Sub
-    Private Sub OnDataReloadRequested(sender As Object, e As System.EventArgs)
+    Private Sub OnDataReloadRequested(sender As Object, e As System.EventArgs) Handles ComboBox03.SelectedIndexChanged
         If DataTools.FormReady = False Then Exit Sub
 
         Call RefreshDataSelection()
 
     End Sub
 
-    Private Sub LoadSelectedTable(sender As Object, e As System.EventArgs)
+    Private Sub LoadSelectedTable(sender As Object, e As System.EventArgs) Handles ComboBox04.SelectedIndexChanged
         ' This flag is cleared on every call, even when the early exit below is taken, so the cell
         ' click and mouse handlers are active again after a table load.
         DataTools.IsTransposed = False
@@ -29,14 +29,14 @@ Partial Friend NotInheritable Class ChartForm
         Button20.Enabled = False
         Button21.Enabled = False
         Button22.Enabled = False
-        cms_Copy.Enabled = False
+        Button23.Enabled = False
 
         ' The combo text is compared with the upper-cased message, so only that entry shows the
         ' grid; every other choice shows the text report.
         If ComboBox04.Text = UCase(DataTools.Messages(1477)) Then
 
-            Button2.Enabled = True
-            DataGridView3.Visible = True
+            TableButton.Enabled = True
+            DataGridView01.Visible = True
             PesgoViewer.Visible = False
             PegoViewer.Visible = False
             Pe3doViewer.Visible = False
@@ -51,14 +51,14 @@ Partial Friend NotInheritable Class ChartForm
 
                     DataTools.CurrentCommand = StringTable.bst(-1928121353)
                     Dim e_Dt As DataTable = DataTools.csql_DataTable(DataTools.CurrentCommand)
-                    Me.DataGridView3.DataSource = e_Dt
-                    Me.DataGridView3.Columns(0).HeaderCell.Value = StringTable.bst(-1927997951)
-                    Me.DataGridView3.Columns(0).Frozen = True
+                    Me.DataGridView01.DataSource = e_Dt
+                    Me.DataGridView01.Columns(0).HeaderCell.Value = StringTable.bst(-1927997951)
+                    Me.DataGridView01.Columns(0).Frozen = True
 
-                    Call DataTools.ColorGridByZScore(Me.DataGridView3)
+                    Call DataTools.ColorGridByZScore(Me.DataGridView01)
 
-                    Me.DataGridView3.Refresh()
-                    Me.DataGridView3.Visible = True
+                    Me.DataGridView01.Refresh()
+                    Me.DataGridView01.Visible = True
 
                     Call FormatGridColumns()
 
@@ -97,17 +97,17 @@ Partial Friend NotInheritable Class ChartForm
 
                 ' DataSource must be cleared first, because Rows.Clear throws on a grid that is
                 ' still bound.
-                Me.DataGridView3.DataSource = Nothing   ' ripulisce
-                Me.DataGridView3.Rows.Clear()           ' pulisce
-                Me.DataGridView3.DataSource = ta1
+                Me.DataGridView01.DataSource = Nothing   ' ripulisce
+                Me.DataGridView01.Rows.Clear()           ' pulisce
+                Me.DataGridView01.DataSource = ta1
 
-                DataGridView3.Columns(0).HeaderCell.Value = StringTable.bst(-1927863618)
+                DataGridView01.Columns(0).HeaderCell.Value = StringTable.bst(-1927863618)
                 ' Freezing column 0 keeps the row labels visible during horizontal scrolling.
-                DataGridView3.Columns(0).Frozen = True
-                Call DataTools.ColorGridByZScore(Me.DataGridView3)
+                DataGridView01.Columns(0).Frozen = True
+                Call DataTools.ColorGridByZScore(Me.DataGridView01)
 
-                Me.DataGridView3.Refresh()
-                Me.DataGridView3.Visible = True
+                Me.DataGridView01.Refresh()
+                Me.DataGridView01.Visible = True
 
                 Call FormatGridColumns()
             Else
@@ -123,37 +123,37 @@ Partial Friend NotInheritable Class ChartForm
                     ta1.Columns(_currentIndex).ColumnName = StringTable.bst(-1927841584) & Str(_currentIndex)
                 Next
 
-                Me.DataGridView3.DataSource = Nothing   ' ripulisce
-                Me.DataGridView3.Rows.Clear()           ' pulisce
-                Me.DataGridView3.DataSource = ta1
+                Me.DataGridView01.DataSource = Nothing   ' ripulisce
+                Me.DataGridView01.Rows.Clear()           ' pulisce
+                Me.DataGridView01.DataSource = ta1
 
-                DataGridView3.Columns(0).HeaderCell.Value = StringTable.bst(-1927863618)
-                DataGridView3.Columns(0).Frozen = True
-                Call DataTools.ColorGridByZScore(Me.DataGridView3)
+                DataGridView01.Columns(0).HeaderCell.Value = StringTable.bst(-1927863618)
+                DataGridView01.Columns(0).Frozen = True
+                Call DataTools.ColorGridByZScore(Me.DataGridView01)
 
-                Me.DataGridView3.Refresh()
-                Me.DataGridView3.Visible = True
+                Me.DataGridView01.Refresh()
+                Me.DataGridView01.Visible = True
 
                 Call FormatGridColumns()
             End If
 
         Else
-            Me.DataGridView3.Visible = False
+            Me.DataGridView01.Visible = False
             PesgoViewer.Visible = False
             PegoViewer.Visible = False
             Pe3doViewer.Visible = False
 
-            Button2.Enabled = False
-            ' Button2 stays disabled while the report file is loading.
+            TableButton.Enabled = False
+            ' TableButton stays disabled while the report file is loading.
             K3_rtb_SazCases.LoadFile(DataTools.OutputFilePath, RichTextBoxStreamType.PlainText)
             K3_rtb_SazCases.Visible = True
-            Button2.Enabled = True
-            Button2.Focus()
+            TableButton.Enabled = True
+            TableButton.Focus()
         End If
 
     End Sub
 
-    Private Sub OnGridCellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnGridCellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView01.CellClick
         ' Clicks on a transposed grid do nothing, because rows and columns are swapped there.
         If DataTools.IsTransposed = True Then Exit Sub
 
@@ -167,21 +167,21 @@ Partial Friend NotInheritable Class ChartForm
         ' A click in column 0 or in the row header opens the chart for the whole row.
         If r2 < 1 Then
 
-            Dim xCase As String = CStr(DataGridView3.Rows(e.RowIndex).Cells(0).Value)
+            Dim xCase As String = CStr(DataGridView01.Rows(e.RowIndex).Cells(0).Value)
             DataTools.LanguageCodes(7) = xCase : DataTools.LanguageCodes(12) = StringTable.bst(-1927851875)
             DataTools.SelectedCount = 0
 
             ' The arrays are indexed from 1, and index 0 stays unused. With 5 columns the arrays
             ' run 0 to 5, entries 1 to 4 are filled, and SelectedCount ends at 4.
-            ReDim DataTools.ResultValues(DataGridView3.ColumnCount)
-            ReDim DataTools.ResultRows(DataGridView3.ColumnCount)
-            For _currentIndex = 1 To DataGridView3.ColumnCount - 1
-                DataTools.ResultRows(_currentIndex) = DataGridView3.Columns(_currentIndex).Name
+            ReDim DataTools.ResultValues(DataGridView01.ColumnCount)
+            ReDim DataTools.ResultRows(DataGridView01.ColumnCount)
+            For _currentIndex = 1 To DataGridView01.ColumnCount - 1
+                DataTools.ResultRows(_currentIndex) = DataGridView01.Columns(_currentIndex).Name
                 DataTools.SelectedCount += 1
             Next
 
-            For r = 1 To DataGridView3.ColumnCount - 1
-                DataTools.ResultValues(r) = CStr(DataGridView3.Rows(e.RowIndex).Cells(r).Value)
+            For r = 1 To DataGridView01.ColumnCount - 1
+                DataTools.ResultValues(r) = CStr(DataGridView01.Rows(e.RowIndex).Cells(r).Value)
             Next
 
             Dim ob1 As New GalleFen.FormTabCharts
@@ -201,17 +201,17 @@ Partial Friend NotInheritable Class ChartForm
         End If
         If DataTools.UseLegacyConfig = True Then Exit Sub
         ' Columns with this name are never exported.
-        If DataGridView3.Columns(e.ColumnIndex).Name = StringTable.bst(-1927820605) Then Exit Sub
+        If DataGridView01.Columns(e.ColumnIndex).Name = StringTable.bst(-1927820605) Then Exit Sub
 
         Dim i As Integer
-        i = CInt(DataGridView3.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+        i = CInt(DataGridView01.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
         ' A zero count has no records to export, so no prompt is shown.
         If i = 0 Then Exit Sub
 
-        Dim xcase2 As String = CStr(DataGridView3.Rows(e.RowIndex).Cells(0).Value)
-        DataTools.LanguageCodes(4) = Trim(CStr(DataGridView3.Rows(e.RowIndex).Cells(0).Value))
+        Dim xcase2 As String = CStr(DataGridView01.Rows(e.RowIndex).Cells(0).Value)
+        DataTools.LanguageCodes(4) = Trim(CStr(DataGridView01.Rows(e.RowIndex).Cells(0).Value))
         r1 = e.ColumnIndex
-        colName = DataGridView3.Columns(e.ColumnIndex).Name
+        colName = DataGridView01.Columns(e.ColumnIndex).Name
 
         Dim rispostaBox = MsgBox(DataTools.Messages(499) & StringTable.bst(-1927912022) & UCase(DataTools.LanguageCodes(4)) & StringTable.bst(-1927912003) &
                                LCase(DataTools.Messages(979)) & StringTable.bst(-1927912022) & colName & StringTable.bst(-1927912127) &
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
     End Sub
-    Private Sub OnGridCellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub OnGridCellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView01.CellMouseDown
         If DataTools.IsTransposed = True Then Exit Sub
         If DataTools.UseLegacyConfig = True Then Exit Sub
 
@@ -236,9 +236,9 @@ Partial Friend NotInheritable Class ChartForm
         ' Column 0 and column 1 never show a tooltip.
         If r1 > 1 Then
             Dim i, t As String
-            i = CStr(DataGridView3.Rows(e.RowIndex).Cells(0).Value)
-            t = DataGridView3.Columns(e.ColumnIndex).Name
-            ToolTip01.Show(UCase(i) & StringTable.bst(-1927843113) & UCase(t) & StringTable.bst(-1927942204), DataGridView3)
+            i = CStr(DataGridView01.Rows(e.RowIndex).Cells(0).Value)
+            t = DataGridView01.Columns(e.ColumnIndex).Name
+            ToolTip01.Show(UCase(i) & StringTable.bst(-1927843113) & UCase(t) & StringTable.bst(-1927942204), DataGridView01)
         End If
 
     End Sub
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnSaveResultsRequested(sender As Object, e As System.EventArgs)
+    Private Sub OnSaveResultsRequested(sender As Object, e As System.EventArgs) Handles Button13.Click
 
         If K3_rtb_SazCases.Visible = True Then
 
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class ChartForm
 
             ' DATAGRID
         Else
-            If Me.DataGridView3.Visible = False Then Exit Sub
+            If Me.DataGridView01.Visible = False Then Exit Sub
             ' PointToClient converts the screen mouse position to form coordinates, as Show
             ' expects.
             ContextMenuStrip3.Show(Me, Me.PointToClient(Control.MousePosition))
@@ -283,14 +283,14 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnToolStripItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub OnToolStripItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip3.ItemClicked
 
         ' The action is chosen by the item's text, so the menu item texts must match
         ' Messages(1735) and Messages(1734) exactly.
         Dim op As String = e.ClickedItem.ToString
         ContextMenuStrip3.Hide() ' obbliga voce - esce altrimenti il programma si pianta
 
-        Dim tab As DataGridView = Me.DataGridView3
+        Dim tab As DataGridView = Me.DataGridView01
 
         Dim s As New SaveFileDialog
         Dim hel As String = (StringTable.bst(-1927943858))

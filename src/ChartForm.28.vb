@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class ChartForm
     ' *********************************************************************
     ' SCRIVE I FILE .TXT I DATI UTILIZZATI NEL CLUSTER
     ' *********************************************************************
-    Private Sub SaveReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveReportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
         Dim itemCount As Integer
         Dim defaultFileName As String
         Dim saveDialog As SaveFileDialog
@@ -509,14 +509,14 @@ ByRef lowerLimits() As Double, ByRef classes() As Integer, ByRef mean As Double)
         Button20.Enabled = False
         Button21.Enabled = False
         Button22.Enabled = False
-        DendrogramButton.Enabled = False
+        Button23.Enabled = False
         TableButton.Enabled = True
         DataGridView01.Visible = True
 
         PesgoViewer.Visible = False
         PegoViewer.Visible = False
         Pe3doViewer.Visible = False
-        ChartPanel.Visible = False
+        K3_rtb_SazCases.Visible = False
 
         Button13.Enabled = True
 
@@ -567,7 +567,7 @@ ByRef lowerLimits() As Double, ByRef classes() As Integer, ByRef mean As Double)
     ' ********************************************************
     ' ESCE CLICCANDO SU USCITA MENU CONTESTUALE TASTO DESTRO
     ' ********************************************************
-    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles GridContextMenu.ItemClicked
 
         GridContextMenu.Hide()
 

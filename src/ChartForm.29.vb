@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim Height As Integer
     End Structure
 
-    Private Sub RefreshData(sender As Object, e As EventArgs)
+    Private Sub RefreshData(sender As Object, e As EventArgs) Handles TopValuesRadio.CheckedChanged
 
         If DataTools.EventsEnabled = False Then Exit Sub
         ' Consumes exactly one change event after this handler has set IgnoreNextChange, so the
@@ -28,17 +28,17 @@ Partial Friend NotInheritable Class ChartForm
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             LoadChart()
             Call ReportExporter.ClearResults()
-            ChartTypeCombo.Items.Clear()
+            ClassificationComboBox.Items.Clear()
             ' The combo is refilled for the top-values view. The item added below depends on the
             ' count.
-            ChartTypeCombo.Items.Add(DataTools.Messages(266)) : ChartTypeCombo.Items.Add(DataTools.Messages(1223)) : ChartTypeCombo.Items.Add(DataTools.Messages(672)) : ChartTypeCombo.Items.Add(DataTools.Messages(1248))
+            ClassificationComboBox.Items.Add(DataTools.Messages(266)) : ClassificationComboBox.Items.Add(DataTools.Messages(1223)) : ClassificationComboBox.Items.Add(DataTools.Messages(672)) : ClassificationComboBox.Items.Add(DataTools.Messages(1248))
             DataTools.CurrentCommand = StringTable.GetText(-1928049054)
             DataTools.CountResult = 0
             Call DataTools.QueryCount(DataTools.CurrentCommand, DataTools.CountResult)
             If DataTools.CountResult <= 3000 Then  ' questo se è maggiore di 3000 non consente di inserire parole
-                ChartTypeCombo.Items.Add(DataTools.Messages(1360))
+                ClassificationComboBox.Items.Add(DataTools.Messages(1360))
             End If
-            ChartTypeCombo.Text = DataTools.Messages(266)
+            ClassificationComboBox.Text = DataTools.Messages(266)
             Dim tableName As String = StringTable.GetText(-1928048966)
             Call DataTools.DropTable(tableName)
             TopValuesRadio.ForeColor = Color.Yellow
@@ -124,20 +124,20 @@ Partial Friend NotInheritable Class ChartForm
         Dim dta As New DataTable
         dta = dtt4.Copy
         ' A bound DataGridView does not allow Rows.Clear, so the data source is detached first.
-        ValuesGrid.DataSource = Nothing : ValuesGrid.Rows.Clear()
+        DataGridView01.DataSource = Nothing : DataGridView01.Rows.Clear()
         ' Kept hidden until width, alignment, header and freeze are set, and shown once formatted.
-        ValuesGrid.Visible = False
-        ValuesGrid.DataSource = dta
-        ValuesGrid.Columns(0).Width = 250
-        For col As Integer = 1 To ValuesGrid.Columns.Count - 1
-            ValuesGrid.Columns(col).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        DataGridView01.Visible = False
+        DataGridView01.DataSource = dta
+        DataGridView01.Columns(0).Width = 250
+        For col As Integer = 1 To DataGridView01.Columns.Count - 1
+            DataGridView01.Columns(col).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         Next
-        ValuesGrid.Columns(0).HeaderCell.Value = StringTable.GetText(-1927997951)
-        ValuesGrid.Columns(0).Frozen = True
-        ValuesGrid.Visible = True
+        DataGridView01.Columns(0).HeaderCell.Value = StringTable.GetText(-1927997951)
+        DataGridView01.Columns(0).Frozen = True
+        DataGridView01.Visible = True
         GridPanel.Visible = True
         ClearHighlight(Me, New EventArgs)
-        ValuesGrid.Refresh()
+        DataGridView01.Refresh()
         ReDim dispersion(0) : DataTools.ChartCaption = StringTable.GetText(-1927936077)
         ' Labels is 1-based. With 4 rows it is sized 0 to 4, slot 0 stays unused and rows fill 1
         ' to 4.
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class ChartForm
         ' charted.
         If answer = 7 Then
             Call ClearHighlight(Me, New EventArgs)
-            ValuesGrid.Refresh()
+            DataGridView01.Refresh()
             TopValuesRadio.Checked = True
             TopValuesRadio.ForeColor = Color.Yellow
             ClusterRadio.ForeColor = Color.White
@@ -244,10 +244,10 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.CurrentCommand = StringTable.GetText(-1928125665) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetText(-1928126245) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         ' The cluster view offers only the first two chart types and selects the second.
-        ChartTypeCombo.Items.Clear()
-        ChartTypeCombo.Items.Add(DataTools.Messages(266))
-        ChartTypeCombo.Items.Add(DataTools.Messages(1223))
-        ChartTypeCombo.Text = DataTools.Messages(1223)
+        ClassificationComboBox.Items.Clear()
+        ClassificationComboBox.Items.Add(DataTools.Messages(266))
+        ClassificationComboBox.Items.Add(DataTools.Messages(1223))
+        ClassificationComboBox.Text = DataTools.Messages(1223)
         Call BuildGraph()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
@@ -359,9 +359,9 @@ Partial Friend NotInheritable Class ChartForm
             FormHost.Instance().ProgressForm().Close()
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Else
-            ChartTypeCombo.Text = DataTools.Messages(266)
+            ClassificationComboBox.Text = DataTools.Messages(266)
         End If
-        ChartTypeCombo.Text = String.Empty
+        ClassificationComboBox.Text = String.Empty
         If Not DataTools.UseLegacyConfig Then
             DataTools.CurrentCommand = StringTable.GetText(-1928005100)
         Else : DataTools.CurrentCommand = StringTable.GetText(-1928004637)
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub ExpandInfoPanel(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExpandInfoPanel(ByVal sender As Object, ByVal e As EventArgs) Handles EnlargeMenuItem.Click
         InfoPanel.Height = 60
         InfoPanel.Visible = True
         Me.WindowState = FormWindowState.Maximized
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class ChartForm
         InfoTextBox.TextBox.Text = UCase(settingValue)
     End Sub
 
-    Private Sub CollapseInfoPanel(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CollapseInfoPanel(ByVal sender As Object, ByVal e As EventArgs) Handles ReduceMenuItem.Click
         InfoPanel.Height = 20
         ' The text is cleared on collapse and read again from settings on each expand.
         InfoTextBox.TextBox.Text = String.Empty
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
     Private Sub ToggleInfoPanel(ByVal sender As Object,
-                   ByVal e As EventArgs)
+                   ByVal e As EventArgs) Handles ToggleInfoButton.Click
         ' Expanded height is 60 and collapsed height is 20, so a height under 30 means the panel
         ' is collapsed.
         If InfoPanel.Height < 30 Then
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub OnGraphHotSpot(ByVal sender As Object, ByVal e As GraphAnnotHotSpotEventArgs)
+    Private Sub OnGraphHotSpot(ByVal sender As Object, ByVal e As GraphAnnotHotSpotEventArgs) Handles PesgoViewer.PeGraphAnnotHotSpot
         ' Only charts whose main title starts with this prefix respond to hot spots. While Timer01
         ' runs, clicks are ignored.
         If Strings.Left(PesgoViewer.PeString.MainTitle, 2) = StringTable.GetText(-1927840311) Then

@@ -73,8 +73,8 @@ Partial Class ChartForm
                 sessionPath = UCase(StringTable.GetString(-1928054332))
         End Select
 
-        TotalsToolStrip.Items(0).Text = DataTools.Messages(1735)
-        TotalsToolStrip.Items(1).Text = DataTools.Messages(1734)
+        ContextMenuStrip3.Items(0).Text = DataTools.Messages(1735)
+        ContextMenuStrip3.Items(1).Text = DataTools.Messages(1734)
 
         StepLabel1.Text = DataTools.Messages(1008)
         StepLabel2.Text = DataTools.Messages(1010)
@@ -83,7 +83,7 @@ Partial Class ChartForm
         ' The group caption is cut to at most 16 characters.
         GroupBox01.Text = Microsoft.VisualBasic.Left(DataTools.Messages(15), 16)
         PathLabel.Text = sessionPath
-        ToolTip01.SetToolTip(ScopeComboBox, DataTools.Messages(1404))
+        ToolTip01.SetToolTip(ComboBox06, DataTools.Messages(1404))
         ToolTip01.SetToolTip(ComboBox05, DataTools.Messages(1404))
         ToolTip01.SetToolTip(Button12, DataTools.Messages(185))
         InfoLabel1.Text = DataTools.Messages(210)
@@ -109,10 +109,10 @@ Partial Class ChartForm
         'Selez documenti
         '----------------
         DocumentsLabel.Text = DataTools.Messages(671)
-        DocumentsButton.Text = StringTable.GetString(-1927977504)
-        ToolTip01.SetToolTip(DocumentsButton, DataTools.Messages(240))
+        Button07.Text = StringTable.GetString(-1927977504)
+        ToolTip01.SetToolTip(Button07, DataTools.Messages(240))
 
-        ToolTip01.SetToolTip(InfoButton, DataTools.Messages(891))
+        ToolTip01.SetToolTip(Button23, DataTools.Messages(891))
         ToolTip01.SetToolTip(Button13, DataTools.Messages(891))
         ToolTip01.SetToolTip(ComboBox02, DataTools.Messages(924))
         Button04.Text = DataTools.Messages(1367)
@@ -149,7 +149,7 @@ Partial Class ChartForm
             ToolTip01.SetToolTip(Button20, DataTools.Messages(1594))
             ToolTip01.SetToolTip(Button22, DataTools.Messages(1595))
             ToolTip01.SetToolTip(Button21, DataTools.Messages(1596))
-            ToolTip01.SetToolTip(ExtraButton, DataTools.Messages(1597))
+            ToolTip01.SetToolTip(Button19, DataTools.Messages(1597))
             ' This replaces the Button13 tooltip set above by language. The legacy branch replaces
             ' it the same way.
             ToolTip01.SetToolTip(Button13, DataTools.Messages(1598))
@@ -174,10 +174,10 @@ Partial Class ChartForm
         End If
 
         TextBox01.Text = UCase(DataTools.ResultPath)
-        ScopeComboBox.Items.Clear()
-        ScopeComboBox.Items.Add(StringTable.GetString(-1927850076))
-        ScopeComboBox.Items.Add(StringTable.GetString(-1927850951))
-        ScopeComboBox.Text = StringTable.GetString(-1927850076)
+        ComboBox06.Items.Clear()
+        ComboBox06.Items.Add(StringTable.GetString(-1927850076))
+        ComboBox06.Items.Add(StringTable.GetString(-1927850951))
+        ComboBox06.Text = StringTable.GetString(-1927850076)
         ComboBox05.Items.Clear()
         ComboBox05.Items.Add(DataTools.Messages(1495))
         ComboBox05.Items.Add(DataTools.Messages(1496))
@@ -216,7 +216,7 @@ Partial Class ChartForm
         OptionsPanel3.Refresh()
         OptionsPanel1.Visible = True
         OptionsPanel1.Refresh()
-        VariablesGrid.Visible = True
+        DataGridView01.Visible = True
         ' Code 7 is cleared on every refresh, in both configurations.
         DataTools.LanguageCodes(7) = String.Empty
 
@@ -264,13 +264,13 @@ Partial Class ChartForm
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
-                VariablesGrid.DataSource = Nothing
-                VariablesGrid.Rows.Clear()
-                VariablesGrid.DataSource = gridTable
-                VariablesGrid.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
-                VariablesGrid.Columns(0).Frozen = True
-                VariablesGrid.Visible = True
-                VariablesGrid.Refresh()
+                DataGridView01.DataSource = Nothing
+                DataGridView01.Rows.Clear()
+                DataGridView01.DataSource = gridTable
+                DataGridView01.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
+                DataGridView01.Columns(0).Frozen = True
+                DataGridView01.Visible = True
+                DataGridView01.Refresh()
 
                 DataTools.NoValidValuesText = StringTable.GetString(-1927936077)
                 ' This takes up to 8 characters after the prefix and cuts them at the separator
@@ -401,13 +401,13 @@ Partial Class ChartForm
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
                         End Try
-                        VariablesGrid.DataSource = Nothing
-                        VariablesGrid.Rows.Clear()
-                        VariablesGrid.DataSource = categoryGrid
-                        VariablesGrid.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
-                        VariablesGrid.Visible = True
-                        VariablesGrid.Refresh()
-                        VariablesGrid.Columns(0).Frozen = True
+                        DataGridView01.DataSource = Nothing
+                        DataGridView01.Rows.Clear()
+                        DataGridView01.DataSource = categoryGrid
+                        DataGridView01.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
+                        DataGridView01.Visible = True
+                        DataGridView01.Refresh()
+                        DataGridView01.Columns(0).Frozen = True
 
                         ' ResultRows mirrors categoriesTable from index 1. The query must return
                         ' at least categoryCount rows, or this loop throws outside any Try.
@@ -472,7 +472,7 @@ Partial Class ChartForm
                             RefreshDisplay()
                             HiddenCategoriesItem.Visible = False
                             ClassificationComboBox.Text = DataTools.Messages(266)
-                            OnExtendModeChanged(ComboBox05, New System.EventArgs)
+                            ComboBox05_SelectedIndexChanged(ComboBox05, New System.EventArgs)
                             DataTools.IsReady = False
                             My.Forms.StartForm.WindowState = FormWindowState.Minimized
                             My.Forms.StartForm.ShowInTaskbar = False
@@ -523,13 +523,13 @@ Partial Class ChartForm
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                     End Try
-                    VariablesGrid.DataSource = Nothing
-                    VariablesGrid.Rows.Clear()
-                    VariablesGrid.DataSource = previewTable
-                    VariablesGrid.Visible = True
-                    VariablesGrid.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
-                    VariablesGrid.Columns(0).Frozen = True
-                    VariablesGrid.Refresh()
+                    DataGridView01.DataSource = Nothing
+                    DataGridView01.Rows.Clear()
+                    DataGridView01.DataSource = previewTable
+                    DataGridView01.Visible = True
+                    DataGridView01.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
+                    DataGridView01.Columns(0).Frozen = True
+                    DataGridView01.Refresh()
 
                 Else
 
@@ -744,13 +744,13 @@ Partial Class ChartForm
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                     End Try
-                    VariablesGrid.DataSource = Nothing
-                    VariablesGrid.Rows.Clear()
-                    VariablesGrid.DataSource = varexGrid
-                    VariablesGrid.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
-                    VariablesGrid.Columns(0).Frozen = True
-                    VariablesGrid.Visible = True
-                    VariablesGrid.Refresh()
+                    DataGridView01.DataSource = Nothing
+                    DataGridView01.Rows.Clear()
+                    DataGridView01.DataSource = varexGrid
+                    DataGridView01.Columns(0).HeaderCell.Value = StringTable.GetString(-1927863618)
+                    DataGridView01.Columns(0).Frozen = True
+                    DataGridView01.Visible = True
+                    DataGridView01.Refresh()
                     rowCount = _resultTable.Rows.Count
                     DataTools.ExecuteStep(StringTable.GetString(-1928058228))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058742)
@@ -959,9 +959,9 @@ Partial Class ChartForm
                     StepLabel2.Visible = False
                     ClusterComboBox.Visible = True
                     GroupBox01.Visible = True
-                    ScopeComboBox.Visible = True
+                    ComboBox06.Visible = True
                     Button08.Visible = True
-                    DocumentsButton.Visible = True
+                    Button07.Visible = True
                     Button03.Visible = True
                     Button06.Visible = True
                     Button09.Visible = True
@@ -997,9 +997,9 @@ Partial Class ChartForm
                     outputCount = CInt(DataTools.ProbeSize)
 
                     My.Forms.ProgressForm.Close()
-                    ShowSummary()
+                    RestoreLayout()
                     Pe3doViewer.Visible = False
-                    ChartViewer.Visible = False
+                    PepsoViewer.Visible = False
                     PegoViewer.Visible = False
                     depth = DataTools.Depth
                     ' The percentage is outputCount divided by docsTotal, times 100. For example,
@@ -1029,7 +1029,7 @@ Partial Class ChartForm
                     StepLabel2.Visible = False
                     ClusterComboBox.Visible = True
                     GroupBox01.Visible = True
-                    ScopeComboBox.Visible = True
+                    ComboBox06.Visible = True
                     Button08.Visible = True
                     Button03.Visible = True
                     Button06.Visible = True
@@ -1044,7 +1044,7 @@ Partial Class ChartForm
                     Button02.Visible = True
                     Button04.Visible = True
                     Button10.Visible = True
-                    DocumentsButton.Visible = True
+                    Button07.Visible = True
                     ClassificationComboBox.Visible = True
                     Button05.Visible = True
 
@@ -1059,7 +1059,7 @@ Partial Class ChartForm
                     depth = DataTools.Depth
 
                     My.Forms.ProgressForm.Close()
-                    ShowSummary()
+                    RestoreLayout()
                     MsgBox(DataTools.Messages(1587) & StringTable.GetString(-1927850543) & Str(outputCount) & StringTable.GetString(-1928057561) _
                            & Str(CDbl(Format(outputCount / docsTotal * 100, StringTable.GetString(-1928057557)))) & StringTable.GetString(-1928057537) & DataTools.Messages(1604) & StringTable.GetString(-1927850543) & Str(docsTotal) & StringTable.GetString(-1928064318) & DataTools.Messages(1605) & StringTable.GetString(-1928064299) & Str(DataTools.ClassCount) & StringTable.GetString(-1927846139) & DataTools.Messages(1606) & StringTable.GetString(-1927846952) & DataTools.Messages(1607) & StringTable.GetString(-1928064294) & Str(depth) & StringTable.GetString(-1927825932) & DataTools.Messages(1606) & StringTable.GetString(-1927846952) & DataTools.Messages(1608) & StringTable.GetString(-1927846952) & DataTools.Messages(1609), MsgBoxStyle.Information, DataTools.Messages(1612))
 

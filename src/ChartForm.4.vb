@@ -6,7 +6,7 @@ Imports System.IO
 Partial Class ChartForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub ExportButton_Click(ByVal e As Object, ByVal args As System.EventArgs)
+    Private Sub ExportButton_Click(ByVal e As Object, ByVal args As System.EventArgs) Handles Button23.Click
 
         ' If dot matches no case below, the format stays 0 (CSV) and extension stays Nothing.
         Dim exportFormat As Short = 0

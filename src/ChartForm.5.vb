@@ -386,9 +386,9 @@ Partial Friend NotInheritable Class ChartForm
 
         ' The grid is unbound before Rows.Clear, because a DataGridView bound to a data source
         ' does not allow its rows to be cleared directly.
-        ResultsGrid.DataSource = Nothing : ResultsGrid.Rows.Clear() : ResultsGrid.DataSource = resultTable
+        DataGridView01.DataSource = Nothing : DataGridView01.Rows.Clear() : DataGridView01.DataSource = resultTable
 
-        ResultsGrid.Columns(0).HeaderCell.Value = StringTable.Lookup(-1927863618)
+        DataGridView01.Columns(0).HeaderCell.Value = StringTable.Lookup(-1927863618)
 
         FormatGridColumns()
 

@@ -135,12 +135,12 @@ Partial Friend NotInheritable Class ChartForm
             End If
             Cursor.Current = Cursors.WaitCursor
 
-            LabCodice.ForeColor = Color.White
-            LabCodice.Refresh()
+            StepLabel5.ForeColor = Color.White
+            StepLabel5.Refresh()
         Else
             Cursor.Current = Cursors.WaitCursor
-            LabCodice.ForeColor = Color.White
-            LabCodice.Refresh()
+            StepLabel5.ForeColor = Color.White
+            StepLabel5.Refresh()
 
             command = StringTable.GetString(-1928054053)
             DataTools.ProcessCommand(command)
@@ -157,22 +157,22 @@ Partial Friend NotInheritable Class ChartForm
 
         ' The upper bound is read once at loop start, so removing item 0 that many times empties
         ' the list.
-        For _currentIndex = 1 To CBClusNumb.Items.Count
-            CBClusNumb.Items.RemoveAt(0)
+        For _currentIndex = 1 To ClusterComboBox.Items.Count
+            ClusterComboBox.Items.RemoveAt(0)
         Next
-        CBIndici.Items.Clear()
-        CBgrNum.Items.Clear()
-        CBClusNumb.Items.Clear()
+        TopLevelComboBox.Items.Clear()
+        LowLevelComboBox.Items.Clear()
+        ClusterComboBox.Items.Clear()
         ' Str puts a leading space before non-negative numbers, so each item reads like " 3"
         ' rather than "3". When RowCount is below 1 the three lists stay empty.
         For _currentIndex = 1 To DataTools.RowCount
-            CBIndici.Items.Add(Str(_currentIndex))
-            CBgrNum.Items.Add(Str(_currentIndex))
-            CBClusNumb.Items.Add(Str(_currentIndex))
+            TopLevelComboBox.Items.Add(Str(_currentIndex))
+            LowLevelComboBox.Items.Add(Str(_currentIndex))
+            ClusterComboBox.Items.Add(Str(_currentIndex))
         Next
-        CBIndici.Text = StringTable.GetString(-1927850582)
-        CBgrNum.Text = StringTable.GetString(-1927850574)
-        CBClusNumb.Text = StringTable.GetString(-1927850582)
+        TopLevelComboBox.Text = StringTable.GetString(-1927850582)
+        LowLevelComboBox.Text = StringTable.GetString(-1927850574)
+        ClusterComboBox.Text = StringTable.GetString(-1927850582)
 
         If Not DataTools.UseLegacyConfig Then
             NumeroPuntiCentrali = CInt(DataTools.Parameters(13))
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class ChartForm
             Button08.Visible = True
             Button03.Visible = True
             Button06.Visible = True
-            CBClusNumb.Visible = True
+            ClusterComboBox.Visible = True
             Button02.Visible = True
             Button04.Visible = True
         Else
@@ -216,30 +216,30 @@ Partial Friend NotInheritable Class ChartForm
         Button12.Enabled = True
         Button13.Enabled = True
         Button11.Enabled = True
-        CodeBox.Visible = False
-        UnitCombo.Visible = False
-        BarCombo.Visible = False
-        LabCodice.Visible = False
-        SheetsOption.Visible = False
-        CBClusNumb.Visible = True
+        StepLabel1.Visible = False
+        StepLabel3.Visible = False
+        StepLabel4.Visible = False
+        StepLabel5.Visible = False
+        StepLabel2.Visible = False
+        ClusterComboBox.Visible = True
         GroupBox01.Visible = True
-        GroupNumberLabel.Visible = True
+        ComboBox06.Visible = True
         Button08.Visible = True
-        ClusterNumberLabel.Visible = True
+        Button07.Visible = True
         Button03.Visible = True
         Button06.Visible = True
         Button09.Visible = True
         ComboBox04.Visible = True
         Button02.Visible = True
         Button04.Visible = True
-        IndexNumberLabel.Visible = True
-        NodeNumberLabel.Visible = True
-        StructureFrame.Visible = True
-        CBIndici.Visible = True
-        CBgrNum.Visible = True
+        PathLabel.Visible = True
+        InfoLabel1.Visible = True
+        InfoLabel2.Visible = True
+        TopLevelComboBox.Visible = True
+        LowLevelComboBox.Visible = True
         ComboBox05.Visible = True
         Button01.Visible = True
-        WindowFrame.Visible = True
+        ClassificationComboBox.Visible = True
         Button05.Visible = True
         CPCBARRA.Visible = False
         ModalFlagForm.Visible = True
@@ -249,8 +249,8 @@ Partial Friend NotInheritable Class ChartForm
         Cursor.Current = Cursors.Default
         WaitLabel.Visible = False
         Button10.Visible = True
-        UpdateView()
-        UpdateView()
+        RestoreLayout()
+        RestoreLayout()
 
         If Not DataTools.UseLegacyConfig Then
             command = StringTable.GetString(-1927926511)
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' argument type makes CType throw InvalidCastException. Setting Handled stops the default
     ''' handling of the event.
     ''' </summary>
-    Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ClassificationComboBox.MouseWheel, ComboBox01.MouseWheel, ComboBox02.MouseWheel, ComboBox04.MouseWheel, ComboBox05.MouseWheel, ComboBox06.MouseWheel, ComboBoxDocSottocorpora.MouseWheel
         CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 End Class

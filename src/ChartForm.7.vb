@@ -6,7 +6,7 @@ Partial Class ChartForm
     '-----------------------------------------------------------------------------------
     ' Percentage bar chart of the selected table and export of its report
     '-----------------------------------------------------------------------------------
-    Private Sub GenerateReport(sender As Object, e As EventArgs)
+    Private Sub GenerateReport(sender As Object, e As EventArgs) Handles ComboBox01.SelectedIndexChanged
         Dim prefixCode As String = Nothing, warningText As String = Nothing
         Dim scalarValue As Integer
         Dim ratio As Single
@@ -108,10 +108,10 @@ Partial Class ChartForm
                         Button20.Enabled = False
                         Button21.Enabled = False
                         Button22.Enabled = False
-                        ExportButton.Enabled = False
+                        Button23.Enabled = False
                     End If
 
-                    ChartPanel.Visible = False
+                    K3_rtb_SazCases.Visible = False
                     PegoViewer.Visible = False
                     PepsoViewer.Visible = False
                     PesgoViewer.Visible = False

@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ToolPanel.Visible = False
         PegoViewer.Visible = False
-        AltChartViewer.Visible = False
+        PepsoViewer.Visible = False
         PesgoViewer.Visible = False
         Pe3doViewer.Visible = False
 
@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class ChartForm
         PegoViewer.PeUserInterface.Menu.GraphPlusTable = 0
 
 
-        AltChartViewer.Visible = False
+        PepsoViewer.Visible = False
         PesgoViewer.Visible = False
         Pe3doViewer.Visible = False
 
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class ChartForm
         Button20.Enabled = False
         Button21.Enabled = False
         Button22.Enabled = False
-        ActionButton.Enabled = False
+        Button23.Enabled = False
 
 
         ' GroupCount starts at 0 on every call and keeps a nonzero value only if a selection is
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class ChartForm
             If TitleLabel.Text <> DataTools.Messages(266) Then
 
                 TitleLabel.Text = DataTools.Messages(266)
-                Call RefreshView()
+                Call BuildGraph()
             End If
 
             PesgoViewer.Visible = True
@@ -182,8 +182,8 @@ Partial Friend NotInheritable Class ChartForm
             Button21.Enabled = False
             Button22.Enabled = False
 
-            ActionButton.Enabled = False
-            ActionButton.Enabled = False
+            Button23.Enabled = False
+            Button23.Enabled = False
 
             DataTools.NeedsUpdate = True
 
@@ -201,11 +201,11 @@ Partial Friend NotInheritable Class ChartForm
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
-            RefreshView()
+            BuildGraph()
 
             Button22.Enabled = False
             Button21.Enabled = False
-            ActionButton.Enabled = False
+            Button23.Enabled = False
 
             ' _isBusy is true only while the selection is being applied, and is cleared before
             ' Button18 is enabled again.

@@ -333,7 +333,7 @@ jumpnext6:
             ' In this configuration No cancels through ExportButton_Click, and none of the cleanup
             ' or report steps below run.
             If answer = MsgBoxResult.No Then
-                ExportButton_Click()
+                ExportButton_Click(Me, New System.EventArgs)
             Else
                 statement = StringTable.GetString(-1928013726)
                 DataTools.ExecuteStatement(statement)
@@ -360,7 +360,7 @@ jumpnext6:
                 ' cancel path in place of the report.
                 ReportExporter.RunStartupChecks()
                 If DataTools.AnalysisMode = 99 Then
-                    ExportButton_Click()
+                    ExportButton_Click(Me, New System.EventArgs)
                 Else
                     GenerateReport()
                     DataTools.CurrentCommand = StringTable.GetString(-1928011777)
@@ -387,11 +387,11 @@ jumpnext6:
                     ' to these controls belong inside that window.
                     DataTools.HandlersEnabled = False
 
-                    OptionsComboBox.Items.Clear()
-                    OptionsComboBox.Items.Add(DataTools.Messages(266))
-                    OptionsComboBox.Items.Add(DataTools.Messages(1223))
-                    OptionsComboBox.Items.Add(DataTools.Messages(672))
-                    OptionsComboBox.Items.Add(DataTools.Messages(1248))
+                    ClassificationComboBox.Items.Clear()
+                    ClassificationComboBox.Items.Add(DataTools.Messages(266))
+                    ClassificationComboBox.Items.Add(DataTools.Messages(1223))
+                    ClassificationComboBox.Items.Add(DataTools.Messages(672))
+                    ClassificationComboBox.Items.Add(DataTools.Messages(1248))
                     statement = StringTable.GetString(-1928048966)
                     DataTools.ExecuteStatement(statement)
                     If Not DataTools.UseLegacyConfig Then
@@ -402,21 +402,21 @@ jumpnext6:
                         ' The extra option is offered only when the count is 3000 or less and the
                         ' language code differs from the one in the string table.
                         If total1 <= 3000 And DataTools.LanguageCodes(1) <> StringTable.GetString(-1928049069) Then
-                            OptionsComboBox.Items.Add(DataTools.Messages(308))
+                            ClassificationComboBox.Items.Add(DataTools.Messages(308))
                         End If
                     Else
                         DataTools.CurrentCommand = StringTable.GetString(-1928049054)
                         DataTools.LongResult = 0
                         DataTools.GetLongScalar(DataTools.CurrentCommand, DataTools.LongResult)
                         If DataTools.LongResult <= 3000 Then
-                            OptionsComboBox.Items.Add(DataTools.Messages(1360))
+                            ClassificationComboBox.Items.Add(DataTools.Messages(1360))
                         End If
                     End If
                     '
-                    OptionsComboBox.Text = DataTools.Messages(266)
+                    ClassificationComboBox.Text = DataTools.Messages(266)
                     StatusLabel.ForeColor = Color.White
-                    FirstRadioButton.ForeColor = Color.Yellow
-                    FirstRadioButton.Checked = True
+                    TopValuesRadio.ForeColor = Color.Yellow
+                    TopValuesRadio.Checked = True
                     DataTools.HandlersEnabled = True
                 End If
             End If
@@ -486,11 +486,11 @@ jumpnext6:
                 DataTools.Progress = 987
                 DataTools.HandlersEnabled = False
 
-                OptionsComboBox.Items.Clear()
-                OptionsComboBox.Items.Add(DataTools.Messages(266))
-                OptionsComboBox.Items.Add(DataTools.Messages(1223))
-                OptionsComboBox.Items.Add(DataTools.Messages(672))
-                OptionsComboBox.Items.Add(DataTools.Messages(1248))
+                ClassificationComboBox.Items.Clear()
+                ClassificationComboBox.Items.Add(DataTools.Messages(266))
+                ClassificationComboBox.Items.Add(DataTools.Messages(1223))
+                ClassificationComboBox.Items.Add(DataTools.Messages(672))
+                ClassificationComboBox.Items.Add(DataTools.Messages(1248))
                 statement = StringTable.GetString(-1928048966)
                 DataTools.ExecuteStatement(statement)
                 If Not DataTools.UseLegacyConfig Then
@@ -499,7 +499,7 @@ jumpnext6:
                     DataTools.GetScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     total2 = DataTools.ScalarResult
                     If total2 <= 3000 And DataTools.LanguageCodes(1) <> StringTable.GetString(-1928049069) Then
-                        OptionsComboBox.Items.Add(DataTools.Messages(308))
+                        ClassificationComboBox.Items.Add(DataTools.Messages(308))
                     End If
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1928049054)
@@ -508,14 +508,14 @@ jumpnext6:
                     ' This configuration reads a Long count and applies the same 3000 limit with
                     ' no language check.
                     If DataTools.LongResult <= 3000 Then
-                        OptionsComboBox.Items.Add(DataTools.Messages(1360))
+                        ClassificationComboBox.Items.Add(DataTools.Messages(1360))
                     End If
                 End If
                 '
-                OptionsComboBox.Text = DataTools.Messages(266)
+                ClassificationComboBox.Text = DataTools.Messages(266)
                 StatusLabel.ForeColor = Color.White
-                FirstRadioButton.ForeColor = Color.Yellow
-                FirstRadioButton.Checked = True
+                TopValuesRadio.ForeColor = Color.Yellow
+                TopValuesRadio.Checked = True
                 DataTools.HandlersEnabled = True
                 ' This path refreshes the display after the handlers are turned back on. The other
                 ' path refreshes before turning them off.

@@ -5,7 +5,6 @@ Partial Friend NotInheritable Class ChartForm2
     Public WithEvents HintToolTip As System.Windows.Forms.ToolTip
     Public WithEvents RunButton As System.Windows.Forms.Button
     Public WithEvents ResetButton As System.Windows.Forms.Button
-    Public WithEvents ExportChartButton As System.Windows.Forms.Button
     Public WithEvents IconList As System.Windows.Forms.ImageList
     Public WithEvents StatusLabel As System.Windows.Forms.Label
     Public WithEvents PrintSetup As System.Windows.Forms.PrintDialog
@@ -21,9 +20,7 @@ Partial Friend NotInheritable Class ChartForm2
     Public WithEvents AxisGroup As System.Windows.Forms.GroupBox
     Public WithEvents SeriesCombo As System.Windows.Forms.ComboBox
     Public WithEvents SeriesGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents PulsePanel As System.Windows.Forms.Panel
     Public WithEvents TitleLabel As System.Windows.Forms.Label
-    Public WithEvents ShortHelpLabel As System.Windows.Forms.Label
     Public WithEvents LoadButton As System.Windows.Forms.Button
     Public WithEvents SaveButton As System.Windows.Forms.Button
     Public WithEvents NotesBox As System.Windows.Forms.RichTextBox
@@ -33,7 +30,6 @@ Partial Friend NotInheritable Class ChartForm2
     Public WithEvents ExportButton As System.Windows.Forms.Button
     Public WithEvents ThumbnailPicture As System.Windows.Forms.PictureBox
     Public WithEvents DataGroup As System.Windows.Forms.GroupBox
-    Public WithEvents SvdSummaryButton As System.Windows.Forms.Button
     Public WithEvents RemoveButton As System.Windows.Forms.Button
     Public WithEvents ClearButton As System.Windows.Forms.Button
 End Class

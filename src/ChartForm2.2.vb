@@ -1,7 +1,6 @@
 Partial Friend NotInheritable Class ChartForm2
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents EnlargeMenuItem As ToolStripMenuItem
     Protected WithEvents SearchTextBoxItem As ToolStripTextBox
     Public WithEvents VTestFrame As GroupBox
     Public WithEvents FactorComboBox As ComboBox
@@ -37,11 +36,11 @@ Partial Friend NotInheritable Class ChartForm2
             If DataTools.blnFormattazioneFinale = True Then
                 DataTools.PannelloNuvole = DataTools.NomePannello
                 If numVAL <> 1 Then
-                    RefreshDisplayState()
+                    RefreshDisplayState(Me, New EventArgs)
                 End If
             Else
                 If numVAL <> 1 And Me.SecondaryChart.Visible = False Then
-                    RefreshDisplayState()
+                    RefreshDisplayState(Me, New EventArgs)
                 End If
             End If
 
@@ -62,10 +61,10 @@ Partial Friend NotInheritable Class ChartForm2
             ' The items are built with Str, so they carry a leading space, for example " 3"; Val
             ' skips it and gives 3. Text that does not start with a number gives 0.
             DataTools.pcl(16) = CInt(Val(FactorComboBox.Text))
-            ' This code is set only while the modal progress window is open. ShowDialog blocks
+            ' This code is set only while the modal multi-filter window is open. ShowDialog blocks
             ' until that window closes, and the code is cleared again right after.
             DataTools.LanguageCodes(12) = StringTable.GetString(-1927850072)
-            FormHost.Forms.ProgressForm.ShowDialog()
+            FormHost.Instance.MultiFilterForm.ShowDialog()
             DataTools.Progress = 3
             DataTools.LanguageCodes(12) = String.Empty
         End If
@@ -75,12 +74,12 @@ Partial Friend NotInheritable Class ChartForm2
     ''' Rebuilds the plot only after loading has finished and only while one of the two charts is
     ''' shown. The working sheet is reset first so the rebuild starts from empty data.
     ''' </summary>
-    Private Sub RefreshDisplayState(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshDisplayState(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxisCombo.SelectedIndexChanged
         If DataTools.blnPreProcessingExit = False Then Exit Sub
-        If Me.SecondaryChart.Visible = True Or Me.FactorChart.Visible = True Then
+        If Me.SecondaryChart.Visible = True Or Me.Chart3D.Visible = True Then
             Dim buttonName As String = StringTable.GetString(-1927850051)
             DataTools.ResetWorksheet(buttonName)
-            BuildPlot(Me.ClusterMethodCombo, New EventArgs)
+            BuildPlot()
 
         End If
 
@@ -89,12 +88,12 @@ Partial Friend NotInheritable Class ChartForm2
     ''' Same rule as the handler above: a reset followed by a rebuild, skipped during loading or
     ''' while no chart is visible.
     ''' </summary>
-    Private Sub RefreshDisplayStateSecond(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshDisplayStateSecond(ByVal sender As Object, ByVal e As System.EventArgs) Handles SeriesCombo.SelectedIndexChanged
         If DataTools.blnPreProcessingExit = False Then Exit Sub
-        If Me.SecondaryChart.Visible = True Or Me.FactorChart.Visible = True Then
+        If Me.SecondaryChart.Visible = True Or Me.Chart3D.Visible = True Then
             Dim buttonName As String = StringTable.GetString(-1927850051)
             DataTools.ResetWorksheet(buttonName)
-            BuildPlot(Me.ClusterMethodCombo, New EventArgs)
+            BuildPlot()
 
         End If
 
@@ -157,7 +156,7 @@ Partial Friend NotInheritable Class ChartForm2
             Me.Text = DataTools.Messages(1028)
             Me.LegendCombo.Text = DataTools.Messages(1161)
             Me.SaveButton.Text = DataTools.Messages(486)
-            HintToolTip.SetToolTip(Me.ClusterMethodCombo, DataTools.Messages(1404))
+            HintToolTip.SetToolTip(Me.ChartTypeCombo, DataTools.Messages(1404))
 
             Me.BothButton.Text = DataTools.Messages(1013)
             HintToolTip.SetToolTip(Me.LegendCombo, DataTools.Messages(1404))
@@ -174,7 +173,7 @@ Partial Friend NotInheritable Class ChartForm2
         Me.SeriesGroup.Text = DataTools.Messages(211)
         Me.StatusLabel.Text = DataTools.Messages(219)
         Me.DisplayGroup.Text = DataTools.Messages(41)
-        HintToolTip.SetToolTip(Me.SchemaButton, StringTable.GetString(-1927850118) & DataTools.Messages(1478))
+        HintToolTip.SetToolTip(Me.SizeButton, StringTable.GetString(-1927850118) & DataTools.Messages(1478))
         HintToolTip.SetToolTip(Me.LoadButton, DataTools.Messages(891))
         Me.OutputTextBox.Text = UCase(DataTools.myLicense)
 
@@ -182,7 +181,7 @@ Partial Friend NotInheritable Class ChartForm2
         HintToolTip.SetToolTip(Me.SeriesCombo, DataTools.Messages(1404))
         HintToolTip.SetToolTip(Me.LabVTestComboBox, DataTools.Messages(1404))
         HintToolTip.SetToolTip(Me.FactorComboBox, DataTools.Messages(1404))
-        HintToolTip.SetToolTip(Me.ClusterMethodCombo, DataTools.Messages(1404))
+        HintToolTip.SetToolTip(Me.ChartTypeCombo, DataTools.Messages(1404))
 
         Me.CaptionLabel.Text = DataTools.Messages(323)
 
@@ -225,10 +224,10 @@ Partial Friend NotInheritable Class ChartForm2
             Me.LabVTestComboBox.Items.Add(StringTable.GetString(-1927850951))
             Me.LabVTestComboBox.Text = StringTable.GetString(-1927850951)
 
-            Me.ClusterMethodCombo.Items.Clear()
-            Me.ClusterMethodCombo.Items.Add(DataTools.Messages(1495))
-            Me.ClusterMethodCombo.Items.Add(DataTools.Messages(1496))
-            Me.ClusterMethodCombo.Text = DataTools.Messages(1495)
+            Me.ChartTypeCombo.Items.Clear()
+            Me.ChartTypeCombo.Items.Add(DataTools.Messages(1495))
+            Me.ChartTypeCombo.Items.Add(DataTools.Messages(1496))
+            Me.ChartTypeCombo.Text = DataTools.Messages(1495)
 
         End If
         DataTools.IsBusy = False
@@ -264,8 +263,8 @@ Partial Friend NotInheritable Class ChartForm2
 
         Me.BothButton.Visible = True
         Me.SecondaryChart.Visible = False
-        Me.FactorChart.Visible = False
-        Me.ClusterChart.Visible = False
+        Me.Chart3D.Visible = False
+        Me.Chart.Visible = False
 
         Me.DisplayGroup.Visible = True
         Me.VTestFrame.Visible = True
@@ -275,7 +274,7 @@ Partial Friend NotInheritable Class ChartForm2
         Me.SeriesCombo.Visible = True
         Me.SaveButton.Visible = True
         Me.FactorComboBox.Visible = True
-        Me.ClusterMethodCombo.Enabled = True
+        Me.ChartTypeCombo.Enabled = True
 
         If DataTools.blnFormattazioneFinale = True Then
             indexVariabile = 0
@@ -298,7 +297,7 @@ Partial Friend NotInheritable Class ChartForm2
             Me.StatusLabel.Visible = True
         Else
             Me.LegendCombo.Visible = True
-            Me.ClusterMethodCombo.Visible = True
+            Me.ChartTypeCombo.Visible = True
         End If
         Me.BothButton.Visible = True
         Me.DisplayGroup.Visible = True
@@ -359,10 +358,10 @@ Partial Friend NotInheritable Class ChartForm2
         If DataTools.blnAssociazioneDocumento = False Then
             If DataTools.blnFormattazioneFinale = True Then
                 FormHost.Forms.MapForm.BackColor = ColorTranslator.FromOle(15130800)
-                FormHost.Forms.MapForm.MapPanel.BackColor = ColorTranslator.FromOle(15130800)
-                FormHost.Forms.MapForm.LeftPanel.BackColor = ColorTranslator.FromOle(15130800)
+                FormHost.Forms.MapForm.MainPanel.BackColor = ColorTranslator.FromOle(15130800)
+                FormHost.Forms.MapForm.ToolbarPanel.BackColor = ColorTranslator.FromOle(15130800)
                 DataTools.LanguageCodes(7) = StringTable.GetString(-1927844009)
-                RefreshDisplayState()
+                RefreshDisplayState(Me, New EventArgs)
                 Me.StatusLabel.Text = DataTools.Messages(1440)
                 Me.StatusLabel.Visible = True
 
@@ -375,19 +374,19 @@ Partial Friend NotInheritable Class ChartForm2
                 Me.LegendCombo.Text = DataTools.Messages(1149)
 
                 FormHost.Forms.MapForm.BackColor = ColorTranslator.FromOle(13434879)
-                FormHost.Forms.MapForm.MapPanel.BackColor = ColorTranslator.FromOle(13434879)
-                FormHost.Forms.MapForm.LeftPanel.BackColor = ColorTranslator.FromOle(13434879)
+                FormHost.Forms.MapForm.MainPanel.BackColor = ColorTranslator.FromOle(13434879)
+                FormHost.Forms.MapForm.ToolbarPanel.BackColor = ColorTranslator.FromOle(13434879)
 
                 Me.StatusLabel.Text = DataTools.Messages(1440)
                 Me.StatusLabel.Visible = True
                 Me.StatusLabel.Refresh()
-                RefreshDisplayStateSecond()
+                RefreshDisplayStateSecond(Me, New EventArgs)
             End If
 
         Else
-            Me.SummaryLabel.Text = DataTools.Messages(49)
+            Me.DataGroup.Text = DataTools.Messages(49)
             Me.ClearButton.Text = DataTools.Messages(672)
-            Me.StopWordsLabel.Text = DataTools.Messages(218)
+            Me.ShowAllButton.Text = DataTools.Messages(218)
             If DataTools.UseLegacyConfig = True Then
                 Me.RemoveButton.Text = DataTools.Messages(1360)
             Else
@@ -400,7 +399,7 @@ Partial Friend NotInheritable Class ChartForm2
             Me.ExportButton.Visible = False
 
             Me.ClearButton.Visible = True
-            Me.StopWordsLabel.Visible = True
+            Me.ShowAllButton.Visible = True
 
             Me.LabVTestComboBox.Visible = False
             Me.FactorComboBox.Visible = False
@@ -409,17 +408,17 @@ Partial Friend NotInheritable Class ChartForm2
             Me.RemoveButton.Visible = True
 
             FormHost.Forms.MapForm.BackColor = ColorTranslator.FromOle(15130800)
-            FormHost.Forms.MapForm.MapPanel.BackColor = ColorTranslator.FromOle(15130800)
-            FormHost.Forms.MapForm.LeftPanel.BackColor = ColorTranslator.FromOle(15130800)
+            FormHost.Forms.MapForm.MainPanel.BackColor = ColorTranslator.FromOle(15130800)
+            FormHost.Forms.MapForm.ToolbarPanel.BackColor = ColorTranslator.FromOle(15130800)
 
             DataTools.LanguageCodes(7) = StringTable.GetString(-1927844009)
             Me.LegendCombo.Items.Clear()
             Me.LegendCombo.Items.Add(DataTools.Messages(672))
             Me.LegendCombo.Text = DataTools.Messages(672)
 
-            Me.ClusterMethodCombo.Items.Clear()
-            Me.ClusterMethodCombo.Items.Add(DataTools.Messages(1495))
-            Me.ClusterMethodCombo.Text = DataTools.Messages(1495)
+            Me.ChartTypeCombo.Items.Clear()
+            Me.ChartTypeCombo.Items.Add(DataTools.Messages(1495))
+            Me.ChartTypeCombo.Text = DataTools.Messages(1495)
             Me.StatusLabel.Text = DataTools.Messages(1440)
             Me.StatusLabel.Visible = True
         End If
@@ -436,13 +435,20 @@ Partial Friend NotInheritable Class ChartForm2
     End Sub
 
     ''' <summary>
+    ''' The cluster-language warning called at the end of loading. The first commit keeps none of
+    ''' its texts, tables or conditions, so it has nothing to show.
+    ''' </summary>
+    Private Sub AvvertimentoClusterLingue(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    ''' <summary>
     ''' Clears every working sheet this view uses. Association mode has its own set of sheets, and
     ''' there the rank index and completion state are also reset.
     ''' </summary>
     Private Sub OnFormClosingReset(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         DataTools.blnMappaAttiva = False
         DataTools.Progress = 0
-        FormHost.Forms.MapForm.EmptyPanel.Visible = False
+        FormHost.Forms.MapForm.BottomPanel.Visible = False
 
         Dim buttonName As String = StringTable.GetString(-1927850686)
         DataTools.ResetWorksheet(buttonName)

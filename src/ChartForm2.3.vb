@@ -163,8 +163,8 @@ Partial Friend NotInheritable Class ChartForm2
         Me.SecondaryChart.PeAnnotation.Show = True
         Me.SecondaryChart.PeFont.LineAnnotationTextSize = 100
 
-        ' After a completed load the legend button is enabled and the load button disabled.
-        Me.BtnLegenda.Enabled = True
+        ' After a completed load the export button is enabled and the load button disabled.
+        Me.ExportButton.Enabled = True
 
         Me.LoadButton.Enabled = False
 

@@ -356,8 +356,8 @@ Partial Friend NotInheritable Class ChartForm2
             End If
 
             ' The other two charts are hidden so that only this chart is visible.
-            OverviewChart.Visible = False
-            DetailChart.Visible = False
+            Chart.Visible = False
+            Chart3D.Visible = False
 
             ' Demo mode replaces the cream background with white and removes the border.
             If DataTools.IsDemoMode Then
@@ -372,12 +372,24 @@ Partial Friend NotInheritable Class ChartForm2
             ' changes these buttons.
             ExportButton.Enabled = True
             LoadButton.Enabled = False
-            WaitLabel.Visible = False
+            StatusLabel.Visible = False
 
             If DataTools.IsStandaloneMode Then
                 OptionsButton.Visible = False
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Builds the table of the two chosen axes from the analysis data: the same drop and command
+    ''' that RenderChart runs for sample data and RenderChart2 runs on the concept-map path.
+    ''' </summary>
+    Private Sub BuildAxisTable()
+        Dim axisNumber As String = CStr(CInt(Val(Trim(AxisCombo.Text))))
+        Dim seriesNumber As String = CStr(CInt(Val(Trim(SeriesCombo.Text))))
+        DataTools.ShowProgress(StringTable.GetString(-1927850656))
+        DataTools.CurrentCommand = StringTable.GetString(-1927847968) & axisNumber & StringTable.GetString(-1927848132) & seriesNumber & StringTable.GetString(-1927848739)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
     End Sub
 
 End Class

@@ -278,8 +278,8 @@ Partial Friend NotInheritable Class ChartForm2
         Dim labza(300) As Double
         If Not (DataTools.IsFromConceptMap) Then
             SecondaryChart.Visible = False
-            PeGrid2.Visible = False
-            PeGridOrd.Visible = False
+            Chart.Visible = False
+            Chart3D.Visible = False
         End If
 
         ' A legend equal to Messages(1247) forces ErrorCode 35, which selects the alternate case
@@ -438,9 +438,9 @@ Partial Friend NotInheritable Class ChartForm2
             SecondaryChart.PeColor.GraphBackground = System.Drawing.Color.FromArgb(255, 255, 255, 204)
             SecondaryChart.PeColor.GraphForeground = System.Drawing.Color.FromArgb(255, 0, 0, 0)
             SecondaryChart.PeFont.Label.Font = StringTable.GetString(-1927844875)
-            PeGrid2.Visible = False
+            Chart.Visible = False
             SecondaryChart.Visible = True
-            butSue.Enabled = True
+            ExportButton.Enabled = True
             LoadButton.Enabled = False
         Else ' dalla mappa temi mentali
             labd = Trim(AxisCombo.Text) & StringTable.GetString(-1927855096) & Trim(SeriesCombo.Text)
@@ -490,10 +490,10 @@ Partial Friend NotInheritable Class ChartForm2
                 'end di titoli
             End If
 
-            PeGrid2.Visible = False
-            PeGridOrd.Visible = False
+            Chart.Visible = False
+            Chart3D.Visible = False
             SecondaryChart.Visible = True
-            butSue.Enabled = True
+            ExportButton.Enabled = True
             LoadButton.Enabled = False
         End If
         Saventidea.Visible = False
@@ -513,6 +513,19 @@ Partial Friend NotInheritable Class ChartForm2
                 ShowConceptMapGuide() ' mappa concettuale gide
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Updates the legend flags of the texts table and rebuilds the concept-map table before the
+    ''' map is redrawn (the note at its call). The first commit keeps none of its commands.
+    ''' </summary>
+    Private Sub RefreshLegendFlags()
+    End Sub
+
+    ''' <summary>
+    ''' The concept-map guide, shown at most once. The first commit keeps none of its texts.
+    ''' </summary>
+    Private Sub ShowConceptMapGuide()
     End Sub
 
 End Class

@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class ChartForm2
                 Chart3D.PeFunction.Dialog.Maximize()
                 ExportButton.Enabled = True
                 LoadButton.Enabled = False
-                WaitLabel.Visible = False
+                StatusLabel.Visible = False
                 _isLoaded = True
             End If
         End If
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class ChartForm2
             SecondaryChart.Visible = True
             ExportButton.Enabled = True
             LoadButton.Enabled = False
-            WaitLabel.Visible = False
+            StatusLabel.Visible = False
         End If
     End Sub
 

@@ -64,6 +64,9 @@ Partial Friend NotInheritable Class ChartForm2
         Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SearchTextBoxItem = New System.Windows.Forms.ToolStripTextBox()
         Me.ClusterSvdButton = New System.Windows.Forms.Button()
+        Me.OutputButton = New System.Windows.Forms.Button()
+        Me.OptionsButton = New System.Windows.Forms.Button()
+        Me.Saventidea = New System.Windows.Forms.Button()
         CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ItemMenu.SuspendLayout()
         Me.DisplayGroup.SuspendLayout()
@@ -405,6 +408,9 @@ Partial Friend NotInheritable Class ChartForm2
         Me.ToolbarPanel.Controls.Add(Me.PreviewPicture)
         Me.ToolbarPanel.Controls.Add(Me.DisplayGroup)
         Me.ToolbarPanel.Controls.Add(Me.DataGroup)
+        Me.ToolbarPanel.Controls.Add(Me.OutputButton)
+        Me.ToolbarPanel.Controls.Add(Me.OptionsButton)
+        Me.ToolbarPanel.Controls.Add(Me.Saventidea)
         Me.ToolbarPanel.Location = New System.Drawing.Point(1, 27)
         Me.ToolbarPanel.Name = "Panel21"
         Me.ToolbarPanel.Size = New System.Drawing.Size(178, 489)
@@ -684,6 +690,30 @@ Partial Friend NotInheritable Class ChartForm2
         Me.ClusterSvdButton.UseVisualStyleBackColor = False
         Me.ClusterSvdButton.Visible = False
         '
+        'OutputButton
+        '
+        Me.OutputButton.Location = New System.Drawing.Point(5, 491)
+        Me.OutputButton.Name = "OutputButton"
+        Me.OutputButton.Size = New System.Drawing.Size(168, 24)
+        Me.OutputButton.TabIndex = 124
+        Me.OutputButton.Visible = False
+        '
+        'OptionsButton
+        '
+        Me.OptionsButton.Location = New System.Drawing.Point(5, 491)
+        Me.OptionsButton.Name = "OptionsButton"
+        Me.OptionsButton.Size = New System.Drawing.Size(168, 24)
+        Me.OptionsButton.TabIndex = 125
+        Me.OptionsButton.Visible = False
+        '
+        'Saventidea
+        '
+        Me.Saventidea.Location = New System.Drawing.Point(5, 491)
+        Me.Saventidea.Name = "Saventidea"
+        Me.Saventidea.Size = New System.Drawing.Size(168, 24)
+        Me.Saventidea.TabIndex = 126
+        Me.Saventidea.Visible = False
+        '
         'T
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -743,5 +773,9 @@ Partial Friend NotInheritable Class ChartForm2
     Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClusterSvdButton As System.Windows.Forms.Button
+    ' Buttons the code names but the first commit's designer does not place; nothing shows them.
+    Friend WithEvents OutputButton As System.Windows.Forms.Button
+    Friend WithEvents OptionsButton As System.Windows.Forms.Button
+    Friend WithEvents Saventidea As System.Windows.Forms.Button
 
 End Class

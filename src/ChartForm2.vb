@@ -22,68 +22,6 @@ Partial Friend NotInheritable Class ChartForm2
 
     'Richiesto da Progettazione Windows Form
 
-    ''' <summary>
-    ''' These fields are declared WithEvents so that Handles clauses can bind to them. Assigning a
-    ''' new control to one of them moves those handlers from the old instance to the new one. While
-    ''' a field is Nothing, no handler runs for it.
-    ''' </summary>
-    Friend WithEvents _rifCorpusTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _toolTip As System.Windows.Forms.ToolTip
-    Friend WithEvents _exitButton As System.Windows.Forms.Button
-    Friend WithEvents _helpButton As System.Windows.Forms.Button
-    Friend WithEvents _exportButton As System.Windows.Forms.Button
-    Friend WithEvents _pegoChart As Gigasoft.ProEssentials.Pego
-    Friend WithEvents _pe3doChart As Gigasoft.ProEssentials.Pe3do
-    Friend WithEvents _pesgoChart As Gigasoft.ProEssentials.Pesgo
-    Friend WithEvents _imageList As System.Windows.Forms.ImageList
-    Friend WithEvents _waitLabel As System.Windows.Forms.Label
-    Friend WithEvents _printDialog As System.Windows.Forms.PrintDialog
-    Friend WithEvents _colorDialog As System.Windows.Forms.ColorDialog
-    Friend WithEvents _timer As System.Windows.Forms.Timer
-    Friend WithEvents _drawComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _openFileDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents _saveFileDialog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents _fontDialog As System.Windows.Forms.FontDialog
-    Friend WithEvents _graphSelectComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _graphFrame As System.Windows.Forms.GroupBox
-    Friend WithEvents _firstComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _xFrame As System.Windows.Forms.GroupBox
-    Friend WithEvents _secondComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _yFrame As System.Windows.Forms.GroupBox
-    Friend WithEvents _outputPanel As System.Windows.Forms.Panel
-    Friend WithEvents _toolsPanel As System.Windows.Forms.Panel
-    Friend WithEvents _pulsePanel As System.Windows.Forms.Panel
-    Friend WithEvents _matrixClusterLabel As System.Windows.Forms.Label
-    Friend WithEvents _shortHelpLabel As System.Windows.Forms.Label
-    Friend WithEvents _saveButton As System.Windows.Forms.Button
-    Friend WithEvents _eigenvalueGraphButton As System.Windows.Forms.Button
-    Friend WithEvents _anacoTable As System.Windows.Forms.RichTextBox
-    Friend WithEvents _picture2 As System.Windows.Forms.PictureBox
-    Friend WithEvents _label5 As System.Windows.Forms.Label
-    Friend WithEvents _image1 As System.Windows.Forms.PictureBox
-    Friend WithEvents _clusterButton As System.Windows.Forms.Button
-    Friend WithEvents _suggestionPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents _dataGridView As System.Windows.Forms.DataGridView
-    Friend WithEvents _svdFrame As System.Windows.Forms.GroupBox
-    Friend WithEvents _svdSummaryButton As System.Windows.Forms.Button
-    Friend WithEvents _svdDocumentsButton As System.Windows.Forms.Button
-    Friend WithEvents _svdWordsButton As System.Windows.Forms.Button
-    Friend WithEvents _contextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _saveAsXlsMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveAsCsvMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents _toolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents _toolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents _reduceMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _enlargeMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _searchTextBoxItem As System.Windows.Forms.ToolStripTextBox
-    Friend WithEvents _actionButtonItem As System.Windows.Forms.ToolStripButton
-    Friend WithEvents _vTestFrame As System.Windows.Forms.GroupBox
-    Friend WithEvents _factorComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _bothButton As System.Windows.Forms.Button
-    Friend WithEvents _labVTestComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents _clusterSvdButton As System.Windows.Forms.Button
-
 #Region "Dichiarazioni"
     ''' <summary>
     ''' These fields have no initializer, so numbers start at 0 and strings start at Nothing, not at

@@ -1,9 +1,9 @@
 Partial Module DataTools
 
-    Partial Public NotInheritable Class ArrayComparer(Of T)
-        Implements IEqualityComparer(Of T())
+    Partial Public NotInheritable Class ArrayComparer(Of T0)
+        Implements IEqualityComparer(Of T0())
 
-        Public Overloads Function Equals(ByVal x As T(), ByVal y As T()) As Boolean Implements IEqualityComparer(Of T()).Equals
+        Public Overloads Function Equals(ByVal x As T0(), ByVal y As T0()) As Boolean Implements IEqualityComparer(Of T0()).Equals
             ' Only x's length is walked; this assert checks equal lengths in debug builds only.
             Debug.Assert(x.Length = y.Length)
             For i As Integer = 0 To x.Length - 1

@@ -11,7 +11,6 @@ Partial Class ExportForm
     Public WithEvents FontPicker As System.Windows.Forms.FontDialog
     Public WithEvents ColorPicker As System.Windows.Forms.ColorDialog
     Public WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
-    Public WithEvents PrintDialog As System.Windows.Forms.PrintDialog
     Public WithEvents ResultsListView As System.Windows.Forms.ListView
     Public WithEvents StatusLabel As System.Windows.Forms.Label
     Public WithEvents TitleLabel As System.Windows.Forms.Label

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class ExportForm
     ''' This saves the list box text and then, depending on dqf, exports a square item matrix with
     ''' labels on the first row and the first column.
     ''' </summary>
-    Private Sub ExportListToFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportListToFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton1.Click
 
         If DataTools.dst = 1 Or DataTools.dst = 4 Then
             MsgBox(StringTable.bst(-1928081801))
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class ExportForm
     ''' This clears and refills the item list, the query depending on dst and dpc, then checks every
     ''' result and resets the zoom.
     ''' </summary>
-    Private Sub ReloadItems(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReloadItems(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton2.Click
 
         If DataTools.dqf = 5 Then
             ReportExporter.edq()

@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class ExportForm
                     ' Fewer than two rows stops here, before any save dialog, and closes the form.
                     If rowCount < 2 Then
                         MsgBox(DataTools.Messages(738) & StringTable.GetString(-1927843940) & DataTools.Messages(686), MsgBoxStyle.Critical, StringTable.GetString(-1927846943))
-                        CloseButton_Click(CloseButton, New EventArgs())
+                        CloseButton_Click(ActionButton4, New EventArgs())
                         Cursor.Current = Cursors.Default
                         Exit Sub
                     End If

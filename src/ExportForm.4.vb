@@ -216,7 +216,7 @@ Partial Friend Class ExportForm
         '
         If DataTools.DecompositionMode = 0 Then
             DataTools.ClusterSource = 3
-            ExportReport(Me, New System.EventArgs)
+            Me.ExportReport(Me, New System.EventArgs)
         ElseIf DataTools.DecompositionMode = 1 Then
             DataTools.ClusterSource = 1
             Dim dendroForm As New GalleFen.FormTabDendro
@@ -309,7 +309,7 @@ Partial Friend Class ExportForm
 
         If DataTools.DecompositionMode = 0 Then
             DataTools.ClusterSource = 3
-            ExportReport(Me, New System.EventArgs)
+            Me.ExportReport(Me, New System.EventArgs)
         ElseIf DataTools.DecompositionMode = 1 Then
             DataTools.ClusterSource = 1
             Dim dendroForm As New GalleFen.FormTabDendro

@@ -117,6 +117,12 @@ Namespace My
                 End Get
             End Property
 
+            Public ReadOnly Property StatusForm As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
             Public Function GetMainForm() As MainForm8
                 Return MainForm8
             End Function
@@ -179,6 +185,13 @@ Namespace My
             Public Function GetChoiceDialog() As ProgressForm
                 Return ProgressForm
             End Function
+
+            ' The format dialog.
+            Public ReadOnly Property fdd As FormatDialog
+                Get
+                    Return FormatDialog
+                End Get
+            End Property
 
             ' The asset (mode) dialog.
             Public Function ModeDialog() As AssetForm
@@ -254,6 +267,114 @@ Namespace My
                     Return ChartForm2
                 End Get
             End Property
+
+            ' Names whose callers only close or hide the window they name: the shared wait window.
+            Public Function GetConnection() As ProgressForm
+                Return ProgressForm
+            End Function
+
+            Public Function GetInfoPanel() As ProgressForm
+                Return ProgressForm
+            End Function
+
+            Public Function GetNetworkViewer() As ProgressForm
+                Return ProgressForm
+            End Function
+
+            Public ReadOnly Property ResultForm As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public ReadOnly Property PeriodsForm As ProgressForm
+                Get
+                    Return ProgressForm
+                End Get
+            End Property
+
+            Public Function GetOptionsForm() As MainForm4
+                Return MainForm4
+            End Function
+
+            Public Function GetComparisonChart() As GalleFen.FormTabCharts
+                Return FormTabCharts
+            End Function
+
+            ' The two forms that open MainForm: ChartForm2 (table_variables) and the main window.
+            Public ReadOnly Property ChartsForm As ChartForm2
+                Get
+                    Return ChartForm2
+                End Get
+            End Property
+
+            Public ReadOnly Property EditorForm As MainForm8
+                Get
+                    Return MainForm8
+                End Get
+            End Property
+
+            ' The tables window AnalysisForm opens as DialogAutoSample; the tables window whose
+            ' Options(5) and vocabulary mode the charts share.
+            Public ReadOnly Property DetailForm As GalleFen.FormTabTables
+                Get
+                    Return FormTabTables
+                End Get
+            End Property
+
+            Public Function GetLastRowConfirmed() As GalleFen.FormTabTables
+                Return FormTabTables
+            End Function
+
+            ' The network, cluster and dendrogram export window.
+            Public ReadOnly Property GraphForm As ExportForm
+                Get
+                    Return ExportForm
+                End Get
+            End Property
+
+            Public ReadOnly Property NetworkForm As ExportForm
+                Get
+                    Return ExportForm
+                End Get
+            End Property
+
+            Public Function GetGraphDialog() As ExportForm
+                Return ExportForm
+            End Function
+
+            ' The analysis window, which picks the variable and category (LanguageCodes(2) and (3))
+            ' and holds the index selector.
+            Public ReadOnly Property SelectionWindow As AnalysisForm
+                Get
+                    Return AnalysisForm
+                End Get
+            End Property
+
+            Public Function NetworkDialog() As AnalysisForm
+                Return AnalysisForm
+            End Function
+
+            Public ReadOnly Property OptionsForm As AnalysisForm
+                Get
+                    Return AnalysisForm
+                End Get
+            End Property
+
+            ' The mode dialog, whose cancel leaves Progress at 15.
+            Public Function ParetoIndexes() As AssetForm
+                Return AssetForm
+            End Function
+
+            ' The grid dialog, which rebuilds the segment tables while DialogFlag is set.
+            Public Function ImportForm() As MainForm4
+                Return MainForm4
+            End Function
+
+            ' The choice dialog the caller has just shown.
+            Public Function ActiveChild() As SelectionDialog
+                Return SelectionDialog
+            End Function
 
         End Class
 

@@ -176,7 +176,7 @@ Public NotInheritable Class LanguageForm
 
 
             ' RISULTATI PASSATI TRAMITE GLOBAL
-            DataTools.CorpusFileName = txtCorpusName.Text & "_corp.txt"
+            DataTools.CurrentFileName = txtCorpusName.Text & "_corp.txt"
             DataTools.SelectedFilePath = CorpusPath
             DataTools.LanguageCodes(20) = vDir
             ' Callers read the outcome from these shared fields. ImportCode 999 is set only on

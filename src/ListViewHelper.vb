@@ -293,7 +293,7 @@ Public NotInheritable Class ListViewHelper
 
             ' Remove the old sort indicator.
             If Left(colAnt.Text.Substring(0), 1) = tUp Or Left(colAnt.Text.Substring(0), 1) = tDown Then
-                colAnt.Text = colAnt.Text.Substring(2)
+                colAnt.Text = colAnt.Text.Substring(1)
             End If
         End If
 

@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class MainForm
 #Region "Procedures: FORM"
 
     Private Sub HandleStartup(ByVal sender As System.Object, _
-                              ByVal e As System.EventArgs)
+                              ByVal e As System.EventArgs) Handles EditSet.Click
         StatusLabel.Visible = False
 
         ' RunMode 2 opens SelectionDialog modally and then acts on the ImportCode it leaves
@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class MainForm
 
     Private Sub ShowChartsTab()
         DataTools.LanguageCodes(12) = StringTable.GetString(-1927977516)
-        Dim chartsForm As New ChartLab.FormTabCharts
+        Dim chartsForm As New GalleFen.FormTabCharts
         chartsForm.ShowDialog()
         ' ActiveTab is set only after the modal chart form has closed.
         DataTools.ActiveTab = 95
@@ -143,10 +143,10 @@ Partial Friend NotInheritable Class MainForm
 
         Text = DataTools.Messages(1082)
         ToolTip1.SetToolTip(CopyButton, DataTools.Messages(1112))
-        ToolTip1.SetToolTip(FinishButton, DataTools.Messages(185))
-        UnitLabel.Text = DataTools.Messages(210)
+        ToolTip1.SetToolTip(Command2, DataTools.Messages(185))
+        GroupBox2.Text = DataTools.Messages(210)
         ScaleGroup.Text = DataTools.Messages(211)
-        ToolTip1.SetToolTip(UnitCombo, DataTools.Messages(1404))
+        ToolTip1.SetToolTip(ColorSet, DataTools.Messages(1404))
         ZoomOutButton.Text = UCase(DataTools.Messages(1479))
         ' Zoom-in is enabled only when LanguageCodes(11) is exactly "PDF".
         If DataTools.LanguageCodes(11) <> "PDF" Then
@@ -163,16 +163,16 @@ Partial Friend NotInheritable Class MainForm
         StyleGroup.Text = DataTools.Messages(41)
         ToolTip1.SetToolTip(SeriesCombo, DataTools.Messages(1404))
         OptionsGroup.Text = DataTools.Messages(49)
-        ToolTip1.SetToolTip(TextLibButton, DataTools.Messages(713))
+        ToolTip1.SetToolTip(EditSet, DataTools.Messages(713))
         PrintButton.Text = "Save"
-        DocLabel.Text = DataTools.Messages(807)
+        Button2.Text = DataTools.Messages(807)
         ToolTip1.SetToolTip(LoadButton, StringTable.GetString(-1927850118) & DataTools.Messages(1478))
         ToolTip1.SetToolTip(CancelButton, DataTools.Messages(891))
-        ToolTip1.SetToolTip(DocLabel, DataTools.Messages(946))
-        PolarityLabel.Text = DataTools.Messages(1443)
+        ToolTip1.SetToolTip(Button2, DataTools.Messages(946))
+        Button10.Text = DataTools.Messages(1443)
         ToolTip1.SetToolTip(PrintButton, DataTools.Messages(886))
         TitleTextBox.Text = UCase(DataTools.QuantityText)
-        ToolTip1.SetToolTip(MinDocCombo, DataTools.Messages(1404))
+        ToolTip1.SetToolTip(LeftCombo, DataTools.Messages(1404))
         ToolTip1.SetToolTip(MarkerCombo, DataTools.Messages(1404))
         ToolTip1.SetToolTip(ThemeCombo, DataTools.Messages(1404))
         Dim myinstructions1 As String = String.Empty
@@ -181,43 +181,43 @@ Partial Friend NotInheritable Class MainForm
         Select Case DataTools.LanguageIndex
             Case 1
                 ToolTip1.SetToolTip(CancelButton, StringTable.GetString(-1927872359))
-                TextLibButton.Text = UCase(StringTable.GetString(-1927977486))
+                EditSet.Text = UCase(StringTable.GetString(-1927977486))
                 myinstructions1 = StringTable.GetString(-1927871721)
             Case 2
                 ToolTip1.SetToolTip(CancelButton, StringTable.GetString(-1927872420))
-                TextLibButton.Text = UCase(StringTable.GetString(-1927977588))
+                EditSet.Text = UCase(StringTable.GetString(-1927977588))
                 myinstructions1 = StringTable.GetString(-1927871702)
             Case 3
                 ToolTip1.SetToolTip(CancelButton, StringTable.GetString(-1927872489))
-                TextLibButton.Text = UCase(StringTable.GetString(-1927977569))
+                EditSet.Text = UCase(StringTable.GetString(-1927977569))
                 myinstructions1 = StringTable.GetString(-1927872299)
             Case 4
                 ToolTip1.SetToolTip(CancelButton, StringTable.GetString(-1927872047))
-                TextLibButton.Text = UCase(StringTable.GetString(-1927977557))
+                EditSet.Text = UCase(StringTable.GetString(-1927977557))
                 myinstructions1 = StringTable.GetString(-1927872279)
 
         End Select
         If DataTools.RunMode = 2 Then
-            TextLibButton.Text = "Lexical terms"
-            TextLibButton.Image = ImageResources.LexicalImage
-            TextLibButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-            ToolTip1.SetToolTip(TextLibButton, myinstructions1)
+            EditSet.Text = "Lexical terms"
+            EditSet.Image = ImageResources.LexicalImage
+            EditSet.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+            ToolTip1.SetToolTip(EditSet, myinstructions1)
         Else
-            TextLibButton.Text = DataTools.Messages(350)
-            ToolTip1.SetToolTip(TextLibButton, String.Empty)
+            EditSet.Text = DataTools.Messages(350)
+            ToolTip1.SetToolTip(EditSet, String.Empty)
         End If
 
         CancelButton.Visible = False
         CopyButton.Visible = False
         SeriesCombo.Visible = False
-        MinDocCombo.Visible = False
+        LeftCombo.Visible = False
         MarkerCombo.Visible = False
-        UnitLabel.Visible = False
+        GroupBox2.Visible = False
         ScaleGroup.Visible = False
         StyleGroup.Visible = False
         OptionsGroup.Visible = False
         ZoomOutButton.Visible = False
-        UnitCombo.Visible = False
+        ColorSet.Visible = False
 
         FontFamilyCombo.Items.Clear()
         FontFamilyCombo.Items.Add(DataTools.Messages(266))
@@ -244,27 +244,27 @@ Partial Friend NotInheritable Class MainForm
         DataTools.ImportCode = 0
 
         CancelButton.Visible = True
-        FinishButton.Visible = True
+        Command2.Visible = True
         CopyButton.Visible = True
         SeriesCombo.Visible = True
-        PolarityLabel.Visible = True
-        MinDocCombo.Visible = True
+        Button10.Visible = True
+        LeftCombo.Visible = True
         MarkerCombo.Visible = True
-        UnitLabel.Visible = True
+        GroupBox2.Visible = True
         ScaleGroup.Visible = True
         StyleGroup.Visible = True
         OptionsGroup.Visible = True
         ZoomOutButton.Visible = True
-        ' Unlike the other controls, UnitCombo stays hidden after this block.
-        UnitCombo.Visible = False
-        DocLabel.Visible = True
+        ' Unlike the other controls, ColorSet stays hidden after this block.
+        ColorSet.Visible = False
+        Button2.Visible = True
         PrintButton.Visible = True
-        TextLibButton.Visible = True
+        EditSet.Visible = True
         LoadButton.Visible = True
         ' The bound is read once at loop entry, so removing index 0 that many times empties the
         ' list.
-        For _rowIndex = 1 To UnitCombo.Items.Count
-            UnitCombo.Items.RemoveAt(0)
+        For _rowIndex = 1 To ColorSet.Items.Count
+            ColorSet.Items.RemoveAt(0)
         Next
         If DataTools.SectionMode = 1 Then
             MaxItems = DataTools.SectionUnits
@@ -272,31 +272,31 @@ Partial Friend NotInheritable Class MainForm
             MaxItems = DataTools.TotalUnits
         End If
 
-        UnitCombo.Items.Clear()
+        ColorSet.Items.Clear()
         ' If MaxItems is 0 or less, nothing is added. For example, 3 adds "1", "2", "3".
         For _rowIndex = 1 To MaxItems
-            UnitCombo.Items.Add(Trim(Str(_rowIndex)))
+            ColorSet.Items.Add(Trim(Str(_rowIndex)))
         Next
 
         ' Str(1) gives " 1" with a leading space, whereas the list items above are trimmed.
-        UnitCombo.Text = Str(1)
+        ColorSet.Text = Str(1)
         Cursor.Current = Cursors.Default
 
-        MinDocCombo.Items.Clear()
+        LeftCombo.Items.Clear()
         MarkerCombo.Items.Clear()
         ' These items keep Str's leading space, for example " 2". With DocumentCount 0 both lists
         ' stay empty and show only the placeholder text.
         For _rowIndex = 1 To DataTools.DocumentCount
-            MinDocCombo.Items.Add(Str(_rowIndex))
+            LeftCombo.Items.Add(Str(_rowIndex))
             MarkerCombo.Items.Add(Str(_rowIndex))
         Next
-        MinDocCombo.Text = "Min."
+        LeftCombo.Text = "Min."
         MarkerCombo.Text = "Max."
         ' In SectionMode 2 the document label and text library button are disabled. ResetButton is
         ' enabled only in SectionMode 1.
         If DataTools.SectionMode = 2 Then
-            DocLabel.Enabled = False
-            TextLibButton.Enabled = False
+            Button2.Enabled = False
+            EditSet.Enabled = False
         End If
         ThemeCombo.Visible = True
         For _rowIndex = 1 To ThemeCombo.Items.Count
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class MainForm
 
         ' The handler is called directly so the series-dependent setup runs once for the default
         ' selection set above.
-        Call SeriesCombo_SelectedIndexChanged(SeriesCombo, New System.EventArgs)
+        Call OnSeriesChanged(SeriesCombo, New System.EventArgs)
 
         DataTools.FormReady = False
 

@@ -300,17 +300,18 @@ Partial Friend NotInheritable Class MainForm
             ' The reset button is enabled only after a report has been written.
             ResetButton.Enabled = True
             ' Raised by hand so the view refreshes for the current series.
-            SeriesCombo_SelectedIndexChanged(SeriesCombo, New System.EventArgs())
+            OnSeriesChanged(SeriesCombo, New System.EventArgs())
         End If
     End Sub
 
     ''' <summary>
     ''' Marks the mouse event handled so the control skips its default handling.
     ''' </summary>
-    Private Sub SuppressMouse(sender As Object, e As System.Windows.Forms.MouseEventArgs)
-        ' Only events that pass HandledMouseEventArgs, such as MouseWheel, may use this handler; a
-        ' plain MouseEventArgs throws InvalidCastException.
-        DirectCast(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+    Private Sub SuppressMouse(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ColorSet.MouseWheel, SeriesCombo.MouseWheel, FontFamilyCombo.MouseWheel, ThemeCombo.MouseWheel, LeftCombo.MouseWheel, MarkerCombo.MouseWheel
+        ' Only MouseWheel passes HandledMouseEventArgs; Mono raises the wheel with a plain
+        ' MouseEventArgs, which has no Handled to set.
+        Dim wheel As System.Windows.Forms.HandledMouseEventArgs = TryCast(e, System.Windows.Forms.HandledMouseEventArgs)
+        If wheel IsNot Nothing Then wheel.Handled = True
     End Sub
 
 End Class

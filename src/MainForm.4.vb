@@ -4,7 +4,7 @@ Imports Gigasoft.ProEssentials.Enums
 Partial Friend NotInheritable Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub RefreshGraph(sender As Object, e As EventArgs)
+    Private Sub RefreshGraph(sender As Object, e As EventArgs) Handles ThemeCombo.SelectedIndexChanged
         Dim k As Integer
         Dim ix, g, p As String
         Dim nx, nn, nina, ny As Short

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm
     ''' Assigns every row to its nearest centre, stores the pairs, then either refreshes the results
     ''' or clears them if any row was left unassigned.
     ''' </summary>
-    Private Sub OnRunClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRunClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
 #Region "INIZIALIZZAZIONI"
 
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class MainForm
 
 #Region " PE TUNING "
 
-    Private Sub OnDisplayMenuClick(ByVal sender As System.Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub OnDisplayMenuClick(ByVal sender As System.Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles MainChart.PeCustomMenu
 
         ' Submenu 1 sets ErrorCode 0 and any other sets 75. Both then redraw through
         ' OnSeriesChanged.
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class MainForm
 
     End Sub
 
-    Private Sub OnMenuItemSelected(ByVal sender As System.Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub OnMenuItemSelected(ByVal sender As System.Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles GraphChart.PeCustomMenu
 
         If e.MenuIndex = 0 Then
             If e.SubmenuIndex = 1 Then
@@ -277,5 +277,35 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
 #End Region '  PE TUNING
+
+    ''' <summary>
+    ''' Redraws for the series chosen in SeriesCombo: the cluster map when it is the chart on show,
+    ''' else the profile of the theme in ThemeCombo. While the form fills its lists FormReady is
+    ''' False and nothing is drawn.
+    ''' </summary>
+    Private Sub OnSeriesChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeriesCombo.SelectedIndexChanged
+        If Not DataTools.FormReady Then Exit Sub
+        If GraphChart.Visible Then
+            RenderChart()
+        Else
+            RefreshGraph(sender, e)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the chart on show as a picture in the file the user names.
+    ''' </summary>
+    Private Sub OnPrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
+        Dim chart As Control = MainChart
+        If GraphChart.Visible Then chart = GraphChart
+        If Chart3D.Visible Then chart = Chart3D
+        If PieChart.Visible Then chart = PieChart
+        SaveFileDialog1.InitialDirectory = DataTools.InitialDirectory
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK OrElse SaveFileDialog1.FileName = String.Empty Then Exit Sub
+        Using picture As New Bitmap(Math.Max(1, chart.Width), Math.Max(1, chart.Height))
+            chart.DrawToBitmap(picture, New Rectangle(0, 0, picture.Width, picture.Height))
+            picture.Save(SaveFileDialog1.FileName)
+        End Using
+    End Sub
 
 End Class

@@ -24,10 +24,10 @@ Partial Friend NotInheritable Class MainForm
 
         ' Val returns 0 for text without a leading number, so an empty or non-numeric box is
         ' rejected here. Each cluster number must lie between 1 and ClusterCount.
-        If Val(Trim(cluster_numberBox.Text)) < 1 Or Val(Trim(cluster_numberBox.Text)) > MaxIndex Then
+        If Val(Trim(LeftCombo.Text)) < 1 Or Val(Trim(LeftCombo.Text)) > MaxIndex Then
 
             MsgBox(DataTools.Messages(835), MsgBoxStyle.OkOnly)
-            cluster_numberBox.Focus()
+            LeftCombo.Focus()
             ' Closes VB file number 2 before leaving without drawing.
             FileClose(2)
 
@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class MainForm
 
             ReDim myFreq(50)
 
-            selectedName = NameBox.Text
+            selectedName = ThemeCombo.Text
             ReportExporter.LoadSamples()
 
             freqFound = 0
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class MainForm
 
                 ' Column 0 holds the item name and column 1 + n holds the coordinate for cluster
                 ' n. Cluster 3, for example, reads column 4.
-                Dim colX As Short = 1 + Val(Trim(cluster_numberBox.Text))
+                Dim colX As Short = 1 + Val(Trim(LeftCombo.Text))
                 Dim colY As Short = 1 + Val(Trim(MarkerCombo.Text))
 
                 MyNX(_rowIndex + 1) = DFr1.Rows(_rowIndex).Item(colX)
@@ -361,13 +361,13 @@ Partial Friend NotInheritable Class MainForm
             GraphChart.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
 
             Dim mylabelX As String
-            mylabelX = Trim(cluster_numberBox.Text) + StringTable.GetText(-1927855096) + Trim(MarkerCombo.Text)
+            mylabelX = Trim(LeftCombo.Text) + StringTable.GetText(-1927855096) + Trim(MarkerCombo.Text)
 
             GraphChart.PeString.MainTitle = FontFamilyCombo.Text
 
             ' CDbl needs the whole box text to parse as a number, which is stricter than the Val
             ' check at the top.
-            GraphChart.PeString.SubTitle = StringTable.GetText(-1927848409) + Str(CDbl(cluster_numberBox.Text)) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(CDbl(cluster_numberBox.Text))) + StringTable.GetText(-1927855064) + Str(CDbl(MarkerCombo.Text)) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(CDbl(MarkerCombo.Text))) + StringTable.GetText(-1927854651)
+            GraphChart.PeString.SubTitle = StringTable.GetText(-1927848409) + Str(CDbl(LeftCombo.Text)) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(CDbl(LeftCombo.Text))) + StringTable.GetText(-1927855064) + Str(CDbl(MarkerCombo.Text)) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(CDbl(MarkerCombo.Text))) + StringTable.GetText(-1927854651)
 
             GraphChart.PeFont.SubTitle.Font = StringTable.GetText(-1927846798)
             GraphChart.PeFont.SubTitle.Bold = False
@@ -393,7 +393,7 @@ Partial Friend NotInheritable Class MainForm
 
             ' Custom menu entries 1 and 2 are changed when the first cluster is not below the
             ' second, when the second is the last cluster, or when there are 50 or more points.
-            If (Val(Trim(cluster_numberBox.Text)) >= Val(Trim(MarkerCombo.Text))) Or (MarkerCombo.Text = DataTools.LastClusterIndex) Or (PointCount >= 50) Then
+            If (Val(Trim(LeftCombo.Text)) >= Val(Trim(MarkerCombo.Text))) Or (MarkerCombo.Text = DataTools.LastClusterIndex) Or (PointCount >= 50) Then
 
                 GraphChart.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, CustomMenu)
                 GraphChart.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, CustomMenu)

@@ -3,8 +3,26 @@ Imports System.Text.RegularExpressions
 Partial Friend NotInheritable Class MainForm2
     Inherits Form
 
+    ''' <summary>
+    ''' FORM LOAD: the text the caller left in DataTools.ExportBuffer goes into the analysis box and
+    ''' is split into Words (runs of letters and digits); then the table of the mode checked, word
+    ''' sequences or single words, is built.
+    ''' </summary>
+    Private Sub OnFormLoad(ByVal e As System.Object, ByVal bk As System.EventArgs) Handles MyBase.Load
+        AnalysisTextBox.Text = DataTools.ExportBuffer
+        Words = Array.FindAll(Regex.Split(AnalysisTextBox.Text, "\W+"), Function(w As String) w <> String.Empty AndAlso IsNotPrefixed(w))
+        DataTools.IsReady = True
+        Me.OnModeChanged(Me, New EventArgs())
+    End Sub
 
-
+    ''' <summary>
+    ''' Keeps the panel toggle (pctMax) at the top right corner, in front of the panel it opens and
+    ''' closes, whatever the size and state of the window.
+    ''' </summary>
+    Private Sub ResizeLayout(ByVal e As System.Object, ByVal bk As System.EventArgs) Handles Me.Resize
+        Me.pctMax.Location = New Point(Me.ClientSize.Width - Me.pctMax.Width - 4, 2)
+        Me.pctMax.BringToFront()
+    End Sub
 
     Private Sub BuildNGramTable(ByVal e As System.Object, ByVal bk As System.EventArgs)
         ' Both builders return without touching the grid when DataTools is not ready or the text
@@ -95,7 +113,7 @@ Partial Friend NotInheritable Class MainForm2
 
 
 
-    Private Sub OnModeChanged(ByVal e As System.Object, ByVal bk As System.EventArgs)
+    Private Sub OnModeChanged(ByVal e As System.Object, ByVal bk As System.EventArgs) Handles AscendingRadio.CheckedChanged
 
         ' A checked AscendingRadio builds the word-sequence table; otherwise the single-word table
         ' is built.
@@ -180,7 +198,7 @@ Partial Friend NotInheritable Class MainForm2
     End Function
 
 
-    Private Sub ExportMatches(ByVal e As System.Object, ByVal bk As System.EventArgs)
+    Private Sub ExportMatches(ByVal e As System.Object, ByVal bk As System.EventArgs) Handles ExportGrid.DoubleClick
 
 
         If DataTools.IsReady And AnalysisTextBox.Text <> String.Empty Then
@@ -353,7 +371,7 @@ Partial Friend NotInheritable Class MainForm2
     End Sub
 
 
-    Private Sub ExportGridToFile(ByVal e As System.Object, ByVal bk As System.EventArgs)
+    Private Sub ExportGridToFile(ByVal e As System.Object, ByVal bk As System.EventArgs) Handles SearchButton.Click
         If Me.HighRadio.Checked = False Then MsgBox(StringTable.GetString(-1927992666)) : Exit Sub
         Dim nRows As Integer = Me.CrossTabGrid.RowCount
         ' Cross-tab export is refused above 500 rows, and also unless HighRadio is checked.
@@ -440,33 +458,33 @@ Partial Friend NotInheritable Class MainForm2
 
         ' ResizeLayout runs after the height and window state change, so the layout uses the new
         ' sizes.
-        Me.ExpandedPanel.Height = 60 : Me.ExpandedPanel.Visible = True : WindowState = FormWindowState.Maximized
+        Me.ToolStrip1.Height = 60 : Me.ToolStrip1.Visible = True : WindowState = FormWindowState.Maximized
         Me.ResizeLayout(Me, New EventArgs())
-        Me.PanelTextBox.TextBox.Multiline = True
-        Me.PanelTextBox.TextBox.Location = New Point(Me.PanelTextBox.TextBox.Location.X, 0)
+        Me.ToolStripTextBoxSelectionSegm.TextBox.Multiline = True
+        Me.ToolStripTextBoxSelectionSegm.TextBox.Location = New Point(Me.ToolStripTextBoxSelectionSegm.TextBox.Location.X, 0)
 
         Dim str1 As String = StringTable.GetString(-1927983796)
         Dim match As String = String.Empty
         ' If FindPattern leaves match unchanged, the panel shows an empty text.
         DataTools.FindPattern(str1, match, DataTools.PatternTable)
-        Me.PanelTextBox.TextBox.Text = UCase(match)
+        Me.ToolStripTextBoxSelectionSegm.TextBox.Text = UCase(match)
 
     End Sub
 
 
     Private Sub HidePanel(ByVal e As System.Object, ByVal bk As System.EventArgs)
 
-        Me.ExpandedPanel.Height = 20 : Me.PanelTextBox.TextBox.Text = String.Empty : Me.ExpandedPanel.Visible = False
+        Me.ToolStrip1.Height = 20 : Me.ToolStripTextBoxSelectionSegm.TextBox.Text = String.Empty : Me.ToolStrip1.Visible = False
         Me.ResizeLayout(Me, New EventArgs())
 
     End Sub
 
-    Private Sub TogglePanel(ByVal e As System.Object, ByVal bk As System.EventArgs)
+    Private Sub TogglePanel(ByVal e As System.Object, ByVal bk As System.EventArgs) Handles pctMax.Click
 
         ' The threshold 30 lies between the collapsed height 20 set by HidePanel and the expanded
         ' height 60 set by ShowPanel. If either height changes, the two must stay on opposite
         ' sides of 30 or the toggle stops switching.
-        If Me.ExpandedPanel.Height < 30 Then
+        If Me.ToolStrip1.Height < 30 Then
             Me.ShowPanel(Me, New EventArgs())
             Me.pctMax.Image = ImageResources.RestoreIcon()
         Else

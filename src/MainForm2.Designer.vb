@@ -77,6 +77,12 @@ Partial Class MainForm2
         Me.ToolStripButtonAdaptText = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripButtonEditAddVar = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripTextBoxSelectionSegm = New System.Windows.Forms.ToolStripTextBox
+        Me.AnalysisTextBox = New System.Windows.Forms.TextBox
+        Me.CrossTabGrid = New System.Windows.Forms.DataGridView
+        Me.TokenCountUpDown = New System.Windows.Forms.NumericUpDown
+        Me.SourceUpDown = New System.Windows.Forms.NumericUpDown
+        Me.MeasureUpDown = New System.Windows.Forms.NumericUpDown
+        Me.pctMax = New System.Windows.Forms.PictureBox
         Me.MainLayoutPanel.SuspendLayout()
         CType(Me.ResultsGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TableLayoutPanel8.SuspendLayout()
@@ -96,6 +102,11 @@ Partial Class MainForm2
         CType(Me.NumUpDownCorrelations_MinFreq, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.NumUpDownCorrelations_Pearson, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ToolStrip1.SuspendLayout()
+        CType(Me.CrossTabGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TokenCountUpDown, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.SourceUpDown, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.MeasureUpDown, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pctMax, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'MainLayoutPanel
@@ -981,12 +992,65 @@ Partial Class MainForm2
         Me.ToolStripTextBoxSelectionSegm.Size = New System.Drawing.Size(1200, 63)
         Me.ToolStripTextBoxSelectionSegm.Text = "Selection: no file selected"
         '
+        'AnalysisTextBox
+        '
+        Me.AnalysisTextBox.Location = New System.Drawing.Point(700, 70)
+        Me.AnalysisTextBox.MaxLength = 0
+        Me.AnalysisTextBox.Multiline = True
+        Me.AnalysisTextBox.Name = "AnalysisTextBox"
+        Me.AnalysisTextBox.ReadOnly = True
+        Me.AnalysisTextBox.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.AnalysisTextBox.Size = New System.Drawing.Size(660, 250)
+        '
+        'CrossTabGrid
+        '
+        Me.CrossTabGrid.AllowUserToAddRows = False
+        Me.CrossTabGrid.AllowUserToDeleteRows = False
+        Me.CrossTabGrid.Location = New System.Drawing.Point(700, 330)
+        Me.CrossTabGrid.Name = "CrossTabGrid"
+        Me.CrossTabGrid.ReadOnly = True
+        Me.CrossTabGrid.RowHeadersWidth = 25
+        Me.CrossTabGrid.Size = New System.Drawing.Size(660, 115)
+        '
+        'TokenCountUpDown
+        '
+        Me.TokenCountUpDown.Location = New System.Drawing.Point(12, 358)
+        Me.TokenCountUpDown.Maximum = New Decimal(New Integer() {5, 0, 0, 0})
+        Me.TokenCountUpDown.Minimum = New Decimal(New Integer() {2, 0, 0, 0})
+        Me.TokenCountUpDown.Name = "TokenCountUpDown"
+        Me.TokenCountUpDown.Size = New System.Drawing.Size(60, 20)
+        Me.TokenCountUpDown.Value = New Decimal(New Integer() {2, 0, 0, 0})
+        '
+        'SourceUpDown
+        '
+        Me.SourceUpDown.Location = New System.Drawing.Point(80, 358)
+        Me.SourceUpDown.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.SourceUpDown.Name = "SourceUpDown"
+        Me.SourceUpDown.Size = New System.Drawing.Size(60, 20)
+        '
+        'MeasureUpDown
+        '
+        Me.MeasureUpDown.Location = New System.Drawing.Point(148, 358)
+        Me.MeasureUpDown.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.MeasureUpDown.Name = "MeasureUpDown"
+        Me.MeasureUpDown.Size = New System.Drawing.Size(60, 20)
+        '
+        'pctMax
+        '
+        Me.pctMax.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.pctMax.Image = ImageResources.RestoreIcon()
+        Me.pctMax.Location = New System.Drawing.Point(1346, 2)
+        Me.pctMax.Name = "pctMax"
+        Me.pctMax.Size = New System.Drawing.Size(20, 20)
+        Me.pctMax.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        '
         'MainForm2
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(1370, 653)
+        Me.Controls.Add(Me.pctMax)
         Me.Controls.Add(Me.ToolStrip1)
         Me.Controls.Add(Me.ButtonPanel)
         Me.Controls.Add(Me.LabelExportToExcel)
@@ -997,6 +1061,11 @@ Partial Class MainForm2
         Me.Controls.Add(Me.SearchGroup)
         Me.Controls.Add(Me.TableLayoutPanel8)
         Me.Controls.Add(Me.MainLayoutPanel)
+        Me.Controls.Add(Me.AnalysisTextBox)
+        Me.Controls.Add(Me.CrossTabGrid)
+        Me.Controls.Add(Me.TokenCountUpDown)
+        Me.Controls.Add(Me.SourceUpDown)
+        Me.Controls.Add(Me.MeasureUpDown)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "LoadResource"
         Me.Text = "Select information type"
@@ -1025,6 +1094,11 @@ Partial Class MainForm2
         CType(Me.NumUpDownCorrelations_Pearson, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ToolStrip1.ResumeLayout(False)
         Me.ToolStrip1.PerformLayout()
+        CType(Me.CrossTabGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TokenCountUpDown, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.SourceUpDown, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MeasureUpDown, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pctMax, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class MainForm3
     ''' </summary>
     Public WithEvents Option1 As System.Windows.Forms.RadioButton
     Public WithEvents Option2 As System.Windows.Forms.RadioButton
-    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents PreliminaryLabel As System.Windows.Forms.Label
     Public WithEvents Label14 As System.Windows.Forms.Label
     Public WithEvents Picture1 As System.Windows.Forms.PictureBox
     Public WithEvents Button1 As System.Windows.Forms.Button
@@ -36,14 +36,14 @@ Partial Friend NotInheritable Class MainForm3
     Public WithEvents Button3 As System.Windows.Forms.Button
     Public WithEvents Group2 As System.Windows.Forms.GroupBox
     Public WithEvents Option3 As System.Windows.Forms.RadioButton
-    Public WithEvents Option4 As System.Windows.Forms.RadioButton
+    Public WithEvents SampleOption2 As System.Windows.Forms.RadioButton
     Public WithEvents Option5 As System.Windows.Forms.RadioButton
     Public WithEvents Label15 As System.Windows.Forms.Label
     Public WithEvents Label16 As System.Windows.Forms.Label
     Public WithEvents Label17 As System.Windows.Forms.Label
     Public WithEvents Label18 As System.Windows.Forms.Label
     Public WithEvents Group3 As System.Windows.Forms.GroupBox
-    Public WithEvents Option6 As System.Windows.Forms.RadioButton
+    Public WithEvents EstimatedTimeOption As System.Windows.Forms.RadioButton
     Public WithEvents Option7 As System.Windows.Forms.RadioButton
     Public WithEvents Option8 As System.Windows.Forms.RadioButton
     Public WithEvents Label19 As System.Windows.Forms.Label
@@ -67,5 +67,8 @@ Partial Friend NotInheritable Class MainForm3
     Public WithEvents Label30 As System.Windows.Forms.Label
     Public WithEvents Label31 As System.Windows.Forms.Label
     Public WithEvents Text2 As System.Windows.Forms.TextBox
-    Public WithEvents MyTextsComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MeasureComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents SimpleOption1 As System.Windows.Forms.RadioButton
+    Public WithEvents SimpleOption2 As System.Windows.Forms.RadioButton
+    Public WithEvents SubstituteTextBox As System.Windows.Forms.TextBox
 End Class

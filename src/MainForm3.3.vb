@@ -23,12 +23,12 @@ Partial Friend NotInheritable Class MainForm3
 
 
     ''' <summary>
-    ''' Sets ElabSettings(10) to 2 before Close, so closing through here always leaves it at 2, even
+    ''' Sets OptionValues(10) to 2 before Close, so closing through here always leaves it at 2, even
     ''' when ImportCode is 999 and FormClosing only resets that code to 0.
     ''' </summary>
-    Private Sub CloseWithCleanup(sender As Object, e As EventArgs)
+    Private Sub CloseWithCleanup(sender As Object, e As EventArgs) Handles Button3.Click
 
-        DataTools.ElabSettings(10) = 2
+        DataTools.OptionValues(10) = 2
 
         _currentFilePath = DataTools.ResultPath
         Dim fileName As String
@@ -37,6 +37,17 @@ Partial Friend NotInheritable Class MainForm3
         End If
         Me.Close()
 
+    End Sub
+
+    ''' <summary>
+    ''' Confirms the options: the chosen measure goes back to CalculationType (1 to 7, the order of
+    ''' the list), and ImportCode 999 tells HandleFormClosing that the dialog was not cancelled, so
+    ''' OptionValues(10) is not set to 2.
+    ''' </summary>
+    Private Sub ConfirmOptions(sender As Object, e As EventArgs) Handles Button2.Click
+        If MeasureComboBox.SelectedIndex >= 0 Then DataTools.CalculationType = MeasureComboBox.SelectedIndex + 1
+        DataTools.ImportCode = 999
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -49,11 +60,11 @@ Partial Friend NotInheritable Class MainForm3
     Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim fileName As String
         ' An ImportCode of 999 is consumed here and reset to 0, so it affects only this one
-        ' closing, and ElabSettings(10) keeps its value.
+        ' closing, and OptionValues(10) keeps its value.
         If DataTools.ImportCode = 999 Then
             DataTools.ImportCode = 0
         Else
-            DataTools.ElabSettings(10) = 2
+            DataTools.OptionValues(10) = 2
         End If
 
         _currentFilePath = DataTools.ResultPath

@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class MainForm3
     ''' measure's changes if that one is chosen. Text that matches no entry leaves the restored
     ''' layout without a status refresh.
     ''' </summary>
-    Private Sub OnSelectionChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OnSelectionChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MeasureComboBox.SelectedIndexChanged
 
         Me.Option13.Checked = True
         Me.Option12.Checked = False

@@ -2,6 +2,9 @@ Partial Class MainForm4
 
     Dim XPos As Integer
     Dim ContrComp As Short
+    Dim OkPreparazione As Boolean
+    Dim DatiSuDb As Boolean
+    Dim ProssimoPasso As Integer
     Dim rispo As String
     Dim contalisted As Integer
     Dim Xpos1 As Integer
@@ -14,50 +17,50 @@ Partial Class MainForm4
 
         CurrentCommand = StringTable.bst(-1928178657)
         ScalarResult = 0
-        pon(CurrentCommand, ScalarResult)
+        ExecuteScalar(CurrentCommand, ScalarResult)
         If ScalarResult >= 298 Then
             MsgBox(StringTable.bst(-1928178219))
             Exit Sub
         End If
 
         lancia = 0
-        If lavoro_caricato(stato_oldsc) Then
+        If TableExists(stato_oldsc) Then
             lancia = 1
         End If
 
-        If lancia = 1 And Scelta41 = 51 And ScalarResult > 3 Then
+        If lancia = 1 And DialogMode = 51 And ScalarResult > 3 Then
             bannina = StringTable.bst(-1927850051)
-            preparaTabella(bannina)
+            DropTable(bannina)
             CurrentCommand = StringTable.bst(-1928178186)
-            eseguiComando(CurrentCommand)
+            ExecuteCommand(CurrentCommand)
         End If
 
         If stato_oldsc = StringTable.bst(-1927850051) Then
-            dicop2 = False
+            DialogFlag = False
         End If
 
-        If dicop2 = False Then
+        If DialogFlag = False Then
             conta_righe_dtm = 0
             CurrentCommand = StringTable.bst(-1928082126)
             ScalarResult = 0
-            conta_righe(CurrentCommand, ScalarResult)
+            ExecuteScalar(CurrentCommand, ScalarResult)
             conta_righe_dtm = ScalarResult
         Else
             If lancia = 1 Then
                 bannina = StringTable.bst(-1928178349)
-                preparaTabella(bannina)
+                DropTable(bannina)
                 CurrentCommand = StringTable.bst(-1928178321)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
                 bannina = StringTable.bst(-1927850512)
-                preparaTabella(bannina)
+                DropTable(bannina)
                 CurrentCommand = StringTable.bst(-1928176947)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
                 bannina = StringTable.bst(-1928178349)
-                preparaTabella(bannina)
+                DropTable(bannina)
                 conta_righe_dtm = 0
                 CurrentCommand = StringTable.bst(-1928176977)
                 ScalarResult = 0
-                conta_righe(CurrentCommand, ScalarResult)
+                ExecuteScalar(CurrentCommand, ScalarResult)
                 conta_righe_dtm = ScalarResult
             End If
         End If
@@ -65,12 +68,12 @@ Partial Class MainForm4
         If conta_righe_dtm < 1 Or lancia = 0 Then
             ContrComp = MsgBox(Messages(629) & StringTable.bst(-1927843940) & Messages(1201), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
             If ContrComp = MsgBoxResult.No Then
-                preparaTabella(stato_oldsc)
-                Progress = 3
+                DropTable(stato_oldsc)
+                DataTools.Progress = 3
                 Me.Close()
             End If
         Else
-            Progress = 3
+            DataTools.Progress = 3
             Me.Close()
         End If
     End Sub
@@ -90,10 +93,10 @@ Partial Class MainForm4
         Dim tbTab1 As DataTable
         Dim nRiga As DataRow
 
-        If Scelta41 = 77 Then
+        If DialogMode = 77 Then
             liLinstring = LanguageCodes(4) + StringTable.bst(-1927825832)
             CurrentCommand = StringTable.bst(-1928177066)
-            dtEspor = eseguiQ(CurrentCommand)
+            dtEspor = QueryTable(CurrentCommand)
             rispo = StringTable.bst(-1928176647)
             Dim salvaFile As New SaveFileDialog()
             salvaFile.FileName = liLinstring
@@ -107,13 +110,13 @@ Partial Class MainForm4
 
             Dim idcop As String = StringTable.bst(-1927810480)
             Dim idope As String = Messages(1744) + StringTable.bst(-1927810458)
-            If esporta_dati_in_formato_csv(salvaFile.FileName, dtEspor, idcop, idope) Then
+            If WriteDataTableToFile(salvaFile.FileName, dtEspor, idcop, idope) Then
                 MsgBox(Messages(1709))
             Else
                 MsgBox(Messages(1744) + StringTable.bst(-1927810458))
             End If
 
-        ElseIf Scelta41 = 51 Then
+        ElseIf DialogMode = 51 Then
             ContrComp = MsgBox(Messages(1366), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, StringTable.bst(-1927846943))
             If ContrComp <> MsgBoxResult.Yes Then
                 Exit Sub
@@ -130,7 +133,7 @@ Partial Class MainForm4
             End If
 
             CurrentCommand = StringTable.bst(-1928176750)
-            tbTab1 = eseguiQ(CurrentCommand)
+            tbTab1 = QueryTable(CurrentCommand)
             Dim dtEsport1 As New DataTable
             dtEsport1.Columns.Add(StringTable.bst(-1927853932))
             For XPos = 2 To tbTab1.Columns.Count - 2
@@ -147,15 +150,15 @@ Partial Class MainForm4
 
             Dim idcop As String = StringTable.bst(-1927810480)
             Dim idope As String = Messages(1744) + StringTable.bst(-1927810458)
-            If esporta_dati_in_formato_csv(salvaFile.FileName, dtEsport1, idcop, idope) Then
+            If WriteDataTableToFile(salvaFile.FileName, dtEsport1, idcop, idope) Then
                 MsgBox(Messages(1709))
             Else
                 MsgBox(Messages(1744) + StringTable.bst(-1927810458))
             End If
 
-        ElseIf dicop2 Then
+        ElseIf DialogFlag Then
             nomeTab = StringTable.bst(-1927842126)
-            If lavoro_caricato(nomeTab) Then
+            If TableExists(nomeTab) Then
                 eh1 = 1
             End If
             If eh1 = 0 Then
@@ -177,7 +180,7 @@ Partial Class MainForm4
             End If
 
             CurrentCommand = StringTable.bst(-1928176809)
-            tbTab1 = eseguiQ(CurrentCommand)
+            tbTab1 = QueryTable(CurrentCommand)
             Dim dtEsport1 As New DataTable
             dtEsport1.Columns.Add(StringTable.bst(-1927853932))
             For XPos = 2 To tbTab1.Columns.Count - 2
@@ -194,7 +197,7 @@ Partial Class MainForm4
 
             Dim idcop As String = StringTable.bst(-1927810480)
             Dim idope As String = Messages(1744) + StringTable.bst(-1927810458)
-            If esporta_dati_in_formato_csv(salvaFile.FileName, dtEsport1, idcop, idope) Then
+            If WriteDataTableToFile(salvaFile.FileName, dtEsport1, idcop, idope) Then
                 MsgBox(Messages(1709))
             Else
                 MsgBox(Messages(1744) + StringTable.bst(-1927810458))
@@ -202,7 +205,7 @@ Partial Class MainForm4
 
         Else
             nomeTab = StringTable.bst(-1927850665)
-            If lavoro_caricato(nomeTab) Then
+            If TableExists(nomeTab) Then
                 eh2 = 1
             End If
             If eh2 = 0 Then
@@ -224,11 +227,11 @@ Partial Class MainForm4
             End If
 
             CurrentCommand = StringTable.bst(-1927854380)
-            dtEspor = eseguiQ(CurrentCommand)
+            dtEspor = QueryTable(CurrentCommand)
 
             Dim idcop As String = StringTable.bst(-1927810480)
             Dim idope As String = Messages(1744) + StringTable.bst(-1927810458)
-            If esporta_dati_in_formato_csv(salvaFile.FileName, dtEspor, idcop, idope) Then
+            If WriteDataTableToFile(salvaFile.FileName, dtEspor, idcop, idope) Then
                 MsgBox(Messages(1709))
             Else
                 MsgBox(Messages(1744) + StringTable.bst(-1927810458))
@@ -245,7 +248,7 @@ Partial Class MainForm4
 
     Private Sub ClearButton_Click(ByVal mittente As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         CurrentCommand = StringTable.bst(-1928176842)
-        eseguiComando(CurrentCommand)
+        ExecuteCommand(CurrentCommand)
         Dim dicx As Short = 0
         CaricaGriglia(dicx)
     End Sub
@@ -257,33 +260,33 @@ Partial Class MainForm4
     End Sub
 
     Private Sub RestoreButton_Click(ByVal mittente As System.Object, ByVal e As System.EventArgs) Handles RestoreButton.Click
-        preparaTabella(stato_oldsc)
+        DropTable(stato_oldsc)
         Dim running As Short
         Dim OldSc As String
-        If dicop2 Then
+        If DialogFlag Then
             If OkPreparazione Then
                 OldSc = StringTable.bst(-1927850622)
-                If lavoro_caricato(OldSc) Then
+                If TableExists(OldSc) Then
                     running = 1
                 End If
                 If running = 1 Then
                     OldSc = StringTable.bst(-1927850512)
-                    preparaTabella(OldSc)
+                    DropTable(OldSc)
                     CurrentCommand = StringTable.bst(-1927857291)
-                    eseguiComando(CurrentCommand)
+                    ExecuteCommand(CurrentCommand)
                 End If
             Else
                 OldSc = StringTable.bst(-1927850594)
-                If lavoro_caricato(OldSc) Then
+                If TableExists(OldSc) Then
                     running = 1
                 End If
                 If running = 1 Then
                     CurrentCommand = StringTable.bst(-1927857354)
-                    eseguiComando(CurrentCommand)
+                    ExecuteCommand(CurrentCommand)
                 End If
             End If
         End If
-        Progress = 3
+        DataTools.Progress = 3
         Me.Close()
     End Sub
 
@@ -313,7 +316,7 @@ Partial Class MainForm4
         Dim posi As Integer
         Dim nomeTabella As String
 
-        If dicop2 = False Then
+        If DialogFlag = False Then
             stato_oldsc = StringTable.bst(-1927850051)
         Else
             stato_oldsc = StringTable.bst(-1927850512)
@@ -333,10 +336,10 @@ Partial Class MainForm4
         ToolTips.SetToolTip(CoordinateButton, Messages(906))
 
         Cursor.Current = Cursors.WaitCursor
-        If dicop2 = True Then
+        If DialogFlag = True Then
             CurrentCommand = StringTable.bst(-1928177439)
         Else
-            Select Case Scelta41
+            Select Case DialogMode
                 Case 1
                     CurrentCommand = StringTable.bst(-1928177655)
                 Case 3
@@ -371,11 +374,11 @@ Partial Class MainForm4
         If DatiSuDb Then
             CurrentCommand = StringTable.bst(-1928176311)
         End If
-        tbTNIR = eseguiQ(CurrentCommand)
+        tbTNIR = QueryTable(CurrentCommand)
         nomeTabella = StringTable.bst(-1927998816)
-        preparaTabella(nomeTabella)
+        DropTable(nomeTabella)
         CurrentCommand = StringTable.bst(-1928176377)
-        eseguiComando(CurrentCommand)
+        ExecuteCommand(CurrentCommand)
         tbNref = New DataTable
         tbNref.Columns.Add(StringTable.bst(-1927923582))
         tbNref.Columns.Add(StringTable.bst(-1927832923))
@@ -383,10 +386,10 @@ Partial Class MainForm4
         For XPos = 0 To tbTNIR.Rows.Count - 1
             dif = tbNref.NewRow
             dif(StringTable.bst(-1927923582)) = tbTNIR.Rows(XPos).Item(0)
-            If dicop2 Or Scelta41 = 51 Or DatiSuDb Then
+            If DialogFlag Or DialogMode = 51 Or DatiSuDb Then
                 dif(StringTable.bst(-1927832923)) = XPos + 1
             Else
-                If Scelta41 = 77 Or Scelta41 = 78 Then
+                If DialogMode = 77 Or DialogMode = 78 Then
                     dif(StringTable.bst(-1927832923)) = 0
                 Else
                     dif(StringTable.bst(-1927832923)) = tbTNIR.Rows(XPos).Item(1)
@@ -397,31 +400,31 @@ Partial Class MainForm4
         Next
 
         tabella = StringTable.bst(-1927998816)
-        inserisciDati(tbNref, tabella)
+        SaveTable(tbNref, tabella)
 
-        If dicop2 = False Then
-            If Scelta41 = 51 Then
+        If DialogFlag = False Then
+            If DialogMode = 51 Then
                 posi = 0
                 nomeTabella = StringTable.bst(-1927850051)
-                If Not lavoro_caricato(nomeTabella) Then
+                If Not TableExists(nomeTabella) Then
                     CurrentCommand = StringTable.bst(-1928183073)
-                    eseguiComando(CurrentCommand)
+                    ExecuteCommand(CurrentCommand)
                 End If
             Else
                 nomeTabella = StringTable.bst(-1927850051)
-                preparaTabella(nomeTabella)
+                DropTable(nomeTabella)
                 CurrentCommand = StringTable.bst(-1928183207)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
             End If
         End If
 
         CurrentCommand = StringTable.bst(-1928182906) & stato_oldsc & StringTable.bst(-1928182856) & stato_oldsc & StringTable.bst(-1928182923)
-        eseguiComando(CurrentCommand)
+        ExecuteCommand(CurrentCommand)
 
         CaricaGriglia(apriLista)
 
         If IsDemoMode Then
-            ApplyTheme(Me, ColoreTemaSfondo, ColoreTemaTesto)
+            ApplyTheme(Me, ThemeBackColor, ThemeForeColor)
         End If
 
         Cursor.Current = Cursors.Default
@@ -433,13 +436,13 @@ Partial Class MainForm4
         Dim tbDati As DataTable
         Dim i As Integer
 
-        If dicop2 Then
+        If DialogFlag Then
             CurrentCommand = StringTable.bst(-1928182917)
         Else
             CurrentCommand = StringTable.bst(-1928182977)
         End If
-        tbDati = eseguiQ(CurrentCommand)
-        If ModoAnalisi = 3 And tbDati.Rows.Count < 2 Then
+        tbDati = QueryTable(CurrentCommand)
+        If AnalysisMode = 3 And tbDati.Rows.Count < 2 Then
             MsgBox(StringTable.bst(-1927882090))
             ProssimoPasso = 53
         Else
@@ -479,10 +482,10 @@ Partial Class MainForm4
 
     Private Sub DoSorting(ByVal mitten As Object, ByVal elf As EventArgs) Handles DataGrid.Sorted
         Dim eh1 As Short
-        If dicop2 = True Then
-            dicop2 = False
+        If DialogFlag = True Then
+            DialogFlag = False
         Else
-            dicop2 = True
+            DialogFlag = True
         End If
         eh1 = 0
         CaricaGriglia(eh1)
@@ -501,18 +504,18 @@ Partial Class MainForm4
             If DataGrid.Rows(e.RowIndex).Cells(0).Value = True Then
 
                 CurrentCommand = StringTable.bst(-1928183674) + weq + StringTable.bst(-1927837004)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
 
                 CurrentCommand = StringTable.bst(-1928179444) & stato_oldsc & StringTable.bst(-1928183722) & weq & StringTable.bst(-1927866227)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
 
             Else
 
                 CurrentCommand = StringTable.bst(-1928183704) + weq + StringTable.bst(-1927837004)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
 
                 CurrentCommand = StringTable.bst(-1928174128) & stato_oldsc & StringTable.bst(-1928183752) & weq & StringTable.bst(-1927866227)
-                eseguiComando(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
 
             End If
             eh = e.RowIndex

@@ -1,53 +1,5 @@
 Partial Friend NotInheritable Class MainForm5
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents firstDataGrid As System.Windows.Forms.DataGridView
-    Friend WithEvents secondTabPage As System.Windows.Forms.TabPage
-    Friend WithEvents secondDataGrid As System.Windows.Forms.DataGridView
-    Friend WithEvents iconImageList As System.Windows.Forms.ImageList
-    Friend WithEvents gridContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents copyMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents pasteMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents importSecondDictionaryButton As System.Windows.Forms.Button
-    Public WithEvents lemmasLabel As System.Windows.Forms.Label
-    Friend WithEvents thirdTabPage As System.Windows.Forms.TabPage
-    Friend WithEvents thirdDataGrid As System.Windows.Forms.DataGridView
-    Friend WithEvents firstPanel As System.Windows.Forms.Panel
-    Friend WithEvents secondPanel As System.Windows.Forms.Panel
-    Public WithEvents subsetsButton As System.Windows.Forms.Button
-    Public WithEvents statsGroupBox As System.Windows.Forms.GroupBox
-    Public WithEvents totalListBox As System.Windows.Forms.TextBox
-    Public WithEvents vocabularyCombo As System.Windows.Forms.ComboBox
-    Public WithEvents measuresFrame As System.Windows.Forms.GroupBox
-    Public WithEvents hapaxBox As System.Windows.Forms.TextBox
-    Public WithEvents countsFrame As System.Windows.Forms.GroupBox
-    Public WithEvents totalLemmasBox As System.Windows.Forms.TextBox
-    Public WithEvents occurrencesFrame As System.Windows.Forms.GroupBox
-    Public WithEvents totalOccurrencesBox As System.Windows.Forms.TextBox
-    Public WithEvents ratiosFrame As System.Windows.Forms.GroupBox
-    Public WithEvents cttrBox As System.Windows.Forms.TextBox
-    Public WithEvents rttrBox As System.Windows.Forms.TextBox
-    Public WithEvents ttrBox As System.Windows.Forms.TextBox
-    Public WithEvents logTtrBox As System.Windows.Forms.TextBox
-    Public WithEvents hapaxPercentBox As System.Windows.Forms.TextBox
-    Public WithEvents seventhLabel As System.Windows.Forms.Label
-    Public WithEvents sixthLabel As System.Windows.Forms.Label
-    Public WithEvents fifthLabel As System.Windows.Forms.Label
-    Public WithEvents firstLabel As System.Windows.Forms.Label
-    Public WithEvents eighthLabel As System.Windows.Forms.Label
-    Friend WithEvents subsetsRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents otherRadioButton As System.Windows.Forms.RadioButton
-    Public WithEvents ninthLabel As System.Windows.Forms.Label
-    Friend WithEvents thirdPanel As System.Windows.Forms.Panel
     Friend WithEvents helpMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents sixthButton As System.Windows.Forms.Button
-    Public WithEvents fifthButton As System.Windows.Forms.Button
-    Public WithEvents useAutoButton As System.Windows.Forms.Button
-    Public WithEvents runButton As System.Windows.Forms.Button
-    Public WithEvents automaticButton As System.Windows.Forms.Button
-    Friend WithEvents customizedRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents automaticRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents thirdLabel As System.Windows.Forms.Label
-    Friend WithEvents firstColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents secondColumn As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class MainForm5
         If primaryTab.SelectedIndex = 0 Then
             optionsGroup.Enabled = True
             applyButton.Enabled = True
-            cancelButton.Enabled = True
+            OptionsActionButton.Enabled = True
             noRadio.Enabled = True
 
             If secondModeRadio.Checked Then
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class MainForm5
         Else
             optionsGroup.Enabled = False
             applyButton.Enabled = False
-            cancelButton.Enabled = False
+            OptionsActionButton.Enabled = False
             noRadio.Checked = False
             noRadio.Enabled = False
             yesRadio.Checked = False
@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class MainForm5
         End If
     End Sub
 
-    Private Sub HandleSaveClick(sender As Object, e As EventArgs)
+    Private Sub HandleSaveClick(sender As Object, e As EventArgs) Handles saveButton.Click
         Dim countValue As Integer
         Dim startRow As Integer
         Dim codedtextfile As Short
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class MainForm5
                     StringTable.GetString(-1927912105), vbQuestion + vbYesNo)
                 If answer = vbNo Then Exit Sub
                 If DataTools.Phase <> 3 Then
-                    If IsBusy() Then Exit Sub
+                    If DataTools.IsBusy Then Exit Sub
                 End If
                 RestoreWords()
                 DataTools.ClearTable(StringTable.GetString(-1928191761))
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class MainForm5
                     Exit Sub
                 End If
                 If DataTools.Phase <> 3 Then
-                    If IsBusy() Then Exit Sub
+                    If DataTools.IsBusy Then Exit Sub
                 End If
                 System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 answer = MsgBox(DataTools.Messages(298) & StringTable.GetString(-1927841309) & DataTools.Messages(1466) &

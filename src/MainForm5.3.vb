@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm5
     ''' characters, has lines of at most 50 characters, and has 20 to 10000 lines. It then rebuilds
     ''' the corpus tables and refreshes counts and analysis items.
     ''' </summary>
-    Private Sub ImportFile(sender As Object, e As EventArgs)
+    Private Sub ImportFile(sender As Object, e As EventArgs) Handles importFilesButton.Click
 
         ' carica corpus 
 
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class MainForm5
     ''' Saves or imports grid content for the Tools item clicked, from the grid of the selected tab.
     ''' Fewer than 10 grid rows stops it.
     ''' </summary>
-    Private Sub ExportData(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub ExportData(sender As Object, e As ToolStripItemClickedEventArgs) Handles toolsMenu.ItemClicked
 
         ' menu contestuale Tools : Var-Set // Tags // Col-Words Filters
 
@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class MainForm5
     ''' Adds a categorical variable after confirmation, with a limit of 10, a name check and an
     ''' optional replacement of an existing table.
     ''' </summary>
-    Private Sub AddEntry(sender As Object, e As EventArgs)
+    Private Sub AddEntry(sender As Object, e As EventArgs) Handles AllTerms_btn.Click
 
         ' click su add var name
 
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class MainForm5
     ''' Removes the selected variable, either by dropping only its table or by running a full
     ''' removal followed by a reload.
     ''' </summary>
-    Private Sub ProcessSelection(sender As Object, e As EventArgs)
+    Private Sub ProcessSelection(sender As Object, e As EventArgs) Handles FindInTxt_btn.Click
 
         ' remove variable: check not empty
 

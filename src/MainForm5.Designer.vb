@@ -16,12 +16,12 @@ Partial Friend NotInheritable Class MainForm5
         Me.HelpButton = New System.Windows.Forms.Button
         Me.ExitButton = New System.Windows.Forms.Button
         Me.OutputButton = New System.Windows.Forms.Button
-        Me.TreeSorter_ContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.toolsMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.R_ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.L_ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.T_ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ThesReplace_TextB = New System.Windows.Forms.TextBox
-        Me.ThesReplace_ComboB = New System.Windows.Forms.ComboBox
+        Me.notesTextBox = New System.Windows.Forms.TextBox
+        Me.modeCombo = New System.Windows.Forms.ComboBox
         Me.ChoiceCombo = New System.Windows.Forms.ComboBox
         Me.ThesSearch_TextB = New System.Windows.Forms.TextBox
         Me.OpenCorpusDialog = New System.Windows.Forms.OpenFileDialog
@@ -29,33 +29,33 @@ Partial Friend NotInheritable Class MainForm5
         Me.FontPickerDialog = New System.Windows.Forms.FontDialog
         Me.ColorPickerDialog = New System.Windows.Forms.ColorDialog
         Me.PrintResultsDialog = New System.Windows.Forms.PrintDialog
-        Me.Grid_ContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.mainMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.GridMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
         Me.GridMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
         Me.GridMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
         Me.GridMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
         Me.GridMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
         Me.GroupBox_selection_scope = New System.Windows.Forms.GroupBox
-        Me.Textvalues_explain_btn = New System.Windows.Forms.Button
+        Me.infoButton = New System.Windows.Forms.Button
         Me.Alluppercase_rb = New System.Windows.Forms.RadioButton
         Me.Case_sensitive_rb = New System.Windows.Forms.RadioButton
-        Me.Selectionscope_label = New System.Windows.Forms.Label
-        Me.Selection_info_label = New System.Windows.Forms.Label
+        Me.selectionLabel = New System.Windows.Forms.Label
+        Me.infoLabel = New System.Windows.Forms.Label
         Me.ThesLib_lstbx = New System.Windows.Forms.ListBox
         Me.RowMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.ExportMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.EditMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.HelpMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.FindInTxt_btn = New System.Windows.Forms.Button
-        Me.Linklabel_thes = New System.Windows.Forms.Label
+        Me.listLabel = New System.Windows.Forms.Label
         Me.Search_terms_fixed = New System.Windows.Forms.GroupBox
         Me.AllTerms_btn = New System.Windows.Forms.Button
-        Me.Terms_ComboB = New System.Windows.Forms.ComboBox
+        Me.tableList = New System.Windows.Forms.ComboBox
         Me.GroupBox_thesaurus = New System.Windows.Forms.GroupBox
-        Me.Thesaurus_grid = New System.Windows.Forms.DataGridView
+        Me.cancelGrid = New System.Windows.Forms.DataGridView
         Me.IdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.NameColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.Thesaurus_ContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.viewMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.ThesaurusMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
         Me.ThesaurusMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
         Me.Library_GroupBox = New System.Windows.Forms.GroupBox
@@ -83,12 +83,12 @@ Partial Friend NotInheritable Class MainForm5
         Me.OpenFile_dialog = New System.Windows.Forms.OpenFileDialog
         Me.TreeViewImage = New System.Windows.Forms.PictureBox
         Me.Output_label = New System.Windows.Forms.Label
-        Me.Grids_TabControl = New System.Windows.Forms.TabControl
-        Me.FirstTab = New System.Windows.Forms.TabPage
-        Me.FirstGrid = New System.Windows.Forms.DataGridView
-        Me.PrimaryTab = New System.Windows.Forms.TabPage
+        Me.primaryTab = New System.Windows.Forms.TabControl
+        Me.overviewTab = New System.Windows.Forms.TabPage
+        Me.itemsGrid = New System.Windows.Forms.DataGridView
+        Me.secondaryTab = New System.Windows.Forms.TabPage
         Me.MainGrid = New System.Windows.Forms.DataGridView
-        Me.SecondaryTab = New System.Windows.Forms.TabPage
+        Me.reportTab = New System.Windows.Forms.TabPage
         Me.ResultsGrid = New System.Windows.Forms.DataGridView
         Me.ImageIcons = New System.Windows.Forms.ImageList(Me._components)
         Me.ApplyButton = New System.Windows.Forms.Button
@@ -119,40 +119,60 @@ Partial Friend NotInheritable Class MainForm5
         Me.PhoneLabel = New System.Windows.Forms.Label
         Me.AddressLabel = New System.Windows.Forms.Label
         Me.MiddlePanel = New System.Windows.Forms.Panel
-        Me.Summary_GroupBox = New System.Windows.Forms.GroupBox
-        Me.SummaryLabel2 = New System.Windows.Forms.Label
-        Me.SummaryTextBox2 = New System.Windows.Forms.TextBox
-        Me.SummaryLabel1 = New System.Windows.Forms.Label
-        Me.SummaryTextBox1 = New System.Windows.Forms.TextBox
-        Me.HiddenLabel2 = New System.Windows.Forms.Label
-        Me.HiddenLabel1 = New System.Windows.Forms.Label
-        Me.HiddenTextBox2 = New System.Windows.Forms.TextBox
-        Me.HiddenTextBox1 = New System.Windows.Forms.TextBox
-        Me.ProceedButton = New System.Windows.Forms.Button
-        Me.ToolStrip_thes = New System.Windows.Forms.ToolStrip
+        Me.secondFrame = New System.Windows.Forms.GroupBox
+        Me.segmentsLabel = New System.Windows.Forms.Label
+        Me.totalUsBox = New System.Windows.Forms.TextBox
+        Me.QueryWithin = New System.Windows.Forms.Label
+        Me.totalUcBox = New System.Windows.Forms.TextBox
+        Me.lemmasCaptionLabel = New System.Windows.Forms.Label
+        Me.occurrencesLabel = New System.Windows.Forms.Label
+        Me.totalLemmasCountBox = New System.Windows.Forms.TextBox
+        Me.totalOccurrencesCountBox = New System.Windows.Forms.TextBox
+        Me.exportCorpusButton = New System.Windows.Forms.Button
+        Me.ToolStrip = New System.Windows.Forms.ToolStrip
         Me.Retrieve_btn = New System.Windows.Forms.ToolStripButton
         Me.Exportimport_btn = New System.Windows.Forms.ToolStripButton
         Me.ManageTextFiles_btn = New System.Windows.Forms.ToolStripSplitButton
         Me.kif_import_btn = New System.Windows.Forms.ToolStripMenuItem
         Me.SNA_import_btn = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripTextBox_info = New System.Windows.Forms.ToolStripTextBox
-        Me.TreeSorter_ContextMenu.SuspendLayout()
-        Me.Grid_ContextMenu.SuspendLayout()
+        Me.toolStripSearchBox = New System.Windows.Forms.ToolStripTextBox
+        Me.commandPanel = New System.Windows.Forms.FlowLayoutPanel
+        Me.titleLabel = New System.Windows.Forms.Label
+        Me.projectNameLabel = New System.Windows.Forms.Label
+        Me.descriptionLabel = New System.Windows.Forms.Label
+        Me.instructionLabel = New System.Windows.Forms.Label
+        Me.sourceLabel = New System.Windows.Forms.Label
+        Me.sourceButton = New System.Windows.Forms.Button
+        Me.targetLabel = New System.Windows.Forms.Label
+        Me.importFilesButton = New System.Windows.Forms.Button
+        Me.importFolderButton = New System.Windows.Forms.Button
+        Me.importTextButton = New System.Windows.Forms.Button
+        Me.importTableButton = New System.Windows.Forms.Button
+        Me.loadButton = New System.Windows.Forms.Button
+        Me.analysisButton = New System.Windows.Forms.Button
+        Me.previewButton = New System.Windows.Forms.Button
+        Me.summaryLabel = New System.Windows.Forms.Label
+        Me.summaryButton = New System.Windows.Forms.Button
+        Me.clearButton = New System.Windows.Forms.Button
+        Me.settingsButton = New System.Windows.Forms.Button
+        Me.printButton = New System.Windows.Forms.Button
+        Me.toolsMenu.SuspendLayout()
+        Me.mainMenu.SuspendLayout()
         Me.GroupBox_selection_scope.SuspendLayout()
         Me.RowMenu.SuspendLayout()
         Me.Search_terms_fixed.SuspendLayout()
         Me.GroupBox_thesaurus.SuspendLayout()
-        CType(Me.Thesaurus_grid, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.Thesaurus_ContextMenu.SuspendLayout()
+        CType(Me.cancelGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.viewMenu.SuspendLayout()
         Me.Library_GroupBox.SuspendLayout()
         CType(Me.Library_NumericUpDown, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TreeViewImage, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.Grids_TabControl.SuspendLayout()
-        Me.FirstTab.SuspendLayout()
-        CType(Me.FirstGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.PrimaryTab.SuspendLayout()
+        Me.primaryTab.SuspendLayout()
+        Me.overviewTab.SuspendLayout()
+        CType(Me.itemsGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.secondaryTab.SuspendLayout()
         CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.SecondaryTab.SuspendLayout()
+        Me.reportTab.SuspendLayout()
         CType(Me.ResultsGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TopPanel.SuspendLayout()
         Me.BottomPanel.SuspendLayout()
@@ -162,8 +182,9 @@ Partial Friend NotInheritable Class MainForm5
         Me.PhoneGroup.SuspendLayout()
         Me.AddressGroup.SuspendLayout()
         Me.MiddlePanel.SuspendLayout()
-        Me.Summary_GroupBox.SuspendLayout()
-        Me.ToolStrip_thes.SuspendLayout()
+        Me.secondFrame.SuspendLayout()
+        Me.ToolStrip.SuspendLayout()
+        Me.commandPanel.SuspendLayout()
         Me.SuspendLayout()
         '
         'HelpButton
@@ -201,7 +222,7 @@ Partial Friend NotInheritable Class MainForm5
         'OutputButton
         '
         Me.OutputButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.OutputButton.ContextMenuStrip = Me.TreeSorter_ContextMenu
+        Me.OutputButton.ContextMenuStrip = Me.toolsMenu
         Me.OutputButton.Cursor = System.Windows.Forms.Cursors.Default
         Me.OutputButton.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.OutputButton.ForeColor = System.Drawing.SystemColors.ControlText
@@ -215,11 +236,11 @@ Partial Friend NotInheritable Class MainForm5
         Me.HelpToolTip.SetToolTip(Me.OutputButton, StringTable.GetString(-1928180625))
         Me.OutputButton.UseVisualStyleBackColor = False
         '
-        'TreeSorter_ContextMenu
+        'toolsMenu
         '
-        Me.TreeSorter_ContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.R_ToolStripMenuItem, Me.L_ToolStripMenuItem, Me.T_ToolStripMenuItem})
-        Me.TreeSorter_ContextMenu.Name = StringTable.GetString(-1927851366)
-        Me.TreeSorter_ContextMenu.Size = New System.Drawing.Size(204, 70)
+        Me.toolsMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.R_ToolStripMenuItem, Me.L_ToolStripMenuItem, Me.T_ToolStripMenuItem})
+        Me.toolsMenu.Name = StringTable.GetString(-1927851366)
+        Me.toolsMenu.Size = New System.Drawing.Size(204, 70)
         '
         'R_ToolStripMenuItem
         '
@@ -239,34 +260,34 @@ Partial Friend NotInheritable Class MainForm5
         Me.T_ToolStripMenuItem.Size = New System.Drawing.Size(203, 22)
         Me.T_ToolStripMenuItem.Text = StringTable.GetString(-1928180686)
         '
-        'ThesReplace_TextB
+        'notesTextBox
         '
-        Me.ThesReplace_TextB.AcceptsReturn = True
-        Me.ThesReplace_TextB.BackColor = System.Drawing.Color.White
-        Me.ThesReplace_TextB.Cursor = System.Windows.Forms.Cursors.IBeam
-        Me.ThesReplace_TextB.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ThesReplace_TextB.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.ThesReplace_TextB.Location = New System.Drawing.Point(15, 225)
-        Me.ThesReplace_TextB.MaxLength = 0
-        Me.ThesReplace_TextB.Name = StringTable.GetString(-1928180272)
-        Me.ThesReplace_TextB.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.ThesReplace_TextB.Size = New System.Drawing.Size(149, 23)
-        Me.ThesReplace_TextB.TabIndex = 37
-        Me.HelpToolTip.SetToolTip(Me.ThesReplace_TextB, StringTable.GetString(-1928180255))
+        Me.notesTextBox.AcceptsReturn = True
+        Me.notesTextBox.BackColor = System.Drawing.Color.White
+        Me.notesTextBox.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.notesTextBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.notesTextBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.notesTextBox.Location = New System.Drawing.Point(15, 225)
+        Me.notesTextBox.MaxLength = 0
+        Me.notesTextBox.Name = StringTable.GetString(-1928180272)
+        Me.notesTextBox.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.notesTextBox.Size = New System.Drawing.Size(149, 23)
+        Me.notesTextBox.TabIndex = 37
+        Me.HelpToolTip.SetToolTip(Me.notesTextBox, StringTable.GetString(-1928180255))
         '
-        'ThesReplace_ComboB
+        'modeCombo
         '
-        Me.ThesReplace_ComboB.BackColor = System.Drawing.SystemColors.Window
-        Me.ThesReplace_ComboB.Cursor = System.Windows.Forms.Cursors.Default
-        Me.ThesReplace_ComboB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ThesReplace_ComboB.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ThesReplace_ComboB.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.ThesReplace_ComboB.Location = New System.Drawing.Point(926, 27)
-        Me.ThesReplace_ComboB.Name = StringTable.GetString(-1927950926)
-        Me.ThesReplace_ComboB.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.ThesReplace_ComboB.Size = New System.Drawing.Size(37, 22)
-        Me.ThesReplace_ComboB.TabIndex = 56
-        Me.HelpToolTip.SetToolTip(Me.ThesReplace_ComboB, StringTable.GetString(-1928180350))
+        Me.modeCombo.BackColor = System.Drawing.SystemColors.Window
+        Me.modeCombo.Cursor = System.Windows.Forms.Cursors.Default
+        Me.modeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.modeCombo.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.modeCombo.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.modeCombo.Location = New System.Drawing.Point(926, 27)
+        Me.modeCombo.Name = StringTable.GetString(-1927950926)
+        Me.modeCombo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.modeCombo.Size = New System.Drawing.Size(37, 22)
+        Me.modeCombo.TabIndex = 56
+        Me.HelpToolTip.SetToolTip(Me.modeCombo, StringTable.GetString(-1928180350))
         '
         'ChoiceCombo
         '
@@ -299,11 +320,11 @@ Partial Friend NotInheritable Class MainForm5
         Me.ThesSearch_TextB.TabIndex = 23
         Me.ThesSearch_TextB.Text = StringTable.GetString(-1927844832)
         '
-        'Grid_ContextMenu
+        'mainMenu
         '
-        Me.Grid_ContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GridMenuItem1, Me.GridMenuItem2, Me.GridMenuItem3, Me.GridMenuItem4, Me.GridMenuItem5})
-        Me.Grid_ContextMenu.Name = StringTable.GetString(-1927991307)
-        Me.Grid_ContextMenu.Size = New System.Drawing.Size(189, 114)
+        Me.mainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GridMenuItem1, Me.GridMenuItem2, Me.GridMenuItem3, Me.GridMenuItem4, Me.GridMenuItem5})
+        Me.mainMenu.Name = StringTable.GetString(-1927991307)
+        Me.mainMenu.Size = New System.Drawing.Size(189, 114)
         '
         'GridMenuItem1
         '
@@ -338,12 +359,12 @@ Partial Friend NotInheritable Class MainForm5
         'GroupBox_selection_scope
         '
         Me.GroupBox_selection_scope.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.GroupBox_selection_scope.Controls.Add(Me.Textvalues_explain_btn)
+        Me.GroupBox_selection_scope.Controls.Add(Me.infoButton)
         Me.GroupBox_selection_scope.Controls.Add(Me.Alluppercase_rb)
         Me.GroupBox_selection_scope.Controls.Add(Me.Case_sensitive_rb)
-        Me.GroupBox_selection_scope.Controls.Add(Me.Selectionscope_label)
-        Me.GroupBox_selection_scope.Controls.Add(Me.ThesReplace_TextB)
-        Me.GroupBox_selection_scope.Controls.Add(Me.Selection_info_label)
+        Me.GroupBox_selection_scope.Controls.Add(Me.selectionLabel)
+        Me.GroupBox_selection_scope.Controls.Add(Me.notesTextBox)
+        Me.GroupBox_selection_scope.Controls.Add(Me.infoLabel)
         Me.GroupBox_selection_scope.Controls.Add(Me.ThesLib_lstbx)
         Me.GroupBox_selection_scope.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.GroupBox_selection_scope.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
@@ -355,20 +376,20 @@ Partial Friend NotInheritable Class MainForm5
         Me.GroupBox_selection_scope.TabStop = False
         Me.GroupBox_selection_scope.Text = StringTable.GetString(-1928187142)
         '
-        'Textvalues_explain_btn
+        'infoButton
         '
-        Me.Textvalues_explain_btn.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.Textvalues_explain_btn.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Textvalues_explain_btn.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Textvalues_explain_btn.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Textvalues_explain_btn.Image = CType(resources.GetObject(StringTable.GetString(-1928187240)), System.Drawing.Image)
-        Me.Textvalues_explain_btn.Location = New System.Drawing.Point(168, 223)
-        Me.Textvalues_explain_btn.Name = StringTable.GetString(-1928187214)
-        Me.Textvalues_explain_btn.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Textvalues_explain_btn.Size = New System.Drawing.Size(27, 26)
-        Me.Textvalues_explain_btn.TabIndex = 61
-        Me.Textvalues_explain_btn.TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.Textvalues_explain_btn.UseVisualStyleBackColor = False
+        Me.infoButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.infoButton.Cursor = System.Windows.Forms.Cursors.Default
+        Me.infoButton.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.infoButton.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.infoButton.Image = CType(resources.GetObject(StringTable.GetString(-1928187240)), System.Drawing.Image)
+        Me.infoButton.Location = New System.Drawing.Point(168, 223)
+        Me.infoButton.Name = StringTable.GetString(-1928187214)
+        Me.infoButton.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.infoButton.Size = New System.Drawing.Size(27, 26)
+        Me.infoButton.TabIndex = 61
+        Me.infoButton.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.infoButton.UseVisualStyleBackColor = False
         '
         'Alluppercase_rb
         '
@@ -392,31 +413,31 @@ Partial Friend NotInheritable Class MainForm5
         Me.Case_sensitive_rb.Text = StringTable.GetString(-1928180425)
         Me.Case_sensitive_rb.UseVisualStyleBackColor = True
         '
-        'Selectionscope_label
+        'selectionLabel
         '
-        Me.Selectionscope_label.BackColor = System.Drawing.Color.Transparent
-        Me.Selectionscope_label.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Selectionscope_label.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Selectionscope_label.ForeColor = System.Drawing.Color.White
-        Me.Selectionscope_label.Location = New System.Drawing.Point(16, 42)
-        Me.Selectionscope_label.Name = StringTable.GetString(-1927951015)
-        Me.Selectionscope_label.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Selectionscope_label.Size = New System.Drawing.Size(180, 15)
-        Me.Selectionscope_label.TabIndex = 38
-        Me.Selectionscope_label.Text = StringTable.GetString(-1927916559)
+        Me.selectionLabel.BackColor = System.Drawing.Color.Transparent
+        Me.selectionLabel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.selectionLabel.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.selectionLabel.ForeColor = System.Drawing.Color.White
+        Me.selectionLabel.Location = New System.Drawing.Point(16, 42)
+        Me.selectionLabel.Name = StringTable.GetString(-1927951015)
+        Me.selectionLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.selectionLabel.Size = New System.Drawing.Size(180, 15)
+        Me.selectionLabel.TabIndex = 38
+        Me.selectionLabel.Text = StringTable.GetString(-1927916559)
         '
-        'Selection_info_label
+        'infoLabel
         '
-        Me.Selection_info_label.BackColor = System.Drawing.Color.Transparent
-        Me.Selection_info_label.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Selection_info_label.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Selection_info_label.ForeColor = System.Drawing.Color.White
-        Me.Selection_info_label.Location = New System.Drawing.Point(17, 211)
-        Me.Selection_info_label.Name = StringTable.GetString(-1928187281)
-        Me.Selection_info_label.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Selection_info_label.Size = New System.Drawing.Size(180, 17)
-        Me.Selection_info_label.TabIndex = 36
-        Me.Selection_info_label.Text = StringTable.GetString(-1928187269)
+        Me.infoLabel.BackColor = System.Drawing.Color.Transparent
+        Me.infoLabel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.infoLabel.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.infoLabel.ForeColor = System.Drawing.Color.White
+        Me.infoLabel.Location = New System.Drawing.Point(17, 211)
+        Me.infoLabel.Name = StringTable.GetString(-1928187281)
+        Me.infoLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.infoLabel.Size = New System.Drawing.Size(180, 17)
+        Me.infoLabel.TabIndex = 36
+        Me.infoLabel.Text = StringTable.GetString(-1928187269)
         '
         'ThesLib_lstbx
         '
@@ -469,27 +490,27 @@ Partial Friend NotInheritable Class MainForm5
         Me.FindInTxt_btn.Text = StringTable.GetString(-1928186904)
         Me.FindInTxt_btn.UseVisualStyleBackColor = False
         '
-        'Linklabel_thes
+        'listLabel
         '
-        Me.Linklabel_thes.BackColor = System.Drawing.Color.Transparent
-        Me.Linklabel_thes.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Linklabel_thes.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Linklabel_thes.ForeColor = System.Drawing.Color.White
-        Me.Linklabel_thes.Location = New System.Drawing.Point(16, 72)
-        Me.Linklabel_thes.Name = StringTable.GetString(-1928187001)
-        Me.Linklabel_thes.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Linklabel_thes.Size = New System.Drawing.Size(127, 13)
-        Me.Linklabel_thes.TabIndex = 13
-        Me.Linklabel_thes.Text = StringTable.GetString(-1927868203)
-        Me.Linklabel_thes.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.listLabel.BackColor = System.Drawing.Color.Transparent
+        Me.listLabel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.listLabel.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.listLabel.ForeColor = System.Drawing.Color.White
+        Me.listLabel.Location = New System.Drawing.Point(16, 72)
+        Me.listLabel.Name = StringTable.GetString(-1928187001)
+        Me.listLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.listLabel.Size = New System.Drawing.Size(127, 13)
+        Me.listLabel.TabIndex = 13
+        Me.listLabel.Text = StringTable.GetString(-1927868203)
+        Me.listLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'Search_terms_fixed
         '
         Me.Search_terms_fixed.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Search_terms_fixed.Controls.Add(Me.AllTerms_btn)
-        Me.Search_terms_fixed.Controls.Add(Me.Terms_ComboB)
+        Me.Search_terms_fixed.Controls.Add(Me.tableList)
         Me.Search_terms_fixed.Controls.Add(Me.FindInTxt_btn)
-        Me.Search_terms_fixed.Controls.Add(Me.Linklabel_thes)
+        Me.Search_terms_fixed.Controls.Add(Me.listLabel)
         Me.Search_terms_fixed.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Search_terms_fixed.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
         Me.Search_terms_fixed.ForeColor = System.Drawing.Color.White
@@ -516,22 +537,22 @@ Partial Friend NotInheritable Class MainForm5
         Me.AllTerms_btn.Text = StringTable.GetString(-1928186949)
         Me.AllTerms_btn.UseVisualStyleBackColor = False
         '
-        'Terms_ComboB
+        'tableList
         '
-        Me.Terms_ComboB.BackColor = System.Drawing.SystemColors.Window
-        Me.Terms_ComboB.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Terms_ComboB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.Terms_ComboB.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Terms_ComboB.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.Terms_ComboB.Location = New System.Drawing.Point(14, 88)
-        Me.Terms_ComboB.Name = StringTable.GetString(-1928187054)
-        Me.Terms_ComboB.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Terms_ComboB.Size = New System.Drawing.Size(166, 22)
-        Me.Terms_ComboB.TabIndex = 37
+        Me.tableList.BackColor = System.Drawing.SystemColors.Window
+        Me.tableList.Cursor = System.Windows.Forms.Cursors.Default
+        Me.tableList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.tableList.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tableList.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.tableList.Location = New System.Drawing.Point(14, 88)
+        Me.tableList.Name = StringTable.GetString(-1928187054)
+        Me.tableList.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.tableList.Size = New System.Drawing.Size(166, 22)
+        Me.tableList.TabIndex = 37
         '
         'GroupBox_thesaurus
         '
-        Me.GroupBox_thesaurus.Controls.Add(Me.Thesaurus_grid)
+        Me.GroupBox_thesaurus.Controls.Add(Me.cancelGrid)
         Me.GroupBox_thesaurus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.GroupBox_thesaurus.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
         Me.GroupBox_thesaurus.ForeColor = System.Drawing.Color.White
@@ -542,31 +563,31 @@ Partial Friend NotInheritable Class MainForm5
         Me.GroupBox_thesaurus.TabStop = False
         Me.GroupBox_thesaurus.Text = StringTable.GetString(-1928187027)
         '
-        'Thesaurus_grid
+        'cancelGrid
         '
-        Me.Thesaurus_grid.AllowDrop = True
-        Me.Thesaurus_grid.AllowUserToAddRows = False
-        Me.Thesaurus_grid.AllowUserToDeleteRows = False
-        Me.Thesaurus_grid.AllowUserToOrderColumns = True
-        Me.Thesaurus_grid.AllowUserToResizeRows = False
-        Me.Thesaurus_grid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
-        Me.Thesaurus_grid.BackgroundColor = System.Drawing.Color.White
-        Me.Thesaurus_grid.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.Disable
-        Me.Thesaurus_grid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.Thesaurus_grid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.IdColumn, Me.NameColumn})
-        Me.Thesaurus_grid.ContextMenuStrip = Me.Thesaurus_ContextMenu
-        Me.Thesaurus_grid.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Thesaurus_grid.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
-        Me.Thesaurus_grid.GridColor = System.Drawing.SystemColors.ActiveBorder
-        Me.Thesaurus_grid.Location = New System.Drawing.Point(3, 14)
-        Me.Thesaurus_grid.MultiSelect = False
-        Me.Thesaurus_grid.Name = StringTable.GetString(-1927951259)
-        Me.Thesaurus_grid.RowHeadersVisible = False
+        Me.cancelGrid.AllowDrop = True
+        Me.cancelGrid.AllowUserToAddRows = False
+        Me.cancelGrid.AllowUserToDeleteRows = False
+        Me.cancelGrid.AllowUserToOrderColumns = True
+        Me.cancelGrid.AllowUserToResizeRows = False
+        Me.cancelGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        Me.cancelGrid.BackgroundColor = System.Drawing.Color.White
+        Me.cancelGrid.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.Disable
+        Me.cancelGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.cancelGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.IdColumn, Me.NameColumn})
+        Me.cancelGrid.ContextMenuStrip = Me.viewMenu
+        Me.cancelGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.cancelGrid.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.cancelGrid.GridColor = System.Drawing.SystemColors.ActiveBorder
+        Me.cancelGrid.Location = New System.Drawing.Point(3, 14)
+        Me.cancelGrid.MultiSelect = False
+        Me.cancelGrid.Name = StringTable.GetString(-1927951259)
+        Me.cancelGrid.RowHeadersVisible = False
         DataGridViewCellStyle1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Thesaurus_grid.RowsDefaultCellStyle = DataGridViewCellStyle1
-        Me.Thesaurus_grid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.Thesaurus_grid.Size = New System.Drawing.Size(204, 223)
-        Me.Thesaurus_grid.TabIndex = 0
+        Me.cancelGrid.RowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.cancelGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.cancelGrid.Size = New System.Drawing.Size(204, 223)
+        Me.cancelGrid.TabIndex = 0
         '
         'IdColumn
         '
@@ -578,11 +599,11 @@ Partial Friend NotInheritable Class MainForm5
         Me.NameColumn.HeaderText = StringTable.GetString(-1927832923)
         Me.NameColumn.Name = StringTable.GetString(-1928187126)
         '
-        'Thesaurus_ContextMenu
+        'viewMenu
         '
-        Me.Thesaurus_ContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ThesaurusMenuItem1, Me.ThesaurusMenuItem2})
-        Me.Thesaurus_ContextMenu.Name = StringTable.GetString(-1927851366)
-        Me.Thesaurus_ContextMenu.Size = New System.Drawing.Size(175, 48)
+        Me.viewMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ThesaurusMenuItem1, Me.ThesaurusMenuItem2})
+        Me.viewMenu.Name = StringTable.GetString(-1927851366)
+        Me.viewMenu.Size = New System.Drawing.Size(175, 48)
         '
         'ThesaurusMenuItem1
         '
@@ -962,44 +983,44 @@ Partial Friend NotInheritable Class MainForm5
         Me.Output_label.TabIndex = 62
         Me.Output_label.Text = StringTable.GetString(-1927916559)
         '
-        'Grids_TabControl
+        'primaryTab
         '
-        Me.Grids_TabControl.Controls.Add(Me.FirstTab)
-        Me.Grids_TabControl.Controls.Add(Me.PrimaryTab)
-        Me.Grids_TabControl.Controls.Add(Me.SecondaryTab)
-        Me.Grids_TabControl.DrawMode = System.Windows.Forms.TabDrawMode.OwnerDrawFixed
-        Me.Grids_TabControl.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Grids_TabControl.ImageList = Me.ImageIcons
-        Me.Grids_TabControl.ItemSize = New System.Drawing.Size(160, 25)
-        Me.Grids_TabControl.Location = New System.Drawing.Point(225, 23)
-        Me.Grids_TabControl.Name = StringTable.GetString(-1928186338)
-        Me.Grids_TabControl.SelectedIndex = 0
-        Me.Grids_TabControl.Size = New System.Drawing.Size(401, 536)
-        Me.Grids_TabControl.TabIndex = 63
+        Me.primaryTab.Controls.Add(Me.overviewTab)
+        Me.primaryTab.Controls.Add(Me.secondaryTab)
+        Me.primaryTab.Controls.Add(Me.reportTab)
+        Me.primaryTab.DrawMode = System.Windows.Forms.TabDrawMode.OwnerDrawFixed
+        Me.primaryTab.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.primaryTab.ImageList = Me.ImageIcons
+        Me.primaryTab.ItemSize = New System.Drawing.Size(160, 25)
+        Me.primaryTab.Location = New System.Drawing.Point(225, 23)
+        Me.primaryTab.Name = StringTable.GetString(-1928186338)
+        Me.primaryTab.SelectedIndex = 0
+        Me.primaryTab.Size = New System.Drawing.Size(401, 536)
+        Me.primaryTab.TabIndex = 63
         '
-        'FirstTab
+        'overviewTab
         '
-        Me.FirstTab.BackColor = System.Drawing.Color.LightGreen
-        Me.FirstTab.Controls.Add(Me.FirstGrid)
-        Me.FirstTab.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.FirstTab.ForeColor = System.Drawing.SystemColors.Desktop
-        Me.FirstTab.ImageKey = StringTable.GetString(-1928186328)
-        Me.FirstTab.Location = New System.Drawing.Point(4, 29)
-        Me.FirstTab.Name = StringTable.GetString(-1927963515)
-        Me.FirstTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.FirstTab.Size = New System.Drawing.Size(393, 503)
-        Me.FirstTab.TabIndex = 0
-        Me.FirstTab.Text = StringTable.GetString(-1928185914)
+        Me.overviewTab.BackColor = System.Drawing.Color.LightGreen
+        Me.overviewTab.Controls.Add(Me.itemsGrid)
+        Me.overviewTab.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.overviewTab.ForeColor = System.Drawing.SystemColors.Desktop
+        Me.overviewTab.ImageKey = StringTable.GetString(-1928186328)
+        Me.overviewTab.Location = New System.Drawing.Point(4, 29)
+        Me.overviewTab.Name = StringTable.GetString(-1927963515)
+        Me.overviewTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.overviewTab.Size = New System.Drawing.Size(393, 503)
+        Me.overviewTab.TabIndex = 0
+        Me.overviewTab.Text = StringTable.GetString(-1928185914)
         '
-        'FirstGrid
+        'itemsGrid
         '
-        Me.FirstGrid.AllowDrop = True
-        Me.FirstGrid.AllowUserToAddRows = False
-        Me.FirstGrid.AllowUserToDeleteRows = False
-        Me.FirstGrid.AllowUserToOrderColumns = True
-        Me.FirstGrid.AllowUserToResizeRows = False
-        Me.FirstGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
-        Me.FirstGrid.BackgroundColor = System.Drawing.Color.White
+        Me.itemsGrid.AllowDrop = True
+        Me.itemsGrid.AllowUserToAddRows = False
+        Me.itemsGrid.AllowUserToDeleteRows = False
+        Me.itemsGrid.AllowUserToOrderColumns = True
+        Me.itemsGrid.AllowUserToResizeRows = False
+        Me.itemsGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        Me.itemsGrid.BackgroundColor = System.Drawing.Color.White
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle2.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1007,29 +1028,29 @@ Partial Friend NotInheritable Class MainForm5
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.FirstGrid.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
-        Me.FirstGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.FirstGrid.ContextMenuStrip = Me.Grid_ContextMenu
-        Me.FirstGrid.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.FirstGrid.Location = New System.Drawing.Point(3, 3)
-        Me.FirstGrid.MultiSelect = False
-        Me.FirstGrid.Name = StringTable.GetString(-1927851378)
-        Me.FirstGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.FirstGrid.Size = New System.Drawing.Size(387, 497)
-        Me.FirstGrid.TabIndex = 1
+        Me.itemsGrid.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
+        Me.itemsGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.itemsGrid.ContextMenuStrip = Me.mainMenu
+        Me.itemsGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.itemsGrid.Location = New System.Drawing.Point(3, 3)
+        Me.itemsGrid.MultiSelect = False
+        Me.itemsGrid.Name = StringTable.GetString(-1927851378)
+        Me.itemsGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.itemsGrid.Size = New System.Drawing.Size(387, 497)
+        Me.itemsGrid.TabIndex = 1
         '
-        'PrimaryTab
+        'secondaryTab
         '
-        Me.PrimaryTab.BackColor = System.Drawing.Color.Yellow
-        Me.PrimaryTab.Controls.Add(Me.MainGrid)
-        Me.PrimaryTab.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.PrimaryTab.ImageKey = StringTable.GetString(-1928185898)
-        Me.PrimaryTab.Location = New System.Drawing.Point(4, 29)
-        Me.PrimaryTab.Name = StringTable.GetString(-1928185874)
-        Me.PrimaryTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.PrimaryTab.Size = New System.Drawing.Size(393, 503)
-        Me.PrimaryTab.TabIndex = 1
-        Me.PrimaryTab.Text = StringTable.GetString(-1927999045)
+        Me.secondaryTab.BackColor = System.Drawing.Color.Yellow
+        Me.secondaryTab.Controls.Add(Me.MainGrid)
+        Me.secondaryTab.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.secondaryTab.ImageKey = StringTable.GetString(-1928185898)
+        Me.secondaryTab.Location = New System.Drawing.Point(4, 29)
+        Me.secondaryTab.Name = StringTable.GetString(-1928185874)
+        Me.secondaryTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.secondaryTab.Size = New System.Drawing.Size(393, 503)
+        Me.secondaryTab.TabIndex = 1
+        Me.secondaryTab.Text = StringTable.GetString(-1927999045)
         '
         'MainGrid
         '
@@ -1049,7 +1070,7 @@ Partial Friend NotInheritable Class MainForm5
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
         Me.MainGrid.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
         Me.MainGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.MainGrid.ContextMenuStrip = Me.Grid_ContextMenu
+        Me.MainGrid.ContextMenuStrip = Me.mainMenu
         Me.MainGrid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainGrid.Location = New System.Drawing.Point(3, 3)
         Me.MainGrid.MultiSelect = False
@@ -1058,17 +1079,17 @@ Partial Friend NotInheritable Class MainForm5
         Me.MainGrid.Size = New System.Drawing.Size(387, 497)
         Me.MainGrid.TabIndex = 2
         '
-        'SecondaryTab
+        'reportTab
         '
-        Me.SecondaryTab.BackColor = System.Drawing.Color.Aqua
-        Me.SecondaryTab.Controls.Add(Me.ResultsGrid)
-        Me.SecondaryTab.ImageKey = StringTable.GetString(-1928185859)
-        Me.SecondaryTab.Location = New System.Drawing.Point(4, 29)
-        Me.SecondaryTab.Name = StringTable.GetString(-1928185976)
-        Me.SecondaryTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.SecondaryTab.Size = New System.Drawing.Size(393, 503)
-        Me.SecondaryTab.TabIndex = 2
-        Me.SecondaryTab.Text = StringTable.GetString(-1928185953)
+        Me.reportTab.BackColor = System.Drawing.Color.Aqua
+        Me.reportTab.Controls.Add(Me.ResultsGrid)
+        Me.reportTab.ImageKey = StringTable.GetString(-1928185859)
+        Me.reportTab.Location = New System.Drawing.Point(4, 29)
+        Me.reportTab.Name = StringTable.GetString(-1928185976)
+        Me.reportTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.reportTab.Size = New System.Drawing.Size(393, 503)
+        Me.reportTab.TabIndex = 2
+        Me.reportTab.Text = StringTable.GetString(-1928185953)
         '
         'ResultsGrid
         '
@@ -1088,7 +1109,7 @@ Partial Friend NotInheritable Class MainForm5
         DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
         Me.ResultsGrid.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle4
         Me.ResultsGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.ResultsGrid.ContextMenuStrip = Me.Grid_ContextMenu
+        Me.ResultsGrid.ContextMenuStrip = Me.mainMenu
         Me.ResultsGrid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ResultsGrid.Location = New System.Drawing.Point(3, 3)
         Me.ResultsGrid.MultiSelect = False
@@ -1519,176 +1540,176 @@ Partial Friend NotInheritable Class MainForm5
         Me.MiddlePanel.Size = New System.Drawing.Size(224, 534)
         Me.MiddlePanel.TabIndex = 77
         '
-        'Summary_GroupBox
+        'secondFrame
         '
-        Me.Summary_GroupBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.Summary_GroupBox.Controls.Add(Me.SummaryLabel2)
-        Me.Summary_GroupBox.Controls.Add(Me.SummaryTextBox2)
-        Me.Summary_GroupBox.Controls.Add(Me.SummaryLabel1)
-        Me.Summary_GroupBox.Controls.Add(Me.SummaryTextBox1)
-        Me.Summary_GroupBox.Controls.Add(Me.HiddenLabel2)
-        Me.Summary_GroupBox.Controls.Add(Me.HiddenLabel1)
-        Me.Summary_GroupBox.Controls.Add(Me.HiddenTextBox2)
-        Me.Summary_GroupBox.Controls.Add(Me.HiddenTextBox1)
-        Me.Summary_GroupBox.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Summary_GroupBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
-        Me.Summary_GroupBox.ForeColor = System.Drawing.Color.White
-        Me.Summary_GroupBox.Location = New System.Drawing.Point(17, 526)
-        Me.Summary_GroupBox.Name = StringTable.GetString(-1928091484)
-        Me.Summary_GroupBox.Padding = New System.Windows.Forms.Padding(0)
-        Me.Summary_GroupBox.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Summary_GroupBox.Size = New System.Drawing.Size(193, 115)
-        Me.Summary_GroupBox.TabIndex = 103
-        Me.Summary_GroupBox.TabStop = False
-        Me.Summary_GroupBox.Text = StringTable.GetString(-1928186831)
+        Me.secondFrame.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.secondFrame.Controls.Add(Me.segmentsLabel)
+        Me.secondFrame.Controls.Add(Me.totalUsBox)
+        Me.secondFrame.Controls.Add(Me.QueryWithin)
+        Me.secondFrame.Controls.Add(Me.totalUcBox)
+        Me.secondFrame.Controls.Add(Me.lemmasCaptionLabel)
+        Me.secondFrame.Controls.Add(Me.occurrencesLabel)
+        Me.secondFrame.Controls.Add(Me.totalLemmasCountBox)
+        Me.secondFrame.Controls.Add(Me.totalOccurrencesCountBox)
+        Me.secondFrame.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.secondFrame.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
+        Me.secondFrame.ForeColor = System.Drawing.Color.White
+        Me.secondFrame.Location = New System.Drawing.Point(17, 526)
+        Me.secondFrame.Name = StringTable.GetString(-1928091484)
+        Me.secondFrame.Padding = New System.Windows.Forms.Padding(0)
+        Me.secondFrame.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.secondFrame.Size = New System.Drawing.Size(193, 115)
+        Me.secondFrame.TabIndex = 103
+        Me.secondFrame.TabStop = False
+        Me.secondFrame.Text = StringTable.GetString(-1928186831)
         '
-        'SummaryLabel2
+        'segmentsLabel
         '
-        Me.SummaryLabel2.BackColor = System.Drawing.Color.Transparent
-        Me.SummaryLabel2.Cursor = System.Windows.Forms.Cursors.Default
-        Me.SummaryLabel2.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.SummaryLabel2.ForeColor = System.Drawing.Color.White
-        Me.SummaryLabel2.Location = New System.Drawing.Point(14, 60)
-        Me.SummaryLabel2.Name = StringTable.GetString(-1928186431)
-        Me.SummaryLabel2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.SummaryLabel2.Size = New System.Drawing.Size(146, 13)
-        Me.SummaryLabel2.TabIndex = 65
-        Me.SummaryLabel2.Text = StringTable.GetString(-1928091479)
+        Me.segmentsLabel.BackColor = System.Drawing.Color.Transparent
+        Me.segmentsLabel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.segmentsLabel.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.segmentsLabel.ForeColor = System.Drawing.Color.White
+        Me.segmentsLabel.Location = New System.Drawing.Point(14, 60)
+        Me.segmentsLabel.Name = StringTable.GetString(-1928186431)
+        Me.segmentsLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.segmentsLabel.Size = New System.Drawing.Size(146, 13)
+        Me.segmentsLabel.TabIndex = 65
+        Me.segmentsLabel.Text = StringTable.GetString(-1928091479)
         '
-        'SummaryTextBox2
+        'totalUsBox
         '
-        Me.SummaryTextBox2.AcceptsReturn = True
-        Me.SummaryTextBox2.BackColor = System.Drawing.Color.White
-        Me.SummaryTextBox2.Cursor = System.Windows.Forms.Cursors.IBeam
-        Me.SummaryTextBox2.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.SummaryTextBox2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.SummaryTextBox2.Location = New System.Drawing.Point(14, 75)
-        Me.SummaryTextBox2.MaxLength = 0
-        Me.SummaryTextBox2.Name = StringTable.GetString(-1928186403)
-        Me.SummaryTextBox2.ReadOnly = True
-        Me.SummaryTextBox2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.SummaryTextBox2.Size = New System.Drawing.Size(166, 23)
-        Me.SummaryTextBox2.TabIndex = 64
-        Me.SummaryTextBox2.Text = StringTable.GetString(-1927862557)
-        Me.SummaryTextBox2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.totalUsBox.AcceptsReturn = True
+        Me.totalUsBox.BackColor = System.Drawing.Color.White
+        Me.totalUsBox.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.totalUsBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.totalUsBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.totalUsBox.Location = New System.Drawing.Point(14, 75)
+        Me.totalUsBox.MaxLength = 0
+        Me.totalUsBox.Name = StringTable.GetString(-1928186403)
+        Me.totalUsBox.ReadOnly = True
+        Me.totalUsBox.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.totalUsBox.Size = New System.Drawing.Size(166, 23)
+        Me.totalUsBox.TabIndex = 64
+        Me.totalUsBox.Text = StringTable.GetString(-1927862557)
+        Me.totalUsBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'SummaryLabel1
+        'QueryWithin
         '
-        Me.SummaryLabel1.BackColor = System.Drawing.Color.Transparent
-        Me.SummaryLabel1.Cursor = System.Windows.Forms.Cursors.Default
-        Me.SummaryLabel1.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.SummaryLabel1.ForeColor = System.Drawing.Color.White
-        Me.SummaryLabel1.Location = New System.Drawing.Point(14, 15)
-        Me.SummaryLabel1.Name = StringTable.GetString(-1928186399)
-        Me.SummaryLabel1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.SummaryLabel1.Size = New System.Drawing.Size(146, 13)
-        Me.SummaryLabel1.TabIndex = 63
-        Me.SummaryLabel1.Text = StringTable.GetString(-1928186382)
+        Me.QueryWithin.BackColor = System.Drawing.Color.Transparent
+        Me.QueryWithin.Cursor = System.Windows.Forms.Cursors.Default
+        Me.QueryWithin.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.QueryWithin.ForeColor = System.Drawing.Color.White
+        Me.QueryWithin.Location = New System.Drawing.Point(14, 15)
+        Me.QueryWithin.Name = StringTable.GetString(-1928186399)
+        Me.QueryWithin.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.QueryWithin.Size = New System.Drawing.Size(146, 13)
+        Me.QueryWithin.TabIndex = 63
+        Me.QueryWithin.Text = StringTable.GetString(-1928186382)
         '
-        'SummaryTextBox1
+        'totalUcBox
         '
-        Me.SummaryTextBox1.AcceptsReturn = True
-        Me.SummaryTextBox1.BackColor = System.Drawing.Color.White
-        Me.SummaryTextBox1.Cursor = System.Windows.Forms.Cursors.IBeam
-        Me.SummaryTextBox1.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.SummaryTextBox1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.SummaryTextBox1.Location = New System.Drawing.Point(14, 30)
-        Me.SummaryTextBox1.MaxLength = 0
-        Me.SummaryTextBox1.Name = StringTable.GetString(-1928186488)
-        Me.SummaryTextBox1.ReadOnly = True
-        Me.SummaryTextBox1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.SummaryTextBox1.Size = New System.Drawing.Size(166, 23)
-        Me.SummaryTextBox1.TabIndex = 62
-        Me.SummaryTextBox1.Text = StringTable.GetString(-1927862557)
-        Me.SummaryTextBox1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.totalUcBox.AcceptsReturn = True
+        Me.totalUcBox.BackColor = System.Drawing.Color.White
+        Me.totalUcBox.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.totalUcBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.totalUcBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.totalUcBox.Location = New System.Drawing.Point(14, 30)
+        Me.totalUcBox.MaxLength = 0
+        Me.totalUcBox.Name = StringTable.GetString(-1928186488)
+        Me.totalUcBox.ReadOnly = True
+        Me.totalUcBox.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.totalUcBox.Size = New System.Drawing.Size(166, 23)
+        Me.totalUcBox.TabIndex = 62
+        Me.totalUcBox.Text = StringTable.GetString(-1927862557)
+        Me.totalUcBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
-        'HiddenLabel2
+        'lemmasCaptionLabel
         '
-        Me.HiddenLabel2.BackColor = System.Drawing.Color.Transparent
-        Me.HiddenLabel2.Cursor = System.Windows.Forms.Cursors.Default
-        Me.HiddenLabel2.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.HiddenLabel2.ForeColor = System.Drawing.Color.White
-        Me.HiddenLabel2.Location = New System.Drawing.Point(17, 188)
-        Me.HiddenLabel2.Name = StringTable.GetString(-1928186468)
-        Me.HiddenLabel2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.HiddenLabel2.Size = New System.Drawing.Size(113, 15)
-        Me.HiddenLabel2.TabIndex = 59
-        Me.HiddenLabel2.Text = StringTable.GetString(-1927965118)
-        Me.HiddenLabel2.Visible = False
+        Me.lemmasCaptionLabel.BackColor = System.Drawing.Color.Transparent
+        Me.lemmasCaptionLabel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lemmasCaptionLabel.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lemmasCaptionLabel.ForeColor = System.Drawing.Color.White
+        Me.lemmasCaptionLabel.Location = New System.Drawing.Point(17, 188)
+        Me.lemmasCaptionLabel.Name = StringTable.GetString(-1928186468)
+        Me.lemmasCaptionLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lemmasCaptionLabel.Size = New System.Drawing.Size(113, 15)
+        Me.lemmasCaptionLabel.TabIndex = 59
+        Me.lemmasCaptionLabel.Text = StringTable.GetString(-1927965118)
+        Me.lemmasCaptionLabel.Visible = False
         '
-        'HiddenLabel1
+        'occurrencesLabel
         '
-        Me.HiddenLabel1.BackColor = System.Drawing.Color.Transparent
-        Me.HiddenLabel1.Cursor = System.Windows.Forms.Cursors.Default
-        Me.HiddenLabel1.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.HiddenLabel1.ForeColor = System.Drawing.Color.White
-        Me.HiddenLabel1.Location = New System.Drawing.Point(11, 123)
-        Me.HiddenLabel1.Name = StringTable.GetString(-1928186451)
-        Me.HiddenLabel1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.HiddenLabel1.Size = New System.Drawing.Size(121, 15)
-        Me.HiddenLabel1.TabIndex = 57
-        Me.HiddenLabel1.Text = StringTable.GetString(-1928186437)
-        Me.HiddenLabel1.Visible = False
+        Me.occurrencesLabel.BackColor = System.Drawing.Color.Transparent
+        Me.occurrencesLabel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.occurrencesLabel.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.occurrencesLabel.ForeColor = System.Drawing.Color.White
+        Me.occurrencesLabel.Location = New System.Drawing.Point(11, 123)
+        Me.occurrencesLabel.Name = StringTable.GetString(-1928186451)
+        Me.occurrencesLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.occurrencesLabel.Size = New System.Drawing.Size(121, 15)
+        Me.occurrencesLabel.TabIndex = 57
+        Me.occurrencesLabel.Text = StringTable.GetString(-1928186437)
+        Me.occurrencesLabel.Visible = False
         '
-        'HiddenTextBox2
+        'totalLemmasCountBox
         '
-        Me.HiddenTextBox2.AcceptsReturn = True
-        Me.HiddenTextBox2.BackColor = System.Drawing.Color.White
-        Me.HiddenTextBox2.Cursor = System.Windows.Forms.Cursors.IBeam
-        Me.HiddenTextBox2.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.HiddenTextBox2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.HiddenTextBox2.Location = New System.Drawing.Point(17, 162)
-        Me.HiddenTextBox2.MaxLength = 0
-        Me.HiddenTextBox2.Name = StringTable.GetString(-1928186532)
-        Me.HiddenTextBox2.ReadOnly = True
-        Me.HiddenTextBox2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.HiddenTextBox2.Size = New System.Drawing.Size(80, 23)
-        Me.HiddenTextBox2.TabIndex = 29
-        Me.HiddenTextBox2.Text = StringTable.GetString(-1927862557)
-        Me.HiddenTextBox2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.HiddenTextBox2.Visible = False
+        Me.totalLemmasCountBox.AcceptsReturn = True
+        Me.totalLemmasCountBox.BackColor = System.Drawing.Color.White
+        Me.totalLemmasCountBox.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.totalLemmasCountBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.totalLemmasCountBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.totalLemmasCountBox.Location = New System.Drawing.Point(17, 162)
+        Me.totalLemmasCountBox.MaxLength = 0
+        Me.totalLemmasCountBox.Name = StringTable.GetString(-1928186532)
+        Me.totalLemmasCountBox.ReadOnly = True
+        Me.totalLemmasCountBox.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.totalLemmasCountBox.Size = New System.Drawing.Size(80, 23)
+        Me.totalLemmasCountBox.TabIndex = 29
+        Me.totalLemmasCountBox.Text = StringTable.GetString(-1927862557)
+        Me.totalLemmasCountBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.totalLemmasCountBox.Visible = False
         '
-        'HiddenTextBox1
+        'totalOccurrencesCountBox
         '
-        Me.HiddenTextBox1.AcceptsReturn = True
-        Me.HiddenTextBox1.BackColor = System.Drawing.Color.White
-        Me.HiddenTextBox1.Cursor = System.Windows.Forms.Cursors.IBeam
-        Me.HiddenTextBox1.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.HiddenTextBox1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.HiddenTextBox1.Location = New System.Drawing.Point(17, 141)
-        Me.HiddenTextBox1.MaxLength = 0
-        Me.HiddenTextBox1.Name = StringTable.GetString(-1928186526)
-        Me.HiddenTextBox1.ReadOnly = True
-        Me.HiddenTextBox1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.HiddenTextBox1.Size = New System.Drawing.Size(80, 23)
-        Me.HiddenTextBox1.TabIndex = 27
-        Me.HiddenTextBox1.Text = StringTable.GetString(-1927862557)
-        Me.HiddenTextBox1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.HiddenTextBox1.Visible = False
+        Me.totalOccurrencesCountBox.AcceptsReturn = True
+        Me.totalOccurrencesCountBox.BackColor = System.Drawing.Color.White
+        Me.totalOccurrencesCountBox.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.totalOccurrencesCountBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.totalOccurrencesCountBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.totalOccurrencesCountBox.Location = New System.Drawing.Point(17, 141)
+        Me.totalOccurrencesCountBox.MaxLength = 0
+        Me.totalOccurrencesCountBox.Name = StringTable.GetString(-1928186526)
+        Me.totalOccurrencesCountBox.ReadOnly = True
+        Me.totalOccurrencesCountBox.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.totalOccurrencesCountBox.Size = New System.Drawing.Size(80, 23)
+        Me.totalOccurrencesCountBox.TabIndex = 27
+        Me.totalOccurrencesCountBox.Text = StringTable.GetString(-1927862557)
+        Me.totalOccurrencesCountBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.totalOccurrencesCountBox.Visible = False
         '
-        'ProceedButton
+        'exportCorpusButton
         '
-        Me.ProceedButton.BackColor = System.Drawing.SystemColors.Control
-        Me.ProceedButton.Cursor = System.Windows.Forms.Cursors.Default
-        Me.ProceedButton.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
-        Me.ProceedButton.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.ProceedButton.Location = New System.Drawing.Point(17, 643)
-        Me.ProceedButton.Name = StringTable.GetString(-1928186512)
-        Me.ProceedButton.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.ProceedButton.Size = New System.Drawing.Size(193, 24)
-        Me.ProceedButton.TabIndex = 104
-        Me.ProceedButton.Text = StringTable.GetString(-1928186624)
-        Me.ProceedButton.UseVisualStyleBackColor = False
+        Me.exportCorpusButton.BackColor = System.Drawing.SystemColors.Control
+        Me.exportCorpusButton.Cursor = System.Windows.Forms.Cursors.Default
+        Me.exportCorpusButton.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.75!, System.Drawing.FontStyle.Bold)
+        Me.exportCorpusButton.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.exportCorpusButton.Location = New System.Drawing.Point(17, 643)
+        Me.exportCorpusButton.Name = StringTable.GetString(-1928186512)
+        Me.exportCorpusButton.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.exportCorpusButton.Size = New System.Drawing.Size(193, 24)
+        Me.exportCorpusButton.TabIndex = 104
+        Me.exportCorpusButton.Text = StringTable.GetString(-1928186624)
+        Me.exportCorpusButton.UseVisualStyleBackColor = False
         '
-        'ToolStrip_thes
+        'ToolStrip
         '
-        Me.ToolStrip_thes.BackColor = System.Drawing.Color.White
-        Me.ToolStrip_thes.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Retrieve_btn, Me.Exportimport_btn, Me.ManageTextFiles_btn, Me.ToolStripTextBox_info})
-        Me.ToolStrip_thes.Location = New System.Drawing.Point(0, 0)
-        Me.ToolStrip_thes.Name = StringTable.GetString(-1927851744)
-        Me.ToolStrip_thes.Size = New System.Drawing.Size(1158, 63)
-        Me.ToolStrip_thes.TabIndex = 122
-        Me.ToolStrip_thes.Text = StringTable.GetString(-1927851744)
+        Me.ToolStrip.BackColor = System.Drawing.Color.White
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Retrieve_btn, Me.Exportimport_btn, Me.ManageTextFiles_btn, Me.toolStripSearchBox})
+        Me.ToolStrip.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip.Name = StringTable.GetString(-1927851744)
+        Me.ToolStrip.Size = New System.Drawing.Size(1158, 63)
+        Me.ToolStrip.TabIndex = 122
+        Me.ToolStrip.Text = StringTable.GetString(-1927851744)
         '
         'Retrieve_btn
         '
@@ -1729,15 +1750,117 @@ Partial Friend NotInheritable Class MainForm5
         Me.SNA_import_btn.Size = New System.Drawing.Size(113, 22)
         Me.SNA_import_btn.Text = StringTable.GetString(-1927850494)
         '
-        'ToolStripTextBox_info
+        'toolStripSearchBox
         '
-        Me.ToolStripTextBox_info.BackColor = System.Drawing.Color.White
-        Me.ToolStripTextBox_info.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.ToolStripTextBox_info.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ToolStripTextBox_info.Name = StringTable.GetString(-1927850480)
-        Me.ToolStripTextBox_info.ReadOnly = True
-        Me.ToolStripTextBox_info.Size = New System.Drawing.Size(1200, 14)
-        Me.ToolStripTextBox_info.Text = StringTable.GetString(-1927850456)
+        Me.toolStripSearchBox.BackColor = System.Drawing.Color.White
+        Me.toolStripSearchBox.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.toolStripSearchBox.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.toolStripSearchBox.Name = StringTable.GetString(-1927850480)
+        Me.toolStripSearchBox.ReadOnly = True
+        Me.toolStripSearchBox.Size = New System.Drawing.Size(1200, 14)
+        Me.toolStripSearchBox.Text = StringTable.GetString(-1927850456)
+        '
+        'commandPanel
+        '
+        Me.commandPanel.AutoScroll = True
+        Me.commandPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.titleLabel, Me.projectNameLabel, Me.descriptionLabel, Me.instructionLabel, Me.sourceLabel, Me.sourceButton, Me.targetLabel, Me.importFilesButton, Me.importFolderButton, Me.importTextButton, Me.importTableButton, Me.loadButton, Me.analysisButton, Me.previewButton, Me.summaryLabel, Me.summaryButton, Me.clearButton, Me.settingsButton, Me.printButton})
+        Me.commandPanel.Location = New System.Drawing.Point(225, 566)
+        Me.commandPanel.Size = New System.Drawing.Size(650, 170)
+        '
+        'titleLabel
+        '
+        Me.titleLabel.AutoSize = True
+        Me.titleLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'projectNameLabel
+        '
+        Me.projectNameLabel.AutoSize = True
+        Me.projectNameLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'descriptionLabel
+        '
+        Me.descriptionLabel.AutoSize = True
+        Me.descriptionLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'instructionLabel
+        '
+        Me.instructionLabel.AutoSize = True
+        Me.instructionLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'sourceLabel
+        '
+        Me.sourceLabel.AutoSize = True
+        Me.sourceLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'sourceButton
+        '
+        Me.sourceButton.Size = New System.Drawing.Size(150, 23)
+        Me.sourceButton.UseVisualStyleBackColor = True
+        '
+        'targetLabel
+        '
+        Me.targetLabel.AutoSize = True
+        Me.targetLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'importFilesButton
+        '
+        Me.importFilesButton.Size = New System.Drawing.Size(150, 23)
+        Me.importFilesButton.UseVisualStyleBackColor = True
+        '
+        'importFolderButton
+        '
+        Me.importFolderButton.Size = New System.Drawing.Size(150, 23)
+        Me.importFolderButton.UseVisualStyleBackColor = True
+        '
+        'importTextButton
+        '
+        Me.importTextButton.Size = New System.Drawing.Size(150, 23)
+        Me.importTextButton.UseVisualStyleBackColor = True
+        '
+        'importTableButton
+        '
+        Me.importTableButton.Size = New System.Drawing.Size(150, 23)
+        Me.importTableButton.UseVisualStyleBackColor = True
+        '
+        'loadButton
+        '
+        Me.loadButton.Size = New System.Drawing.Size(150, 23)
+        Me.loadButton.UseVisualStyleBackColor = True
+        '
+        'analysisButton
+        '
+        Me.analysisButton.Size = New System.Drawing.Size(150, 23)
+        Me.analysisButton.UseVisualStyleBackColor = True
+        '
+        'previewButton
+        '
+        Me.previewButton.Size = New System.Drawing.Size(150, 23)
+        Me.previewButton.UseVisualStyleBackColor = True
+        '
+        'summaryLabel
+        '
+        Me.summaryLabel.AutoSize = True
+        Me.summaryLabel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 3)
+        '
+        'summaryButton
+        '
+        Me.summaryButton.Size = New System.Drawing.Size(150, 23)
+        Me.summaryButton.UseVisualStyleBackColor = True
+        '
+        'clearButton
+        '
+        Me.clearButton.Size = New System.Drawing.Size(150, 23)
+        Me.clearButton.UseVisualStyleBackColor = True
+        '
+        'settingsButton
+        '
+        Me.settingsButton.Size = New System.Drawing.Size(150, 23)
+        Me.settingsButton.UseVisualStyleBackColor = True
+        '
+        'printButton
+        '
+        Me.printButton.Size = New System.Drawing.Size(150, 23)
+        Me.printButton.UseVisualStyleBackColor = True
         '
         'MainForm5
         '
@@ -1745,21 +1868,22 @@ Partial Friend NotInheritable Class MainForm5
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(1158, 741)
-        Me.Controls.Add(Me.ToolStrip_thes)
-        Me.Controls.Add(Me.ProceedButton)
-        Me.Controls.Add(Me.Summary_GroupBox)
+        Me.Controls.Add(Me.ToolStrip)
+        Me.Controls.Add(Me.exportCorpusButton)
+        Me.Controls.Add(Me.secondFrame)
         Me.Controls.Add(Me.MiddlePanel)
         Me.Controls.Add(Me.BottomPanel)
         Me.Controls.Add(Me.TopPanel)
         Me.Controls.Add(Me.StatusLabel)
-        Me.Controls.Add(Me.Grids_TabControl)
+        Me.Controls.Add(Me.primaryTab)
         Me.Controls.Add(Me.Output_label)
-        Me.Controls.Add(Me.ThesReplace_ComboB)
+        Me.Controls.Add(Me.modeCombo)
         Me.Controls.Add(Me.TreeViewImage)
         Me.Controls.Add(Me.HelpButton)
         Me.Controls.Add(Me.ExitButton)
         Me.Controls.Add(Me.OutputButton)
         Me.Controls.Add(Me.ThesSearch_TextB)
+        Me.Controls.Add(Me.commandPanel)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Icon = CType(resources.GetObject(StringTable.GetString(-1927845240)), System.Drawing.Icon)
         Me.Location = New System.Drawing.Point(4, 23)
@@ -1768,25 +1892,25 @@ Partial Friend NotInheritable Class MainForm5
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = StringTable.GetString(-1928186572)
         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
-        Me.TreeSorter_ContextMenu.ResumeLayout(False)
-        Me.Grid_ContextMenu.ResumeLayout(False)
+        Me.toolsMenu.ResumeLayout(False)
+        Me.mainMenu.ResumeLayout(False)
         Me.GroupBox_selection_scope.ResumeLayout(False)
         Me.GroupBox_selection_scope.PerformLayout()
         Me.RowMenu.ResumeLayout(False)
         Me.Search_terms_fixed.ResumeLayout(False)
         Me.GroupBox_thesaurus.ResumeLayout(False)
-        CType(Me.Thesaurus_grid, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.Thesaurus_ContextMenu.ResumeLayout(False)
+        CType(Me.cancelGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.viewMenu.ResumeLayout(False)
         Me.Library_GroupBox.ResumeLayout(False)
         Me.Library_GroupBox.PerformLayout()
         CType(Me.Library_NumericUpDown, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TreeViewImage, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.Grids_TabControl.ResumeLayout(False)
-        Me.FirstTab.ResumeLayout(False)
-        CType(Me.FirstGrid, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.PrimaryTab.ResumeLayout(False)
+        Me.primaryTab.ResumeLayout(False)
+        Me.overviewTab.ResumeLayout(False)
+        CType(Me.itemsGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.secondaryTab.ResumeLayout(False)
         CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.SecondaryTab.ResumeLayout(False)
+        Me.reportTab.ResumeLayout(False)
         CType(Me.ResultsGrid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TopPanel.ResumeLayout(False)
         Me.BottomPanel.ResumeLayout(False)
@@ -1802,13 +1926,135 @@ Partial Friend NotInheritable Class MainForm5
         Me.AddressGroup.ResumeLayout(False)
         Me.AddressGroup.PerformLayout()
         Me.MiddlePanel.ResumeLayout(False)
-        Me.Summary_GroupBox.ResumeLayout(False)
-        Me.Summary_GroupBox.PerformLayout()
-        Me.ToolStrip_thes.ResumeLayout(False)
-        Me.ToolStrip_thes.PerformLayout()
+        Me.secondFrame.ResumeLayout(False)
+        Me.secondFrame.PerformLayout()
+        Me.ToolStrip.ResumeLayout(False)
+        Me.ToolStrip.PerformLayout()
+        Me.commandPanel.ResumeLayout(False)
+        Me.commandPanel.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
+
+    Friend WithEvents toolsMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents R_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents notesTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents modeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents ChoiceCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents ThesSearch_TextB As System.Windows.Forms.TextBox
+    Friend WithEvents mainMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents GridMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox_selection_scope As System.Windows.Forms.GroupBox
+    Friend WithEvents infoButton As System.Windows.Forms.Button
+    Friend WithEvents Alluppercase_rb As System.Windows.Forms.RadioButton
+    Friend WithEvents Case_sensitive_rb As System.Windows.Forms.RadioButton
+    Friend WithEvents selectionLabel As System.Windows.Forms.Label
+    Friend WithEvents infoLabel As System.Windows.Forms.Label
+    Friend WithEvents ThesLib_lstbx As System.Windows.Forms.ListBox
+    Friend WithEvents RowMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FindInTxt_btn As System.Windows.Forms.Button
+    Friend WithEvents listLabel As System.Windows.Forms.Label
+    Friend WithEvents Search_terms_fixed As System.Windows.Forms.GroupBox
+    Friend WithEvents AllTerms_btn As System.Windows.Forms.Button
+    Friend WithEvents tableList As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox_thesaurus As System.Windows.Forms.GroupBox
+    Friend WithEvents IdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents viewMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ThesaurusMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThesaurusMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Library_GroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents ResetButton As System.Windows.Forms.Button
+    Friend WithEvents BrowseButton As System.Windows.Forms.Button
+    Friend WithEvents DifferentFonts_btn As System.Windows.Forms.Button
+    Friend WithEvents FirstModeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents SecondModeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents ModeLabel As System.Windows.Forms.Label
+    Friend WithEvents CloseButton As System.Windows.Forms.Button
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents LibraryButton1 As System.Windows.Forms.Button
+    Friend WithEvents LibraryButton2 As System.Windows.Forms.Button
+    Friend WithEvents LibraryButton3 As System.Windows.Forms.Button
+    Friend WithEvents Library_NumericUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Library_TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents IconButton1 As System.Windows.Forms.Button
+    Friend WithEvents ValueTextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents ValueTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents IconButton2 As System.Windows.Forms.Button
+    Friend WithEvents ValueTextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents IconButton3 As System.Windows.Forms.Button
+    Friend WithEvents IconButton4 As System.Windows.Forms.Button
+    Friend WithEvents Library_label As System.Windows.Forms.Label
+    Friend WithEvents OpenFile_dialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents TreeViewImage As System.Windows.Forms.PictureBox
+    Friend WithEvents Output_label As System.Windows.Forms.Label
+    Friend WithEvents primaryTab As System.Windows.Forms.TabControl
+    Friend WithEvents overviewTab As System.Windows.Forms.TabPage
+    Friend WithEvents itemsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents secondaryTab As System.Windows.Forms.TabPage
+    Friend WithEvents MainGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents reportTab As System.Windows.Forms.TabPage
+    Friend WithEvents ResultsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ImageIcons As System.Windows.Forms.ImageList
+    Friend WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents TopPanel As System.Windows.Forms.Panel
+    Friend WithEvents BottomPanel As System.Windows.Forms.Panel
+    Friend WithEvents YesRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents NoRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents OptionsActionButton As System.Windows.Forms.Button
+    Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents HintLabel As System.Windows.Forms.Label
+    Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents CodeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ContactGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents EmailTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PhoneGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents PhoneTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AddressGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents StreetTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CityTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ZipTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CountryTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents RegionTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NameLabel As System.Windows.Forms.Label
+    Friend WithEvents CodeLabel As System.Windows.Forms.Label
+    Friend WithEvents EmailLabel As System.Windows.Forms.Label
+    Friend WithEvents PhoneLabel As System.Windows.Forms.Label
+    Friend WithEvents AddressLabel As System.Windows.Forms.Label
+    Friend WithEvents MiddlePanel As System.Windows.Forms.Panel
+    Friend WithEvents Retrieve_btn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Exportimport_btn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ManageTextFiles_btn As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents kif_import_btn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SNA_import_btn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents commandPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents titleLabel As System.Windows.Forms.Label
+    Friend WithEvents projectNameLabel As System.Windows.Forms.Label
+    Friend WithEvents descriptionLabel As System.Windows.Forms.Label
+    Friend WithEvents instructionLabel As System.Windows.Forms.Label
+    Friend WithEvents sourceLabel As System.Windows.Forms.Label
+    Friend WithEvents sourceButton As System.Windows.Forms.Button
+    Friend WithEvents targetLabel As System.Windows.Forms.Label
+    Friend WithEvents importFilesButton As System.Windows.Forms.Button
+    Friend WithEvents importFolderButton As System.Windows.Forms.Button
+    Friend WithEvents importTextButton As System.Windows.Forms.Button
+    Friend WithEvents importTableButton As System.Windows.Forms.Button
+    Friend WithEvents loadButton As System.Windows.Forms.Button
+    Friend WithEvents analysisButton As System.Windows.Forms.Button
+    Friend WithEvents previewButton As System.Windows.Forms.Button
+    Friend WithEvents summaryLabel As System.Windows.Forms.Label
+    Friend WithEvents summaryButton As System.Windows.Forms.Button
+    Friend WithEvents clearButton As System.Windows.Forms.Button
+    Friend WithEvents settingsButton As System.Windows.Forms.Button
+    Friend WithEvents printButton As System.Windows.Forms.Button
 
 End Class

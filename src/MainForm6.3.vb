@@ -25,11 +25,11 @@ Partial Friend NotInheritable Class MainForm6
 
 #Region "Form - Load - Closing"
 
-    Private Sub OnCloseClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnCloseClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Close()
     End Sub
 
-    Private Sub OnRefreshClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         RunSearch(Me.ComboBox2, New System.EventArgs)
     End Sub
 
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class MainForm6
                         If RecordCount <= 1 Then
                             DataTools.CurrentCommand = StringTable.GetString(-1928239950) & Me.ComboBox3.Text & StringTable.GetString(-1927843274)
                             Dim msgerr_mod8 As String = String.Empty
-                            DataTools.QueryText(DataTools.CurrentCommand, msgerr_mod8)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, msgerr_mod8)
                             Me.ComboBox1.Text = UCase(msgerr_mod8)
                             Me.ComboBox1.Enabled = False
                             If Me.Label8.Enabled = True And Not Me.ComboBox2.Text = String.Empty Then Exit Sub
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class MainForm6
         End If
     End Sub
 
-    Private Sub UpdateNavigationButtons(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UpdateNavigationButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         DataTools.ErrorCode = 0
         DataTools.IsBusy = False
         If Me.RadioButton5.Checked = True Then
@@ -129,12 +129,13 @@ Partial Friend NotInheritable Class MainForm6
     End Sub
 
     Private Sub SuppressMouseEvent(ByVal sender As Object, _
-                                   ByVal e As System.Windows.Forms.MouseEventArgs)
-        DirectCast(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+                                   ByVal e As System.Windows.Forms.MouseEventArgs) Handles ComboBox1.MouseWheel, ComboBox2.MouseWheel, ComboBox3.MouseWheel
+        ' Mono raises MouseWheel with a plain MouseEventArgs, which has no Handled to set.
+        If TypeOf e Is System.Windows.Forms.HandledMouseEventArgs Then DirectCast(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 
     Private Sub OnSearchTextChanged(ByVal sender As System.Object, _
-                                    ByVal e As System.EventArgs)
+                                    ByVal e As System.EventArgs) Handles ComboBox3.TextChanged
         If DataTools.IsFormReady = False Then Exit Sub
         If DataTools.IsBusy = True Then Exit Sub
         LoadSearchResults(Me.ComboBox3, New System.EventArgs)
@@ -302,7 +303,7 @@ salta:
             If DataTools.SourceMode = 4 Then
                 DataTools.CurrentCommand = StringTable.GetString(-1928238356)
                 Dim _var As Object = String.Empty
-                DataTools.QueryText(DataTools.CurrentCommand, _var)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, _var)
                 Me.ComboBox3.Text = _var
             End If
         End If

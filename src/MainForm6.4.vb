@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class MainForm6
         GetImagesButton().Top = GetToolStrip().Height + 10
         GetPanel1().Top = GetToolStrip().Height + 10
 
-        If DataTools.MultiDimensLavoroOpenAlive = False Then Me.Opacity = 0 : Exit Sub
+        If DataTools.IsFormOpen = False Then Me.Opacity = 0 : Exit Sub
 
 
         ' Both bounds are exclusive, so a width of exactly 500 or 1300 leaves the search button
@@ -37,12 +37,12 @@ Partial Friend NotInheritable Class MainForm6
         GetTextBox1().Visible = True
     End Sub
 
-    Private Sub RunSearch2(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RunSearch2(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged, RadioButton6.CheckedChanged
         Dim NomeRomanzo_str As String
         Dim NumeroTotaleParole, NcodiciTotali As Long
         Dim ComboBoxDimGetFromOpenedDataFonts As String
         Dim dc1_dtb As DataTable
-        If DataTools.MultiDimensLavoroOpenAlive = False Then Exit Sub
+        If DataTools.IsFormOpen = False Then Exit Sub
         ' Checked is resolved late-bound, so sender must expose a Checked property or the call
         ' fails at run time. When a radio button changes, both the button losing the check and the
         ' one gaining it reach this handler; only the checked one runs this block.
@@ -119,9 +119,9 @@ Partial Friend NotInheritable Class MainForm6
         UpdateControlStates()
     End Sub
 
-    Private Sub HandleOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged
         Dim PiuBassaDimensione_Str As String()
-        If DataTools.MultiDimensLavoroOpenAlive = False Then Exit Sub
+        If DataTools.IsFormOpen = False Then Exit Sub
         If sender.Checked Then
             DataTools.ErrorCode = 0
             DataTools.IsBusy = False
@@ -168,10 +168,10 @@ Partial Friend NotInheritable Class MainForm6
         UpdateControlStates()
     End Sub
 
-    Private Sub HandleModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged, RadioButton4.CheckedChanged
         Dim NomeRomanzo_str, ComboBoxDimGetFromOpenedDataFonts As String
         Dim dc1_t As DataTable
-        If DataTools.MultiDimensLavoroOpenAlive = False Then Exit Sub
+        If DataTools.IsFormOpen = False Then Exit Sub
 
         If sender.Checked Then
             DataTools.ErrorCode = 0

@@ -1,7 +1,7 @@
 Partial Class MainForm6
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleRunClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleRunClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiagramButton.Click
 
         Dim windowLength As String, sliceLength As String, partitions As String : Dim matrixKind As String = Nothing
         '----------------------------------------------------------------------------------load adjacency matrix

@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm6
     ''' <summary>
     ''' click right, voci di visualizzazione e salvataggio
     ''' </summary>
-    Private Sub HandleViewMenuItemClick(ByVal sp_sender As System.Object, ByVal sp_e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleViewMenuItemClick(ByVal sp_sender As System.Object, ByVal sp_e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip2.ItemClicked
         GetContextMenuStrip2().Hide()
         Dim v_datagrid As DataGridView
         Dim v_formato As String
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class MainForm6
     ''' <summary>
     ''' click right, salvataggio
     ''' </summary>
-    Private Sub HandleSaveMenuItemClick(ByVal sp_sender As System.Object, ByVal sp_e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleSaveMenuItemClick(ByVal sp_sender As System.Object, ByVal sp_e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ContextMenuStrip1.ItemClicked
         Dim v_datagrid As DataGridView
         Dim v_formato As String
         Dim v_dialogo As SaveFileDialog
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class MainForm6
     '''<summary>
     ''' click right, visualizza il menu contestuale
     '''</summary>
-    Private Sub ShowContextMenu(ByVal sp_sender As System.Object, ByVal sp_e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ShowContextMenu(ByVal sp_sender As System.Object, ByVal sp_e As System.Windows.Forms.MouseEventArgs) Handles Button3.MouseClick
         ' sp_sender must be a Control, or CType throws InvalidCastException. The location is
         ' relative to that control.
         GetContextMenuStrip1().Show(CType(sp_sender, Control), sp_e.Location)
@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class MainForm6
     '''<summary>
     ''' esporta le righe in due file di testo
     '''</summary>
-    Private Sub ExportRowsToFile(ByVal sp_sender As System.Object, ByVal sp_e As System.EventArgs)
+    Private Sub ExportRowsToFile(ByVal sp_sender As System.Object, ByVal sp_e As System.EventArgs) Handles exportToolStripButton.Click
         Dim v_dialogoA As New SaveFileDialog
         v_dialogoA.FileName = StringTable.bst(-1927915497)
         v_dialogoA.Filter = StringTable.bst(-1927827005)

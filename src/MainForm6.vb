@@ -7,8 +7,8 @@ Partial Friend NotInheritable Class MainForm6
     ''' </summary>
     <DebuggerNonUserCode()>
     Public Sub New()
-        ' The WithEvents fields below stay Nothing until they are assigned, so no code in this
-        ' constructor may use them before this call.
+        ' The WithEvents fields (MainForm6.2.vb, MainForm6.3.vb) stay Nothing until they are
+        ' assigned, so no code in this constructor may use them before this call.
         InitializeLayout()
     End Sub
 
@@ -32,70 +32,218 @@ Partial Friend NotInheritable Class MainForm6
     'Required by the Windows Form Designer
     Private _components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' Reassigning any of these WithEvents fields moves every Handles-clause handler from the old
-    ''' control to the new one. Setting one to Nothing detaches those handlers.
-    ''' </summary>
-    Friend WithEvents RifCorpus As System.Windows.Forms.TextBox
-    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents Annulla As System.Windows.Forms.Button
-    Friend WithEvents TastoHelp As System.Windows.Forms.Button
-    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents SalvaConNomePrint As System.Windows.Forms.PrintDialog
-    Friend WithEvents SalvaConNomeColor As System.Windows.Forms.ColorDialog
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    Friend WithEvents SalvaConNomeOpen As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents SalvaConNomeSave As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents SalvaConNomeFont As System.Windows.Forms.FontDialog
-    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
-    Friend WithEvents PanelOutput As System.Windows.Forms.Panel
-    Friend WithEvents PanelTools As System.Windows.Forms.Panel
-    Friend WithEvents PanelPuls As System.Windows.Forms.Panel
-    Friend WithEvents SaveXLS As System.Windows.Forms.Button
-    Friend WithEvents ContextMenu3 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ShowValuesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExportTableInxlsFormatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExportTableIncsvFormatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ClickRowsAndCellsForFurtherOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TotForme As System.Windows.Forms.TextBox
-    Friend WithEvents TotLemmi As System.Windows.Forms.TextBox
-    Friend WithEvents FrRighe As System.Windows.Forms.GroupBox
-    Friend WithEvents _OptRighe_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _OptRighe_0 As System.Windows.Forms.RadioButton
-    Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents FrValori As System.Windows.Forms.GroupBox
-    Friend WithEvents _OptValori_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _OptValori_0 As System.Windows.Forms.RadioButton
-    Friend WithEvents Label8 As System.Windows.Forms.Label
-    Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents _OptContext_1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _OptContext_0 As System.Windows.Forms.RadioButton
-    Friend WithEvents ComboSubset As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboMod As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboVar As System.Windows.Forms.ComboBox
-    Friend WithEvents FrContesto As System.Windows.Forms.GroupBox
-    Friend WithEvents LabSottoinsieme As System.Windows.Forms.Label
-    Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents LabSubset As System.Windows.Forms.Label
-    Friend WithEvents LabSub1 As System.Windows.Forms.Label
-    Friend WithEvents LabVar As System.Windows.Forms.Label
-    Friend WithEvents TastoTabella As System.Windows.Forms.Button
-    Friend WithEvents Esegui As System.Windows.Forms.Button
-    Friend WithEvents HeatMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents btnAnalisi1 As System.Windows.Forms.Button
-    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents ReduceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents EnlargeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
-    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
-
     Private _rowIndex As Integer
     Private _savedHeight As Integer
     Private _columnIndex As Integer
+
+    ' The names the handlers reach the controls by (MainForm6.3-6.6.vb).
+    Private ReadOnly Property GetComboBox1 As System.Windows.Forms.ComboBox
+        Get
+            Return ComboBox1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetComboBox2 As System.Windows.Forms.ComboBox
+        Get
+            Return ComboBox2
+        End Get
+    End Property
+
+    Private ReadOnly Property GetComboBox3 As System.Windows.Forms.ComboBox
+        Get
+            Return ComboBox3
+        End Get
+    End Property
+
+    Private ReadOnly Property GetRadioButton1 As System.Windows.Forms.RadioButton
+        Get
+            Return RadioButton1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetRadioButton2 As System.Windows.Forms.RadioButton
+        Get
+            Return RadioButton2
+        End Get
+    End Property
+
+    Private ReadOnly Property GetRadioButton3 As System.Windows.Forms.RadioButton
+        Get
+            Return RadioButton3
+        End Get
+    End Property
+
+    Private ReadOnly Property GetRadioButton4 As System.Windows.Forms.RadioButton
+        Get
+            Return RadioButton4
+        End Get
+    End Property
+
+    Private ReadOnly Property GetRadioButton5 As System.Windows.Forms.RadioButton
+        Get
+            Return RadioButton5
+        End Get
+    End Property
+
+    Private ReadOnly Property GetRadioButton6 As System.Windows.Forms.RadioButton
+        Get
+            Return RadioButton6
+        End Get
+    End Property
+
+    Private ReadOnly Property GetTextBox1 As System.Windows.Forms.TextBox
+        Get
+            Return TextBox1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetTextBox2 As System.Windows.Forms.TextBox
+        Get
+            Return TextBox2
+        End Get
+    End Property
+
+    Private ReadOnly Property GetWordsTextBox As System.Windows.Forms.TextBox
+        Get
+            Return WordsTextBox
+        End Get
+    End Property
+
+    Private ReadOnly Property GetDataGridView1 As System.Windows.Forms.DataGridView
+        Get
+            Return DataGridView1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetLabel8 As System.Windows.Forms.Label
+        Get
+            Return Label8
+        End Get
+    End Property
+
+    Private ReadOnly Property GetColorLabel As System.Windows.Forms.Label
+        Get
+            Return ComboBox1Label
+        End Get
+    End Property
+
+    Private ReadOnly Property GetCategoryLabel As System.Windows.Forms.Label
+        Get
+            Return ComboBox3Label
+        End Get
+    End Property
+
+    Private ReadOnly Property GetCategoryButton As System.Windows.Forms.Button
+        Get
+            Return DiagramButton
+        End Get
+    End Property
+
+    Private ReadOnly Property GetDimensionButton As System.Windows.Forms.Button
+        Get
+            Return analysisButton
+        End Get
+    End Property
+
+    Private ReadOnly Property GetImagesButton As System.Windows.Forms.Button
+        Get
+            Return Button3
+        End Get
+    End Property
+
+    Private ReadOnly Property GetButton2 As System.Windows.Forms.Button
+        Get
+            Return Button2
+        End Get
+    End Property
+
+    Private ReadOnly Property GetButton4 As System.Windows.Forms.Button
+        Get
+            Return Button4
+        End Get
+    End Property
+
+    Private ReadOnly Property GetPanel1 As System.Windows.Forms.Panel
+        Get
+            Return Panel1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetPanel3 As System.Windows.Forms.Panel
+        Get
+            Return Panel3
+        End Get
+    End Property
+
+    Private ReadOnly Property GetGroupBox1 As System.Windows.Forms.GroupBox
+        Get
+            Return GroupBox1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+        Get
+            Return ContextMenuStrip1
+        End Get
+    End Property
+
+    Private ReadOnly Property GetContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+        Get
+            Return ContextMenuStrip2
+        End Get
+    End Property
+
+    Private ReadOnly Property GetToolStrip As System.Windows.Forms.ToolStrip
+        Get
+            Return toolStrip
+        End Get
+    End Property
+
+    Private ReadOnly Property GetToolStripButton As System.Windows.Forms.ToolStripButton
+        Get
+            Return saveToolStripButton
+        End Get
+    End Property
+
+    Private ReadOnly Property GetSearchTextBox As System.Windows.Forms.ToolStripTextBox
+        Get
+            Return searchTextBox
+        End Get
+    End Property
+
+    Private ReadOnly Property _Clusters_cooccurrence_adj_matrix As System.Windows.Forms.Button
+        Get
+            Return DiagramButton
+        End Get
+    End Property
+
+    Private ReadOnly Property _Similarity_form As System.Windows.Forms.Button
+        Get
+            Return analysisButton
+        End Get
+    End Property
+
+    Private ReadOnly Property _Number_of_Documents As System.Windows.Forms.TextBox
+        Get
+            Return CaseCountBox
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Draws the grid again after the heat-map item of the grid menu flips DataTools.dth: with
+    ''' dth the cells are coloured by z-score, without it they take the grid's own colour again.
+    ''' </summary>
+    Private Sub dax(ByVal sender As Object, ByVal e As EventArgs)
+        If GetDataGridView1().Rows.Count < 2 Or GetDataGridView1().Columns.Count < 2 Then Exit Sub
+        If DataTools.dth Then
+            DataTools.ColorGridByZScore(GetDataGridView1())
+        Else
+            For Each row As DataGridViewRow In GetDataGridView1().Rows
+                For _columnIndex = 1 To GetDataGridView1().Columns.Count - 1
+                    row.Cells(_columnIndex).Style.BackColor = Color.Empty
+                Next
+            Next
+        End If
+        GetDataGridView1().Refresh()
+    End Sub
 End Class

@@ -194,7 +194,7 @@ DataTools.ApplyTheme(Me, DataTools.ThemeBackColor, DataTools.ThemeForeColor)
 
          FilterLabel.Text = UCase(DataTools.Messages(597))
 
-         PastLabel.Text = DataTools.Messages(1010)
+         StatusLabel.Text = DataTools.Messages(1010)
 
          PrintButton.Text = UCase(DataTools.Messages(455))
 

@@ -73,15 +73,15 @@ Partial Friend NotInheritable Class MainForm7
             Case 4
                 Select Case DataTools.LanguageIndex
 
-                    ' The user's text from TextBox7 is uppercased in this message only. Code 6
+                    ' The user's text from NewCodeTextBox is uppercased in this message only. Code 6
                     ' shows the same box as typed.
-                    Case 1 : MsgBox(StringTable.bst(-1928202350) & UCase(TextBox7.Text) & StringTable.bst(-1927838482), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928202350) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928202412) & UCase(TextBox7.Text) & StringTable.bst(-1927838482), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928202412) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928202480) & UCase(TextBox7.Text) & StringTable.bst(-1927838482), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928202480) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928203048) & UCase(TextBox7.Text) & StringTable.bst(-1927838482), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928203048) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
 
                 End Select
 
@@ -105,13 +105,13 @@ Partial Friend NotInheritable Class MainForm7
 
                     ' Codes 6, 9 and 11 use the same caption string for every language. Only the
                     ' message body is localized.
-                    Case 1 : _dialogResult = MsgBox(StringTable.bst(-1928202796) & TextBox7.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
+                    Case 1 : _dialogResult = MsgBox(StringTable.bst(-1928202796) & NewCodeTextBox.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
 
-                    Case 2 : _dialogResult = MsgBox(StringTable.bst(-1928202756) & TextBox7.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
+                    Case 2 : _dialogResult = MsgBox(StringTable.bst(-1928202756) & NewCodeTextBox.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
 
-                    Case 3 : _dialogResult = MsgBox(StringTable.bst(-1928202861) & TextBox7.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
+                    Case 3 : _dialogResult = MsgBox(StringTable.bst(-1928202861) & NewCodeTextBox.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
 
-                    Case 4 : _dialogResult = MsgBox(StringTable.bst(-1928202823) & TextBox7.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
+                    Case 4 : _dialogResult = MsgBox(StringTable.bst(-1928202823) & NewCodeTextBox.Text & StringTable.bst(-1927819464), 36, StringTable.bst(-1927846943))
 
                 End Select
 
@@ -131,13 +131,13 @@ Partial Friend NotInheritable Class MainForm7
             Case 8
                 Select Case DataTools.LanguageIndex
 
-                    Case 1 : MsgBox(StringTable.bst(-1928201641) & TextBox12.Text & StringTable.bst(-1927825932), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928201641) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928201709) & TextBox12.Text & StringTable.bst(-1927825932), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928201709) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928201250) & TextBox12.Text & StringTable.bst(-1927825932), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928201250) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928201312) & TextBox12.Text & StringTable.bst(-1927825932), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928201312) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
 
                 End Select
 

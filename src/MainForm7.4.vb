@@ -15,9 +15,9 @@ Partial Friend NotInheritable Class MainForm7
         ' Widths strictly between 500 and 1300 collapse and hide the grid and clear the included
         ' words on every resize.
         If Me.Width > 500 And Me.Width < 1300 Then
-            Me.FrequencyGrid.Height = 20
+            Me.ResultsGrid.Height = 20
             Me.IncludedWordsBox.TextBox.Text = String.Empty
-            Me.FrequencyGrid.Visible = False
+            Me.ResultsGrid.Visible = False
         End If
 
         If Not DataTools.IsCodingMode Then
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' The clicked column is skipped here, so its text reaches the helper unchanged. Every other
     ''' column that begins with either two-character sort marker loses those first two characters.
     ''' </summary>
-    Private Sub SortByColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub SortByColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles FileList.ColumnClick
         ' =============================================================================================
         '''RESET SORTING
         ' =============================================================================================
@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' method and is reset here. ImportCode 1144 makes this method return at once. 745 and 8754 are
     ''' cleared without further action in the branches below.
     ''' </summary>
-    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThesaurusRadio.CheckedChanged, ManualRetrievalRadio.CheckedChanged, HierarchyRadio.CheckedChanged
 
         Dim found As Int16
         Dim dialog As DetailsDialog
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.UploadButton.BackColor = Drawing.Color.Gold
     End Sub
 
-    Private Sub BindGridData(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindGridData(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmitButton.Click
         Dim firstCount As Integer
         Dim secondCount As Integer
         Dim thirdCount As Integer

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' Runs the analysis on the grid's table. Every +1 shift applied to the numeric cells must be
     ''' undone after the analysis window closes, so the grid shows its original values again.
     ''' </summary>
-    Private Sub ProcessButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ProcessButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UploadButton.Click
 
         Dim array_contributi(,) As Single
         Dim array As String()

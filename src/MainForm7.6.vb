@@ -4,7 +4,7 @@ Imports System.Text
 Partial Friend NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnRunAnalysisClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRunAnalysisClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RunButton.Click
         Call ReportBuilder.ShowRowCountWarning()
         Dim firstItem As Object
         Dim optionsDialog As OptionsDialog3
@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class MainForm7
         Else
             DataTools.ItemCount = 0
             GridModeRadio.Checked = True
-            ViewModeRadio.Enabled = False
+            ListModeRadio.Enabled = False
             GridModeRadio.Enabled = False
             SelectAllButton.Enabled = False
             EditButton.Enabled = False
@@ -66,13 +66,13 @@ Partial Friend NotInheritable Class MainForm7
                 ClearButton.Enabled = False
                 ViewButton.Enabled = False
                 SearchButton.Enabled = True
-                ItemComboBox.Text = ""
-                ItemComboBox.Enabled = False
+                CodeComboBox.Text = ""
+                CodeComboBox.Enabled = False
                 FileList.Items.Clear()
                 FileList.Refresh()
                 FileList.Columns.Clear()
                 FileList.Enabled = False
-                ItemComboBox.Items.Clear()
+                CodeComboBox.Items.Clear()
                 DataTools.ErrorCode = 315
                 DownloadButton.Enabled = False
                 HelpButton.Enabled = False
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' Redraws ResultsGrid from the result table. It returns early, leaving the grid unchanged,
     ''' when that table does not exist.
     ''' </summary>
-    Private Sub OnShowTableClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnShowTableClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
         ' SelectedRow is reset even when the method returns early because the table is missing.
         DataTools.SelectedRow = 0
         Dim j, secondCount, firstCount As Integer
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class MainForm7
         ResultsGrid.Visible = True
         ResultsGrid.Refresh()
         ResetButton.Enabled = True
-        ViewModeRadio.Enabled = True
+        ListModeRadio.Enabled = True
         GridModeRadio.Enabled = True
     End Sub
 End Class

@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class MainForm7
     End Sub
 #End Region
 
-    Private Sub OnDeleteClick(sender As Object, e As EventArgs)
+    Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles DeleteButton.Click
 
         ' The category named in LanguageCodes(9) cannot be deleted; the match ignores case.
         If UCase(LanguageCodes(9)) = UCase(WordComboBox.Text) Then
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class MainForm7
         WordComboBox.Items.RemoveAt(WordComboBox.SelectedIndex)
     End Sub
 
-    Private Sub OnAnalyzeClick(sender As Object, e As EventArgs)
+    Private Sub OnAnalyzeClick(sender As Object, e As EventArgs) Handles PrintButton.Click
         ' Texts longer than 5000 characters are refused before any work starts.
         If Len(ResultTextBox.Text) > 5000 Then
             MsgBox(Messages(1526) & " " & Str(Len(ResultTextBox.Text)) & Messages(1153), 0, Nothing)
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class MainForm7
                             End If
                         Loop Until K = 0
                     Next
-                    LineWrap(HH4)
+                    DataTools.TextManipulation(HH4)
                     _rtw.WriteLine(_dpr(86)) : _rtw.WriteLine(HH4) : _rtw.WriteLine(_dph(623))
                     _rtw.WriteLine(_dfu(938)) : _rtw.WriteLine(_dfu(938))  'crea una nuova riga
                 Next I
@@ -335,5 +335,74 @@ Partial Friend NotInheritable Class MainForm7
         Cursor.Current = Cursors.Default
         ResultTextBox.Enabled = True
     End Sub
+
+#Region "TEXT HELPERS"
+    ' The texts of the report above come from the Messages table (filled by UpdateLanguage with one
+    ' token per index; nothing is decoded here). Each helper taking a number reads the entry at
+    ' that number.
+    Private Function _dfp(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dfs(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dpr(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dfz(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dfu(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dph(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dfm(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dty(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dir(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dfg(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dii(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    Private Function _dmd(ByVal index As Integer) As String
+        Return Messages(index)
+    End Function
+    ' The helpers without a number read the entry at the digit in their name; _dpp, which has
+    ' none, reads entry 3, the one of 1 to 5 the other four leave free, so the five stay distinct.
+    Private ReadOnly Property _dc1 As String
+        Get
+            Return Messages(1)
+        End Get
+    End Property
+    Private ReadOnly Property _dg2 As String
+        Get
+            Return Messages(2)
+        End Get
+    End Property
+    Private ReadOnly Property _dpp As String
+        Get
+            Return Messages(3)
+        End Get
+    End Property
+    Private ReadOnly Property _dc4 As String
+        Get
+            Return Messages(4)
+        End Get
+    End Property
+    Private ReadOnly Property _dg5 As String
+        Get
+            Return Messages(5)
+        End Get
+    End Property
+#End Region
 
 End Class

@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class MainForm7
         Dim xNColumns As Integer
         Dim xChi As Integer
 
-        ReportBuilder.StringManipulations(Me.TextBox1.Text)
+        ReportBuilder.StringManipulations(Me.ResultTextBox.Text)
 
         DataTools.CorpusSource = 0
         DataTools.ErrorCode = 0
@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class MainForm7
         ' Later it selects which header block is written.
         DataTools.IsBusy = True
 
-        If Me.TextBox1.Text = String.Empty Then Exit Sub
+        If Me.ResultTextBox.Text = String.Empty Then Exit Sub
 
         Dim xTwordsSource As Integer = 0
         If DataTools.IsKeySource(StringTable.GetString(-1927810027)) Then xTwordsSource = 1
@@ -93,14 +93,14 @@ Partial Friend NotInheritable Class MainForm7
                 Exit Sub
             End If
         Else
-            Me.TextBox1.Visible = True
-            Me.TextBox1.Visible = False
+            Me.ResultTextBox.Visible = True
+            Me.ResultTextBox.Visible = False
             Me.DeleteButton.Enabled = False
             Me.StatusLabel.Text = UCase(DataTools.Messages(1501)) & StringTable.GetString(-1927855088) & UCase(DataTools.Messages(1510)) & StringTable.GetString(-1928225596) & DataTools.Messages(1502) & StringTable.GetString(-1927843405)
             Exit Sub
         End If
 
-        If Me.TextBox1.Text <> String.Empty Then
+        If Me.ResultTextBox.Text <> String.Empty Then
 
             DataTools.CurrentCommand = StringTable.GetString(-1928073051)
             Dim xwordChar As DataTable = DataTools.GetSource(DataTools.CurrentCommand)
@@ -201,11 +201,11 @@ Partial Friend NotInheritable Class MainForm7
             End If
         End If
 
-        Me.TextBox1.Visible = True
-        Me.TextBox1.Visible = False
+        Me.ResultTextBox.Visible = True
+        Me.ResultTextBox.Visible = False
 
-        ' Saved here because TextBox1 is cleared and rebuilt as the preview before the loop.
-        _currentText = Me.TextBox1.Text
+        ' Saved here because ResultTextBox is cleared and rebuilt as the preview before the loop.
+        _currentText = Me.ResultTextBox.Text
 
         Dim xMinLen As Integer = 0
         If DataTools.IsKeySource(StringTable.GetString(-1927911672)) Then xMinLen = 1
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class MainForm7
             If DataTools.ErrorCode = 14 Then Exit Sub
 
             Cursor.Current = Cursors.WaitCursor
-            ProfilesPanel.Visible = False
+            ToolsPanel.Visible = False
 
             ' ---------------------------------------------------------------------------------------------
             ' CREATING a FILE that contains the elementary contexts of the lexical units
@@ -353,8 +353,9 @@ Partial Friend NotInheritable Class MainForm7
                 ' 100 to 249 are skipped.
                 If xMaxRows > 100 Then xMaxRows = 100
 
-                ' TextBox1 is rebuilt below as an on-screen copy of what is written for each item.
-                Me.TextBox1.Text = String.Empty
+                ' ResultTextBox is rebuilt below as an on-screen copy of what is written for each
+                ' item.
+                Me.ResultTextBox.Text = String.Empty
 
                 ' Dim per i cicli
                 Dim xExpression As Object
@@ -417,18 +418,18 @@ Partial Friend NotInheritable Class MainForm7
 
                     If DataTools.CorpusSource = 1 Then
 
-                        Me.TextBox1.Text = Me.TextBox1.Text & StringTable.GetString(-1927971120) & xWord & StringTable.GetString(-1927841309)
-                        Me.TextBox1.Text = Me.TextBox1.Text & StringTable.GetString(-1928225900) & Replace(Format(xPAR_table.Rows(j)(2), StringTable.GetString(-1927834686)), StringTable.GetString(-1927843413), StringTable.GetString(-1927843405)) & StringTable.GetString(-1928225884)
+                        Me.ResultTextBox.Text = Me.ResultTextBox.Text & StringTable.GetString(-1927971120) & xWord & StringTable.GetString(-1927841309)
+                        Me.ResultTextBox.Text = Me.ResultTextBox.Text & StringTable.GetString(-1928225900) & Replace(Format(xPAR_table.Rows(j)(2), StringTable.GetString(-1927834686)), StringTable.GetString(-1927843413), StringTable.GetString(-1927843405)) & StringTable.GetString(-1928225884)
                     Else
 
-                        Me.TextBox1.Text = Me.TextBox1.Text & StringTable.GetString(-1928231305) + xPAR_table.Rows(j)(0) + StringTable.GetString(-1927841309)
-                        Me.TextBox1.Text = Me.TextBox1.Text & StringTable.GetString(-1927971120) & xWord & StringTable.GetString(-1927841309)
-                        Me.TextBox1.Text = Me.TextBox1.Text & StringTable.GetString(-1928225900) & Replace(Format(xPAR_table.Rows(j)(1), StringTable.GetString(-1927834686)), StringTable.GetString(-1927843413), StringTable.GetString(-1927843405)) & StringTable.GetString(-1928231422)
+                        Me.ResultTextBox.Text = Me.ResultTextBox.Text & StringTable.GetString(-1928231305) + xPAR_table.Rows(j)(0) + StringTable.GetString(-1927841309)
+                        Me.ResultTextBox.Text = Me.ResultTextBox.Text & StringTable.GetString(-1927971120) & xWord & StringTable.GetString(-1927841309)
+                        Me.ResultTextBox.Text = Me.ResultTextBox.Text & StringTable.GetString(-1928225900) & Replace(Format(xPAR_table.Rows(j)(1), StringTable.GetString(-1927834686)), StringTable.GetString(-1927843413), StringTable.GetString(-1927843405)) & StringTable.GetString(-1928231422)
                     End If
 
                     ' The frequency text goes to the preview before the variable names in it are
                     ' marked below, so the preview shows it unmarked.
-                    Me.TextBox1.Text = Me.TextBox1.Text & xFrequencyTotResponse & StringTable.GetString(-1927841309)
+                    Me.ResultTextBox.Text = Me.ResultTextBox.Text & xFrequencyTotResponse & StringTable.GetString(-1927841309)
 
                     DataTools.CurrentCommand = StringTable.GetString(-1928225873)
                     Dim xDivGroupTable As DataTable = DataTools.GetSource(DataTools.CurrentCommand)
@@ -492,13 +493,29 @@ Partial Friend NotInheritable Class MainForm7
             Process.Start(xSF.FileName)
             Cursor.Current = Cursors.Default
 
-            ProfilesPanel.Visible = True
+            ToolsPanel.Visible = True
             PrintButton.Enabled = False
 
-            Me.TextBox1.Visible = True
+            Me.ResultTextBox.Visible = True
             ResultsGrid.Visible = False
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Lets the user set the export's options in the options dialog, opened in the mode
+    ''' LoadComboItems opens it in (ErrorCode 31). Its cancel answer (35) comes back as ErrorCode
+    ''' 14, which makes ExportData stop before the file dialog; any other answer leaves 0.
+    ''' </summary>
+    Private Sub SelectOptions()
+        DataTools.ErrorCode = 31
+        Dim optionsDialog As New OptionsDialog
+        optionsDialog.ShowDialog()
+        If DataTools.ErrorCode = 35 Then
+            DataTools.ErrorCode = 14
+        Else
+            DataTools.ErrorCode = 0
+        End If
     End Sub
 
 End Class

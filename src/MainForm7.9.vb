@@ -1,10 +1,10 @@
 Partial Friend NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnCollapseToggle(sender As Object, e As System.EventArgs)
+    Private Sub OnCollapseToggle(sender As Object, e As System.EventArgs) Handles BtnCollapse.Click
         ' A grid shorter than 30 pixels counts as folded, so the click unfolds it and shows the
         ' down arrow; any other height folds it.
-        If Me.DataGridView1.Height < 30 Then ' minimize
+        If Me.ResultsGrid.Height < 30 Then ' minimize
             MaximizeDataGridView(Me, New System.EventArgs)
             Me.BtnCollapse.Image = ImageResources.arrow_down
         Else                                 ' maximize
@@ -13,11 +13,28 @@ Partial Friend NotInheritable Class MainForm7
         End If
     End Sub
 
+    ''' <summary>
+    ''' Folds the grid to a 20-pixel strip, the height LayoutControls also folds it to, so the next
+    ''' toggle unfolds it.
+    ''' </summary>
+    Private Sub MinimizeDataGridView(sender As Object, e As System.EventArgs)
+        Me.ResultsGrid.Height = 20
+    End Sub
+
+    ''' <summary>
+    ''' Unfolds the grid down to the bottom of the window and shows it again, since LayoutControls
+    ''' hides it when it folds it.
+    ''' </summary>
+    Private Sub MaximizeDataGridView(sender As Object, e As System.EventArgs)
+        Me.ResultsGrid.Height = Me.ClientSize.Height - Me.ResultsGrid.Top - 10
+        Me.ResultsGrid.Visible = True
+    End Sub
+
     '***************************************************************
     ' Export corpus and results to text or xls file 
     ' -------------------------------------------------------------
     '***************************************************************
-    Private Sub OnExportClicked(sender As Object, e As System.EventArgs)
+    Private Sub OnExportClicked(sender As Object, e As System.EventArgs) Handles ExportButton.Click
         Dim gDescription As String
         If DataTools.myAnalysisType = 1 Then
             gDescription = "Corpus"

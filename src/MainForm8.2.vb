@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class MainForm8
     Private TitleText As String
     Private ActiveLabel As String
     Private InactiveLabel As String
-    Private LoadTimer As Stopwatch
+    Private LoadTimer As New Stopwatch
     ''' <summary>
     ''' Shared, so the named mutex stays referenced for the life of the process. If it were
     ''' collected, the name would be released and a second copy could start.

@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class MainForm8
 
 #Region "-> USE_Analysis_WordsA"
 
-    Private Sub ShowErrorState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ShowErrorState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LabMenu2.Click
         ''Cancel
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
@@ -18,8 +18,8 @@ Partial Friend NotInheritable Class MainForm8
 
         FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(GetMenuButton2.Text)
 
-        ' Each handler writes its own SelectionMode, 2 to 5, for later steps to read.
-        DataTools.SelectionMode = 2
+        ' Each handler writes its own SectionIndex, 2 to 5, for later steps to read.
+        DataTools.SectionIndex = 2
         Button_Table.Text = Trim(DataTools.MessageTexts(29))
         InfoLabel.Text = Trim(DataTools.MessageTexts(36))
 
@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class MainForm8
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
     End Sub
 
-    Private Sub ShowInfoState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ShowInfoState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LabMenu3.Click
         ''Cancel
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class MainForm8
 
         FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(GetMenuButton3.Text)
 
-        DataTools.SelectionMode = 3
+        DataTools.SectionIndex = 3
         Button_Table.Text = Trim(DataTools.MessageTexts(24))
         InfoLabel.Text = Trim(DataTools.MessageTexts(1430))
         WarningLabel.Text = Trim(DataTools.MessageTexts(30))
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class MainForm8
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
     End Sub
 
-    Private Sub ShowSuccessState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ShowSuccessState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LabMenu4.Click
         ''Cancel
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class MainForm8
 
         FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(GetMenuButton4.Text)
 
-        DataTools.SelectionMode = 4
+        DataTools.SectionIndex = 4
 
         Dim ExtraCaption As String = String.Empty
         ' Languages 1 and 2 share one caption. Any other index leaves ExtraCaption empty, which
@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class MainForm8
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
     End Sub
 
-    Private Sub ShowNeutralState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ShowNeutralState(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles labMenu5.Click
         ''Cancel
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class MainForm8
         ' Unlike the other handlers, this caption is upper-cased.
         FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(BrowseButton2.Text))
 
-        DataTools.SelectionMode = 5
+        DataTools.SectionIndex = 5
 
         ' Stays Nothing for a LanguageIndex outside 1..4. "&" then treats it as empty, and
         ' HoverLabel keeps its previous text.

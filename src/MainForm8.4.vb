@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Partial Friend NotInheritable Class MainForm8
     Inherits System.Windows.Forms.Form
 
-    Private Sub InitializeControls(ByVal e As System.Object, ByVal args As System.EventArgs)
+    Private Sub InitializeControls(ByVal e As System.Object, ByVal args As System.EventArgs) Handles labMenu6.Click
 
         Dim check As Boolean
         ' VB's And does not short-circuit, so IsProjectReady() runs even when ConfigLoaded is
@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class MainForm8
             GetDataGrid().Visible = False
             GetGridTabs().Visible = False
             FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(ProjectNameLabel.Text))
-            DataTools.CurrentMode = 6
+            DataTools.SectionIndex = 6
             Dim wordTip, optionTip As String
             wordTip = String.Empty
             ' For a LanguageIndex outside 1 to 4, InfoLabel keeps its old text, wordTip stays
@@ -110,13 +110,13 @@ Partial Friend NotInheritable Class MainForm8
         CType(args, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 
-    Private Sub ApplyLanguageSelection(ByVal e As System.Object, ByVal args As System.EventArgs)
+    Private Sub ApplyLanguageSelection(ByVal e As System.Object, ByVal args As System.EventArgs) Handles myInterface.SelectedIndexChanged
 
         Dim check As Boolean
         Dim secondCount, firstCount As Integer
         ' Changes are ignored until initialization is done, so the combo can be filled without
         ' triggering this.
-        check = Not DataTools.IsInitialized
+        check = Not DataTools.UiReady
         If check Then
             Exit Sub
         End If
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm8
         My.Computer.Registry.SetValue(StringTable.GetString(-1927896812), StringTable.GetString(-1927963303), Str(DataTools.LanguageIndex), RegistryValueKind.String)
         DataTools.UpdateLanguage()
         ' Set before HandleStartup so that call sees it.
-        DataTools.SkipProjectReload = True
+        DataTools.StartPageVisible = True
         HandleStartup(Me, New System.EventArgs)
         ' The summary is rebuilt only while TimeLabel has text.
         check = Not (TimeLabel.Text = String.Empty)

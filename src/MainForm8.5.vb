@@ -7,7 +7,7 @@ Imports System.Data.DataTable
 Partial Friend NotInheritable Class MainForm8
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleActionClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleActionClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItem4.Click
 
         ' And evaluates both sides, so CheckAccess runs even when ConfigLoaded is False; the
         ' action stops only when the configuration is loaded and access is refused.
@@ -18,10 +18,10 @@ Partial Friend NotInheritable Class MainForm8
 
 
         '_ chiudi scheda file se selezionata
-        If DataTools.SelectedAction = 1 = False And DataTools.ResultPath <> vbNullString Then ReportBuilder.CloseCurrentFile()
+        If DataTools.SectionIndex = 1 = False And DataTools.ResultPath <> vbNullString Then ReportBuilder.CloseCurrentFile()
 
         Cursor.Current = Cursors.WaitCursor
-        Select Case DataTools.SelectedAction
+        Select Case DataTools.SectionIndex
             Case 1
                 '_____________________________ Nuovo file di progetto
                 Dim cdf0 As String = StringTable.GetString(-1928044477)

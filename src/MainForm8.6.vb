@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' need no ResultPath. Every Exit Sub inside the Select skips the CanInteract reset and cursor
     ''' change at the end of the method.
     ''' </summary>
-    Private Sub HandleMainAction(sender As Object, e As EventArgs)
+    Private Sub HandleMainAction(sender As Object, e As EventArgs) Handles mnuItem1.Click
         Dim builderForm As GalleFen.FormBuilder
         Dim fileName As String
         Dim folderPath As String
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' Second button. Sections 1 and 5 are exempt from the ResultPath check. Section 5 with no
     ''' result opens an empty editor without preparing an analysis.
     ''' </summary>
-    Private Sub HandleSecondaryAction(sender As Object, e As EventArgs)
+    Private Sub HandleSecondaryAction(sender As Object, e As EventArgs) Handles mnuItem2.Click
         Dim editorForm As MainForm2
         Dim nameLength As Integer
         Dim pathLength As String

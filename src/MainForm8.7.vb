@@ -120,10 +120,10 @@ Partial Friend NotInheritable Class MainForm8
     End Sub
 
     ''' <summary>
-    ''' Runs the module chosen by SelectedAction. Actions 2, 3, 4 and 6 need an open project,
+    ''' Runs the module chosen by SectionIndex. Actions 2, 3, 4 and 6 need an open project,
     ''' meaning ResultPath is not empty.
     ''' </summary>
-    Private Sub OnMainActionClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnMainActionClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItem3.Click
 
         ' When a configuration has been loaded, it must pass CheckConfiguration before any module
         ' runs.
@@ -135,9 +135,9 @@ Partial Friend NotInheritable Class MainForm8
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         ' The open report is saved before switching to any module except the record list.
-        If DataTools.SelectedAction <> 1 And DataTools.ResultPath <> String.Empty Then ReportBuilder.SaveReport()
+        If DataTools.SectionIndex <> 1 And DataTools.ResultPath <> String.Empty Then ReportBuilder.SaveReport()
 
-        Select Case DataTools.SelectedAction
+        Select Case DataTools.SectionIndex
             Case 1
                 LoadRecordList()
                 ' A 7115 from LoadRecordList aborts the action. This exit skips the final
@@ -360,8 +360,8 @@ Partial Friend NotInheritable Class MainForm8
 
                 If DataTools.Phase > 1 Then
                     DataTools.UsePreprocessing = True
-                    ShowSuccessState()
-                    ShowNeutralState()
+                    ShowSuccessState(Me, New System.EventArgs)
+                    ShowNeutralState(Me, New System.EventArgs)
                 End If
 
         End Select
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' <summary>
     ''' Menu items are matched by their display text. The first Case whose text matches wins.
     ''' </summary>
-    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles contextMenu1.ItemClicked
 
         Dim S70 As String
         Dim cr As Short = GetDataGrid.CurrentCell.RowIndex
@@ -582,13 +582,13 @@ Partial Friend NotInheritable Class MainForm8
                                 MsgBox(StringTable.GetString(-1928048020))
                         End Select
 
-                        ShowSuccessState()
+                        ShowSuccessState(Me, New System.EventArgs)
                     End If
                 Else
                     MsgBox(StringTable.GetString(-1928048077))
                 End If
 
-            Case DataTools.FilterText
+            Case DataTools.ReportFileName
                 ' Duplicate, save a copy
                 x = GetDataGrid.CurrentRow.Cells(1).Value
                 ' The project that is currently open cannot be copied.

@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub OnAboutClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAboutClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LinkLabel.Click
         Dim fer As New AboutDialog
         fer.ShowDialog(Me)
     End Sub
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' Periodic licence check. The timer is switched off first so a slow check or message box can't
     ''' overlap another tick. It is switched back on at the end and after any exception.
     ''' </summary>
-    Private Sub OnTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
 
         Dim attempts As Integer
         Dim cartaApp As String, checksum As String, configPath As String

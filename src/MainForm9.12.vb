@@ -232,12 +232,12 @@ Partial Friend NotInheritable Class MainForm9
         End If
     End Sub
 
-    Private Sub HandlePointHotSpot(ByVal e As Object, ByVal args As Gigasoft.ProEssentials.EventArg.PointHotSpotEventArgs)
+    Private Sub HandlePointHotSpot(ByVal e As Object, ByVal args As Gigasoft.ProEssentials.EventArg.PointHotSpotEventArgs) Handles PEtable_6_1.PePointHotSpot
         DataTools.LanguageCodes(4) = _pointLabels(args.PointIndex + 1)
         RefreshResults(DataTools.LanguageCodes(4))
     End Sub
 
-    Private Sub HandleCellClick(ByVal e As Object, ByVal args As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub HandleCellClick(ByVal e As Object, ByVal args As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg4.CellClick
         Dim selectedWord As String
         Dim command As String
 

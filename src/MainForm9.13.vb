@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub HandleCommandClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleCommandClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MeasureBox.SelectedIndexChanged
 
         If DataTools.ErrorCode = 1111 Then DataTools.ErrorCode = 0 : Exit Sub
 

@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class MainForm9
     '
     ' RE-TITLE MAP
     '----------------------------------------------------------------------
-    Private Sub ApplyMainTitle(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ApplyMainTitle(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProEssentials1.Click
         ' Analysis types 2 and 3 never rescale or retitle here.
         If DataTools.AnalysisType = 3 Then Exit Sub
         If DataTools.AnalysisType = 2 Then Exit Sub
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class MainForm9
     '
     ' POP UP MENU
     '-------------------------------------------------------------------------------
-    Private Sub OnCustomMenuClick(ByVal sender As Object, ByVal e As CustomMenuEventArgs)
+    Private Sub OnCustomMenuClick(ByVal sender As Object, ByVal e As CustomMenuEventArgs) Handles ScatterChart.PeCustomMenu, AxPE1.PeCustomMenu, PeFunction1.PeCustomMenu, Pegasus.PeCustomMenu, hl01.PeCustomMenu, PEtable_6_1.PeCustomMenu
         Dim dialog As AnnotationDetailsDialog
         Dim tableName As String
 
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class MainForm9
     '
     ' CLICK on DATA POINTS
     '-------------------------------------------------------------------------------
-    Private Sub OnDataHotSpotClick(ByVal sender As Object, ByVal e As DataHotSpotEventArgs)
+    Private Sub OnDataHotSpotClick(ByVal sender As Object, ByVal e As DataHotSpotEventArgs) Handles PeFunction1.PeDataHotSpot, GridG.PeDataHotSpot
         Dim dialog As AnnotationDetailsDialog
         Dim tableName As String
 

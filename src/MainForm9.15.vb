@@ -3,7 +3,7 @@ Imports System.IO
 Partial Friend NotInheritable Class MainForm9
     Inherits System.Windows.Forms.Form
 
-    Private Sub ExportMenuItemClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub ExportMenuItemClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cms10.ItemClicked
         Dim Selezione As String = eventArgs.ClickedItem.ToString()
         If DataTools.ViewMode = 3 And GetResultsGrid().Visible Then
             Call GetNasconderPannelloDestra().Hide()

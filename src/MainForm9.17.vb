@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class MainForm9
 
 #Region "GridView Context Menu"
 
-    Private Sub ShowPopupMenus(sender As Object, e As System.EventArgs)
+    Private Sub ShowPopupMenus(sender As Object, e As System.EventArgs) Handles btnPLegenda.Click
         Dim TabsD As Integer
 
         ' In mode 3 only the first chart gets a popup. Otherwise both may open, and TabsD keeps
@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub HandleMenuItemClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleMenuItemClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cms3.ItemClicked
         Dim Rw As Int16 = GetMainGrid().CurrentCell.RowIndex
         Dim Row As String = e.ClickedItem.ToString
         Dim Wrd As String = GetMainGrid().CurrentRow.Cells(0).Value
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub HandleSecondaryMenuClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleSecondaryMenuClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles RowMenu.ItemClicked
         Dim Row As String = e.ClickedItem.ToString
 
         GetContextMenu().Hide()
@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class MainForm9
 
 #Region " Manage Empty Words"
     Private Sub LoadReportTable()
-        Dim oSelect As New ProgressForm
+        Dim oSelect As New FormatDialog
         oSelect.Text = StringTable.GetString(-1927834423)
         oSelect.GetOptionsPanel().Visible = False
         oSelect.GetExcludedTextBox().Text = DataTools.Messages(932)

@@ -188,12 +188,12 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     Private Sub OnCellContextMenuStripNeeded(ByVal sender As System.Object, _
-                 ByVal e As System.Windows.Forms.DataGridViewCellContextMenuStripNeededEventArgs)
+                 ByVal e As System.Windows.Forms.DataGridViewCellContextMenuStripNeededEventArgs) Handles ResultsGrid.CellContextMenuStripNeeded
 
     End Sub
 
     Private Sub PaintGradientCell(ByVal sender As System.Object, _
-                 ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs)
+                 ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles ResultsGrid.CellPainting
 
         Dim gradientBrush As Drawing2D.LinearGradientBrush
         Dim maxValue As Int32
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class MainForm9
 
             e.Handled = True
 
-            maxValue = CInt(Aggregate row In GetResultsGrid().Rows.Cast(Of DataGridViewRow)() Into Max(row.Cells(e.ColumnIndex - 1).Value))
+            maxValue = CInt(Aggregate row In GetResultsGrid().Rows.Cast(Of DataGridViewRow)() Into Max(CInt(row.Cells(e.ColumnIndex - 1).Value)))
             cellValue = CInt(GetResultsGrid().Rows(e.RowIndex).Cells(e.ColumnIndex - 1).Value)
 
             barBounds = e.CellBounds
@@ -230,14 +230,14 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub ShowContextMenu(ByVal sender As System.Object, ByVal e As MouseEventArgs)
+    Private Sub ShowContextMenu(ByVal sender As System.Object, ByVal e As MouseEventArgs) Handles dg4.MouseClick
 
         GetGridMenu().Show(CType(sender, Control), e.Location)
 
     End Sub
 
     Private Sub ExecuteAction(ByVal sender As System.Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles ChartButton.Click
 
         Dim rowTotal As Long
         Dim dialog As SelectionDialog
@@ -328,13 +328,13 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefreshGraph.Click
 
         BuildChart2()
 
     End Sub
 
-    Private Sub HandleAnnotationHotSpot(ByVal sender As System.Object, ByVal e As GraphAnnotHotSpotEventArgs)
+    Private Sub HandleAnnotationHotSpot(ByVal sender As System.Object, ByVal e As GraphAnnotHotSpotEventArgs) Handles ScatterChart.PeGraphAnnotHotSpot, AxPE1.PeGraphAnnotHotSpot, PeFunction1.PeGraphAnnotHotSpot, Pegasus.PeGraphAnnotHotSpot, PeX.PeGraphAnnotHotSpot, hl01.PeGraphAnnotHotSpot, GridG.PeGraphAnnotHotSpot
 
         Dim details As AnnotationDetailsDialog
         Dim detailsTable As DataTable

@@ -29,6 +29,5 @@ Partial Friend NotInheritable Class MainForm9
     Public WithEvents _secondaryMapCombo As System.Windows.Forms.ComboBox
     Public WithEvents _secondarySubsetsButton As System.Windows.Forms.Button
     Public WithEvents _secondaryTableFrame As System.Windows.Forms.GroupBox
-    Public WithEvents _secondaryTableCombo As System.Windows.Forms.ComboBox
 
 End Class

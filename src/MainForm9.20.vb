@@ -54,7 +54,7 @@ Partial Class MainForm9
         End Try
         Dim bj As Short = 1
         PointCount = Nb
-        _statusText = U_case(DataTools.LanguageCodes(3))
+        _statusText = UCase(DataTools.LanguageCodes(3))
         ' Clears any earlier chart's settings and image before the new configuration is applied.
         PeX.PeFunction.Reinitialize()
         PeX.PeFunction.ReinitializeResetImage()
@@ -64,7 +64,7 @@ Partial Class MainForm9
 
         DataTools.Select_font_bold_italic(PeX)
 
-        _statusText = U_case(DataTools.LanguageCodes(3))
+        _statusText = UCase(DataTools.LanguageCodes(3))
         ChartConfigurator.ConfigureGraph(PeX, Corpi, X, Y, Perc, PointCount, bj, _statusText)
 
 

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Rebuilds the chart for the view chosen in cb02. It runs nothing while ChartsReady is False.
     ''' Each branch sets the data mode its view needs before it draws.
     ''' </summary>
-    Private Sub HandleModeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleModeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewBox.SelectedIndexChanged
         GetSidePanel().Visible = False
         If Not DataTools.ChartsReady Then Exit Sub
         GetResultsGrid().Visible = False
@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class MainForm9
         cb03.Text = StringTable.GetText(-1927850582) : cb04.Text = StringTable.GetText(-1927850574) : cb05.Text = StringTable.GetText(-1927850582) : cb05.Visible = True
         itemTotal = DataTools.ItemCount
         tableName = StringTable.GetText(-1927907894)
-        DataTools.ExecuteSql(tableName)
+        DataTools.DropTable(tableName)
         DataTools.CurrentCommand = StringTable.GetText(-1927907879)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Dim dt As New System.Data.DataTable()
@@ -392,9 +392,9 @@ Partial Friend NotInheritable Class MainForm9
         ' whatever args holds after the call.
         Dim args As Object = dt : DataTools.StoreTable(args, targetName) : dt = args
         tableName = StringTable.GetText(-1927850665)
-        DataTools.ExecuteSql(tableName)
+        DataTools.DropTable(tableName)
         tableName = StringTable.GetText(-1927866218)
-        DataTools.ExecuteSql(tableName)
+        DataTools.DropTable(tableName)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Keep this in step with SyncMenuClick; both record the same line and pair.
     ''' </summary>
-    Private Sub SyncButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SyncButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles _coupleGraphsButton.Click
         Dim vLine As String
 
         If DataTools.dor = False Then Exit Sub
@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
     End Sub
 
-    Private Sub SyncMenuClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SyncMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReDrawToolStripMenuItem.Click
         Dim vLine As String
 
         If DataTools.dor = False Then Exit Sub
@@ -64,13 +64,14 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        ' This only works where e is a HandledMouseEventArgs; any other argument type makes
-        ' DirectCast throw. Setting Handled stops the control's default handling of the event.
-        DirectCast(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+    Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MeasureBox.MouseWheel, ModeBox.MouseWheel
+        ' Setting Handled stops the control's default handling of the event. Mono raises the wheel
+        ' with a plain MouseEventArgs, which has no Handled to set.
+        Dim wheel As System.Windows.Forms.HandledMouseEventArgs = TryCast(e, System.Windows.Forms.HandledMouseEventArgs)
+        If wheel IsNot Nothing Then wheel.Handled = True
     End Sub
 
-    Private Sub DispatchCommand(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DispatchCommand(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommandBox.SelectedIndexChanged
         Dim vCommand As String
         If DataTools.dor = False Then Exit Sub
 

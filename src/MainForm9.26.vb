@@ -5,7 +5,7 @@ Imports Microsoft.VisualBasic.CompilerServices
 Partial Friend NotInheritable Class MainForm9
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnConfirmClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnConfirmClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
 
         DataTools.IsBusy = True
         ReportBuilder.LoadRecordsFromDatabase()

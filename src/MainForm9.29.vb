@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' assignment tables. It then either reports categories with no unit or exports the
     ''' dominant-category and result files.
     ''' </summary>
-    Private Sub RunBayesianClassification(sender As Object, e As EventArgs)
+    Private Sub RunBayesianClassification(sender As Object, e As EventArgs) Handles SearchButton.Click
 
         Dim bestColumn As Integer = 0
         Dim totalCount As Integer = 0

@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Owner-draw handler that draws only in ActiveMode 3. In any other mode, or when there is no
     ''' item (Index &lt; 0), it returns before drawing anything.
     ''' </summary>
-    Private Sub DrawTypeOneItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub DrawTypeOneItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ModeBox.DrawItem
 
         If e.Index < 0 Then Exit Sub
         If DataTools.ActiveMode <> 3 Then Exit Sub
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub DrawTypeTwoItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub DrawTypeTwoItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ViewBox.DrawItem
         If e.Index < 0 Then Exit Sub
         ' Draws only in ActiveMode 5, and so does DrawTypeThreeItem.
         If DataTools.ActiveMode <> 5 Then Exit Sub
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub DrawTypeThreeItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub DrawTypeThreeItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles SortBox.DrawItem
         If e.Index < 0 Then Exit Sub
         If DataTools.ActiveMode <> 5 Then Exit Sub
 
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Draws only in ActiveMode 3. One entry is greyed out when its feature is off.
     ''' </summary>
-    Private Sub DrawDisabledItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub DrawDisabledItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MeasureBox.DrawItem
 
         If e.Index < 0 Then Exit Sub
         If DataTools.ActiveMode <> 3 Then Exit Sub

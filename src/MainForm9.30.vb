@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class MainForm9
     ' sceglie la voce selezionata e apre la finestra di dettaglio
     ' ------------------------------------------------------------------------------------------
     '
-    Private Sub ChooseEntry(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChooseEntry(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextButton.Click
         Dim dialog As AnnotationDetailsDialog
         Dim selected As String
         '
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm9
         HandleFormResize(Me, New System.EventArgs)
     End Sub
 
-    Private Sub RecalculateStatistics(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RecalculateStatistics(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStat.Click
         Cursor.Current = Cursors.WaitCursor
         ComputeCovariance()
         ReportExporter.ExportSimilarityReport(StringTable.bst(-1927912075))
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.DropTable(StringTable.bst(-1927926175))
     End Sub
 
-    Private Sub RunStartupChecks(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunStartupChecks(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Dim recordCount As Integer
         Dim hasMarker As Short
         Dim lastValue As Object

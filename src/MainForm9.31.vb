@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Writes one line per Tabs row to a user-chosen text file. The default file name is the
     ''' upper-cased LicenseKey plus ".txt".
     ''' </summary>
-    Private Sub ExportButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click
         Dim outE As String
         Dim prenameWF As String = UCase(DataTools.LicenseKey)
         prenameWF = prenameWF & ".txt"
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' When ResetButton shows Messages(1309), the click only re-shows the results. ErrorCode 878
     ''' also triggers ResetSelection once, because the code is cleared before running it.
     ''' </summary>
-    Private Sub ActionButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ActionButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Dim prova As Integer, j As Short
         Dim dc As DataTable
         Dim HoDati As Boolean

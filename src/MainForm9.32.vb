@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Handles the analyze click in three ways: re-apply the filter, run the keyword analysis, or
     ''' run the profile analysis with chart and dendrogram choices.
     ''' </summary>
-    Private Sub HandleAnalyzeClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleAnalyzeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SubmitButton.Click
 
         ' Ignores clicks until the shared state reports it is ready.
         If DataTools.IsReady = False Then Return

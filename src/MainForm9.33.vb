@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' shows them in the grid. Any other mode computes pairwise similarities for the selected
     ''' measure and opens the graph dialog.
     ''' </summary>
-    Private Sub RunAnalysis(sender As Object, e As System.EventArgs)
+    Private Sub RunAnalysis(sender As Object, e As System.EventArgs) Handles RunButton.Click
 
         If DataTools.AnalysisMode = 3 Then
 

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' </summary>
     Private Sub HandleButtonClick(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs) _
-                                  Handles Me.FormClosing, Me.FormClosed
+                                  Handles OpenButton.Click
 
         Dim chartsForm As GalleFen.FormTabCharts
         Dim savedLanguage As String

@@ -6,13 +6,13 @@ Partial Friend Class MainForm9
         Return value
     End Function
 
-    Private Sub HandlePreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub HandlePreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles dg4.PreviewKeyDown
     End Sub
 
-    Private Sub OnNoOpEvent(sender As Object, e As EventArgs)
+    Private Sub OnNoOpEvent(sender As Object, e As EventArgs) Handles ModeBox.SelectedIndexChanged
     End Sub
 
-    Private Sub OnOpenTablesClicked(sender As Object, e As EventArgs)
+    Private Sub OnOpenTablesClicked(sender As Object, e As EventArgs) Handles AnalysisButton.Click, PageBox.SelectionChangeCommitted
 
         If DataTools.CommandsEnabled = False Then Exit Sub
         '
@@ -43,7 +43,7 @@ Partial Friend Class MainForm9
     End Sub
 
 
-    Private Sub OnShowSearchPanel(sender As Object, e As EventArgs)
+    Private Sub OnShowSearchPanel(sender As Object, e As EventArgs) Handles SearchTextBox.DoubleClick
 
         Me.GetSearchPanel().Height = 60
         Me.GetSearchPanel().Visible = True
@@ -61,7 +61,7 @@ Partial Friend Class MainForm9
     End Sub
 
 
-    Private Sub OnHideSearchPanel(sender As Object, e As EventArgs)
+    Private Sub OnHideSearchPanel(sender As Object, e As EventArgs) Handles Ta_Panel21.Click
 
         Me.GetSearchPanel().Height = 20
         ' Showing the panel again reloads this text from the stored setting.
@@ -72,7 +72,7 @@ Partial Friend Class MainForm9
     End Sub
 
 
-    Private Sub OnToggleSearchPanel(sender As Object, e As EventArgs)
+    Private Sub OnToggleSearchPanel(sender As Object, e As EventArgs) Handles HomeToolButton.Click
 
         ' Hiding sets height 20 and showing sets 60, so anything under 30 counts as hidden.
         If Me.GetSearchPanel().Height < 30 Then
@@ -86,7 +86,7 @@ Partial Friend Class MainForm9
     End Sub
 
 
-    Private Sub OnLoadTableRows(sender As Object, e As EventArgs)
+    Private Sub OnLoadTableRows(sender As Object, e As EventArgs) Handles Button4.Click
 
         Dim dbl As New SelectionDialog
         dbl.ShowDialog()
@@ -112,7 +112,7 @@ Partial Friend Class MainForm9
             Dim selected_IdType As String = Trim(DataTools.LanguageCodes(19))
             DataTools.CurrentCommand = StringTable.GetString(-1927890666) & selected_IdType & StringTable.GetString(-1927889156)
             '
-            Dim dt_Texts As System.Data.DataTable = DataTools.ExecuteQuery(DataTools.CurrentCommand)
+            Dim dt_Texts As System.Data.DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             Dim dv As New DataView(dt_Texts)
             dv.Sort = StringTable.GetString(-1927889257)
             ' ToTable copies rows in the view's sort order, so dt_Numbers receives them already

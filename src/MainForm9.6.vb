@@ -211,7 +211,7 @@ Partial Class MainForm9
         Try
             ' Only SqlException is caught here. Any other exception from the query leaves this
             ' method.
-            Dim SqlCom As New Data.SqlClient.SqlDataAdapter(CurrentCommand, dnz)
+            Dim SqlCom As New Data.SqlClient.SqlDataAdapter(CurrentCommand, ConnectionString)
             Dim dt As New DataTable
             SqlCom.Fill(dt)
             ' The open button is enabled only when the query returns at least 100 rows; 99 rows

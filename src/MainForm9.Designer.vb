@@ -1204,6 +1204,7 @@ Partial Class MainForm9
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(101, Byte), Integer), CType(CType(152, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.InitializeMissingControls()
         Me.ClientSize = New System.Drawing.Size(1370, 749)
         Me.Controls.Add(Me.MainToolStrip)
         Me.Controls.Add(Me.OpenButton)

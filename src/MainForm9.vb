@@ -5,71 +5,6 @@ Partial Friend NotInheritable Class MainForm9
     'Richiesto da Progettazione Windows Form
 
     ''' <summary>
-    ''' Reassigning any WithEvents field moves its Handles-bound event handlers to the new object
-    ''' and detaches them from the old one.
-    ''' </summary>
-    Friend WithEvents _panelKey As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents _tableGrid As System.Windows.Forms.DataGridView
-    Friend WithEvents _toolTip As System.Windows.Forms.ToolTip
-    Friend WithEvents _pesgoChart As Gigasoft.ProEssentials.Pesgo
-    Friend WithEvents _pegoChart As Gigasoft.ProEssentials.Pego
-    Friend WithEvents _comPanel As System.Windows.Forms.Panel
-    Friend WithEvents _contextMenuStripThree As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _menuItemTwo As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _menuItemThree As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _contextMenuStripOne As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _selectedItemMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _showMembersMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveTableXlsxMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveTableCsvMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveCooccurrenceMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveIndexValuesMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveFileDialog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents _picture1Box As System.Windows.Forms.PictureBox
-    Friend WithEvents _mapsPanel As System.Windows.Forms.Panel
-    Friend WithEvents mFrameTabelle As System.Windows.Forms.GroupBox
-    Friend WithEvents _pulsePanel As System.Windows.Forms.Panel
-    Friend WithEvents _exitButton As System.Windows.Forms.Button
-    Friend WithEvents _saveButton As System.Windows.Forms.Button
-    Friend WithEvents _panel1 As System.Windows.Forms.Panel
-    Friend WithEvents _outputPanel As System.Windows.Forms.Panel
-    Friend WithEvents _panelT1 As System.Windows.Forms.Panel
-    Friend WithEvents _exitTButton As System.Windows.Forms.Button
-    Friend WithEvents _helpTButton As System.Windows.Forms.Button
-    Friend WithEvents _exportTButton As System.Windows.Forms.Button
-    Friend WithEvents _saveTButton As System.Windows.Forms.Button
-    Friend WithEvents _panelT2 As System.Windows.Forms.Panel
-    Friend WithEvents _exportDizioButton As System.Windows.Forms.Button
-    Friend WithEvents _mdsMapButton As System.Windows.Forms.Button
-    Friend WithEvents _browseGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _outputCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents _modelTestButton As System.Windows.Forms.Button
-    Friend WithEvents _renameTopButton As System.Windows.Forms.Button
-    Friend WithEvents _dendroButton As System.Windows.Forms.Button
-    Friend WithEvents _mapsTGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _topicsCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents _contextMenuStripTwo As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents _menuItemFive As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _menuItemSix As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _grMakAssButton As System.Windows.Forms.Button
-    Friend WithEvents _overTreeButton As System.Windows.Forms.Button
-    Friend WithEvents _exportButton As System.Windows.Forms.Button
-    Friend WithEvents _adiaButton As System.Windows.Forms.Button
-    Friend WithEvents _webBrowser As System.Windows.Forms.WebBrowser
-    Friend WithEvents _dataGridView2 As System.Windows.Forms.DataGridView
-    Friend WithEvents _helpButton As System.Windows.Forms.Button
-    Friend WithEvents _assocTableFrame As System.Windows.Forms.GroupBox
-    Friend WithEvents _assocTableCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents _toolStripButtonOne As System.Windows.Forms.ToolStripButton
-    Friend WithEvents _toolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents _reduceMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _enlargeMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _toolStripTextBox As System.Windows.Forms.ToolStripTextBox
-    Friend WithEvents _toolStripButtonTwo As System.Windows.Forms.ToolStripButton
-    Friend WithEvents _gmTopicButton As System.Windows.Forms.Button
-
-    ''' <summary>
     ''' Field initializers run before the constructor body, so this is already 250 when
     ''' InitializeComponent runs.
     ''' </summary>
@@ -164,6 +99,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        PlaceMissingControls()
     End Sub
 
     'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.

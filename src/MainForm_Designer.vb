@@ -2,40 +2,40 @@ Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
     Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
-    Public WithEvents From_ClusLastXL As System.Windows.Forms.Button
+    Public WithEvents Button10 As System.Windows.Forms.Button
     Public WithEvents PrintButton As System.Windows.Forms.Button
     Public WithEvents ZoomInButton As System.Windows.Forms.Button
     Public WithEvents ZoomOutButton As System.Windows.Forms.Button
     Public WithEvents TitleTextBox As System.Windows.Forms.TextBox
     Public WithEvents ResetButton As System.Windows.Forms.Button
-    Public WithEvents FormToolTip As System.Windows.Forms.ToolTip
-    Public WithEvents ClusterComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents ColorSet As System.Windows.Forms.ComboBox
     Public WithEvents CopyButton As System.Windows.Forms.Button
-    Public WithEvents HelpInfoButton As System.Windows.Forms.Button
+    Public WithEvents Command2 As System.Windows.Forms.Button
     Public WithEvents LoadButton As System.Windows.Forms.Button
     Friend WithEvents MainChart As Gigasoft.ProEssentials.Pego
     Friend WithEvents Chart3D As Gigasoft.ProEssentials.Pe3do
     Friend WithEvents GraphChart As Gigasoft.ProEssentials.Pesgo
     Public WithEvents IconList As System.Windows.Forms.ImageList
-    Public WithEvents PrintSetupDialog As System.Windows.Forms.PrintDialog
-    Public WithEvents ColorPicker As System.Windows.Forms.ColorDialog
+    Public WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Public WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
     Public WithEvents RefreshTimer As System.Windows.Forms.Timer
     Public WithEvents SeriesCombo As System.Windows.Forms.ComboBox
-    Public WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
-    Public WithEvents SaveDialog As System.Windows.Forms.SaveFileDialog
-    Public WithEvents FontPicker As System.Windows.Forms.FontDialog
+    Public WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Public WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Public WithEvents FontDialog1 As System.Windows.Forms.FontDialog
     Public WithEvents FontFamilyCombo As System.Windows.Forms.ComboBox
     Public WithEvents StyleGroup As System.Windows.Forms.GroupBox
-    Public WithEvents PrimaryComboBox As System.Windows.Forms.ComboBox
-    Public WithEvents XFrame As System.Windows.Forms.GroupBox
+    Public WithEvents LeftCombo As System.Windows.Forms.ComboBox
+    Public WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Public WithEvents MarkerCombo As System.Windows.Forms.ComboBox
     Public WithEvents ScaleGroup As System.Windows.Forms.GroupBox
     Friend WithEvents PieChart As Gigasoft.ProEssentials.Pepco
     Friend WithEvents LeftPanel As System.Windows.Forms.Panel
     Friend WithEvents RightPanel As System.Windows.Forms.Panel
     Friend WithEvents BottomPanel As System.Windows.Forms.Panel
-    Public WithEvents WeightButton As System.Windows.Forms.Button
-    Public WithEvents DendrogramButton As System.Windows.Forms.Button
+    Public WithEvents Button2 As System.Windows.Forms.Button
+    Public WithEvents EditSet As System.Windows.Forms.Button
     Public WithEvents ThemeGroup As System.Windows.Forms.GroupBox
     Public WithEvents ThemeCombo As System.Windows.Forms.ComboBox
     Public WithEvents StatusLabel As System.Windows.Forms.Label

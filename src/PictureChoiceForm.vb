@@ -32,7 +32,7 @@ Friend NotInheritable Class PictureChoiceForm
     ''' form, and each one sets ImportCode before Close.
     ''' </summary>
     Private Sub CancelButton_Click(sender As Object, e As EventArgs) Handles Puls2.Click
-        DataTools.ImportCode = DataTools.ErrorCode.Cancel
+        DataTools.ImportCode = 3
         Me.Close()
     End Sub
 

@@ -348,15 +348,15 @@ Partial Module ReportBuilder
 
     Public Function ResolveStatusLevel() As Short
 
-        CheckQuery = StringTable.GetText(-1927872107)
-        If QueryHasRows(CheckQuery) Then
+        QueryText = StringTable.GetText(-1927872107)
+        If QueryHasRows(QueryText) Then
 
             CurrentCommand = StringTable.GetText(-1927452544) : ScalarResult = 0 : GetScalar(CurrentCommand, ScalarResult) : If ScalarResult < 2 Then ResolveStatusLevel = 0 Else ResolveStatusLevel = 1 ' 2° condizione
 
         End If
 
-        CheckQuery = StringTable.GetText(-1927845828)
-        If QueryHasRows(CheckQuery) Then ResolveStatusLevel = 2
+        QueryText = StringTable.GetText(-1927845828)
+        If QueryHasRows(QueryText) Then ResolveStatusLevel = 2
 
     End Function
 

@@ -338,7 +338,7 @@ Partial Module ReportBuilder
                 W0 = String.Empty
                 DataTools.CurrentCommand = StringTable.GetString(-1927926308)
                 C5 = String.Empty
-                Call DataTools.QueryText(DataTools.CurrentCommand, C5)
+                Call DataTools.ExecuteScalar(DataTools.CurrentCommand, C5)
                 W0 = C5
                 objForm3.Text = DataTools.Messages(1053)
 

@@ -28,7 +28,7 @@ Partial Module ReportBuilder
                 Dim soglia_fissa As Single
 
                 Dim qwerty As Short = 0
-                If DataTools.ExecuteQuery(StringTable.GetString(-1927998909)) Then qwerty = 1
+                If DataTools.TableExists(StringTable.GetString(-1927998909)) Then qwerty = 1
                 If qwerty = 0 Then
                     DataTools.SetStatus(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366161))
@@ -39,7 +39,7 @@ Partial Module ReportBuilder
                 '*****************************************************************************************************
                 'T-test t > 1,96 oppure t > 3,84
                 '*****************************************************************************************************
-                If FormHost.GetMainForm().GetOptionsForm().ThresholdOption.Text = DataTools.Messages(1298) Then
+                If FormHost.MainForm.OptionsForm.RadioButton1.Text = DataTools.Messages(1298) Then
                     soglia_fissa = 3.84
                 Else
                     soglia_fissa = 1.96
@@ -93,9 +93,9 @@ Partial Module ReportBuilder
                 ' UseLegacyConfig picks which query checks for the table. tableFound then decides
                 ' whether labels are generated from numbers or read from tbItems.
                 If Not DataTools.UseLegacyConfig Then
-                    If DataTools.ExecuteQuery(StringTable.GetString(-1927926511)) Then tableFound = 1
+                    If DataTools.TableExists(StringTable.GetString(-1927926511)) Then tableFound = 1
                 Else
-                    If DataTools.ExecuteQuery(StringTable.GetString(-1928055731)) Then tableFound = 1
+                    If DataTools.TableExists(StringTable.GetString(-1928055731)) Then tableFound = 1
                 End If
 
                 Dim tbPPx As DataTable
@@ -233,7 +233,7 @@ Partial Module ReportBuilder
                 Dim tbl_aforismi As DataTable
 
                 Dim qwerty As Short = 0
-                If DataTools.ExecuteQuery(StringTable.GetString(-1927809994)) Then qwerty = 1
+                If DataTools.TableExists(StringTable.GetString(-1927809994)) Then qwerty = 1
                 ' In a single-line If, every statement after Then belongs to it, so the status,
                 ' message and exit all run only when qwerty is 0.
                 If qwerty = 0 Then DataTools.SetStatus(StringTable.GetString(-1927861464)) : MsgBox(StringTable.GetString(-1927366161)) : Exit Sub
@@ -360,7 +360,7 @@ Partial Module ReportBuilder
 
             Case 6
 
-                If Not DataTools.ExecuteQuery(StringTable.GetString(-1927810695)) Then
+                If Not DataTools.TableExists(StringTable.GetString(-1927810695)) Then
                     DataTools.SetStatus(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366161))
                     Exit Sub

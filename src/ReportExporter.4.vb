@@ -322,13 +322,13 @@ Partial Friend Module ReportExporter
             dropName = StringTable.GetString(-1928058228)
             DataTools.DropTable(dropName)
             sql = StringTable.GetString(-1927289795)
-            DataTools.QueryValue = 0
-            DataTools.QueryScalar(sql, DataTools.QueryValue)
-            termTotal = CInt(DataTools.QueryValue)
+            DataTools.ScalarResult = 0
+            DataTools.QueryScalar(sql, DataTools.ScalarResult)
+            termTotal = CInt(DataTools.ScalarResult)
             sql = StringTable.GetString(-1927289374)
-            DataTools.QueryValue = 0
-            DataTools.QueryScalar(sql, DataTools.QueryValue)
-            docCount = CInt(DataTools.QueryValue)
+            DataTools.ScalarResult = 0
+            DataTools.QueryScalar(sql, DataTools.ScalarResult)
+            docCount = CInt(DataTools.ScalarResult)
 
             If docCount < 50 Then
                 FormHost.GetMainForm().GetConnection().Close()
@@ -369,9 +369,9 @@ Partial Friend Module ReportExporter
                 Next
 
                 sql = StringTable.GetString(-1927287959)
-                DataTools.QueryValue = 0
-                DataTools.QueryScalar(sql, DataTools.QueryValue)
-                DataTools.CurrentCount = CInt(DataTools.QueryValue)
+                DataTools.ScalarResult = 0
+                DataTools.QueryScalar(sql, DataTools.ScalarResult)
+                DataTools.CurrentCount = CInt(DataTools.ScalarResult)
                 ' In this branch the dimension count is read only after the document check passes,
                 ' and it is stored in FactorCount as well.
                 dimensionCount = CShort(DataTools.CurrentCount)

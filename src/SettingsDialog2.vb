@@ -4,10 +4,10 @@ Partial Friend NotInheritable Class SettingsDialog2
         Me.Text = UCase("Configurazione")
         ' Str gives non-negative numbers a leading space, which separates the count from the first
         ' character.
-        Mess1.Text = Chr(149) & Str(MM_DOCUMENTI) & " Documenti"
-        Mess2.Text = Chr(149) & Str(MM_PAROLE) & " Parole"
-        Mess3.Text = Chr(149) & Str(MM_TERMINI) & " Parole distinte"
-        Mess4.Text = Chr(149) & Str(MM_CONTESTI) & " Contesti di analisi"
+        Mess1.Text = Chr(149) & Str(DataTools.ParamDocuments) & " Documenti"
+        Mess2.Text = Chr(149) & Str(DataTools.ParamWords) & " Parole"
+        Mess3.Text = Chr(149) & Str(DataTools.ParamTokens) & " Parole distinte"
+        Mess4.Text = Chr(149) & Str(DataTools.ParamTopics) & " Contesti di analisi"
 
         NotaBeta.Text = UCase("Configurazione della ricerca di POLI SEMANTICI")
         NotaAlpha.Text = UCase("Statistiche lessicali del testo")
@@ -18,23 +18,23 @@ Partial Friend NotInheritable Class SettingsDialog2
         ' outside its range, so a stored setting outside 0.01-0.2 makes Load fail.
         numBeta.Minimum = 0.01
         numBeta.Increment = 0.01
-        numBeta.Value = config_TOPIC_BETA
+        numBeta.Value = DataTools.ParamBeta
         numBeta.DecimalPlaces = 2
         numAlpha.Maximum = 2
         numAlpha.Minimum = 0.01
         numAlpha.Increment = 0.01
-        numAlpha.Value = config_TOPIC_ALPHA
+        numAlpha.Value = DataTools.ParamAlpha
         numAlpha.DecimalPlaces = 2
 
         numItera.Maximum = 1000
         numItera.Minimum = 100
         numItera.Increment = 50
-        numItera.Value = config_ITERAZIONI_GIBBS
+        numItera.Value = DataTools.ParamIterations
 
         numTopic.Maximum = 50
         numTopic.Minimum = 3
         numTopic.Increment = 1
-        numTopic.Value = config_TOPIC_DEFAULT
+        numTopic.Value = DataTools.ParamTopicsChosen
 
         If IsDemoMode Then ApplyTheme(Me, ThemeBackColor, ThemeForeColor)
 
@@ -47,11 +47,11 @@ Partial Friend NotInheritable Class SettingsDialog2
     End Sub
 
     Private Sub TastoAbilita_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TastoAbilita.Click
-        config_TOPIC_BETA = numBeta.Value
-        config_TOPIC_ALPHA = numAlpha.Value
+        DataTools.ParamBeta = numBeta.Value
+        DataTools.ParamAlpha = numAlpha.Value
         ' The range caps iterations at 1000, so CShort cannot overflow.
-        config_ITERAZIONI_GIBBS = CShort(numItera.Value)
-        config_TOPIC_DEFAULT = CInt(numTopic.Value)
+        DataTools.ParamIterations = CShort(numItera.Value)
+        DataTools.ParamTopicsChosen = CInt(numTopic.Value)
 
         ' ImportCode tells the caller how the dialog closed: 2 after saving, 3 after cancelling.
         ImportCode = 2

@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class TopicPickerForm
         ' Needs vmrio of at least 6, since NumericUpDown throws ArgumentOutOfRangeException for a
         ' Value outside Minimum..Maximum.
         numTopic.Value = 6
-        If IsDemoMode Then ApplyTheme(Me, X_freccia, Y_freccia)
+        If IsDemoMode Then ApplyTheme(Me, DataTools.ThemeBackColor, DataTools.ThemeForeColor)
     End Sub
 
     Private Sub Annulla_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Annulla.Click
@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class TopicPickerForm
     End Sub
 
     Private Sub TastoAbilita_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TastoAbilita.Click
-        gonzoengine = Convert.ToInt32(numTopic.Value)
+        DataTools.TopicCount = Convert.ToInt32(numTopic.Value)
         ' ImportCode 2 records confirm; cancel records 3.
         ImportCode = 2 : Me.Close() : Me.Dispose()
     End Sub

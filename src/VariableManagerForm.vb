@@ -965,7 +965,7 @@ Public NotInheritable Class VariableManagerForm
 
     End Sub
 
-    Private Sub HelpPicture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HelpPicture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpPicture.Click
     End Sub
 
     Private Sub openFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles openFileDialog1.FileOk

@@ -4,7 +4,7 @@ Option Explicit On
 Partial Friend NotInheritable Class ChartForm2
     Inherits System.Windows.Forms.Form
 
-    Private Sub BuildReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BuildReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClusterSvdButton.Click
 
         DataTools.CurrentCommand = StringTable.GetString(-1927863312)
 

@@ -2,7 +2,6 @@ Option Strict Off
 
 Imports System.IO
 
-Namespace ChartLab
 
     Partial Friend NotInheritable Class ExportForm
         Inherits Form
@@ -12,7 +11,7 @@ Namespace ChartLab
         ''' file and writes the data in the chosen format. All table access goes through DataTools,
         ''' using query text from StringTable.
         ''' </summary>
-        Private Sub ExportReport(sender As Object, e As EventArgs) Handles Me.MouseMove, Me.FormClosed, Me.FormClosing, Me.KeyUp
+        Private Sub ExportReport(sender As Object, e As EventArgs) Handles ActionButton8.Click
 
             Dim Crp, Extension, ForProgram, SaveFle, PathPrefix As String
             Dim LCorpus As Integer
@@ -189,7 +188,7 @@ Namespace ChartLab
                     ' closed.
                     If LCorpus < 2 Then
                         MsgBox(DataTools.Messages(738) + StringTable.GetString(-1927843940) + DataTools.Messages(686), MsgBoxStyle.Critical, StringTable.GetString(-1927846943))
-                        CloseButton_Click(CloseButton, New EventArgs())
+                        CloseButton_Click(ActionButton4, New EventArgs())
                         Exit Sub
                     End If
 
@@ -213,7 +212,7 @@ Namespace ChartLab
                     ' DendroMode 3 only shows the dendrogram dialog, resets DendroMode and
                     ' SelectionLevel, and returns without writing a file.
                     If DataTools.DendroMode = 3 Then
-                        Dim DendroForm As New FormTabDendro
+                        Dim DendroForm As New GalleFen.FormTabDendro
                         DendroForm.ShowDialog()
                         DataTools.DendroMode = 0
                         DataTools.SelectionLevel = 0
@@ -615,4 +614,3 @@ Namespace ChartLab
 
     End Class
 
-End Namespace

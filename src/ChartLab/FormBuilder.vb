@@ -1,43 +1,8 @@
 Imports System.IO
 
-Namespace ChartLab
+Namespace GalleFen
 Partial Public Class FormBuilder
     Inherits Form
-
-    Private WithEvents _csvOptionsComboBox As System.Windows.Forms.ComboBox
-    Private WithEvents _openExcelButton As System.Windows.Forms.Button
-    Public WithEvents btnExportExcel As System.Windows.Forms.Button
-    Private WithEvents _openInExcelButton As System.Windows.Forms.Button
-    Private WithEvents _openTxtFileDialog As System.Windows.Forms.OpenFileDialog
-    Private WithEvents _saveFileDialog As System.Windows.Forms.SaveFileDialog
-    Private WithEvents _corpusCheckerOpenFileDialog As System.Windows.Forms.OpenFileDialog
-    Private WithEvents _openFileDialog As System.Windows.Forms.OpenFileDialog
-    Private WithEvents _downTextButton As System.Windows.Forms.Button
-    Private WithEvents _upTextButton As System.Windows.Forms.Button
-    Private WithEvents _mnuOpenPanel As System.Windows.Forms.Panel
-    Private WithEvents _menuPanel As System.Windows.Forms.Panel
-    Private WithEvents _optionGeneratePanel As System.Windows.Forms.Panel
-    Private WithEvents _optionOpenPanel As System.Windows.Forms.Panel
-    Private WithEvents _corpusOptionMenuLabel As System.Windows.Forms.Label
-    Private WithEvents _openCreateOptionsMenuLabel As System.Windows.Forms.Label
-    Private WithEvents _genericButton As System.Windows.Forms.Button
-    Private WithEvents _clearButton As System.Windows.Forms.Button
-    Private WithEvents _varManagerButton As System.Windows.Forms.Button
-    Private WithEvents _addButton As System.Windows.Forms.Button
-    Private WithEvents _mnuEditPanel As System.Windows.Forms.Panel
-    Private WithEvents _demoPictureBox As System.Windows.Forms.PictureBox
-    Private WithEvents _toolTip As System.Windows.Forms.ToolTip
-    Private WithEvents _contentPanel As System.Windows.Forms.Panel
-    Public WithEvents txtOutput As RichTextBox
-    Private WithEvents _helpImageList As System.Windows.Forms.ImageList
-    Public WithEvents btnScreening As System.Windows.Forms.Button
-    Public WithEvents TastoCorpusDis As System.Windows.Forms.Button
-    Private WithEvents _helpButton As System.Windows.Forms.Button
-    Private WithEvents _saveTextButton As System.Windows.Forms.Button
-    Private WithEvents _exportButton As System.Windows.Forms.Button
-    Private WithEvents _exportExButton As System.Windows.Forms.Button
-    Friend WithEvents _minHeightPanel As System.Windows.Forms.Panel
-    Friend WithEvents _maxHeightPanel As System.Windows.Forms.Panel
 
     ''' <summary>
     ''' WS_EX_COMPOSITED paints the window and its children bottom-to-top with double buffering,
@@ -57,45 +22,45 @@ Partial Public Class FormBuilder
         ' designer text, and a message box reports the error.
         Try
             GetButtonOpen().Text = GetLocalizedText("loc032", "Cancella righe")
-            _toolTip.SetToolTip(GetButtonOpen(), GetLocalizedText("loc032s", "Cancella righe"))
-            _openExcelButton.Text = GetLocalizedText("loc031", "Cancella colonne")
-            _toolTip.SetToolTip(_openExcelButton, GetLocalizedText("loc031s", "Cancella colonne"))
-            btnOkMultiField.Text = GetLocalizedText("loc017", "Ricodifica")
-            _toolTip.SetToolTip(btnOkMultiField, GetLocalizedText("loc017s", "Ricodifica"))
-            _varManagerButton.Text = GetLocalizedText("loc018", "Variabili")
-            _toolTip.SetToolTip(_varManagerButton, GetLocalizedText("loc018s0", "Variabili"))
-            _clearButton.Text = GetLocalizedText("PathView", "Path Analysis")
+            ToolTip1.SetToolTip(GetButtonOpen(), GetLocalizedText("loc032s", "Cancella righe"))
+            LanguageButton.Text = GetLocalizedText("loc031", "Cancella colonne")
+            ToolTip1.SetToolTip(LanguageButton, GetLocalizedText("loc031s", "Cancella colonne"))
+            OkButton.Text = GetLocalizedText("loc017", "Ricodifica")
+            ToolTip1.SetToolTip(OkButton, GetLocalizedText("loc017s", "Ricodifica"))
+            ResetButton.Text = GetLocalizedText("loc018", "Variabili")
+            ToolTip1.SetToolTip(ResetButton, GetLocalizedText("loc018s0", "Variabili"))
+            SearchButton.Text = GetLocalizedText("PathView", "Path Analysis")
             btnExportExcel.Text = GetLocalizedText("Gcolumns", "Gestione colonne")
-            _saveTextButton.Text = GetLocalizedText("Grows", "Gestione righe")
-            _toolTip.SetToolTip(_saveTextButton, GetLocalizedText("loc029s", "Attiva un elenco che mostra le modalità (contenuti delle celle) di ogni variabile selezionata"))
-            _exportButton.Text = GetLocalizedText(StringTable.GetString(-1927897330), StringTable.GetString(-1927897309))
-            _toolTip.SetToolTip(_exportButton, GetLocalizedText(StringTable.GetString(-1927897284), StringTable.GetString(-1927897892)))
+            RefreshButton.Text = GetLocalizedText("Grows", "Gestione righe")
+            ToolTip1.SetToolTip(RefreshButton, GetLocalizedText("loc029s", "Attiva un elenco che mostra le modalità (contenuti delle celle) di ogni variabile selezionata"))
+            ClearButton.Text = GetLocalizedText(StringTable.GetString(-1927897330), StringTable.GetString(-1927897309))
+            ToolTip1.SetToolTip(ClearButton, GetLocalizedText(StringTable.GetString(-1927897284), StringTable.GetString(-1927897892)))
             btnScreening.Text = GetLocalizedText(StringTable.GetString(-1927897877), StringTable.GetString(-1927897973))
-            _toolTip.SetToolTip(btnScreening, GetLocalizedText(StringTable.GetString(-1927897877), StringTable.GetString(-1927897973)))
-            _helpButton.Text = GetLocalizedText(StringTable.GetString(-1927897951), StringTable.GetString(-1927898044))
+            ToolTip1.SetToolTip(btnScreening, GetLocalizedText(StringTable.GetString(-1927897877), StringTable.GetString(-1927897973)))
+            CorpusButton.Text = GetLocalizedText(StringTable.GetString(-1927897951), StringTable.GetString(-1927898044))
             ' The language code picks a branded help caption and an image index. Indices 0 to 3
             ' must exist in the button's image list. Any other code keeps the localized caption
             ' and the current image.
             If DataTools.LanguageCode = "ULISSE" Then
-                _helpButton.Text = StringTable.GetString(-1927898031)
-                _helpButton.ImageIndex = 0
+                CorpusButton.Text = StringTable.GetString(-1927898031)
+                CorpusButton.ImageIndex = 0
             ElseIf DataTools.LanguageCode = "DOXA" Then
-                _helpButton.Text = StringTable.GetString(-1927898003)
-                _helpButton.ImageIndex = 1
+                CorpusButton.Text = StringTable.GetString(-1927898003)
+                CorpusButton.ImageIndex = 1
             ElseIf DataTools.LanguageCode = "EMILE" Then
-                _helpButton.Text = StringTable.GetString(-1927897990)
-                _helpButton.ImageIndex = 2
+                CorpusButton.Text = StringTable.GetString(-1927897990)
+                CorpusButton.ImageIndex = 2
             ElseIf DataTools.LanguageCode = StringTable.GetString(-1927898099) Then
-                _helpButton.Text = StringTable.GetString(-1927898090)
-                _helpButton.ImageIndex = 3
+                CorpusButton.Text = StringTable.GetString(-1927898090)
+                CorpusButton.ImageIndex = 3
             End If
-            _corpusOptionMenuLabel.Text = GetLocalizedText(StringTable.GetString(-1927898086), StringTable.GetString(-1927897663))
+            StatusLabel.Text = GetLocalizedText(StringTable.GetString(-1927898086), StringTable.GetString(-1927897663))
             GetButtonHelp().Text = GetLocalizedText(StringTable.GetString(-1927897633), StringTable.GetString(-1927897723))
-            _toolTip.SetToolTip(GetButtonHelp(), GetLocalizedText(StringTable.GetString(-1927897698), StringTable.GetString(-1927897723)))
+            ToolTip1.SetToolTip(GetButtonHelp(), GetLocalizedText(StringTable.GetString(-1927897698), StringTable.GetString(-1927897723)))
             GetCheckOption().Text = GetLocalizedText(StringTable.GetString(-1927897785), StringTable.GetString(-1927897758))
             GetLabelNote().Text = GetLocalizedText(StringTable.GetString(-1927897736), "Selezionare il file")
             lblFileNameField.Text = GetLocalizedText("labfile", "Selezionare il file")
-            _openCreateOptionsMenuLabel.Text = GetLocalizedText(StringTable.GetString(-1927904559), StringTable.GetString(-1927904635))
+            TitleLabel.Text = GetLocalizedText(StringTable.GetString(-1927904559), StringTable.GetString(-1927904635))
             GetLabelStatusText().Text = GetLocalizedText(StringTable.GetString(-1927904616), StringTable.GetString(-1927904577))
             GetCheckOptionAlt().Text = GetLocalizedText(StringTable.GetString(-1927904683), StringTable.GetString(-1927904656))
             GetButtonStop().Text = GetLocalizedText(StringTable.GetString(-1927904745), StringTable.GetString(-1927904716))

@@ -5,17 +5,15 @@ Imports Gigasoft.ProEssentials
 Imports Gigasoft.ProEssentials.Enums
 
 
-Namespace ChartLab
+Namespace GalleFen
 Partial Public Class FormTabCharts
     Inherits System.Windows.Forms.Form
-
-    Public WithEvents ShortHelp As System.Windows.Forms.Label
 
     ''' <summary>
     ''' On load, builds the chart: one invisible subset with a labelled point per lemma, and one
     ''' bracket of annotations per code pair, drawn above those points.
     ''' </summary>
-    Private Sub PopulateCharts2() Handles MyBase.Load
+    Private Sub PopulateCharts2()
         Dim defaultCount As Integer
         Dim e As Integer
         Dim labelsAxis(DataTools.CorpusMaxLemmas) As String

@@ -1,6 +1,6 @@
 Imports Microsoft.VisualBasic.CompilerServices
 
-Namespace ChartLab
+Namespace GalleFen
 Partial Public Class FormTabTables
     Inherits System.Windows.Forms.Form
 
@@ -9,7 +9,7 @@ Partial Public Class FormTabTables
     ''' that file with its associated program. The progress form fdb stays shown until the export
     ''' ends.
     ''' </summary>
-    Private Sub ExportTables(sender As Object, e As EventArgs)
+    Private Sub ExportTables(sender As Object, e As EventArgs) Handles CmdHtml.Click
 
         Dim lastLabel As Object, foundPos, hasExtraInfo As Integer, docNumber As Object, baseName, fileStem As String
         Dim j, docIndex, k, wordIdx, wordCount, lookupValue As Integer, docCode, chunkKey As Object, selectedDoc As Short

@@ -88,7 +88,7 @@ Partial Public Class FormBuilder
 
     End Sub
 
-    Private Sub BrowseFileClick(sender As System.Object, e As System.EventArgs) Handles Me.DragDrop, gvSelCols.ColumnWidthChanged
+    Private Sub BrowseFileClick(sender As System.Object, e As System.EventArgs) Handles LanguageButton.Click
 
         ' Reset before the dialog so the Catch branch reflects only this attempt.
         DataTools.HasExcelSource = False

@@ -9,11 +9,10 @@ Partial Public Class FormBuilder
 
 
     ''' <summary>
-    ''' Validation and output are rebuilt from scratch whenever a grid cell or a column type
-    ''' changes. Earlier output and selections are cleared first, so stale results never appear next
-    ''' to new errors.
+    ''' Validation and output are rebuilt from scratch on each run (ProcessButtonClick). Earlier
+    ''' output and selections are cleared first, so stale results never appear next to new errors.
     ''' </summary>
-    Private Sub BuildExportOutput() Handles gvExcel.CellValueChanged, gvSelCols.CurrentCellDirtyStateChanged
+    Private Sub BuildExportOutput()
         Try
             Dim sText As New StringBuilder
 

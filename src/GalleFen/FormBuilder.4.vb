@@ -156,7 +156,7 @@ Partial Public Class FormBuilder
     End Sub
     ' ==============================================================================
     'reset text base   
-    Private Sub ConfirmClearData(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfirmClearData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchButton.Click
         ' ==============================================================================
         If MessageBox.Show(GetLocalizedText(StringTable.bst(-1927978310), "msg_Reset3"), GetLocalizedText(StringTable.bst(-1927978380), "msgCap_Reset3"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
             resetdatagridview()
@@ -165,7 +165,7 @@ Partial Public Class FormBuilder
     End Sub
     ' ==============================================================================
     'active/disable new column name
-    Private Sub ToggleNameColumnVisibility(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToggleNameColumnVisibility(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
         ' ==============================================================================
         If gvSelNameCol.Visible = False Then
             gvSelNameCol.Visible = True
@@ -238,7 +238,7 @@ Partial Public Class FormBuilder
     End Sub
     ' ==============================================================================
     'Modify basetext and variable
-    Private Sub SaveCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDetail.Click
         ' ==============================================================================
 
         If m_iTextColIndex > -1 Then
@@ -268,7 +268,7 @@ Partial Public Class FormBuilder
 #Region "add mode value"
     ' ==============================================================================
     'Add mode value
-    Private Sub AddModeEntry(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AddModeEntry(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRun.Click
         ' ==============================================================================
 
         Dim check As Boolean = False
@@ -384,7 +384,7 @@ Partial Public Class FormBuilder
 
 #Region "btn define analysis sample & metatext "
     ' ==============================================================================
-    Private Sub ShowSelectionDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowSelectionDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         ' ==============================================================================
         'INSERT variables
         If gvExcel.Columns.Count = 0 Then
@@ -395,18 +395,18 @@ Partial Public Class FormBuilder
         ' One dialog instance is created and reused, so any state it holds carries over between
         ' openings.
         If _selectionDialog Is Nothing Then
-            _selectionDialog = New SelectionDialog(Me)
+            _selectionDialog = New VariableManagerForm(Me)
         End If
         _selectionDialog.ShowDialog(Me)
     End Sub
     ' ==============================================================================
-    Private Sub OpenSelectionDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenSelectionDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         ' ==============================================================================
         If gvExcel.Columns.Count = 0 Then
             InitializeGrids()
         End If
         If _selectionDialog Is Nothing Then
-            _selectionDialog = New SelectionDialog(Me)
+            _selectionDialog = New VariableManagerForm(Me)
         End If
         _selectionDialog.ShowDialog(Me)
     End Sub
@@ -480,7 +480,7 @@ Partial Public Class FormBuilder
 #Region "add column/variable "
     ' ==============================================================================
     'add column/variable 
-    Private Sub AddVariable(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AddVariable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbSelCol_01.Click
         ' ==============================================================================
 
         If gvExcel.ColumnCount > 0 Then
@@ -538,7 +538,7 @@ Partial Public Class FormBuilder
 #Region "  btn extract keywords "
     ' ==============================================================================
     '  btn extract keywords  ============================== 
-    Private Sub ShowColumnDialog(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowColumnDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClose.Click
         ' ==============================================================================
         If gvExcel.Columns.Count = 0 Then
             InitializeGrids()
@@ -554,7 +554,7 @@ Partial Public Class FormBuilder
     ' ==============================================================================
     ' btn Paste from CLIPBOARD 
     ' ==============================================================================
-    Private Sub PasteCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PasteCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonExport.Click
         ' ==============================================================================
         Dim iData As IDataObject
         iData = Clipboard.GetDataObject()
@@ -569,7 +569,7 @@ Partial Public Class FormBuilder
     ' ==============================================================================
     ' btn Copy to CLIPBOARD
     ' ==============================================================================
-    Private Sub CopyCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles xDrawerHelpBtn.Click
         ' ==============================================================================
         'Copy from txtCorpusDetail to CLIPBOARD 
         If txtCorpusDetail.Text <> String.Empty Then
@@ -583,7 +583,7 @@ Partial Public Class FormBuilder
     ' ==============================================================================
     ' btn OPEN  TXT FILE
     ' ==============================================================================
-    Private Sub OpenCorpusFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenCorpusFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOpen.Click
         ' ==============================================================================
         GetTemplateDialog().Filter = GetLocalizedText(StringTable.bst(-1927978923), "msgArchiveText1") & "|" & "*.txt"
         GetTemplateDialog().FileName = String.Empty
@@ -602,7 +602,7 @@ Partial Public Class FormBuilder
 
 #Region "Clear data and make comment for the analysis"
     ' Clear data and make comment for the analysis 
-    Private Sub ClearCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearCorpusText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSave.Click
         txtCorpusDetail.Text = String.Empty
     End Sub
 
@@ -611,7 +611,7 @@ Partial Public Class FormBuilder
 
 #Region "Choose the previous line of the text "
     ' ==============================================================================
-    Private Sub SelectPreviousRow(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectPreviousRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         ' ==============================================================================
 
         If m_iTextColIndex > 0 AndAlso gvExcel.CurrentCell.RowIndex > 0 Then

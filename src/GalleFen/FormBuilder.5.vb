@@ -11,7 +11,7 @@ Partial Public Class FormBuilder
 
     Public WithEvents txtOutput As RichTextBox
 
-    Private Sub OnExcelSelectionChanged(sender As Object, e As System.EventArgs)
+    Private Sub OnExcelSelectionChanged(sender As Object, e As System.EventArgs) Handles CloseButton.Click
         Dim bTextColumnSelected As Boolean
         Dim gvCellEnum As IEnumerator
         Dim gvCell As DataGridViewCell
@@ -70,13 +70,13 @@ Partial Public Class FormBuilder
         MessageBox.Show(sMessageConfirm)
     End Sub
 
-    Private Sub OnExcelCellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvExcel.CellValueChanged, gvSelCols.CurrentCellDirtyStateChanged
+    Private Sub OnExcelCellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gvSelCols.CellContentClick
     End Sub
 
 #Region "BUTTON_EVENTS"
 
     '' Evento per pressure del pulsante "Help"
-    Private Sub ShowHelpFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowHelpFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CorpusButton.Click
         Try
 
             Dim FILE_NAME As String = Application.StartupPath & Cfg.Slash(Cfg.HDeskBoard) & DataTools.GL_ModuleOnFocus & ".CHM"
@@ -103,7 +103,7 @@ Partial Public Class FormBuilder
         Me.GetPanelDetail().MaximumSize = New Size(Me.Width - 307, 2000)
     End Sub
 
-    Private Sub OnExitRequested(sender As System.Object, e As System.EventArgs)
+    Private Sub OnExitRequested(sender As System.Object, e As System.EventArgs) Handles ClearButton.Click
         ' Genera l'immagine del corpus nello stato in cui è arrivato da Builder 
 
         If DataTools.RegistrationShown = True Then

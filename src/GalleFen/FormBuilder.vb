@@ -6,83 +6,6 @@ Partial Public Class FormBuilder
     Inherits Form
 
     Private _components As System.ComponentModel.IContainer = Nothing
-    Friend WithEvents pbTopLeft As System.Windows.Forms.PictureBox
-    Friend WithEvents pbTopRight As System.Windows.Forms.PictureBox
-    Friend WithEvents TopCenter As System.Windows.Forms.PictureBox
-    Friend WithEvents pnlTop As System.Windows.Forms.Panel
-    Friend WithEvents lblVer As System.Windows.Forms.Label
-    Friend WithEvents pnlMain As System.Windows.Forms.Panel
-    Friend WithEvents splitExcel As System.Windows.Forms.SplitContainer
-    Friend WithEvents pnlExcelVars As System.Windows.Forms.Panel
-    Friend WithEvents pnlVars As System.Windows.Forms.Panel
-    Friend WithEvents lblVarHead As System.Windows.Forms.Label
-    Friend WithEvents pnlModes As System.Windows.Forms.Panel
-    Friend WithEvents lblModesHead As System.Windows.Forms.Label
-    Friend WithEvents pnlAddVar As System.Windows.Forms.Panel
-    Friend WithEvents lblAddVar As System.Windows.Forms.Label
-    Friend WithEvents btnAddVar As System.Windows.Forms.Button
-    Friend WithEvents txtAddVar As System.Windows.Forms.TextBox
-    Friend WithEvents pnlAddMode As System.Windows.Forms.Panel
-    Friend WithEvents lblAddMode As System.Windows.Forms.Label
-    Friend WithEvents btnAddMode As System.Windows.Forms.Button
-    Friend WithEvents txtAddMode As System.Windows.Forms.TextBox
-    Friend WithEvents pnlSelCol As System.Windows.Forms.Panel
-    Friend WithEvents btnApplyMode As System.Windows.Forms.Button
-    Friend WithEvents lblEdit As System.Windows.Forms.Label
-    Friend WithEvents SplitText As System.Windows.Forms.Splitter
-    Friend WithEvents pnlTextDetail As System.Windows.Forms.Panel
-    Friend WithEvents btnDeleteText As System.Windows.Forms.Button
-    Friend WithEvents btnCopy As System.Windows.Forms.Button
-    Friend WithEvents btnPaste As System.Windows.Forms.Button
-    Public WithEvents txtCorpusDetail As System.Windows.Forms.TextBox
-    Friend WithEvents btnApplyText As System.Windows.Forms.Button
-    Friend WithEvents lblEditText As System.Windows.Forms.Label
-    Friend WithEvents pbOutput As System.Windows.Forms.ProgressBar
-    Friend WithEvents pnlExcelOpt As System.Windows.Forms.Panel
-    Friend WithEvents btnOpenCorpus As System.Windows.Forms.Button
-    Friend WithEvents btnNewCorpus As System.Windows.Forms.Button
-    Friend WithEvents lblFName As System.Windows.Forms.Label
-    Friend WithEvents btnEditColumnNames As System.Windows.Forms.Button
-    Friend WithEvents cbExcelIdNumber As System.Windows.Forms.CheckBox
-    Friend WithEvents cbFistRowHeader As System.Windows.Forms.CheckBox
-    Friend WithEvents lblFileName As System.Windows.Forms.Label
-    Friend WithEvents lblFileNameHead As System.Windows.Forms.Label
-    Friend WithEvents btnCancelOpen As System.Windows.Forms.Button
-    Friend WithEvents btnOkOpen As System.Windows.Forms.Button
-    Friend WithEvents lblDesctOpt As System.Windows.Forms.Label
-    Friend WithEvents cbCSVOptions As System.Windows.Forms.ComboBox
-    Friend WithEvents btnOpenExcel As System.Windows.Forms.Button
-    Friend WithEvents btnExportExcel As System.Windows.Forms.Button
-    Friend WithEvents btnOpenInExcel As System.Windows.Forms.Button
-    Friend WithEvents openTxtFileDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents saveFileDialog1 As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents openFileDialogCorpusChecker As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents openFileDialog1 As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents btnDownText As System.Windows.Forms.Button
-    Friend WithEvents btnUpText As System.Windows.Forms.Button
-    Friend WithEvents pnlMnuOpen As System.Windows.Forms.Panel
-    Friend WithEvents pnlMenu As System.Windows.Forms.Panel
-    Friend WithEvents pnlOptionGenerate As System.Windows.Forms.Panel
-    Friend WithEvents pnlOptionOpen As System.Windows.Forms.Panel
-    Friend WithEvents lblCorpusOptionMenu As System.Windows.Forms.Label
-    Friend WithEvents lblOpenCreateOptionsMenu As System.Windows.Forms.Label
-    Friend WithEvents button1 As System.Windows.Forms.Button
-    Friend WithEvents btnClear As System.Windows.Forms.Button
-    Friend WithEvents btnVarManager As System.Windows.Forms.Button
-    Friend WithEvents btnAdd As System.Windows.Forms.Button
-    Friend WithEvents pnlMnuEdit As System.Windows.Forms.Panel
-    Friend WithEvents pbDemo As System.Windows.Forms.PictureBox
-    Friend WithEvents toolTipMain As System.Windows.Forms.ToolTip
-    Friend WithEvents pnlTxtOutput As System.Windows.Forms.Panel
-    Friend WithEvents imageListHelp As System.Windows.Forms.ImageList
-    Friend WithEvents btnScreening As System.Windows.Forms.Button
-    Friend WithEvents TastoCorpusDis As System.Windows.Forms.Button
-    Friend WithEvents btnHelp As System.Windows.Forms.Button
-    Friend WithEvents btnSaveText As System.Windows.Forms.Button
-    Friend WithEvents btnExport As System.Windows.Forms.Button
-    Friend WithEvents btnExport_ex As System.Windows.Forms.Button
-    Friend WithEvents pnlMinHeight As System.Windows.Forms.Panel
-    Friend WithEvents pnlMaxHeight As System.Windows.Forms.Panel
 
     Private _isReady As Boolean = False
     Public m_ExcelTable As DataTable
@@ -95,7 +18,7 @@ Partial Public Class FormBuilder
     Private _workingForm As frmWorking
     Private _columnDialog As ColumnDialog
     Private _workState As LanguageForm
-    Private _selectionDialog As SelectionDialog
+    Private _selectionDialog As VariableManagerForm
     Public b_CancelWork As Boolean = False
     Public g_sErrors As String = String.Empty
     ''' <summary>

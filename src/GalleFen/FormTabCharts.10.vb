@@ -163,7 +163,7 @@ Partial Public Class FormTabCharts
 
             Dim chartObject As Object = GetPegoControl()
             DataTools.PrepareChart(chartObject)
-            SetConfigureChart(CType(chartObject, Pego))
+            SetPegoControl(CType(chartObject, Pego))
             ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
             GetPegoControl().PeFunction.Reinitialize()
             ' Each bar stacks its subsets to 100% of that point.
@@ -241,7 +241,7 @@ Partial Public Class FormTabCharts
         End If
 
     End Sub
-    Private Sub HandleCustomMenu(ByVal sender As Object, ByVal e As CustomMenuEventArgs)
+    Private Sub HandleCustomMenu(ByVal sender As Object, ByVal e As CustomMenuEventArgs) Handles PesgoControl.PeCustomMenu
 
         ' And evaluates both sides, so the title of the Pesgo control is read even when MenuIndex
         ' is not 0.

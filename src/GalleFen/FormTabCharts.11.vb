@@ -199,11 +199,11 @@ Partial Public Class FormTabCharts
         Dim Totale, rws As Integer
         ' The stored value is upper-cased before comparing, so it matches only if Messages(1298)
         ' is itself upper case. In that case no data is loaded; the message is shown and
-        ' PieChart_Re_Design takes over.
+        ' MyShowYearlyChartDials draws the values as bars.
         If DataTools.G_SingleNgram = 2 And UCase(DataTools.G_NgramFrequency(2)) = DataTools.Messages(1298) Then
             MsgBox(stwn.stw_getTranslation(1525))
             GetPepsoControl().Visible = True
-            PieChart_Re_Design()
+            MyShowYearlyChartDials()
         Else
             GetAggregaButton().Visible = False
             ShortHelp.Left = 280
@@ -222,7 +222,7 @@ Partial Public Class FormTabCharts
                 ' negative share. The first negative value shows the message and ends the method.
                 If Val(DataTools.ResultValues(i1)) < 0 Then
                     MsgBox(stwn.stw_getTranslation(1525))
-                    PieChart_Re_Design()
+                    MyShowYearlyChartDials()
                     Exit Sub
                 End If
             Next

@@ -32,7 +32,7 @@ Partial Public Class FormTabCharts
                 DataTools.CurrentCommand = StringTable.GetString(-1928163638)
             End If
         End If
-        MyDataTable = DataTools.ExecuteQuery(DataTools.CurrentCommand)
+        MyDataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         percTotale = 0
 
@@ -203,7 +203,7 @@ Partial Public Class FormTabCharts
         ' other case computes the data instead.
         If DataTools.TableExists(StringTable.GetString(-1927865448)) And DataTools.FrequencySource = 3 Then
             DataTools.CurrentCommand = StringTable.GetString(-1928163815)
-            MyDataTable = DataTools.ExecuteQuery(DataTools.CurrentCommand)
+            MyDataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             For i = 0 To MyDataTable.Rows.Count - 1
                 ' Column 3 holds the value and column 1 the label. Row i goes to slot i + 1.
                 valori(i + 1) = CSng(MyDataTable.Rows(i)(3))

@@ -219,7 +219,7 @@ Partial Public Class FormTabCharts
     ''' <summary>
     ''' Only the first visible chart, checked in this order, gets focus and shows its popup menu.
     ''' </summary>
-    Private Sub MySelectTest(ByVal e As Object, ByVal r As EventArgs)
+    Private Sub MySelectTest(ByVal e As Object, ByVal r As EventArgs) Handles SaveKeyButton.Click
 
         If GetPegoControl().Visible = True Then
             GetPegoControl().Focus()
@@ -329,7 +329,7 @@ Partial Public Class FormTabCharts
         Tota = DvF - 1
     End Sub
 
-    Private Sub OitavaCliccataSHDrop(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.TitleHotSpotEventArgs)
+    Private Sub OitavaCliccataSHDrop(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.TitleHotSpotEventArgs) Handles PegoControl.PeTitleHotSpot
         Dim Jk, nTr As Integer
         Dim id As Short = 0
         Dim Supra As String

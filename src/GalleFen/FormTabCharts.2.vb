@@ -9,7 +9,7 @@ Partial Public Class FormTabCharts
     Inherits System.Windows.Forms.Form
 
 #Region " TYPE B FORMS "
-    Private Sub OnTabSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTabSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PieButton.Click
         If DataTools.LanguageCodes(12) = StringTable.GetString(-1927909850) Then
             PlotChartData()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1927819687) Then
@@ -17,16 +17,16 @@ Partial Public Class FormTabCharts
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1927992223) Then
             PopulateChart4()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1927851875) Or DataTools.LanguageCodes(12) = StringTable.GetString(-1928162236) Then
-            ShowPrintMessage()
+            Chart_ParSim_Torta()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1927984623) Then
-            ExportJpg()
+            Chart_ParFreq_Torta()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1927865431) Then
             InitializeChart()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1928055699) Then
             DataTools.ImportCode = 333
             LoadChartData2()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1928162231) Then
-            CloseChart()
+            est()
         ElseIf Me.GetSplashControl.Visible = True Then
         End If
     End Sub
@@ -71,7 +71,7 @@ Partial Public Class FormTabCharts
                 If Convert.ToString(dtx.Rows(y).Item(x)) = String.Empty Then dtx.Rows(y).Item(x) = 0
             Next
         Next
-        DataTools.RunQuery(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
 
 
         lS = dtx.Rows.Count : nL = dtx.Columns.Count

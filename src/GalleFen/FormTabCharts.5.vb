@@ -55,7 +55,7 @@ Partial Public Class FormTabCharts
             Case StringTable.GetString(-1927862932)
 
                 Me.Text = DataTools.Messages(1056)
-                BuildHistogramChart()
+                ShowComparisonChart()
 
             Case StringTable.GetString(-1927909850)
 
@@ -75,7 +75,7 @@ Partial Public Class FormTabCharts
             Case StringTable.GetString(-1927912075)
 
                 Me.Text = DataTools.Messages(1410) + StringTable.GetString(-1928160283)
-                BuildScatterChart()
+                MyShowYearlyChart()
 
             Case StringTable.GetString(-1928055699)
 
@@ -98,7 +98,7 @@ Partial Public Class FormTabCharts
 
             Case StringTable.GetString(-1927984623)
 
-                BuildResultChart()
+                Chart_ParFreq_Torta()
 
             Case StringTable.GetString(-1927849408)
 
@@ -125,7 +125,7 @@ Partial Public Class FormTabCharts
                     DataTools.ErrorCode = 0
                     Exit Sub
                 End If
-                BuildDefaultChart()
+                MyShowYearlyChartDials()
 
             Case StringTable.GetString(-1928162236)
 

@@ -92,7 +92,7 @@ Partial Public Class FormTabCharts
         ' and stored, so it must remain a Pego.
         Dim mygraph As Object = GetPegoControl()
         DataTools.GraphSetup(mygraph)
-        SetGraphControl(CType(mygraph, Pego))
+        SetPegoControl(CType(mygraph, Pego))
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
 
         '   set attributes for the summary chart
@@ -258,7 +258,7 @@ Partial Public Class FormTabCharts
         diff = StringTable.GetString(-1927807204)
         Dim mygraph As Object = GetPegoControl()
         DataTools.GraphSetup(mygraph)
-        SetGraphControl(CType(mygraph, Pego))
+        SetPegoControl(CType(mygraph, Pego))
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
 
         '   set attributes for the comparison chart

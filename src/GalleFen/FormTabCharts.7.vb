@@ -81,7 +81,7 @@ Partial Public Class FormTabCharts
         ' back and stored.
         Dim popupChart As Object = GetPegoControl()
         DataTools.MyPOPULATE_POPUP(popupChart)
-        SetCoMChart(CType(popupChart, Gigasoft.ProEssentials.Pego))
+        SetPegoControl(CType(popupChart, Gigasoft.ProEssentials.Pego))
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
         GetPegoControl().PeFunction.Reinitialize()
         GetPegoControl().PePlot.Method = GraphPlottingMethod.BarStacked

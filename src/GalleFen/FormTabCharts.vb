@@ -259,11 +259,11 @@ Partial Public Class FormTabCharts
         End If
         ' Accepts both the multiplication sign and the letter x.
         If DataTools.LanguageCodes(12) = "7×24" Or DataTools.LanguageCodes(12) = "7x24" Then
-            ShowCombinedChart()
+            esu()
             Exit Sub
         End If
         If DataTools.LanguageCodes(12) = "26" Then
-            ShowExtraChart()
+            MyShowYearlyChartDials()
             Exit Sub
         End If
         If DataTools.LanguageCodes(12) = "161" Then

@@ -13,6 +13,15 @@ Public Class FormTabDemo
     ''' preview box.
     ''' </summary>
     Dim WasManagedByStruRead As Boolean = False
+    ''' <summary>
+    ''' True once the user has chosen to keep a text in which dates were found.
+    ''' </summary>
+    Dim DatesAccepted As Boolean
+    ''' <summary>
+    ''' Set by the opener before showing the form: True imports one document into a new corpus,
+    ''' False (the default) offers the demo corpora.
+    ''' </summary>
+    Public ImportFromFile As Boolean
 
     ''' <summary>
     ''' Closing releases the form, so a closed instance cannot be shown again.
@@ -431,7 +440,7 @@ Public Class FormTabDemo
 
             If boo = True Then
                 Dim RTA3 As String
-                RTA3 = "The text contains at least one date: " & DetectedDateText & Chr(13) & Chr(13) & UCase("Do you want to keep the text as it is?") & " (Yes/No)"
+                RTA3 = "The text contains at least one date: " & NewDataDet & Chr(13) & Chr(13) & UCase("Do you want to keep the text as it is?") & " (Yes/No)"
                 ' DefaultButton2 makes No the default, so pressing Enter clears the preview.
                 Dim msgresp As Short = MsgBox(RTA3, MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2)
                 If msgresp = MsgBoxResult.Yes Then
@@ -516,19 +525,19 @@ Public Class FormTabDemo
         End If
 
         Dim NomeCorp As String = Microsoft.VisualBasic.Left(txtCorpusName.Text, 1)
-        ChkForCod1(NomeCorp, CodeErr)
+        CheckUnicode(NomeCorp, warnStart)
 
-        If CodeErr = True Then
+        If warnStart = True Then
             MsgBox("- The corpus name must begin with a letter." & Chr(13) & Chr(13) & "REQUIRED INFO:" & Chr(13) & "- Select a file with documents" & Chr(13) & "- Select a destination folder" & Chr(13) & "- Enter a suitable name for the corpus")
             Exit Sub
         End If
 
-        MsgErr = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
+        InvalidChars = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
         Dim ComprovaNomeCorpus As String = txtCorpusName.Text.Trim
-        ChkForCod1(ComprovaNomeCorpus, MsgErr, CodeErr)
+        CheckUnicode(ComprovaNomeCorpus, InvalidChars, warnStart)
 
-        If CodeErr = True Then
-            Dim SolaLettura As String = UCase(MsgErr)
+        If warnStart = True Then
+            Dim SolaLettura As String = UCase(InvalidChars)
             MsgBox("Corpus " & SolaLettura)
             Exit Sub
         End If
@@ -547,23 +556,23 @@ Public Class FormTabDemo
 
         Dim theLang As String = GetLang()
 
-        ' With no language chosen, CorpusLang keeps its previous value. The check below then
+        ' With no language chosen, CorpusLanguage keeps its previous value. The check below then
         ' refuses to continue, because theLang is empty.
         Select Case theLang
             Case "ENG"
-                CorpusLang = 1
+                CorpusLanguage = 1
             Case "ITA"
-                CorpusLang = 2
+                CorpusLanguage = 2
             Case "FRA"
-                CorpusLang = 3
+                CorpusLanguage = 3
             Case "SPA"
-                CorpusLang = 4
+                CorpusLanguage = 4
             Case "POR"
-                CorpusLang = 5
+                CorpusLanguage = 5
             Case "DEU"
-                CorpusLang = 6
+                CorpusLanguage = 6
             Case "?"
-                CorpusLang = 7
+                CorpusLanguage = 7
         End Select
 
         Dim NewCorp As String
@@ -700,21 +709,21 @@ Public Class FormTabDemo
     End Sub
 
     ''' <summary>
-    ''' CodeErr and MsgErr are reset so results from an earlier check cannot leak in. An empty
-    ''' return means the name passed. A failure returns the message in brackets with a leading
-    ''' space, so "x" becomes " [x]", ready to append after the label text.
+    ''' warnStart and InvalidChars are reset so results from an earlier check cannot leak in. An
+    ''' empty return means the name passed. A failure returns the message in brackets with a
+    ''' leading space, so "x" becomes " [x]", ready to append after the label text.
     ''' </summary>
     Private Function VerificaNomeCorpus(ByVal NomeCorpus As String) As String
 
 
-        CodeErr = False
-        MsgErr = String.Empty
+        warnStart = False
+        InvalidChars = String.Empty
 
-        ChkForCod1(NomeCorpus, MsgErr, CodeErr)
+        CheckUnicode(NomeCorpus, InvalidChars, warnStart)
 
-        If CodeErr = True Then
+        If warnStart = True Then
 
-            Return " [" & MsgErr & "]"
+            Return " [" & InvalidChars & "]"
 
         Else
 
@@ -746,14 +755,14 @@ Public Class FormTabDemo
 
     Private Sub txtCorpusName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCorpusName.TextChanged
 
-        CodeErr = False
-        MsgErr = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
+        warnStart = False
+        InvalidChars = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
 
-        ChkForCod1(txtCorpusName.Text, MsgErr, CodeErr)
+        CheckUnicode(txtCorpusName.Text, InvalidChars, warnStart)
 
-        Dim RTA As String = MsgErr
+        Dim RTA As String = InvalidChars
 
-        If CodeErr = True Then
+        If warnStart = True Then
             lblInvalid.Visible = True
             lblInvalid.Text = callResErr("chars", "FormBuilder") & RTA
             txtCorpusName.BackColor = Color.Yellow
@@ -856,12 +865,12 @@ Public Class FormTabDemo
             Exit Sub
         End If
 
-        MsgErr = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
+        InvalidChars = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
         Dim ComprovaNomeCorpus As String = txtCorpusName.Text.Trim
-        ChkForCod1(ComprovaNomeCorpus, MsgErr, CodeErr)
+        CheckUnicode(ComprovaNomeCorpus, InvalidChars, warnStart)
 
-        If CodeErr = True Then
-            Dim SolaLettura As String = UCase(MsgErr)
+        If warnStart = True Then
+            Dim SolaLettura As String = UCase(InvalidChars)
             MsgBox("Corpus " & SolaLettura)
             Exit Sub
         End If

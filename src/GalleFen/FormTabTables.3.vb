@@ -158,7 +158,7 @@ Namespace GalleFen
                     Istruisci.ForeColor = Color.Blue
                     Information1.ForeColor = Color.Blue
                     If DataTools.AnalysisOptions(5) = StringTable.GetString(-1927984626) Then
-                        BindGroups()
+                        LoadDetailGrid()
                     Else
                         BindResults()
                     End If
@@ -347,7 +347,7 @@ Namespace GalleFen
             ' after the grid widths above are set.
             If DataTools.LanguageCodes(12) = StringTable.GetString(-1927851933) And DataTools.AnalysisKind = 1 Then
                 If DataTools.AnalysisOptions(5) = StringTable.GetString(-1927984626) Then
-                    BindGroups()
+                    LoadDetailGrid()
                 Else
                     BindResults()
                 End If

@@ -17,7 +17,7 @@ Partial Public Class FormTabTables
     ''' <param name="e"></param>
     ''' <param name="as"></param>
     ''' <remarks></remarks>
-    Private Sub ExportTablesToFiles(ByVal e As System.Object, ByVal [as] As System.EventArgs)
+    Private Sub ExportTablesToFiles(ByVal e As System.Object, ByVal [as] As System.EventArgs) Handles TastoSalva.Click
 
         '***********************************************************************
         '
@@ -189,7 +189,7 @@ Partial Public Class FormTabTables
             If TabControl1.SelectedIndex = 0 Then
                 ' EXPORT DOCUMENTS
                 Dim dt As New DataTable
-                dt = TryCast(DataGridView1.DataSource, DataTable)
+                dt = TryCast(GridDati1.DataSource, DataTable)
 
                 Dim sSave2 As New SaveFileDialog
                 sSave2.Filter = StringTable.GetString(-1927869090)
@@ -268,18 +268,18 @@ Partial Public Class FormTabTables
             If TabControl1.TabPages(0).Text = UCase(DataTools.Messages(1479)) Or TabControl1.TabPages(1).Text = DataTools.Messages(807) Then
 
                 ' DEVICE
-                DataGridView1.Refresh()
+                GridDati1.Refresh()
 
                 ' COMPLETE TABLE
                 Dim mGrid As DataGridView
-                mGrid = DataGridView1
+                mGrid = GridDati1
 
                 ' The three SelectedIndex tests are separate Ifs, but only one index can match. At
                 ' most one of these exports runs per call.
                 If TabControl1.SelectedIndex = 0 Then
                     ' EXPORT DOCUMENTS
                     Dim dt As New DataTable
-                    dt = TryCast(DataGridView1.DataSource, DataTable)
+                    dt = TryCast(GridDati1.DataSource, DataTable)
                     ' This branch renames six columns, one more than the dictionary export, so the
                     ' bound table must have at least six.
                     dt.Columns(0).ColumnName = StringTable.GetString(-1928048803)
@@ -668,9 +668,9 @@ Partial Public Class FormTabTables
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1927912075) Then
             ' The suggested name embeds AnalysisSettings(5) between the two fixed parts.
             Dim scrivi As String = StringTable.GetString(-1927923032) & DataTools.AnalysisSettings(5) & StringTable.GetString(-1927825835)
-            ' The parentheses pass DataGridView1 as an evaluated value. Even a ByRef parameter in
+            ' The parentheses pass GridDati1 as an evaluated value. Even a ByRef parameter in
             ' ExportGridToFile cannot replace the form's grid reference.
-            DataTools.ExportGridToFile((DataGridView1), scrivi)
+            DataTools.ExportGridToFile((GridDati1), scrivi)
         End If
 
     End Sub

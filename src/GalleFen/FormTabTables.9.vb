@@ -24,11 +24,11 @@ Partial Public Class FormTabTables
         DataTools.OptionValues(16) = Val(Me.Combo1.Text) ' to guarantee the right selection also in transcriptions
 
         '================================================
-        If Me.tabTables.TabPages.Count = 3 Then Me.tabTables.TabPages.Remove(Me.tabTables.TabPages(0))
+        If Me.TabControl1.TabPages.Count = 3 Then Me.TabControl1.TabPages.Remove(Me.TabControl1.TabPages(0))
         ' After a three-page control loses its first page, indices 0 and 1 name the two pages that
         ' remain, so at least two pages must exist here.
-        Me.tabTables.TabPages(0).Text = UCase(DataTools.Messages(1473))
-        Me.tabTables.TabPages(1).Text = UCase(DataTools.Messages(1474))
+        Me.TabControl1.TabPages(0).Text = UCase(DataTools.Messages(1473))
+        Me.TabControl1.TabPages(1).Text = UCase(DataTools.Messages(1474))
         Select Case DataTools.InterfaceLevel
 
             Case Is <> 1                                  ' default 
@@ -51,7 +51,7 @@ Partial Public Class FormTabTables
                             & "AND ((d_ana01.CaF" & LTrim(Str(kAnaCat)) & ")<>0));"
                     dvCat_S2 = DataTools.GetDataTable(DataTools.CurrentCommand)
 
-                    Me.tabTables.SelectedIndex = 1
+                    Me.TabControl1.SelectedIndex = 1
 
                     Me.DataGridView4.DataSource = dvCat_S1
                     Me.DataGridView5.DataSource = dvCat_S2
@@ -95,11 +95,11 @@ Partial Public Class FormTabTables
 
                     ' This branch shows the first page, while the OptionValues(15)=1 branch above
                     ' shows the second.
-                    Me.tabTables.SelectedIndex = 0
+                    Me.TabControl1.SelectedIndex = 0
                     Me.DataGridView2.DataSource = dvTopLevel      ' sub-categories are series
                     Me.DataGridView3.DataSource = dvFiltered      ' filtered are df
 
-                    Me.FilteredSeriesLabel.Visible = False
+                    Me.LabSpiega.Visible = False
 
                     Me.DataGridView2.Columns(2).DefaultCellStyle.Format = "g"
                     Me.DataGridView3.Columns(2).DefaultCellStyle.Format = "g"
@@ -197,7 +197,7 @@ Partial Public Class FormTabTables
                 End If
 
                 '================================================
-                Me.tabTables.SelectedIndex = 1
+                Me.TabControl1.SelectedIndex = 1
 
                 Me.DataGridView4.DataSource = dvFilteredTopLevel      ' filtered are series
                 Me.DataGridView5.DataSource = dvTopLevelFiltered      ' sub-categories are df

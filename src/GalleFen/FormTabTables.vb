@@ -3,10 +3,6 @@ Namespace GalleFen
 Partial Public Class FormTabTables
     Inherits System.Windows.Forms.Form
 
-    'Richiesto da Progettazione Windows Form
-
-    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
-
     Private _rowIndex As Integer
     Private _binIndex As Short
     Private _fileStem As String

@@ -1,7 +1,6 @@
 Imports System.IO
 
 
-Namespace GalleFen
 Partial Friend NotInheritable Class MainForm7
     Inherits Form
 
@@ -314,7 +313,7 @@ goto1:
 
     '<  EVENT OF PIECE OF MENU >
 
-    Private Sub OnReportClick(sender As Object, e As EventArgs)
+    Private Sub OnReportClick(sender As Object, e As EventArgs) Handles SaveButton.Click
 
         If DataTools.ReportMode = 1 Then
 
@@ -329,7 +328,7 @@ goto1:
 
     End Sub
 
-    Private Sub LoadComboItems(sender As Object, e As EventArgs)
+    Private Sub LoadComboItems(sender As Object, e As EventArgs) Handles EditButton.Click
 
         Cursor.Current = Cursors.WaitCursor
 
@@ -394,7 +393,7 @@ goto1:
 
     End Sub
 
-    Private Sub OnCellClickShowChart(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub OnCellClickShowChart(sender As Object, e As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
 
         If ImportButton.Enabled = True Then Exit Sub
 
@@ -432,7 +431,7 @@ goto1:
 
         Next
 
-        Dim chartForm As New FormTabCharts
+        Dim chartForm As New GalleFen.FormTabCharts
         chartForm.ShowDialog()
 
         Dim k As Integer
@@ -447,7 +446,7 @@ goto1:
 
     End Sub
 
-    Private Sub OnMultiSelectChanged(sender As Object, e As EventArgs)
+    Private Sub OnMultiSelectChanged(sender As Object, e As EventArgs) Handles GridModeRadio.CheckedChanged, ListModeRadio.CheckedChanged
 
         If DataTools.IsFormReady = False Then Exit Sub
 
@@ -470,7 +469,7 @@ goto1:
 
     End Sub
 
-    Private Sub OnChartSelectedRows(sender As Object, e As EventArgs)
+    Private Sub OnChartSelectedRows(sender As Object, e As EventArgs) Handles ImportButton.Click
 
         '******************** MACRO-ANALYSIS  ******************
 
@@ -546,7 +545,7 @@ goto1:
         End If
         DataTools.LanguageCodes(12) = StringTable.Lookup(-1928160330)
         DataTools.LanguageCodes(4) = StringTable.Lookup(-1927917366)
-        Dim chartForm As New FormTabCharts
+        Dim chartForm As New GalleFen.FormTabCharts
         chartForm.ShowDialog()
         DataTools.ChartItemCount = 0
         tableName = StringTable.Lookup(-1927977691)
@@ -557,4 +556,3 @@ goto1:
 
 
 End Class
-End Namespace

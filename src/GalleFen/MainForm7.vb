@@ -1,16 +1,7 @@
 Imports Microsoft.VisualBasic.CompilerServices
 
-Namespace GalleFen
 Partial Friend NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
-
-    Private _dialogResult As Integer
-    Private _rowIndex As Integer
-    Private _columnIndex As Integer
-    Private _itemNames() As String
-    Private _currentSlot As Short
-    Private _lastSlot As Short
-    Private _modeCode As Short
 
     '' ============================================================================================================================================
     Private Sub PopulateResultList()
@@ -23,7 +14,7 @@ Partial Friend NotInheritable Class MainForm7
         Dim flag As Short
 
         '' --------------------------------------------------------------------------------------------------------------------------------------------
-        Dim noneChecked As Boolean = (Not pickbox_01.Checked) And (Not pickbox_11.Checked)
+        Dim noneChecked As Boolean = (Not ThesaurusRadio.Checked) And (Not HierarchyRadio.Checked)
         '' --------------------------------------------------------------------------------------------------------------------------------------------
 
         If (noneChecked = True) Then
@@ -39,7 +30,7 @@ Partial Friend NotInheritable Class MainForm7
 
             If (DataTools.ScalarResult < 5) Then
                 Me.ShowMessageForCode(5)
-                comboBox_MODI_Selez.Text = StringTable.bst(-1927850574)
+                CodeComboBox.Text = StringTable.bst(-1927850574)
                 Exit Sub
             End If
 
@@ -52,7 +43,7 @@ Partial Friend NotInheritable Class MainForm7
             If DataTools.fan(StringTable.bst(-1927809994)) Then flag = 1
             If (Not (flag = 1)) Then Exit Sub
 
-            DataTools.CurrentCommand = StringTable.bst(-1928204655) & comboBox_MODI_Selez.Text & StringTable.bst(-1928204693)
+            DataTools.CurrentCommand = StringTable.bst(-1928204655) & CodeComboBox.Text & StringTable.bst(-1928204693)
 
         End If
 
@@ -78,15 +69,15 @@ Partial Friend NotInheritable Class MainForm7
 
         FileList.Refresh()
 
-        comboBox_MODI_Selez.Enabled = True
+        CodeComboBox.Enabled = True
         FileList.Enabled = True
         buttonFREQ_A.Enabled = True
         DataTools.dor = True
 
     End Sub
-    Private Sub OnSearchClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnSearchClick(ByVal e As Object, ByVal [as] As EventArgs) Handles SearchButton.Click
 
-        Button6.Enabled = False
+        InvokeButton.Enabled = False
         GridModeRadio.Enabled = False
         ImportButton.Enabled = False
         SubmitButton.Enabled = False
@@ -97,27 +88,27 @@ Partial Friend NotInheritable Class MainForm7
         LanguageComboBox.Enabled = False
         Button45.Enabled = False
         PreviousButton.Enabled = False
-        Button74.Enabled = False
+        NextButton.Enabled = False
         Button9.Enabled = False
         SelectAllButton.Enabled = False
         EditButton.Enabled = False
 
         '' ----------------------------------------------------------------------------------------------------
 
-        If (combo_TabTyp.Text = UCase(DataTools.Messages(1516))) Then
+        If (CodesLabel.Text = UCase(DataTools.Messages(1516))) Then
 
             Me.LoadPageList()
 
-            If (Not (label_11.Text = String.Empty)) And (Not visualLabel.Visible) Then
+            If (Not (RuleTextBox.Text = String.Empty)) And (Not UniqueWordsLabel.Visible) Then
 
-                label_11.Text = UCase(DataTools.Messages(1520)) & StringTable.bst(-1927843113) & UCase(DataTools.Messages(1427))
+                RuleTextBox.Text = UCase(DataTools.Messages(1520)) & StringTable.bst(-1927843113) & UCase(DataTools.Messages(1427))
                 SearchButton.Enabled = True
 
             End If
 
-        ElseIf (pickbox_11.Checked = True) Then
+        ElseIf (HierarchyRadio.Checked = True) Then
 
-            Me.OnModeChanged(pickbox_11, New System.EventArgs)
+            Me.OnModeChanged(HierarchyRadio, New System.EventArgs)
 
         End If
 
@@ -125,7 +116,7 @@ Partial Friend NotInheritable Class MainForm7
     Private Sub LoadPageList()
 
         DataTools.FormatCode = 1
-        comboBox_MODI_Selez.Items.Clear()
+        CodeComboBox.Items.Clear()
         ReportBuilder.ImportDataFile()
 
         Dim table As DataTable
@@ -135,8 +126,8 @@ Partial Friend NotInheritable Class MainForm7
 
         If (Not (DataTools.FormatCode = 99)) Then
 
-            label_11.Text = UCase(DataTools.Messages(1520)) & StringTable.bst(-1927843113) & UCase(DataTools.Messages(1427))
-            visualLabel.Visible = False
+            RuleTextBox.Text = UCase(DataTools.Messages(1520)) & StringTable.bst(-1927843113) & UCase(DataTools.Messages(1427))
+            UniqueWordsLabel.Visible = False
 
         End If
 
@@ -151,11 +142,11 @@ Partial Friend NotInheritable Class MainForm7
 
             For index = 0 To table.Rows.Count - 1
 
-                comboBox_MODI_Selez.Items.Add(table.Rows(index)(0))
+                CodeComboBox.Items.Add(table.Rows(index)(0))
 
             Next
-            comboBox_MODI_Selez.Text = comboBox_MODI_Selez.Items.Item(0).ToString
-            comboBox_MODI_Selez.Enabled = True
+            CodeComboBox.Text = CodeComboBox.Items.Item(0).ToString
+            CodeComboBox.Enabled = True
 
         Else
 
@@ -169,7 +160,7 @@ Partial Friend NotInheritable Class MainForm7
 
         UploadButton.Enabled = True
         PreviousButton.Enabled = True
-        Button74.Enabled = True
+        NextButton.Enabled = True
 
         SubmitButton.Enabled = True
         ExitButton.Enabled = False
@@ -178,18 +169,18 @@ Partial Friend NotInheritable Class MainForm7
 
         PopulateResultList()
 
-        combo_TabTyp.Enabled = False
+        CodesLabel.Enabled = False
 
         Windows.Forms.Cursor.Current = Cursors.Default      '' Cambio il puntatore in quello classico.
 
-        Button6.Enabled = True
+        InvokeButton.Enabled = True
         GridModeRadio.Enabled = True
         ImportButton.Enabled = False
 
         '' ----------------------------------------------------------------------------------------------------
 
     End Sub
-    Private Sub OnResetClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnResetClick(ByVal e As Object, ByVal [as] As EventArgs) Handles CodeComboBox.SelectedIndexChanged
 
         If (DataTools.ErrorCode = 1578) Then
 
@@ -202,11 +193,11 @@ Partial Friend NotInheritable Class MainForm7
         End If
 
     End Sub
-    Private Sub OnRemoveClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnRemoveClick(ByVal e As Object, ByVal [as] As EventArgs) Handles RemoveButton.Click
 
         Dim flag As Short
 
-        If (radioTypeParola.Checked = True) And (Not (textBoxSelCateg.Text = String.Empty)) Then
+        If (ManualRetrievalRadio.Checked = True) And (Not (NewCodeTextBox.Text = String.Empty)) Then
 
             Me.ShowMessageForCode(2)
 
@@ -214,17 +205,17 @@ Partial Friend NotInheritable Class MainForm7
 
             If (Not (_dialogResult = 6)) Then Exit Sub
 
-            _dialogResult = comboBox_MODI_Selez.Items.Count - 1
+            _dialogResult = CodeComboBox.Items.Count - 1
 
             ClearButton.Enabled = False
 
-            If (_dialogResult >= 0) Then comboBox_MODI_Selez.Items.RemoveAt(_dialogResult)
+            If (_dialogResult >= 0) Then CodeComboBox.Items.RemoveAt(_dialogResult)
 
-            comboBox_MODI_Selez.Text = String.Empty
+            CodeComboBox.Text = String.Empty
             BrowseButton.Enabled = False
-            textBoxSelCateg.Text = String.Empty
+            NewCodeTextBox.Text = String.Empty
             FileList.Items.Clear()
-            combo_TabTyp.Enabled = True
+            CodesLabel.Enabled = True
             DataTools.dps = False
 
         Else
@@ -245,17 +236,17 @@ Partial Friend NotInheritable Class MainForm7
         End If
 
     End Sub
-    Private Sub OnHighlightEnter(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnHighlightEnter(ByVal e As Object, ByVal [as] As EventArgs) Handles NewCodeTextBox.Enter
 
         ClearButton.Enabled = True
         ClearButton.BackColor = Color.Gold
 
     End Sub
-    Private Sub OnSaveClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnSaveClick(ByVal e As Object, ByVal [as] As EventArgs) Handles ClearButton.Click
 
         DataTools.ErrorCode = 8
 
-        ReportBuilder.eid(textBoxSelCateg.Text)
+        ReportBuilder.eid(NewCodeTextBox.Text)
 
         DataTools.ErrorCode = 0
 
@@ -331,8 +322,8 @@ Partial Friend NotInheritable Class MainForm7
 
             '' --------------------------------------------------------------------------
 
-            comboBox_MODI_Selez.Items.Add(StringTable.bst(-1927923032) & suffix)
-            comboBox_MODI_Selez.Text = StringTable.bst(-1927923032) & suffix
+            CodeComboBox.Items.Add(StringTable.bst(-1927923032) & suffix)
+            CodeComboBox.Text = StringTable.bst(-1927923032) & suffix
 
         End If
 
@@ -340,13 +331,13 @@ Partial Friend NotInheritable Class MainForm7
 
         ClearButton.Enabled = False
         BrowseButton.Enabled = True
-        label_11.Text = UCase(DataTools.Messages(1520)) & StringTable.bst(-1927843113) & UCase(DataTools.Messages(1427))
-        visualLabel.Visible = False
+        RuleTextBox.Text = UCase(DataTools.Messages(1520)) & StringTable.bst(-1927843113) & UCase(DataTools.Messages(1427))
+        UniqueWordsLabel.Visible = False
         BrowseButton.BackColor = Color.Gold
         ClearButton.BackColor = Color.White
 
     End Sub
-    Private Sub OnProcessClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnProcessClick(ByVal e As Object, ByVal [as] As EventArgs) Handles BrowseButton.Click
 
         Dim item As ListViewItem
         Dim itemIndex As Integer = 0
@@ -421,16 +412,16 @@ Partial Friend NotInheritable Class MainForm7
                         _itemNames(_lastSlot) = String.Empty
                         _lastSlot = _lastSlot - 1
 
-                        Dim lastItem As Short = comboBox_MODI_Selez.Items.Count - 1  '' Ultimo elemento.
-                        If (lastItem > 0) Then comboBox_MODI_Selez.Items.RemoveAt(lastItem)
+                        Dim lastItem As Short = CodeComboBox.Items.Count - 1  '' Ultimo elemento.
+                        If (lastItem > 0) Then CodeComboBox.Items.RemoveAt(lastItem)
 
-                        comboBox_MODI_Selez.Text = String.Empty
-                        textBoxSelCateg.Text = String.Empty
+                        CodeComboBox.Text = String.Empty
+                        NewCodeTextBox.Text = String.Empty
                         FileList.Items.Clear()
                         FileList.Refresh()
                         ClearButton.Enabled = False
                         BrowseButton.Enabled = False
-                        combo_TabTyp.Enabled = True
+                        CodesLabel.Enabled = True
 
                         Exit Sub
 
@@ -461,7 +452,7 @@ Partial Friend NotInheritable Class MainForm7
             For Each item In FileList.Items
                 If (FileList.Items.Item(itemIndex).Checked = True) Then
                     Dim newRow As DataRow = resultTable.NewRow
-                    newRow(StringTable.bst(-1927881433)) = comboBox_MODI_Selez.Text
+                    newRow(StringTable.bst(-1927881433)) = CodeComboBox.Text
                     newRow(StringTable.bst(-1927917366)) = item.Text
                     newRow(StringTable.bst(-1927832923)) = item.SubItems(1).Text
                     resultTable.Rows.Add(newRow)
@@ -472,7 +463,7 @@ Partial Friend NotInheritable Class MainForm7
 
             DataTools.dul(CObj(resultTable), StringTable.bst(-1927809994))
 
-            textBoxSelCateg.Text = String.Empty
+            NewCodeTextBox.Text = String.Empty
 
             FileList.Items.Clear()
             FileList.Refresh()
@@ -489,15 +480,15 @@ Partial Friend NotInheritable Class MainForm7
             If (DataTools.ScalarResult = DataTools.dot) Then
 
                 Me.ShowMessageForCode(7)
-                combo_TabTyp.Enabled = False
+                CodesLabel.Enabled = False
 
             Else
 
-                label_11.Text = UCase(DataTools.Messages(1514)) & StringTable.bst(-1927827214) & Str(DataTools.ScalarResult + 1)
-                label_11.Refresh()
+                RuleTextBox.Text = UCase(DataTools.Messages(1514)) & StringTable.bst(-1927827214) & Str(DataTools.ScalarResult + 1)
+                RuleTextBox.Refresh()
 
                 Me.ShowMessageForCode(8)
-                combo_TabTyp.Enabled = True
+                CodesLabel.Enabled = True
 
             End If
 
@@ -525,7 +516,7 @@ Partial Friend NotInheritable Class MainForm7
             DataTools.CurrentCommand = StringTable.bst(-1928211681) & rowName & StringTable.bst(-1928212252) & rowName & StringTable.bst(-1927992904) & CStr(nextNumber) & StringTable.bst(-1927847559)
             DataTools.dut(DataTools.CurrentCommand)
 
-            comboBox_MODI_Selez.Text = String.Empty
+            CodeComboBox.Text = String.Empty
 
             If (count + 1 >= 2) Then
 
@@ -535,7 +526,7 @@ Partial Friend NotInheritable Class MainForm7
 
                 UploadButton.Enabled = True
                 PreviousButton.Enabled = True
-                Button74.Enabled = True
+                NextButton.Enabled = True
                 DownloadButton.Enabled = True
                 SubmitButton.Enabled = True
                 ExitButton.Enabled = False
@@ -547,9 +538,9 @@ Partial Friend NotInheritable Class MainForm7
         End If
 
     End Sub
-    Private Sub OnChartClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnChartClick(ByVal e As Object, ByVal [as] As EventArgs) Handles ChartButton.Click
 
-        Dim chartForm As FormTabCharts
+        Dim chartForm As GalleFen.FormTabCharts
 
         Try
 
@@ -604,7 +595,7 @@ Partial Friend NotInheritable Class MainForm7
 
         GridModeRadio.Checked = True
         DataTools.LanguageCodes(12) = StringTable.bst(-1927936281)
-        chartForm = New FormTabCharts
+        chartForm = New GalleFen.FormTabCharts
         chartForm.ShowDialog()
         DataTools.dpi = 0
         DataTools.duu(StringTable.bst(-1927810695))
@@ -613,11 +604,10 @@ Partial Friend NotInheritable Class MainForm7
         DataTools.dor = True
 
     End Sub
-    Private Sub OnExitClick(ByVal e As Object, ByVal [as] As EventArgs)
+    Private Sub OnExitClick(ByVal e As Object, ByVal [as] As EventArgs) Handles CloseButton.Click
 
         Me.Close()
 
     End Sub
 
 End Class
-End Namespace

@@ -4,14 +4,13 @@ Imports Microsoft.VisualBasic.CompilerServices
 
 #End Region ' Imports
 
-Namespace GalleFen
 Partial Class MainForm9
     Inherits Form
 
 #Region "PROCEDURE_EVENTI"
 
     ' DATAGRID  CLIC
-    Private Sub OnGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub OnGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
         If DataTools.AnalysisType = 4 Then
             If Strings.Left(GetResultsGrid().Columns(2).Name, 5) = StringTable.GetText(-1927912351) Then Exit Sub
         End If
@@ -107,7 +106,7 @@ Partial Class MainForm9
                 For _columnIndex = 1 To GetResultsGrid().ColumnCount - 1
                     DataTools.ResultValues(_columnIndex) = CStr(GetResultsGrid().Rows(e.RowIndex).Cells(_columnIndex).Value)
                 Next
-                Dim chartForm As FormTabCharts = New FormTabCharts()
+                Dim chartForm As GalleFen.FormTabCharts = New GalleFen.FormTabCharts()
                 chartForm.ShowDialog()
                 For _rowIndex = 1 To DataTools.ResultCount
                     DataTools.ResultRows(_rowIndex) = String.Empty
@@ -139,7 +138,7 @@ Partial Class MainForm9
                 For _columnIndex = 1 To GetResultsGrid().ColumnCount - 1
                     DataTools.ResultValues(_columnIndex) = CStr(GetResultsGrid().Rows(e.RowIndex).Cells(_columnIndex).Value)
                 Next
-                Dim tableChartForm As FormTabCharts = New FormTabCharts()
+                Dim tableChartForm As GalleFen.FormTabCharts = New GalleFen.FormTabCharts()
                 tableChartForm.ShowDialog()
                 For _rowIndex = 1 To DataTools.ResultCount
                     DataTools.ResultRows(_rowIndex) = String.Empty
@@ -279,7 +278,7 @@ Partial Class MainForm9
                         Else
                             DataTools.Settings(28) = 3
                             DataTools.LanguageCodes(12) = StringTable.GetText(-1927909850)
-                            Dim termChartForm As FormTabCharts = New FormTabCharts()
+                            Dim termChartForm As GalleFen.FormTabCharts = New GalleFen.FormTabCharts()
                             termChartForm.ShowDialog()
                         End If
                     End If
@@ -291,4 +290,3 @@ Partial Class MainForm9
 #End Region '
 
 End Class
-End Namespace

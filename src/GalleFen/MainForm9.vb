@@ -1,11 +1,5 @@
-Namespace GalleFen
 Partial Friend NotInheritable Class MainForm9
     Inherits Form
-
-    ''' <summary>
-    ''' Set only in mode 1; the other modes leave the previous value.
-    ''' </summary>
-    Private SelectedView As Short
 
     Private Sub RunMainAction(ByVal e As Object, ByVal as2 As System.EventArgs)
 
@@ -90,7 +84,7 @@ Partial Friend NotInheritable Class MainForm9
 
     End Sub
 
-    Private Sub OnCancelClick(ByVal e As Object, ByVal as2 As System.EventArgs)
+    Private Sub OnCancelClick(ByVal e As Object, ByVal as2 As System.EventArgs) Handles CancelButton.Click
 
         Me.Close()
 
@@ -98,4 +92,3 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
 End Class
-End Namespace

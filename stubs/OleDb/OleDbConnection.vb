@@ -1,8 +1,8 @@
 ' Stands in for System.Data.OleDb's OleDbConnection and OleDbSchemaGuid with the Microsoft ACE
-' provider (Windows only), for the one use the program makes of them: listing a workbook's sheets
-' (New(connection string), Open, GetOleDbSchemaTable(OleDbSchemaGuid.Tables, restrictions), Close).
-' The workbook (.xls, .xlsx, .xlsb) is read by ExcelDataReader. A type declared in source wins over
-' the framework's type of the same name.
+' provider (Windows only), for the uses the program makes of them: listing a workbook's sheets
+' (New(connection string), Open, GetOleDbSchemaTable(OleDbSchemaGuid.Tables, restrictions), Close)
+' and reading one sheet (OleDbDataAdapter.vb). The workbook (.xls, .xlsx, .xlsb) is read by
+' ExcelDataReader. A type declared in source wins over the framework's type of the same name.
 Imports System.Data.Common
 Imports System.IO
 Imports ExcelDataReader
@@ -17,6 +17,7 @@ Namespace System.Data.OleDb
         Implements IDisposable
 
         Private ReadOnly dataSource As String
+        Private ReadOnly headerRow As Boolean = True
         Private sheetNames As List(Of String)
 
         Public Sub New(ByVal connectionString As String)
@@ -24,7 +25,24 @@ Namespace System.Data.OleDb
             parts.ConnectionString = connectionString
             Dim value As Object = Nothing
             If parts.TryGetValue("Data Source", value) Then dataSource = CStr(value)
+            ' Extended Properties "...;HDR=NO;..." reads the first row as data (the provider's default is YES).
+            If parts.TryGetValue("Extended Properties", value) Then
+                headerRow = Not CStr(value).ToUpperInvariant().Replace(" ", "").Contains("HDR=NO")
+            End If
         End Sub
+
+        ' The workbook file and whether its first row names the columns, for OleDbDataAdapter.
+        Friend ReadOnly Property WorkbookPath As String
+            Get
+                Return dataSource
+            End Get
+        End Property
+
+        Friend ReadOnly Property FirstRowHasNames As Boolean
+            Get
+                Return headerRow
+            End Get
+        End Property
 
         ''' <summary>Reads the names of the workbook's sheets; a missing or unreadable file throws.</summary>
         Public Sub Open()

@@ -23,6 +23,14 @@ Namespace Gigasoft.ProEssentials
         Public ReadOnly Property PeFunction As PeFunction
         Public ReadOnly Property PeSpecial As PeSpecial
 
+        ' The events the forms handle. Nothing here raises them: the stand-in draws no menu or
+        ' hot spot to click.
+        Public Event PeCustomMenu As EventHandler(Of EventArg.CustomMenuEventArgs)
+        Public Event PeDataHotSpot As EventHandler(Of EventArg.DataHotSpotEventArgs)
+        Public Event PePointHotSpot As EventHandler(Of EventArg.PointHotSpotEventArgs)
+        Public Event PeGraphAnnotHotSpot As EventHandler(Of EventArg.GraphAnnotHotSpotEventArgs)
+        Public Event PeTitleHotSpot As EventHandler(Of EventArg.TitleHotSpotEventArgs)
+
         ' The title as it stood at the last PeFunction call: what the chart area shows.
         Private shownTitle As String = ""
 

@@ -84,9 +84,11 @@ Namespace System.Data.SqlClient
 
         ' SQL Server statements that SQLite does not know, in SQLite's words. Only what the
         ' program's plain SQL needs: TRUNCATE TABLE t (SimilarityAnalyzer) empties t, which SQLite
-        ' writes DELETE FROM t.
+        ' writes DELETE FROM t; the server's table catalog INFORMATION_SCHEMA.TABLES (the list of
+        ' tables, DataTools.ListTables) is SQLite's sqlite_master.
         Friend Shared Function ToSqlite(ByVal sql As String) As String
             If sql Is Nothing Then Return String.Empty
+            sql = Regex.Replace(sql, "\bINFORMATION_SCHEMA\.TABLES\b", "(SELECT name AS TABLE_NAME, 'BASE TABLE' AS TABLE_TYPE FROM sqlite_master WHERE type = 'table')", RegexOptions.IgnoreCase)
             Return Regex.Replace(sql, "^\s*TRUNCATE\s+TABLE\b", "DELETE FROM", RegexOptions.IgnoreCase)
         End Function
 
