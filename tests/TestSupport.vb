@@ -1,0 +1,78 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.Threading
+Imports System.Windows.Forms
+
+' What the tests share: one UI thread for the forms, a fresh database file for each test that needs
+' one, and a closer for the message boxes and dialogs that a job opens on its way.
+Friend Module Ui
+
+    Private ReadOnly Work As New BlockingCollection(Of Action)
+    Private ReadOnly UiThread As Thread = StartUiThread()
+
+    Private Function StartUiThread() As Thread
+        Dim t As New Thread(Sub()
+                                For Each item As Action In Work.GetConsumingEnumerable()
+                                    item()
+                                Next
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
+
+    ' Runs body on the UI thread and rethrows what it threw. Mono's Windows Forms keeps every window
+    ' on the thread that made it, so all forms of the run are made on this one thread.
+    Public Sub Run(ByVal body As Action)
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim()
+            Work.Add(Sub()
+                         Try
+                             body()
+                         Catch ex As Exception
+                             failure = ex
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    ' Points the SQL Server stand-in at a new, empty database file and drops the helpers' connection.
+    Public Function FreshDatabase() As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), "apptest-" & Guid.NewGuid().ToString("N") & ".sqlite")
+        Environment.SetEnvironmentVariable("APP_SQLITE_DB", file)
+        DataTools.Connection = Nothing
+        DataTools.UpdateLanguage()
+        Return file
+    End Function
+
+    ' While a job runs on the UI thread, closes every form that opens over the ones open at the
+    ' start (message boxes, dialogs), after answer has seen it, and records their captions.
+    Public Function CloseDialogs(ByVal body As Action, Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 150}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If Not before.Contains(f) AndAlso f.Visible AndAlso f.Modal Then
+                                           seen.Add(f.GetType().Name & ": " & f.Text)
+                                           If answer IsNot Nothing Then answer(f)
+                                           If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            body()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+End Module
