@@ -9,7 +9,7 @@ Partial Friend Module DataTools
     Public FormatCode As Short
     Public IsRegistered As Boolean
     Public ProbeSize As Long
-    Public FileExtensions() As String
+    Public FileExtensions(3) As String
 
     Function CheckDocumentFormat() As Boolean
 

@@ -426,7 +426,6 @@ Partial Module DataTools
     Public CurrentId As Integer
     Public CurrentLanguage As String
     Public CurrentLevel As Integer
-    Public CurrentMode As Integer
     Public CurrentModeText As String
     Public CurrentPage As Integer
     Public CurrentProject As String
@@ -652,7 +651,6 @@ Partial Module DataTools
     Public ModeIndex As Integer
     Public ModelIndex As Integer
     Public ModuleReady As Boolean
-    Public MultiDimensLavoroOpenAlive As Boolean
     Public myAnalysisType As Integer
     Public myLicense As String
     Public NameInvalid As Boolean
@@ -682,7 +680,15 @@ Partial Module DataTools
     Public OutputFormat As Integer
     Public OutputMode As Integer
     Public OutputName As String
-    Public OutputType As Integer
+    ' The export kind ExportForm's buttons set as ClusterSource.
+    Public Property OutputType As Integer
+        Get
+            Return ClusterSource
+        End Get
+        Set(ByVal value As Integer)
+            ClusterSource = value
+        End Set
+    End Property
     Public PairState As Integer
     Public PannelloNuvole As String
     Public ParagraphMode As Integer
@@ -798,7 +804,6 @@ Partial Module DataTools
     Public SegmenterOpen As Boolean
     Public SegmentsActive As Boolean
     Public SegmentStep As Integer
-    Public SelectedAction As Integer
     Public SelectedCode As String
     Public SelectedColumns As Integer
     Public SelectedCriterion As Integer
@@ -835,7 +840,15 @@ Partial Module DataTools
     Public SkipPreprocessing As Boolean
     Public SkipProjectReload As Boolean
     Public SkipTest As Boolean
-    Public SourceMode As Integer
+    ' The source ExportForm sets as dsj before its clustering export.
+    Public Property SourceMode As Integer
+        Get
+            Return dsj
+        End Get
+        Set(ByVal value As Integer)
+            dsj = value
+        End Set
+    End Property
     Public SourcePath As String
     Public SourceType As Integer
     Public SplitMode As Boolean
@@ -942,7 +955,6 @@ Partial Module DataTools
     Public ColumnScores(,) As Double
     Public ComboboxStates(1) As Integer
     Public CommandFlags(1) As Integer
-    Public CorpusCounts(1) As Integer
     Public Counters(16) As Integer
     Public CurrentQuestions(5) As String
     Public DisplayFlags(1) As Integer
@@ -954,7 +966,6 @@ Partial Module DataTools
     Public dqv() As String
     Public drc(1) As String
     Public dtm(,) As Double
-    Public ElabSettings(10) As Integer
     Public EssentialStopWords(20) As Integer
     Public ExcludedNames() As String
     Public Flags(15) As Integer
@@ -978,7 +989,6 @@ Partial Module DataTools
     Public PendingRequests(3) As String
     Public ProductMatrix(,) As Double
     Public ReportTitles(50) As String
-    Public ResultFlags(10) As Integer
     Public ResultRows(1) As String
     Public SelectedOptions(2) As String
     Public SelectedVariables(2) As String

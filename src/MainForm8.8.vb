@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class MainForm8
         Dim myinfo As New FileInfo(DataTools.SelectedFilePath)
         x = myinfo.Length
         Dim temp_old As Single
-        ' Size in thousands of bytes. 12345 bytes gives 12.345, and ResultFlags(1) stores Int of
+        ' Size in thousands of bytes. 12345 bytes gives 12.345, and OptionValues(1) stores Int of
         ' it, 12.
         temp_old = CSng(x / 1000)
 
@@ -182,10 +182,10 @@ Partial Friend NotInheritable Class MainForm8
         End If
 
         For i As Integer = 1 To 10
-            DataTools.ResultFlags(i) = 0
+            DataTools.OptionValues(i) = 0
         Next i
 
-        DataTools.ResultFlags(1) = Int(temp_old)
+        DataTools.OptionValues(1) = Int(temp_old)
 
         ' Zero here means a zero-byte file, since any positive length gives a positive quotient.
         If temp_old = 0 Then
@@ -233,8 +233,8 @@ Partial Friend NotInheritable Class MainForm8
 
         ' A value of 2 is reset to 0 before leaving, so the next run does not see it, and the run
         ' ends with ErrorCode 3.
-        If DataTools.ResultFlags(10) = 2 Then
-            DataTools.ResultFlags(10) = 0
+        If DataTools.OptionValues(10) = 2 Then
+            DataTools.OptionValues(10) = 0
 
             DataTools.ErrorCode = 3
             Cursor.Current = Cursors.Default
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 ' When SuppressNotice is set and no format suffix applies, app stays Nothing,
                 ' which VB concatenation treats as an empty string.
-                If DataTools.ResultFlags(5) = 1 Then
+                If DataTools.OptionValues(5) = 1 Then
                     Select Case DataTools.OutputFormat
                         Case Is = 1
                             app = UCase(DataTools.Messages(662)) & StringTable.GetString(-1928047426)
