@@ -7,9 +7,10 @@ Partial Friend NotInheritable Class ChartForm
     ''' clears the work tables, sets ImportCode to 2222 and closes the form. Each Exit Sub below
     ''' skips the final cursor reset, the 2222 and Me.Close, so the form stays open and ImportCode
     ''' keeps whatever value it had at that point.
+    ''' OnFormLoad calls it after the session set-up (RefreshScreen), which fills Paths.
     ''' </summary>
     Private Sub OnFormLoad2(ByVal sender As Object, _
-                            ByVal e As System.EventArgs) Handles MyBase.Load
+                            ByVal e As System.EventArgs)
         '
         '  Wizard001 :  WORKSPACE 1, documents
         '

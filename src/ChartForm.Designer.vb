@@ -388,7 +388,6 @@ Partial Friend NotInheritable Class ChartForm
         Me.GroupBox03.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.GroupBox03.Controls.Add(Me.DynamicFlow)
         Me.GroupBox03.Name = "GroupBox03"
-        Me.GroupBox03.Visible = False
         '
         'SideFlow: everything else, one under the other in the left column
         '

@@ -44,6 +44,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' The session set-up is the one of RefreshScreen (ChartForm.3.vb); this part repeated it.
         RefreshScreen()
+        OnFormLoad2(sender, e)
     End Sub
 
 End Class
