@@ -181,7 +181,8 @@ Public NotInheritable Class VariableManagerForm
 
         For Item As Integer = 0 To lbVarsManager.Items.Count - 1
 
-            varStringName = lbVarsManager.GetItemText(lbVarsManager.SelectedItem).ToString
+            ' No selection reads as an empty name, as .NET's GetItemText(Nothing) gives (Mono's throws).
+            varStringName = If(lbVarsManager.SelectedItem Is Nothing, String.Empty, lbVarsManager.GetItemText(lbVarsManager.SelectedItem))
 
             ' A name that fails checkAsciiString closes the dialog, and nothing is saved.
             If Not m_FormBuilder.checkAsciiString(varStringName) Then
@@ -231,7 +232,7 @@ Public NotInheritable Class VariableManagerForm
 
         For Item As Integer = 0 To lbModesManager.Items.Count - 1
 
-            modeStringName = lbModesManager.GetItemText(lbModesManager.SelectedItem).ToString
+            modeStringName = If(lbModesManager.SelectedItem Is Nothing, String.Empty, lbModesManager.GetItemText(lbModesManager.SelectedItem))
 
             If Not m_FormBuilder.checkAsciiString(modeStringName) Then
                 MessageBox.Show("The category name: " & modeStringName & " is not an ascii string. Close the form, please.")
@@ -352,7 +353,7 @@ Public NotInheritable Class VariableManagerForm
 
         For Item As Integer = varStartCount To varEndCount
 
-            varStringName = lbVarsManager.GetItemText(lbVarsManager.SelectedItem).ToString
+            varStringName = If(lbVarsManager.SelectedItem Is Nothing, String.Empty, lbVarsManager.GetItemText(lbVarsManager.SelectedItem))
 
             If Not m_FormBuilder.checkAsciiString(varStringName) Then
                 MessageBox.Show("The variable name: " & varStringName & " is not an ascii string. Close the form, please.")
@@ -896,7 +897,7 @@ Public NotInheritable Class VariableManagerForm
 
         For Item As Integer = varStartCount To varEndCount
 
-            varStringName = lbVarsManager.GetItemText(lbVarsManager.SelectedItem).ToString
+            varStringName = If(lbVarsManager.SelectedItem Is Nothing, String.Empty, lbVarsManager.GetItemText(lbVarsManager.SelectedItem))
 
             If Not m_FormBuilder.checkAsciiString(varStringName) Then
 
