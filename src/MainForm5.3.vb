@@ -78,6 +78,7 @@ Partial Friend NotInheritable Class MainForm5
                 ' so far, and the line-count range below still decides.
                 MessageBox.Show(ex.ToString)
             End Try
+            check.Close()
 
             ' fuori dal ciclo
             If valid = 0 Then
