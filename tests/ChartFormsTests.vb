@@ -6,6 +6,7 @@ Imports Gigasoft.ProEssentials.Enums
 ' The jobs of the analysis window (AnalysisForm), the cluster workbench (ChartForm), the factor map
 ' viewer (ChartForm2) and the shared chart set-up (ChartConfigurator), through the forms' handlers.
 Public Class ChartFormsTests
+    Inherits UiTest
 
     ' Mono hands an exception thrown in a Load handler to Application.ThreadException; this collects
     ' them while body runs.

@@ -8,6 +8,7 @@ Imports Xl = DocumentFormat.OpenXml.Spreadsheet
 ' The corpus builder (GalleFen.FormBuilder) on a small spreadsheet and a text file, the variable
 ' manager it opens, the small dialogs with the codes they leave in DataTools, and the Sammon map.
 Public Class CorpusBuilderTests
+    Inherits UiTest
 
     ' 25 documents: Id, Region, Year and the text (the longest column, so the text column).
     Private Shared Function MakeWorkbook() As String

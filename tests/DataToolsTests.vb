@@ -1,5 +1,6 @@
 ' The database helpers of DataTools, as the forms call them, on the SQLite stand-in.
 Public Class DataToolsTests
+    Inherits UiTest
 
     <Fact>
     Public Sub SavedTableReadsBackThroughTheQueryHelpers()

@@ -5,6 +5,7 @@ Imports System.Windows.Forms
 ' The shared wait/choice window (ProgressForm), the format dialog fdd and the other dialogs, each
 ' opened the way its callers open it and answered by a click while it is shown.
 Public Class DialogsTests
+    Inherits UiTest
 
     ' Raises a control's event as the user would (a click on a label, a key on a form).
     Private Shared Sub Raise(ByVal target As Control, ByVal onEvent As String, ByVal args As EventArgs)

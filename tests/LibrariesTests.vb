@@ -9,6 +9,7 @@ Imports X = DocumentFormat.OpenXml.Spreadsheet
 ' The jobs that use the outside libraries (stemmers, PDF and Word text, workbook sheets, Louvain
 ' communities, hierarchical clustering), each through the program's own caller.
 Public Class LibrariesTests
+    Inherits UiTest
 
     Private Shared Function Invoke(ByVal target As Object, ByVal type As Type, ByVal name As String, ParamArray args As Object()) As Object
         Dim method As MethodInfo = type.GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static Or BindingFlags.Instance).

@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 ' options), MainForm4 (item selection), MainForm5 (lemma editor) and MainForm6 (co-occurrence
 ' matrix), driven through their own handlers, and the main window's dispatchers that open them.
 Public Class MainFormsTests
+    Inherits UiTest
     Implements IDisposable
 
     ' The program's own SqlException (the SQL Server stand-in), as the helpers pass it on.
@@ -698,12 +699,19 @@ Public Class MainFormsTests
         Ui.Run(Sub()
                    Ui.FreshDatabase()
                    DataTools.HasData = False
-                   Using f As New MainForm()
-                       Assert.Null(Open(f))
-                       Dim stopped = Assert.Throws(Of FileNotFoundException)(Sub() f.OkButton.PerformClick())
-                       Assert.EndsWith("S1927861738", stopped.FileName)
-                       Assert.False(DataTools.recrnd)
-                   End Using
+                   ' A work folder without the centres file, whatever an earlier job left in its own.
+                   Dim workFolder As String = DataTools.dpp
+                   DataTools.dpp = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName & Path.DirectorySeparatorChar
+                   Try
+                       Using f As New MainForm()
+                           Assert.Null(Open(f))
+                           Dim stopped = Assert.Throws(Of FileNotFoundException)(Sub() f.OkButton.PerformClick())
+                           Assert.EndsWith("S1927861738", stopped.FileName)
+                           Assert.False(DataTools.recrnd)
+                       End Using
+                   Finally
+                       DataTools.dpp = workFolder
+                   End Try
                End Sub)
     End Sub
 

@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 ' The jobs of the modules (DatabaseSetup, SomTrainer, ReportExporter, ListViewHelper) as the forms
 ' call them, and the rules of the DataTools helper families those jobs rest on.
 Public Class ModulesTests
+    Inherits UiTest
 
     ' A new work folder (DataTools.dpp, ending with a separator) and a new database.
     Private Shared Function FreshWorkFolder() As String

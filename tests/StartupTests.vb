@@ -7,6 +7,7 @@ Imports System.Windows.Forms
 ' MainForm8 is never shown here: its Load stops at the hidden registry key, so its handlers are
 ' driven through the events their Handles clauses join.
 Public Class StartupTests
+    Inherits UiTest
 
     ' Raises a control's Click as a mouse click does (the form is not shown, so PerformClick would
     ' do nothing).

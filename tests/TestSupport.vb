@@ -41,6 +41,18 @@ Friend Module Ui
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
+    ' Disposes the forms an earlier test left open, so that each test starts with none (the shared
+    ' windows of My.Forms are then made anew).
+    Public Sub ResetForms()
+        If Thread.CurrentThread IsNot UiThread Then
+            Run(AddressOf ResetForms)
+            Return
+        End If
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.IsDisposed Then f.Dispose()
+        Next
+    End Sub
+
     ' Points the SQL Server stand-in at a new, empty database file and drops the helpers' connection.
     Public Function FreshDatabase() As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "apptest-" & Guid.NewGuid().ToString("N") & ".sqlite")
@@ -76,3 +88,13 @@ Friend Module Ui
     End Function
 
 End Module
+
+' The base of the test classes: xunit makes one instance a test, so every test starts with no form
+' left open by the one before.
+Public MustInherit Class UiTest
+
+    Protected Sub New()
+        Ui.ResetForms()
+    End Sub
+
+End Class
