@@ -7,9 +7,7 @@
 '   path to a SQLite file). When it is not set, the file is
 '   <local application data folder>/App/App.sqlite (on Linux ~/.local/share/App/App.sqlite).
 '   Every connection string maps to that one file, so the import, the opened project and the
-'   analyses all see the same tables. Only a connection string with a readable database part
-'   ("Database=name" or "Initial Catalog=name") gets a file of its own, name.sqlite, in the same
-'   folder. The folder is created when a connection opens.
+'   analyses all see the same tables. The folder is created when a connection opens.
 Imports System.IO
 Imports Mono.Data.Sqlite
 
@@ -81,21 +79,7 @@ Namespace System.Data.SqlClient
             If String.IsNullOrEmpty(file) Then
                 file = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "App", "App.sqlite")
             End If
-            file = Path.GetFullPath(file)
-            For Each part As String In If(connectionString, String.Empty).Split(";"c)
-                Dim pair() As String = part.Split(New Char() {"="c}, 2)
-                If pair.Length = 2 Then
-                    Dim key As String = pair(0).Trim().ToLowerInvariant()
-                    Dim name As String = pair(1).Trim()
-                    If (key = "database" OrElse key = "initial catalog") AndAlso name <> String.Empty Then
-                        For Each c As Char In Path.GetInvalidFileNameChars()
-                            name = name.Replace(c, "_"c)
-                        Next
-                        Return Path.Combine(Path.GetDirectoryName(file), name & ".sqlite")
-                    End If
-                End If
-            Next
-            Return file
+            Return Path.GetFullPath(file)
         End Function
 
     End Class
