@@ -405,7 +405,6 @@ Partial Module DataTools
     Public ControlsReady As Boolean
     Public CooccurrenceMode As Boolean
     Public CorpsDimension As Integer
-    Public CorpusFileName As String
     Public CorpusLanguage As Integer
     Public CorpusLevel As Integer
     Public CorpusMaxLemmas As Integer
@@ -593,7 +592,6 @@ Partial Module DataTools
     Public IsFormReady As Boolean
     Public IsFromConceptMap As Boolean
     Public IsIdle As Boolean
-    Public IsInitialized As Boolean
     Public IsInteractive As Boolean
     Public IsManualSelection As Boolean
     Public IsNewServer As Boolean
@@ -838,7 +836,6 @@ Partial Module DataTools
     Public SkipDialog As Boolean
     Public SkipNextChange As Integer
     Public SkipPreprocessing As Boolean
-    Public SkipProjectReload As Boolean
     Public SkipTest As Boolean
     ' The source ExportForm sets as dsj before its clustering export.
     Public Property SourceMode As Integer
