@@ -58,16 +58,8 @@ Module Analysis
                     Next
                 End If
             Next
-            ' Group b joins group a.
-            For k As Integer = 1 To n
-                If active(k) AndAlso k <> a AndAlso k <> b Then
-                    Dim merged As Double = (d(a, k) * size(a) + d(b, k) * size(b)) / (size(a) + size(b))
-                    d(a, k) = merged
-                    d(k, a) = merged
-                End If
-            Next
-            size(a) += size(b)
-            active(b) = False
+            ' Group b joins group a, by average linkage.
+            ReportExporter.JoinClusters(a, b, n, 3, d, size, active)
             For i As Integer = 1 To n
                 If owner(i) = b Then owner(i) = a
             Next

@@ -257,24 +257,7 @@ Partial Module ReportExporter
             row(3) = stepIndex
             pairTable.Rows.Add(row)
 
-            ' Cluster b joins cluster a.
-            For k As Integer = 1 To n
-                If active(k) AndAlso k <> a AndAlso k <> b Then
-                    Dim merged As Double
-                    Select Case method
-                        Case 1
-                            merged = Math.Min(workMatrix(a, k), workMatrix(b, k))
-                        Case 2
-                            merged = Math.Max(workMatrix(a, k), workMatrix(b, k))
-                        Case Else
-                            merged = (workMatrix(a, k) * sizes(a) + workMatrix(b, k) * sizes(b)) / (sizes(a) + sizes(b))
-                    End Select
-                    workMatrix(a, k) = merged
-                    workMatrix(k, a) = merged
-                End If
-            Next
-            sizes(a) += sizes(b)
-            active(b) = False
+            JoinClusters(a, b, n, method, workMatrix, sizes, active)
             For i As Integer = 1 To n
                 If active(i) AndAlso (i = a OrElse nearest(i) = a OrElse nearest(i) = b) Then
                     nearest(i) = FindNearest(i, n, active, workMatrix)
@@ -287,6 +270,32 @@ Partial Module ReportExporter
         Dim tableName As String = StringTable.GetString(-1927865075)
         DataTools.DropTable(tableName)
         DataTools.SaveTable(pairTable, tableName)
+    End Sub
+
+    ''' <summary>
+    ''' Cluster b joins cluster a: the distances of a to the other active clusters become the
+    ''' linkage of the two (method 1 nearest, 2 farthest, any other value the size-weighted mean),
+    ''' a takes b's size and b leaves. Analysis.ClusterDistances merges its groups the same way.
+    ''' </summary>
+    Friend Sub JoinClusters(ByVal a As Integer, ByVal b As Integer, ByVal n As Integer, ByVal method As Integer,
+                            ByVal workMatrix(,) As Double, ByVal sizes() As Integer, ByVal active() As Boolean)
+        For k As Integer = 1 To n
+            If active(k) AndAlso k <> a AndAlso k <> b Then
+                Dim merged As Double
+                Select Case method
+                    Case 1
+                        merged = Math.Min(workMatrix(a, k), workMatrix(b, k))
+                    Case 2
+                        merged = Math.Max(workMatrix(a, k), workMatrix(b, k))
+                    Case Else
+                        merged = (workMatrix(a, k) * sizes(a) + workMatrix(b, k) * sizes(b)) / (sizes(a) + sizes(b))
+                End Select
+                workMatrix(a, k) = merged
+                workMatrix(k, a) = merged
+            End If
+        Next
+        sizes(a) += sizes(b)
+        active(b) = False
     End Sub
 
     Private Function FindNearest(ByVal item As Integer, ByVal n As Integer, ByVal active() As Boolean, ByVal workMatrix(,) As Double) As Integer
