@@ -497,7 +497,15 @@ Partial Module DataTools
 
         Return dt
     End Function
+    ' Two things stood under the name ExportTableToFile. Its callers (about a hundred) store a
+    ' DataTable as the database table title and then query it, so under that name the table is
+    ' stored (SaveTable). The page writer below, columns 0 and 1 as an HTML page through a save
+    ' dialog, is ExportTableToPage.
     Public Sub ExportTableToFile(ByRef table As DataTable, ByRef title As String)
+        SaveTable(table, title)
+    End Sub
+
+    Public Sub ExportTableToPage(ByRef table As DataTable, ByRef title As String)
         Dim i As Integer
 
         Dim initfile As String = Trim(title) & StringTable.GetString(-1928329253)

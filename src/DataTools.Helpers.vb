@@ -388,9 +388,10 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>duo(LicenseKey), called at the start and at the end of
-    ''' DatabaseSetup.ImportAndExportText (its abort paths call dur instead). Nothing its callers
-    ''' do shows what it did, so it does nothing.</summary>
+    ''' DatabaseSetup.ImportAndExportText, whose abort paths call dur, the run log's failure line
+    ''' (FailLog): duo is the run log's normal line, UpdateLog.</summary>
     Public Sub duo(ByRef projectName As String)
+        UpdateLog(projectName)
     End Sub
 
     ''' <summary>dul(table) at the end of a report (ReportBuilder.11, with dpi set to 812 for the

@@ -521,8 +521,12 @@ Partial Module DataTools
     Public Function Get_Base(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
-    Public Function Get_Translated_Segment_Of_Corpus(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
+    ' MainForm7's corpus export passes a description, not SQL. The corpus (myAnalysisType 1) gives
+    ' back its segments, the units table ImportAndExportText stores (Messages(1917): id_doc,
+    ' name_doc, text); the database gives back its records, the documents table stored beside it
+    ' (Messages(2167)).
+    Public Function Get_Translated_Segment_Of_Corpus(ByRef description As String) As DataTable
+        Return GetDataTable("SELECT * FROM " & QuotedName(If(myAnalysisType = 1, Messages(1917), Messages(2167))))
     End Function
     Public Function LoadDataTable(ByRef sql As String) As DataTable
         Return GetDataTable(sql)

@@ -212,8 +212,15 @@ Partial Module DataTools
         Return fan(tableName)
     End Function
 
-    Public Function FindRecords(ByVal tableName As String) As Boolean
-        Return fan(tableName)
+    ''' <summary>
+    ''' Files holds rows that match the condition given (MainForm: "NomeCommand = 3"); with no
+    ''' Files table there are none.
+    ''' </summary>
+    Public Function FindRecords(ByVal condition As String) As Boolean
+        If Not fan("Files") Then Return False
+        Dim count As Object = 0
+        dup("SELECT COUNT(*) FROM Files WHERE " & condition, count)
+        Return CLng(count) > 0
     End Function
 
     Public Function HasLabelTable(ByVal tableName As String) As Boolean

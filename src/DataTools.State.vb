@@ -507,7 +507,7 @@ Partial Module DataTools
     Public drk As Integer
     Public drl As Integer
     Public drm As Integer
-    Public dro As Integer
+    Public dro As Double
     Public drp As Boolean
     Public dsg As String
     Public dsj As Integer

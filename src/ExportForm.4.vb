@@ -398,7 +398,7 @@ Partial Friend Class ExportForm
         ' The wait cursor is set only after the table has been read, so it covers the file export
         ' alone.
         Cursor.Current = Cursors.WaitCursor
-        DataTools.ExportTableToFile(table, reportName)
+        DataTools.ExportTableToPage(table, reportName)
     End Sub
 
 

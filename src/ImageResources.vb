@@ -228,7 +228,7 @@ Friend NotInheritable Class ImageResources
     Private Const ScriptEnd As String = "</script></body></html>"
 
     ''' <summary>
-    ''' Put before the table rows of DataTools.ExportTableToFile.
+    ''' Put before the table rows of DataTools.ExportTableToPage.
     ''' </summary>
     Friend Shared ReadOnly Property ChartHeader As String
         Get

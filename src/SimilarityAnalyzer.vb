@@ -370,8 +370,8 @@ Module SimilarityAnalyzer
             ExportBuffer &= StringTable.bst(-1927842090)
         Next
         ExportBuffer &= vbCrLf
-        Asse1 = New Double(Num_Voci) {}
-        Asse2 = New Double(Num_Voci) {}
+        Asse1 = New Double(Num_Voci - 1) {}
+        Asse2 = New Double(Num_Voci - 1) {}
         For i = 0 To Num_Voci - 1
             Asse1(i) = Coord(i + 1, 1)
             Asse2(i) = Coord(i + 1, 2)

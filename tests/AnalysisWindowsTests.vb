@@ -164,12 +164,18 @@ Public Class AnalysisWindowsTests
     End Sub
 
     <Fact>
-    Public Sub ExportCorpusStopsAtTheSegmentQuery()
+    Public Sub ExportCorpusReadsTheSegmentsTheImportStored()
         Ui.FreshDatabase()
         Ui.Run(Sub()
+                   Dim units As New DataTable
+                   units.Columns.Add("text")
+                   units.Rows.Add("The cat sat.")
+                   DataTools.SaveTable(units, DataTools.Messages(1917))
                    Using f As New MainForm7()
                        DataTools.myAnalysisType = 1
-                       StopsAtSql(Sub() Click(f.ExportButton))
+                       ' The units table is read (there is no documents table) and the export's
+                       ' save dialog opens.
+                       Assert.Single(Ui.CloseDialogs(Sub() Click(f.ExportButton)))
                        Assert.Equal("GALLEFEN Corpus *.IRaMuTeQ", DataTools.CurrentCommand)
                    End Using
                End Sub)

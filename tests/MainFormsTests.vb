@@ -598,12 +598,12 @@ Public Class MainFormsTests
         Ui.Run(Sub()
                    Ui.FreshDatabase()
                    DataTools.HasData = False : DataTools.SectionMode = 0 : DataTools.TotalUnits = 3 : DataTools.DocumentCount = 2
-                   DataTools.SaveTable(Table("X"), "NomeCommand = 3")
-                   Dim files As DataTable = Table("NomeDoc", "DocNum")
+                   ' The theme list comes from Files when it holds rows with NomeCommand = 3.
+                   Dim files As DataTable = Table("NomeDoc", "DocNum", "NomeCommand")
                    files.Columns("DocNum").DataType = GetType(Integer)
-                   files.Rows.Add("Beta", 3)
-                   files.Rows.Add("Alpha", 1)
-                   files.Rows.Add("S1927843111", 2)
+                   files.Rows.Add("Beta", 3, "3")
+                   files.Rows.Add("Alpha", 1, "1")
+                   files.Rows.Add("S1927843111", 2, "1")
                    DataTools.SaveTable(files, "Files")
                    Using f As New MainForm()
                        Assert.Null(Open(f))

@@ -91,11 +91,15 @@ Public Class ModulesTests
         Dim thrown As Exception = RunJob(Sub() DatabaseSetup.ImportAndExportText(), shown)
 
         ' A level-1 unit over 400 characters with no break between 200 and 400: a message, code
-        ' 991 for RunUpdateSequence, and the failure written to the run's log.
+        ' 991 for RunUpdateSequence, and the run's log gets its normal line at the start, then
+        ' the failure.
         Assert.Null(thrown)
         Assert.Equal(1, shown)
         Assert.Equal(991, DataTools.ErrorCode)
-        Assert.EndsWith(vbTab & "991", File.ReadAllLines(folder & "corpus.log").Last())
+        Dim log As String() = File.ReadAllLines(folder & "corpus.log")
+        Assert.Equal(2, log.Length)
+        Assert.EndsWith(vbTab & "corpus" & vbTab, log(0))
+        Assert.EndsWith(vbTab & "991", log(1))
     End Sub
 
     <Fact>
@@ -130,8 +134,8 @@ Public Class ModulesTests
         Dim mapFile As String = folder & StringTable.bst(-1927331338)
         Process.Start("ln", "-s """ & folder & "map.txt"" """ & mapFile & """").WaitForExit()
 
-        ' Its table then goes to a hidden statement and to the export (hidden file filter); the
-        ' job's On Error Resume Next passes over both.
+        ' Its table then goes to a hidden statement, which the job's On Error Resume Next passes
+        ' over, and is stored under its name.
         Dim shown As Integer
         Dim thrown As Exception = RunJob(Sub() SomTrainer.TrainSelfOrganizingMap(DataTools.pClusterCount), shown)
 
@@ -144,6 +148,8 @@ Public Class ModulesTests
         Assert.Equal(20, cells.Length)
         Assert.All(cells, Sub(c) Assert.Matches("^[1-3][1-3]$", c))
         Assert.Empty(cells.Take(10).Intersect(cells.Skip(10)))
+        Dim stored As DataTable = DataTools.GetDataTable("SELECT * FROM [" & StringTable.bst(-1927861486) & "]")
+        Assert.Equal(cells, stored.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(1))).ToArray())
     End Sub
 
     <Fact>
@@ -162,6 +168,34 @@ Public Class ModulesTests
         Assert.Equal(1.0, similarity(1, 3), 9)
         Assert.Equal(24.0 / 25.0, similarity(2, 3), 9)
         Assert.Equal(0.0, similarity(2, 1))
+    End Sub
+
+    <Fact>
+    Public Sub ScalingKeepsItsFinalStressWithItsDecimals()
+        Dim distances(3, 3) As Single
+        distances(1, 2) = 1 : distances(2, 1) = 1 : distances(1, 3) = 2 : distances(3, 1) = 2
+        distances(2, 3) = 2 : distances(3, 2) = 2
+        Dim coordinates(3, 2) As Single
+
+        SimilarityAnalyzer.OptimizeWeights(3, 2, distances, coordinates, StringTable.bst(-1927912075))
+
+        Assert.InRange(DataTools.dro, 0.0001, 0.9999)
+    End Sub
+
+    <Fact>
+    Public Sub DistanceTableCentresTheAxesOnTheMedianOfTheItems()
+        Ui.FreshDatabase()
+        Dim coordinates(4, 2) As Single
+        For i As Integer = 1 To 4
+            coordinates(i, 1) = If(i = 4, 10, i) : coordinates(i, 2) = i
+        Next
+
+        ' The table of the centred coordinates is made by a hidden statement, where the job stops.
+        Dim thrown As Exception = Record.Exception(Sub() SimilarityAnalyzer.AppendDistanceTable(4, 2, coordinates, {"", "a", "b", "c", "d"}))
+        Assert.Equal("SqlException", thrown.GetType().Name)
+
+        Assert.Equal({-1.5F, -0.5F, 0.5F, 7.5F}, {coordinates(1, 1), coordinates(2, 1), coordinates(3, 1), coordinates(4, 1)})
+        Assert.Equal(-1.5F, coordinates(1, 2))
     End Sub
 
     <Fact>
