@@ -23,7 +23,7 @@ Partial Module DataTools
     Public IsTrialMode As Boolean
 
 
-    Public ConfigValues() As String
+    Public ConfigValues(3) As String
 
     Public IsDemoMode As Boolean
 
@@ -415,8 +415,6 @@ Partial Module DataTools
             If HasSecondaryConfig Then
                 ImportCode = 0
                 secondaryReader = New ConfigReader(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & StringTable.bst(-1927896734))
-                ' ConfigValues must already hold at least four elements, otherwise the exception
-                ' is caught and shown.
                 ConfigValues(0) = secondaryReader.eji(StringTable.bst(-1927934913), StringTable.bst(-1927896601), String.Empty)
                 ConfigValues(1) = secondaryReader.eji(StringTable.bst(-1927896599), StringTable.bst(-1927896590), String.Empty)
                 ConfigValues(2) = secondaryReader.eji(StringTable.bst(-1927896700), StringTable.bst(-1927896691), String.Empty)

@@ -4,11 +4,12 @@ Partial Module DatabaseSetup
 
     ''' <summary>
     ''' Checks the input file before the import runs: returns the success code the caller compares
-    ''' with when the file at filePath exists and is not empty, otherwise an empty string. fileName
-    ''' and folderPath are the caller's name and folder of the same file.
+    ''' with when the file at filePath exists, is not empty and passes the trial limit of the main
+    ''' file (DataTools.EnsureFileWithinTrialLimit, which shows its own message), otherwise an empty
+    ''' string. fileName and folderPath are the caller's name and folder of the same file.
     ''' </summary>
     Public Function CheckInputFile(ByVal filePath As String, ByVal fileName As String, ByVal folderPath As String) As String
-        If File.Exists(filePath) AndAlso New FileInfo(filePath).Length > 0 Then
+        If File.Exists(filePath) AndAlso New FileInfo(filePath).Length > 0 AndAlso DataTools.EnsureFileWithinTrialLimit(filePath) Then
             Return StringTable.GetString(-1928039839)
         End If
         Return String.Empty

@@ -306,7 +306,7 @@ Public Class MainFormsTests
     End Sub
 
     <Fact>
-    Public Sub MainWindowImportOpensMainForm3AndStopsOnItsCancel()
+    Public Sub MainWindowImportRefusesALargeFileInTheRestrictedModeAndOpensMainForm3WhenLicensed()
         Ui.Run(Sub()
                    Ui.FreshDatabase()
                    Dim folder As String = Path.Combine(Path.GetTempPath(), "mf3-" & Guid.NewGuid().ToString("N"))
@@ -316,6 +316,13 @@ Public Class MainFormsTests
                    DataTools.SelectedFilePath = file
                    DataTools.ImportCode = 0 : DataTools.ErrorCode = 0 : DataTools.OptionValues(10) = 0
                    Using main As New MainForm8()
+                       ' Restricted mode: the trial limit (1000 bytes) refuses the file with its own
+                       ' message, before MainForm3 opens.
+                       DataTools.HasFatalError = True
+                       Dim said As New List(Of String)
+                       Ui.CloseDialogs(Sub() GetType(MainForm8).GetMethod("OpenProjectFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing), Sub(d) said.Add(MessageOf(d)))
+                       Assert.StartsWith(StringTable.bst(-1928329632), said.Single())
+                       DataTools.HasFatalError = False
                        Dim seen = Ui.CloseDialogs(Sub() GetType(MainForm8).GetMethod("OpenProjectFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing),
                                                   Sub(d As Form)
                                                       Dim options As MainForm3 = TryCast(d, MainForm3)

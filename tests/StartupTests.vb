@@ -199,6 +199,25 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub LicenceFileThatDoesNotCheckOutIsReadRefusedAndRemoved()
+        ResetState()
+        DataTools.HasFatalError = True
+        Dim file As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & StringTable.bst(-1927896653)
+        IO.File.WriteAllText(file, "[" & StringTable.bst(-1927934913) & "]" & vbLf & StringTable.bst(-1927896601) & "=not-a-key" & vbLf)
+        ' The refusal ends with Application.Exit; DoEvents takes the quit message it leaves, which
+        ' would otherwise end the next test's message box at once.
+        Ui.Run(Sub()
+                   Ui.CloseDialogs(Sub() DataTools.LoadConfiguration(String.Empty))
+                   Application.DoEvents()
+               End Sub)
+        Dim removed As Boolean = Not IO.File.Exists(file)
+        IO.File.Delete(file)
+        Assert.Equal("not-a-key", DataTools.ConfigValues(0))
+        Assert.True(removed)
+        Assert.True(DataTools.HasFatalError)
+    End Sub
+
+    <Fact>
     Public Sub ConfigFileGivesBackTheKeyedValuesWrittenToIt()
         ' As the periodic check writes the settings file (one Save after each value) and the
         ' licence check reads it back.
