@@ -636,7 +636,8 @@ Partial Module DataTools
     Public MaxCategories As Integer
     Public MaxFrequencyText As String
     Public MaxItemCount As Integer
-    Public MaxNumOfVariables As Integer
+    ' A choice: 10, the cap MainForm5's AddEntry puts on variables; the builder's example (11 documents in two halves) fits it.
+    Public MaxNumOfVariables As Integer = 10
     Public MaxNumQWords As String
     Public maxOccur As Integer
     Public MeasureType As Integer

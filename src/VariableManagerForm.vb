@@ -423,6 +423,8 @@ Public NotInheritable Class VariableManagerForm
 
                 m_FormBuilder.m_ExcelTableVariables.Columns.Add(lbVarsManager.GetItemText(colId), GetType(String))
                 m_FormBuilder.m_ExcelTable.Columns.Add(lbVarsManager.GetItemText(colId), GetType(String))
+                ' Mono's grid does not follow a column added to its bound table: the column joins gvExcel bound to it by name, as .NET's grid makes it.
+                If Not m_FormBuilder.gvExcel.Columns.Contains(lbVarsManager.GetItemText(colId)) Then m_FormBuilder.gvExcel.Columns.Add(New DataGridViewTextBoxColumn With {.Name = lbVarsManager.GetItemText(colId), .HeaderText = lbVarsManager.GetItemText(colId), .DataPropertyName = lbVarsManager.GetItemText(colId)})
                 m_FormBuilder.gvExcel.Refresh()
                 ' Assumes the column just added to the tables is now the last column of gvExcel.
                 m_FormBuilder.gvExcel.Columns(m_FormBuilder.gvExcel.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable

@@ -202,6 +202,21 @@ Public Class CorpusBuilderTests
     End Sub
 
     <Fact>
+    Public Sub ExportWritesANumericColumnAsEachRecordsVariable()
+        Ui.FreshDatabase()
+        Dim file As String = MakeWorkbook()
+        Ui.Run(Sub()
+                   Dim fb As GalleFen.FormBuilder = OpenBuilderOn(file)
+                   fb.gvSelCols.Rows(0).Cells(1).Value = "Doc_Label"
+                   fb.gvSelCols.Rows(0).Cells(2).Value = "Numeric"
+                   Ui.CloseDialogs(Sub() fb.btnExportExcel.PerformClick())
+                   Assert.Equal(String.Empty, fb.g_sErrors)
+                   Assert.Contains("REGION" & StringTable.GetString(-1927842872) & "NORTH", IO.File.ReadAllText(file & StringTable.GetString(-1927973011)))
+                   fb.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExportWithoutADocumentLabelColumnListsTheErrorAndWritesNothing()
         Ui.FreshDatabase()
         Dim file As String = MakeWorkbook()
@@ -238,7 +253,7 @@ Public Class CorpusBuilderTests
     End Sub
 
     <Fact>
-    Public Sub VariableManagerAddsAVariableWithItsCategoriesToTheBuilder()
+    Public Sub VariableManagerAddsAVariableWhoseCategoriesGoOnTheBuildersRows()
         Ui.FreshDatabase()
         Dim file As String = MakeWorkbook()
         Ui.Run(Sub()
@@ -262,6 +277,13 @@ Public Class CorpusBuilderTests
                    Assert.Equal(New String() {"Farm", "Mill"}, fb.m_ExcelTableVariables.Rows.Cast(Of DataRow)().Where(Function(r) Not IsDBNull(r("Sector"))).Select(Function(r) CStr(r("Sector"))).ToArray())
                    Assert.Equal("action", fb.gvSelCols.Rows(0).Cells(fb.gvSelCols.Columns.Count - 1).Value)
                    Assert.True(CBool(fb.gvExcel.Rows(0).Cells(0).Value))
+                   ' The new variable's column is in the grid, so a category goes on the selected rows.
+                   fb.lbVars.SelectedIndex = fb.lbVars.Items.IndexOf("Sector")
+                   fb.lbModes.SelectedIndex = 0
+                   fb.gvExcel.ClearSelection()
+                   fb.gvExcel.Rows(2).Cells(5).Selected = True
+                   fb.ButtonClear.PerformClick()
+                   Assert.Equal("Farm", fb.m_ExcelTable.Rows(2)("Sector").ToString())
                    fb.Close()
                End Sub)
     End Sub

@@ -246,6 +246,22 @@ Public Class MainFormsTests
     End Sub
 
     <Fact>
+    Public Sub MainForm3OkHandsTheKeyAndTheUnitLevelToTheImport()
+        Ui.Run(Sub()
+                   Ui.FreshDatabase()
+                   DataTools.ImportCode = 0 : DataTools.CalculationType = 1 : DataTools.OptionValues(3) = 0 : DataTools.dpk(6) = 0
+                   Dim f As New MainForm3()
+                   Assert.Null(Open(f))
+                   f.OptionKeyOneRadio.Checked = True
+                   f.Option3.Checked = True
+                   f.Button2.PerformClick()
+                   Assert.Equal(1, CInt(DataTools.OptionValues(11)))
+                   Assert.Equal(1, CInt(DataTools.OptionValues(5)))
+                   Assert.Equal(1, DataTools.dpk(6))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MainForm3CancelAndCloseBothReportACancel()
         Ui.Run(Sub()
                    Ui.FreshDatabase()
