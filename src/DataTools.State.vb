@@ -959,7 +959,14 @@ Partial Module DataTools
     Public DistanceMatrix(,) As Double
     Public doz(49) As Integer
     Public dpd(50) As Integer
-    Public dpk(15) As Integer
+    ' dpk and Parameters are OptionValues under the names the import's readers use: slot 1 the file
+    ' size (the 30000 limit), 5 the mode, 6 the unit level, 8, 11 the key, 13, 15 and 16 the same
+    ' choices.
+    Public ReadOnly Property dpk As Integer()
+        Get
+            Return OptionValues
+        End Get
+    End Property
     Public dqg(50) As String
     Public dqv() As String
     Public drc(1) As String
@@ -981,7 +988,11 @@ Partial Module DataTools
     Public Options(49) As Object
     Public OptionValues(48) As Integer
     Public PairValues(,) As Double
-    Public Parameters(48) As Integer
+    Public ReadOnly Property Parameters As Integer()
+        Get
+            Return OptionValues
+        End Get
+    End Property
     Public ParameterValues(48) As Boolean
     Public pcl(17) As Integer
     Public PendingRequests(3) As String

@@ -249,14 +249,15 @@ Public Class MainFormsTests
     Public Sub MainForm3OkHandsTheKeyAndTheUnitLevelToTheImport()
         Ui.Run(Sub()
                    Ui.FreshDatabase()
-                   DataTools.ImportCode = 0 : DataTools.CalculationType = 1 : DataTools.OptionValues(3) = 0 : DataTools.dpk(6) = 0
+                   DataTools.ImportCode = 0 : DataTools.CalculationType = 1 : DataTools.OptionValues(3) = 0 : DataTools.OptionValues(6) = 0
                    Dim f As New MainForm3()
                    Assert.Null(Open(f))
                    f.OptionKeyOneRadio.Checked = True
                    f.Option3.Checked = True
                    f.Button2.PerformClick()
-                   Assert.Equal(1, CInt(DataTools.OptionValues(11)))
-                   Assert.Equal(1, CInt(DataTools.OptionValues(5)))
+                   ' As the import reads them: the key as Parameters(11), the mode as Parameters(5), the unit level as dpk(6).
+                   Assert.Equal(1, DataTools.Parameters(11))
+                   Assert.Equal(1, DataTools.Parameters(5))
                    Assert.Equal(1, DataTools.dpk(6))
                End Sub)
     End Sub
