@@ -207,8 +207,10 @@ Partial Module DataTools
     ' --------------------------------------------------------------------------------- GRID2
     ''' <summary>Saves what a grid shows as a text file: a save dialog offers fileName, and the file
     ''' gets one line per row with the cells separated by tabs, the column headers first unless
-    ''' withHeaders is False.</summary>
+    ''' withHeaders is False. A grid on no form (MainForm7's export binds its table to a new one)
+    ''' gets a binding context of its own, so that it shows its table's rows.</summary>
     Public Sub SaveGrid(ByVal grid As DataGridView, ByRef fileName As String, Optional ByVal withHeaders As Boolean = True)
+        If grid.BindingContext Is Nothing Then grid.BindingContext = New BindingContext()
         Using dialog As New SaveFileDialog()
             dialog.FileName = fileName
             If dialog.ShowDialog() <> DialogResult.OK OrElse dialog.FileName = String.Empty Then Exit Sub

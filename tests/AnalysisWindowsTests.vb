@@ -166,6 +166,7 @@ Public Class AnalysisWindowsTests
     <Fact>
     Public Sub ExportCorpusReadsTheSegmentsTheImportStored()
         Ui.FreshDatabase()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "aw-" & Guid.NewGuid().ToString("N") & ".txt")
         Ui.Run(Sub()
                    Dim units As New DataTable
                    units.Columns.Add("text")
@@ -173,12 +174,14 @@ Public Class AnalysisWindowsTests
                    DataTools.SaveTable(units, DataTools.Messages(1917))
                    Using f As New MainForm7()
                        DataTools.myAnalysisType = 1
-                       ' The units table is read (there is no documents table) and the export's
-                       ' save dialog opens.
-                       Assert.Single(Ui.CloseDialogs(Sub() Click(f.ExportButton)))
+                       ' The units table is read (there is no documents table) and written to the
+                       ' file chosen in the export's save dialog.
+                       Assert.Single(Ui.CloseDialogs(Sub() Click(f.ExportButton), SaveAs(file)))
                        Assert.Equal("GALLEFEN Corpus *.IRaMuTeQ", DataTools.CurrentCommand)
                    End Using
                End Sub)
+        Assert.Contains("The cat sat.", IO.File.ReadAllText(file))
+        IO.File.Delete(file)
     End Sub
 
     <Fact>
@@ -337,21 +340,25 @@ Public Class AnalysisWindowsTests
         Assert.Equal("S1927840716S19273009600S1927300930", DataTools.CurrentCommand)
     End Sub
 
+    ' Answers a Mono save dialog with file.
+    Private Shared Function SaveAs(ByVal file As String) As Action(Of Form)
+        Return Sub(d)
+                   ' The file name box: the plain editable combo (the type list is a drop-down list).
+                   Dim name = d.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If name Is Nothing Then Return
+                   name.Text = file
+                   d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
     <Fact>
     Public Sub ExportOfTheTabsTableWritesTheChosenFile()
         Ui.FreshDatabase()
         Dim file As String = Path.Combine(Path.GetTempPath(), "aw-" & Guid.NewGuid().ToString("N") & ".txt")
         DataTools.ExecuteCommand("CREATE TABLE Tabs (Id INTEGER, A TEXT, B TEXT, C REAL)")
-        Dim saveAs As Action(Of Form) = Sub(d)
-                                            ' The file name box: the plain editable combo (the type list is a drop-down list).
-                                            Dim name = d.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                            If name Is Nothing Then Return
-                                            name.Text = file
-                                            d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-                                        End Sub
         Ui.Run(Sub()
                    Using f As New MainForm9()
-                       Dim seen = Ui.CloseDialogs(Sub() Click(f.ExportButton), saveAs)
+                       Dim seen = Ui.CloseDialogs(Sub() Click(f.ExportButton), SaveAs(file))
                        ' The dialog, then only the closing notice (an error would show its own box first).
                        Assert.Equal({"DialogForm: Save a Text File", "MessageBoxForm: "}, seen)
                    End Using
