@@ -306,11 +306,10 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
     ''' <summary>
-    ''' Only attach to events that pass HandledMouseEventArgs, such as MouseWheel; any other
-    ''' argument type makes CType throw InvalidCastException. Setting Handled stops the default
-    ''' handling of the event.
+    ''' Setting Handled stops the default handling of the wheel. Mono raises MouseWheel with a
+    ''' plain MouseEventArgs, which has no Handled to set.
     ''' </summary>
     Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ClassificationComboBox.MouseWheel, ComboBox01.MouseWheel, ComboBox02.MouseWheel, ComboBox04.MouseWheel, ComboBox05.MouseWheel, ComboBox06.MouseWheel, ComboBoxDocSottocorpora.MouseWheel
-        CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+        If TypeOf e Is System.Windows.Forms.HandledMouseEventArgs Then CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 End Class

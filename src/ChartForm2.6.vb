@@ -161,7 +161,8 @@ Partial Friend NotInheritable Class ChartForm2
     ''' Draws the labelled 2D scatter map of the two chosen factors, with padded fixed axis ranges
     ''' and custom menu entries.
     ''' </summary>
-    Public Sub BuildAnnotatedPlot()
+    ' SaveButton, the first commit's _eigenvalueGraphButton: this map's subtitle gives each axis's eigenvalue; a choice.
+    Public Sub BuildAnnotatedPlot() Handles SaveButton.Click
         Dim menuText As String
         _maxValue = DataTools.FactorCount
         NotesBox.Visible = False
@@ -364,11 +365,10 @@ Partial Friend NotInheritable Class ChartForm2
         End If
     End Sub
 
-    Private Sub MarkMouseHandled(ByVal sender As Object, ByVal e As MouseEventArgs)
-        ' Marking the event handled stops the default handling. Only events that pass
-        ' HandledMouseEventArgs, such as MouseWheel, can use this handler. Any other
-        ' MouseEventArgs throws InvalidCastException.
-        CType(CObj(e), HandledMouseEventArgs).Handled = True
+    Private Sub MarkMouseHandled(ByVal sender As Object, ByVal e As MouseEventArgs) Handles FactorComboBox.MouseWheel, LabVTestComboBox.MouseWheel, AxisCombo.MouseWheel, SeriesCombo.MouseWheel, LegendCombo.MouseWheel, ChartTypeCombo.MouseWheel
+        ' Marking the event handled stops the default handling. Mono raises MouseWheel with a
+        ' plain MouseEventArgs, which has no Handled to set.
+        If TypeOf e Is HandledMouseEventArgs Then CType(CObj(e), HandledMouseEventArgs).Handled = True
     End Sub
 
 End Class

@@ -339,7 +339,7 @@ Partial Module DataTools
     Public AutoAnalysis As Boolean
     Public AutoSelect As Boolean
     Public AutoSelectMode As Integer
-    Public AutoStart As Boolean
+    Public AutoStart As Boolean = True
     Public AxisCount As Integer
     Public AxisLimit As Integer
     Public BaseFileName As String

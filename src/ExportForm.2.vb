@@ -352,7 +352,8 @@ Partial Friend NotInheritable Class ExportForm
         DataTools.ErrorCode = 0
     End Sub
 
-    Private Sub ValidateAndStart(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' The gallery's fifth picture: this check sets 5 where ExportForm.4's checks set their export kind; a choice.
+    Private Sub ValidateAndStart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imageBox5.Click
 
         If DataTools.dqf = 3 And DataTools.drh <> 0 Then
             MsgBox(StringTable.bst(-1928087655))

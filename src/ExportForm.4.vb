@@ -3,7 +3,8 @@ Partial Friend Class ExportForm
 
 #Region " Clustering: HCA, k-means, Graph Maps, MultiDendrograms "
 
-    Private Sub RunStandardCheck(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' The gallery's third picture: its number is the export kind this check sets (3); a choice.
+    Private Sub RunStandardCheck(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox3.Click
         ' And does not short-circuit, so both settings are always read. The block applies only to
         ' mode 3 with a nonzero criterion.
         If DataTools.AnalysisMode = 3 And DataTools.SelectedCriterion <> 0 Then
@@ -43,7 +44,8 @@ Partial Friend Class ExportForm
         RunClusteringAndExport()
     End Sub
 
-    Private Sub RunFullAnalysis(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' The gallery's second picture: its number is the export kind this check sets (2); a choice.
+    Private Sub RunFullAnalysis(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox2.Click
         If DataTools.AnalysisMode = 3 And DataTools.SelectedCriterion <> 0 Then
             MsgBox(StringTable.GetString(-1928087655))
             Exit Sub
@@ -158,7 +160,8 @@ Partial Friend Class ExportForm
         End If
     End Sub
 
-    Private Sub RunQuickAnalysis(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' The gallery's fourth picture: its number is the export kind this check sets (4); a choice.
+    Private Sub RunQuickAnalysis(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox4.Click
         If DataTools.AnalysisMode = 3 And DataTools.SelectedCriterion <> 0 Then
             MsgBox(StringTable.GetString(-1928087655))
             Exit Sub
@@ -197,7 +200,8 @@ Partial Friend Class ExportForm
     '''''''''''''''''''''''''
     ' VISUALIZE DENDROGRAMS
     '''''''''''''''''''''''''
-    Private Sub OpenDendrogramTab(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' ImageBox6, the first commit's _sunburstPictureBox: a view of the same hierarchy; a choice.
+    Private Sub OpenDendrogramTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox6.Click
         If DataTools.TableExists(StringTable.GetString(-1927850051)) = True Then
             DataTools.CurrentCommand = StringTable.GetString(-1928082126)
             DataTools.ScalarResult = 0
@@ -234,7 +238,8 @@ Partial Friend Class ExportForm
     End Sub
 
 
-    Private Sub RunLocalCheck(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' The gallery's first picture: its number is the export kind this check sets (1); a choice.
+    Private Sub RunLocalCheck(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox1.Click
         ' Mode 5 skips the decomposition check entirely.
         If DataTools.AnalysisMode <> 5 Then
             If DataTools.DecompositionMode > 0 Then
@@ -269,7 +274,8 @@ Partial Friend Class ExportForm
     End Sub
 
 
-    Private Sub OpenDendrogramWithFlag(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' ImageBox8, the first commit's _mdsPictureBox: the other map of the hierarchy; a choice.
+    Private Sub OpenDendrogramWithFlag(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox8.Click
 
         Dim allowed As Boolean = True
 
@@ -328,7 +334,8 @@ Partial Friend Class ExportForm
     End Sub
 
 
-    Private Sub ExportDataTable(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' ImageBox7, the first commit's _wordCloudPictureBox: the items with their values; a choice.
+    Private Sub ExportDataTable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox7.Click
         If DataTools.TableExists(StringTable.GetString(-1927850051)) = True Then
             DataTools.CurrentCommand = StringTable.GetString(-1928082126)
             DataTools.ScalarResult = 0
@@ -366,7 +373,8 @@ Partial Friend Class ExportForm
     End Sub
 
 
-    Private Sub ShowDataTable(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ' ImageBox9, the first commit's _barChartPictureBox: the items and values as a chart page; a choice.
+    Private Sub ShowDataTable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageBox9.Click
         If DataTools.TableExists(StringTable.GetString(-1927850051)) = True Then
             DataTools.CurrentCommand = StringTable.GetString(-1928082126)
             DataTools.ScalarResult = 0

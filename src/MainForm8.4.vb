@@ -103,11 +103,11 @@ Partial Friend NotInheritable Class MainForm8
     End Sub
 
     ''' <summary>
-    ''' The cast throws unless the event supplies HandledMouseEventArgs, as MouseWheel does. Setting
-    ''' Handled stops the control's default response.
+    ''' Setting Handled stops the control's default response to the wheel. Mono raises MouseWheel
+    ''' with a plain MouseEventArgs, which has no Handled to set.
     ''' </summary>
-    Private Sub SuppressMouseEvent(ByVal e As Object, ByVal args As System.Windows.Forms.MouseEventArgs)
-        CType(args, System.Windows.Forms.HandledMouseEventArgs).Handled = True
+    Private Sub SuppressMouseEvent(ByVal e As Object, ByVal args As System.Windows.Forms.MouseEventArgs) Handles myInterface.MouseWheel
+        If TypeOf args Is System.Windows.Forms.HandledMouseEventArgs Then CType(args, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 
     Private Sub ApplyLanguageSelection(ByVal e As System.Object, ByVal args As System.EventArgs) Handles myInterface.SelectedIndexChanged

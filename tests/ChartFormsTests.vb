@@ -28,6 +28,17 @@ Public Class ChartFormsTests
             Invoke(menu, New Object() {New ToolStripItemClickedEventArgs(item)})
     End Sub
 
+    ' A click or a wheel on a control of a form that is not shown, raised as the control raises it.
+    Private Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal args As EventArgs)
+        control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, New Object() {args})
+    End Sub
+
+    ' The text of a message box (Mono keeps it in a field of its message box form).
+    Private Shared Function MessageOf(ByVal dialog As Form) As String
+        Dim field = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(field Is Nothing, dialog.Text, CStr(field.GetValue(dialog)))
+    End Function
+
     Private Shared Function Counts() As DataTable
         Dim t As New DataTable
         t.Columns.Add("LABEL", GetType(String))
@@ -40,6 +51,17 @@ Public Class ChartFormsTests
         t.Rows.Add("d", 9, 2, 1, 0)
         Return t
     End Function
+
+    ' Shows the window with its Load's own start (the variables list, which stops at a hidden query)
+    ' switched off for the while.
+    Private Shared Sub ShowWithoutLoad(ByVal f As AnalysisForm)
+        DataTools.AutoStart = False
+        Try
+            f.Show()
+        Finally
+            DataTools.AutoStart = True
+        End Try
+    End Sub
 
     Private Shared Sub ListItems(ByVal f As AnalysisForm, ByVal checkedCount As Integer)
         f.ItemsListView.Items.Clear()
@@ -56,7 +78,7 @@ Public Class ChartFormsTests
         Ui.Run(Sub()
                    Dim f As New AnalysisForm()
                    Try
-                       f.Show()
+                       ShowWithoutLoad(f)
                        f.DataGrid.DataSource = Counts()
                        Dim colours As String = StringTable.GetString(-1927998578) & DataTools.Messages(953) & StringTable.GetString(-1927847559)
                        Dim plain As String = StringTable.GetString(-1927998578) & DataTools.Messages(744) & StringTable.GetString(-1927847559)
@@ -85,7 +107,7 @@ Public Class ChartFormsTests
         Ui.Run(Sub()
                    Dim f As New AnalysisForm()
                    Try
-                       f.Show()
+                       ShowWithoutLoad(f)
                        Dim table As DataTable = Counts()
                        f.DataGrid.DataSource = table
                        ListItems(f, 3)
@@ -115,7 +137,7 @@ Public Class ChartFormsTests
         Ui.Run(Sub()
                    Dim f As New AnalysisForm()
                    Try
-                       f.Show()
+                       ShowWithoutLoad(f)
                        Dim table As DataTable = Counts()
                        f.DataGrid.DataSource = table
                        DataTools.ExcludedCount = 0
@@ -134,6 +156,28 @@ Public Class ChartFormsTests
                        Assert.Equal(5, table.Columns.Count)
                        Assert.Equal(4, table.Rows.Count)
                    Finally
+                       f.Dispose()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The window opens on its own: the Load lists the active variables, so it empties the list and
+    ' stops at the hidden query that fills it.
+    <Fact>
+    Public Sub AnalysisWindowLoadListsTheVariablesFromTheStart()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   Dim f As New AnalysisForm()
+                   Try
+                       DataTools.DisplayMode = 0
+                       f.ItemsListView.Items.Add("old")
+                       Dim stopped = Record.Exception(Sub() Raise(f, "OnLoad", EventArgs.Empty))
+                       Assert.Equal("SqlException", stopped.InnerException.GetType().Name)
+                       Assert.Empty(f.ItemsListView.Items)
+                       Assert.False(f.DrawButton.Enabled)
+                       Assert.Equal(DataTools.Messages(1029), FormHost.Forms.ProgressForm.Text)
+                   Finally
+                       FormHost.Forms.ProgressForm.Close()
                        f.Dispose()
                    End Try
                End Sub)
@@ -289,6 +333,70 @@ Public Class ChartFormsTests
                        DataTools.blnPreProcessingExit = loaded
                        f.Dispose()
                    End Try
+               End Sub)
+    End Sub
+
+    ' The display group's button (SaveButton) draws the labelled map of the two chosen factors: past
+    ' the sample loading's message it stops at the hidden query of the factor coordinates.
+    <Fact>
+    Public Sub DisplayButtonDrawsTheFactorMapUntilItsHiddenQuery()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   Dim f As New ChartForm2()
+                   Try
+                       DataTools.FactorCount = 3
+                       DataTools.IsBusy = False
+                       f.AxisCombo.Text = " 1"
+                       f.SeriesCombo.Text = " 2"
+                       f.LegendCombo.Items.Add(DataTools.Messages(1149))
+                       f.LegendCombo.SelectedIndex = 0
+                       Dim stopped As Exception = Nothing
+                       Ui.CloseDialogs(Sub() stopped = Record.Exception(Sub() Raise(f.SaveButton, "OnClick", EventArgs.Empty)))
+                       Assert.Equal("SqlException", stopped.InnerException.GetType().Name)
+                       Assert.Equal(StringTable.GetString(-1927857509), DataTools.CurrentCommand)
+                   Finally
+                       f.Dispose()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' A wheel over the map's combos is swallowed; the workbench's guard lets Mono's plain
+    ' MouseEventArgs pass.
+    <Fact>
+    Public Sub WheelOverTheMapCombosIsSwallowedAndMonosPlainArgsPass()
+        Ui.Run(Sub()
+                   Using map As New ChartForm2(), bench As New ChartForm()
+                       For Each combo As ComboBox In {map.FactorComboBox, map.LabVTestComboBox, map.AxisCombo, map.SeriesCombo, map.LegendCombo, map.ChartTypeCombo}
+                           Dim handled As New HandledMouseEventArgs(MouseButtons.None, 0, 1, 1, -120)
+                           Raise(combo, "OnMouseWheel", handled)
+                           Assert.True(handled.Handled)
+                       Next
+                       Raise(bench.ComboBox01, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 1, 1, -120))
+                   End Using
+               End Sub)
+    End Sub
+
+    ' ------------------------------------------------------------------ ExportForm
+
+    ' The gallery's pictures start the window's checks: with no items each says so, the cluster
+    ' exports (pictures 2 to 5) at their minimum of 20, the others at 10.
+    <Fact>
+    Public Sub GalleryPicturesStartTheExportChecks()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   DataTools.AnalysisMode = 0
+                   DataTools.DecompositionMode = 0
+                   DataTools.dqf = 0
+                   Using f As New ExportForm()
+                       Dim said As New List(Of String)
+                       Ui.CloseDialogs(Sub()
+                                           For Each picture As Control In {f.ImageBox1, f.ImageBox2, f.ImageBox3, f.ImageBox4, f.imageBox5, f.ImageBox6, f.ImageBox7, f.ImageBox8, f.ImageBox9}
+                                               Raise(picture, "OnClick", EventArgs.Empty)
+                                           Next
+                                       End Sub, Sub(d) said.Add(MessageOf(d)))
+                       Dim ten As String = StringTable.GetString(-1928092310), twenty As String = StringTable.GetString(-1928087727)
+                       Assert.Equal({ten, twenty, twenty, twenty, twenty, ten, ten, ten, ten}, said)
+                   End Using
                End Sub)
     End Sub
 

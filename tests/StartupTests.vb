@@ -265,4 +265,19 @@ Public Class StartupTests
                End Sub)
     End Sub
 
+    ' A wheel over the interface language combo is swallowed, so it does not change the language;
+    ' Mono's plain MouseEventArgs passes without a cast error.
+    <Fact>
+    Public Sub WheelOverTheInterfaceLanguageComboIsSwallowed()
+        ResetState()
+        Ui.Run(Sub()
+                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim wheel As MethodInfo = GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance)
+                   Dim handled As New HandledMouseEventArgs(MouseButtons.None, 0, 1, 1, -120)
+                   wheel.Invoke(main.myInterface, New Object() {handled})
+                   Assert.True(handled.Handled)
+                   wheel.Invoke(main.myInterface, New Object() {New MouseEventArgs(MouseButtons.None, 0, 1, 1, -120)})
+               End Sub)
+    End Sub
+
 End Class
