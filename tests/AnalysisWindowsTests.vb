@@ -340,15 +340,9 @@ Public Class AnalysisWindowsTests
         Assert.Equal("S1927840716S19273009600S1927300930", DataTools.CurrentCommand)
     End Sub
 
-    ' Answers a Mono save dialog with file.
+    ' Answers a Mono save dialog with file (and lets a message box close).
     Private Shared Function SaveAs(ByVal file As String) As Action(Of Form)
-        Return Sub(d)
-                   ' The file name box: the plain editable combo (the type list is a drop-down list).
-                   Dim name = d.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                   If name Is Nothing Then Return
-                   name.Text = file
-                   d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-               End Sub
+        Return Sub(d) If d.GetType().Name <> "MessageBoxForm" Then Ui.AnswerFileDialog(d, file)
     End Function
 
     <Fact>

@@ -33,12 +33,6 @@ Public Class ChartFormsTests
         control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, New Object() {args})
     End Sub
 
-    ' The text of a message box (Mono keeps it in a field of its message box form).
-    Private Shared Function MessageOf(ByVal dialog As Form) As String
-        Dim field = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Return If(field Is Nothing, dialog.Text, CStr(field.GetValue(dialog)))
-    End Function
-
     Private Shared Function Counts() As DataTable
         Dim t As New DataTable
         t.Columns.Add("LABEL", GetType(String))

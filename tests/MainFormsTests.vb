@@ -69,28 +69,6 @@ Public Class MainFormsTests
         Return t
     End Function
 
-    ' The text of a message box (Mono keeps it in a field of its message box form), else the caption.
-    Private Shared Function MessageOf(ByVal dialog As Form) As String
-        Dim field As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If field Is Nothing Then Return dialog.Text
-        Return CStr(field.GetValue(dialog))
-    End Function
-
-    ' Fills in the file name of an open Mono file dialog and presses its Save or Open button.
-    Private Shared Sub AnswerFileDialog(ByVal dialog As Form, ByVal fileName As String)
-        Dim all As New List(Of Control)
-        Dim walk As Action(Of Control) = Nothing
-        walk = Sub(c As Control)
-                   all.Add(c)
-                   For Each child As Control In c.Controls
-                       walk(child)
-                   Next
-               End Sub
-        walk(dialog)
-        all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible AndAlso c.GetType() Is GetType(ComboBox)).Text = fileName
-        all.OfType(Of Button)().First(Function(b) New String() {"Save", "&Save", "Open", "&Open"}.Contains(b.Text)).PerformClick()
-    End Sub
-
     ' ------------------------------------------------------------------------------ MainForm2
 
     <Fact>

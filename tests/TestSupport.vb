@@ -62,6 +62,27 @@ Friend Module Ui
         Return file
     End Function
 
+    ' The text of a message box (Mono keeps it in a field of its message box form), else the caption.
+    Public Function MessageOf(ByVal dialog As Form) As String
+        Dim field = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(field Is Nothing, dialog.Text, CStr(field.GetValue(dialog)))
+    End Function
+
+    ' Fills in the file name of an open Mono file dialog and presses its Save or Open button.
+    Public Sub AnswerFileDialog(ByVal dialog As Form, ByVal fileName As String)
+        Dim all As New List(Of Control)
+        Dim walk As Action(Of Control) = Nothing
+        walk = Sub(c As Control)
+                   all.Add(c)
+                   For Each child As Control In c.Controls
+                       walk(child)
+                   Next
+               End Sub
+        walk(dialog)
+        all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible AndAlso c.GetType() Is GetType(ComboBox)).Text = fileName
+        all.OfType(Of Button)().First(Function(b) New String() {"Save", "&Save", "Open", "&Open"}.Contains(b.Text)).PerformClick()
+    End Sub
+
     ' While a job runs on the UI thread, closes every form that opens over the ones open at the
     ' start (message boxes, dialogs), after answer has seen it, and records their captions.
     Public Function CloseDialogs(ByVal body As Action, Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
