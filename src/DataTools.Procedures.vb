@@ -219,7 +219,7 @@ Partial Module DataTools
     Public Function FindRecords(ByVal condition As String) As Boolean
         If Not fan("Files") Then Return False
         Dim count As Object = 0
-        dup("SELECT COUNT(*) FROM Files WHERE " & condition, count)
+        ExecuteScalar("SELECT COUNT(*) FROM Files WHERE " & condition, count)
         Return CLng(count) > 0
     End Function
 
