@@ -56,18 +56,6 @@ Friend Module AnalysisSolver
             Next
             Dim w(,) As Double = Nothing
             JacobiEigen(h, ritz, w)
-            Dim rotated(blockSize - 1)() As Double
-            For c As Integer = 0 To blockSize - 1
-                rotated(c) = New Double(idxCount - 1) {}
-                For b As Integer = 0 To blockSize - 1
-                    Dim f As Double = w(b, c)
-                    If f <> 0 Then
-                        For i As Integer = 0 To idxCount - 1
-                            rotated(c)(i) += z(b)(i) * f
-                        Next
-                    End If
-                Next
-            Next
             Dim converged As Boolean = iteration > 1
             For c As Integer = 0 To wanted - 1
                 If Math.Abs(ritz(c) - previous(c)) > 0.000000001 * Math.Max(1.0, Math.Abs(ritz(c))) Then converged = False
@@ -75,22 +63,10 @@ Friend Module AnalysisSolver
             Next
             If converged Then
                 ' The Ritz vectors of the last step are the result.
-                Dim final(blockSize - 1)() As Double
-                For c As Integer = 0 To blockSize - 1
-                    final(c) = New Double(idxCount - 1) {}
-                    For b As Integer = 0 To blockSize - 1
-                        Dim f As Double = w(b, c)
-                        If f <> 0 Then
-                            For i As Integer = 0 To idxCount - 1
-                                final(c)(i) += q(b)(i) * f
-                            Next
-                        End If
-                    Next
-                Next
-                q = final
+                q = Rotate(q, w)
                 Exit For
             End If
-            q = rotated
+            q = Rotate(z, w)
             Orthonormalize(q)
         Next
 
@@ -140,6 +116,26 @@ Friend Module AnalysisSolver
             End If
         Next
         Return z
+    End Function
+
+    ''' <summary>
+    ''' The block turned by w: column c of the result is the sum of w(b, c) * vectors(b).
+    ''' </summary>
+    Private Function Rotate(ByVal vectors()() As Double, ByVal w(,) As Double) As Double()()
+        Dim n As Integer = vectors(0).Length
+        Dim result(vectors.Length - 1)() As Double
+        For c As Integer = 0 To vectors.Length - 1
+            result(c) = New Double(n - 1) {}
+            For b As Integer = 0 To vectors.Length - 1
+                Dim f As Double = w(b, c)
+                If f <> 0 Then
+                    For i As Integer = 0 To n - 1
+                        result(c)(i) += vectors(b)(i) * f
+                    Next
+                End If
+            Next
+        Next
+        Return result
     End Function
 
     Private Function Dot(ByVal a() As Double, ByVal b() As Double) As Double

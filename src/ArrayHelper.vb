@@ -106,7 +106,6 @@ Friend Module ArrayHelper
             row(1) = assigned(r)
             assignments.Rows.Add(row)
         Next
-        DataTools.DropTable(tableName)
         DataTools.SaveTable(assignments, tableName)
     End Sub
 

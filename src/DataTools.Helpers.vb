@@ -96,27 +96,21 @@ Partial Module DataTools
     ' --------------------------------------------------------------------------------- EXIST
     ''' <summary>True when the database has a table of this name.</summary>
     Public Function TableExists(ByRef tableName As String) As Boolean
-        Dim opened As Boolean
-        Dim db As SqlConnection = HelperConnection(opened)
-        Try
-            Using command As New SqlCommand("SELECT * FROM " & QuotedName(tableName) & " WHERE 1 = 0", db)
-                command.ExecuteScalar()
-            End Using
-            Return True
-        Catch ex As SqlException
-            Return False
-        Finally
-            If opened Then db.Close()
-        End Try
+        Return QueryRuns("SELECT * FROM " & QuotedName(tableName) & " WHERE 1 = 0")
     End Function
 
     ' -------------------------------------------------------------------------------- EXIST2
     ''' <summary>True when the table exists and has a column of this name.</summary>
     Public Function ColumnExists(ByVal tableName As String, ByVal columnName As String) As Boolean
+        Return QueryRuns("SELECT " & QuotedName(columnName) & " FROM " & QuotedName(tableName) & " WHERE 1 = 0")
+    End Function
+
+    ''' <summary>True when the database runs the query without an error.</summary>
+    Private Function QueryRuns(ByVal sql As String) As Boolean
         Dim opened As Boolean
         Dim db As SqlConnection = HelperConnection(opened)
         Try
-            Using command As New SqlCommand("SELECT " & QuotedName(columnName) & " FROM " & QuotedName(tableName) & " WHERE 1 = 0", db)
+            Using command As New SqlCommand(sql, db)
                 command.ExecuteScalar()
             End Using
             Return True

@@ -20,7 +20,6 @@ Friend Module Exporter
             Next
             lexical.Rows.Add(row)
         Next
-        DataTools.DropTable(tableName)
         DataTools.SaveTable(lexical, tableName)
     End Sub
 

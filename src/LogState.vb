@@ -47,7 +47,6 @@ Module LogState
             Next
             scores.Rows.Add(row)
         Next
-        DataTools.DropTable(title)
         DataTools.SaveTable(scores, title)
     End Sub
 

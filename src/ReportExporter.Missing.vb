@@ -268,7 +268,6 @@ Partial Module ReportExporter
         Next
 
         Dim tableName As String = StringTable.GetString(-1927865075)
-        DataTools.DropTable(tableName)
         DataTools.SaveTable(pairTable, tableName)
     End Sub
 

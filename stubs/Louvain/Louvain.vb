@@ -45,13 +45,7 @@ Namespace LouvainCommunity
         Friend Function TotalWeight() As Double
             Dim total As Double = 0
             For Each node As Integer In Nodes
-                For Each link In Links(node)
-                    If link.Key = node Then
-                        total += link.Value * 2
-                    Else
-                        total += link.Value
-                    End If
-                Next
+                total += Degree(node)
             Next
             Return total / 2
         End Function
