@@ -494,7 +494,15 @@ Partial Module DataTools
     Public dpw As Boolean
     Public dpx As Integer
     Public dpy As Integer
-    Public dqf As Integer
+    ' The analysis mode; ExportForm.2's fifth picture checks it as its twins in ExportForm.4 check AnalysisMode.
+    Public Property dqf As Integer
+        Get
+            Return AnalysisMode
+        End Get
+        Set(ByVal value As Integer)
+            AnalysisMode = value
+        End Set
+    End Property
     Public dqj As Integer
     Public dqm As Integer
     Public dqw As Integer
@@ -503,14 +511,30 @@ Partial Module DataTools
     Public DragDropMode As Boolean
     Public drb As Integer
     Public drg As Integer
-    Public drh As Integer
+    ' The criterion; ExportForm.2's fifth picture checks it as its twins in ExportForm.4 check SelectedCriterion.
+    Public Property drh As Integer
+        Get
+            Return SelectedCriterion
+        End Get
+        Set(ByVal value As Integer)
+            SelectedCriterion = value
+        End Set
+    End Property
     Public drk As Integer
     Public drl As Integer
     Public drm As Integer
     Public dro As Double
     Public drp As Boolean
     Public dsg As String
-    Public dsj As Integer
+    ' The export kind; ExportForm.2's fifth picture sets it as its twins in ExportForm.4 set ClusterSource.
+    Public Property dsj As Integer
+        Get
+            Return ClusterSource
+        End Get
+        Set(ByVal value As Integer)
+            ClusterSource = value
+        End Set
+    End Property
     Public dsr As Boolean
     Public dss As Boolean
     Public dst As Integer
@@ -838,15 +862,7 @@ Partial Module DataTools
     Public SkipNextChange As Integer
     Public SkipPreprocessing As Boolean
     Public SkipTest As Boolean
-    ' The source ExportForm sets as dsj before its clustering export.
-    Public Property SourceMode As Integer
-        Get
-            Return dsj
-        End Get
-        Set(ByVal value As Integer)
-            dsj = value
-        End Set
-    End Property
+    Public SourceMode As Integer
     Public SourcePath As String
     Public SourceType As Integer
     Public SplitMode As Boolean

@@ -394,6 +394,30 @@ Public Class ChartFormsTests
                End Sub)
     End Sub
 
+    ' In analysis mode 3 with a criterion the fifth picture refuses as the third does.
+    <Fact>
+    Public Sub GalleryFifthPictureRefusesModeThreeWithACriterion()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   DataTools.AnalysisMode = 3
+                   DataTools.SelectedCriterion = 1
+                   Try
+                       Using f As New ExportForm()
+                           Dim said As New List(Of String)
+                           Ui.CloseDialogs(Sub()
+                                               Raise(f.ImageBox3, "OnClick", EventArgs.Empty)
+                                               Raise(f.imageBox5, "OnClick", EventArgs.Empty)
+                                           End Sub, Sub(d) said.Add(MessageOf(d)))
+                           Dim refused As String = StringTable.GetString(-1928087655)
+                           Assert.Equal({refused, refused}, said)
+                       End Using
+                   Finally
+                       DataTools.AnalysisMode = 0
+                       DataTools.SelectedCriterion = 0
+                   End Try
+               End Sub)
+    End Sub
+
     ' ------------------------------------------------------------------ ChartConfigurator
 
     Private Shared Function Member(ByVal chart As Object, ByVal group As Integer, ByVal name As Integer, ParamArray index() As Object) As Object
