@@ -380,14 +380,8 @@ Public Class ChartFormsTests
         Ui.Run(Sub()
                    DataTools.AnalysisMode = 0
                    DataTools.DecompositionMode = 0
-                   DataTools.dqf = 0
                    Using f As New ExportForm()
-                       Dim said As New List(Of String)
-                       Ui.CloseDialogs(Sub()
-                                           For Each picture As Control In {f.ImageBox1, f.ImageBox2, f.ImageBox3, f.ImageBox4, f.imageBox5, f.ImageBox6, f.ImageBox7, f.ImageBox8, f.ImageBox9}
-                                               Raise(picture, "OnClick", EventArgs.Empty)
-                                           Next
-                                       End Sub, Sub(d) said.Add(MessageOf(d)))
+                       Dim said As List(Of String) = MessagesOfClicks(f.ImageBox1, f.ImageBox2, f.ImageBox3, f.ImageBox4, f.imageBox5, f.ImageBox6, f.ImageBox7, f.ImageBox8, f.ImageBox9)
                        Dim ten As String = StringTable.GetString(-1928092310), twenty As String = StringTable.GetString(-1928087727)
                        Assert.Equal({ten, twenty, twenty, twenty, twenty, ten, ten, ten, ten}, said)
                    End Using
@@ -403,13 +397,8 @@ Public Class ChartFormsTests
                    DataTools.SelectedCriterion = 1
                    Try
                        Using f As New ExportForm()
-                           Dim said As New List(Of String)
-                           Ui.CloseDialogs(Sub()
-                                               Raise(f.ImageBox3, "OnClick", EventArgs.Empty)
-                                               Raise(f.imageBox5, "OnClick", EventArgs.Empty)
-                                           End Sub, Sub(d) said.Add(MessageOf(d)))
                            Dim refused As String = StringTable.GetString(-1928087655)
-                           Assert.Equal({refused, refused}, said)
+                           Assert.Equal({refused, refused}, MessagesOfClicks(f.ImageBox3, f.imageBox5))
                        End Using
                    Finally
                        DataTools.AnalysisMode = 0
@@ -417,6 +406,17 @@ Public Class ChartFormsTests
                    End Try
                End Sub)
     End Sub
+
+    ' The messages the pictures' clicks show, in order.
+    Private Shared Function MessagesOfClicks(ByVal ParamArray pictures() As Control) As List(Of String)
+        Dim said As New List(Of String)
+        Ui.CloseDialogs(Sub()
+                            For Each picture As Control In pictures
+                                Raise(picture, "OnClick", EventArgs.Empty)
+                            Next
+                        End Sub, Sub(d) said.Add(MessageOf(d)))
+        Return said
+    End Function
 
     ' ------------------------------------------------------------------ ChartConfigurator
 
