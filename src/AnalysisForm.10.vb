@@ -158,6 +158,8 @@ Partial Class AnalysisForm
             e.Graphics.DrawString(e.Header.Text, MyFont, Brushes.Orange, e.Bounds, sf)
 
         End If
+        MyFont.Dispose()
+        sf.Dispose()
 
     End Sub
     Private Sub HandleItemDraw(ByVal sender As Object, ByVal e As DrawListViewItemEventArgs) Handles SListView1.DrawItem
