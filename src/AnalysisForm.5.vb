@@ -142,6 +142,8 @@ Partial Friend NotInheritable Class AnalysisForm
                 ConfirmAbort()
                 If _abortRequested Then
                     DataTools.ErrorCode = 589
+                    ResetButton.Enabled = True
+                    GetAnalisi1Button.Enabled = True
                     Exit Sub
                 End If
             End If
@@ -178,6 +180,8 @@ Partial Friend NotInheritable Class AnalysisForm
                 Cursor.Current = Cursors.Default
                 ConfirmAbort()
                 If _abortRequested Then
+                    ResetButton.Enabled = True
+                    GetAnalisi1Button.Enabled = True
                     Exit Sub
                 End If
             End If
