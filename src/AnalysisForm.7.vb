@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
         If Val(Trim(SeriesComboBox.Text)) < 1 Or Val(Trim(SeriesComboBox.Text)) > MaxValue Then
             MsgBox(DataTools.Messages(919), MsgBoxStyle.OkOnly)
-            AxisComboBox.Focus()
+            SeriesComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
@@ -99,6 +99,10 @@ Partial Friend NotInheritable Class AnalysisForm
         End If
 
         Dim sourceTable As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
+        ReDim xValues(Math.Max(300, sourceTable.Rows.Count))
+        ReDim yValues(Math.Max(300, sourceTable.Rows.Count))
+        ReDim labels(Math.Max(300, sourceTable.Rows.Count))
+        ReDim percentages(Math.Max(300, sourceTable.Rows.Count))
         Dim xColumn, yColumn As Short
         For _rowIndex = 1 To sourceTable.Rows.Count
             ' Column 0 holds the item label, so variable number n sits in column n + 1. For
@@ -167,6 +171,7 @@ Partial Friend NotInheritable Class AnalysisForm
             ' Percentages are each item's share of the total frequency. For example, frequencies
             ' 30, 50 and 20 give 30, 50 and 20 percent. They are filled from index 1 to line up
             ' with labels and values. When the legend is not Messages(1149), they stay 0.
+            If RowTotal > UBound(percentages) Then ReDim Preserve percentages(RowTotal)
             For _rowIndex = 1 To RowTotal
                 percentages(_rowIndex) = CDbl(frequencyTable.Rows(_rowIndex - 1).Item(1) / TotalSum * 100)
             Next
@@ -225,7 +230,7 @@ Partial Friend NotInheritable Class AnalysisForm
         SecondChartControl.PeString.MainTitle = LegendComboBox.Text
         ' The subtitle indexes VariableNames by the chosen variable numbers, which the checks
         ' above limit to 1 through VariableCount.
-        SecondChartControl.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AxisComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(CDbl(AxisComboBox.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(SeriesComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(CDbl(SeriesComboBox.Text)))) & StringTable.GetString(-1927854651)
+        SecondChartControl.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(AxisComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(Val(Trim(AxisComboBox.Text))))) & StringTable.GetString(-1927855064) & Str(Val(Trim(SeriesComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(Val(Trim(SeriesComboBox.Text))))) & StringTable.GetString(-1927854651)
         SecondChartControl.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
         SecondChartControl.PeFont.SubTitle.Bold = False
         SecondChartControl.PeFont.MainTitle.Font = StringTable.GetString(-1927846798)
@@ -256,7 +261,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
         ' Custom menu items 1 and 2 get state 1 when the x variable is not below the y variable,
         ' when y is the last variable, or when there are 50 or more points.
-        If Val(Trim(AxisComboBox.Text)) >= Val(Trim(SeriesComboBox.Text)) Or CDbl(SeriesComboBox.Text) = DataTools.VariableCount Or PointCount >= 50 Then
+        If Val(Trim(AxisComboBox.Text)) >= Val(Trim(SeriesComboBox.Text)) Or Val(Trim(SeriesComboBox.Text)) = DataTools.VariableCount Or PointCount >= 50 Then
             SecondChartControl.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, CustomMenu)
             SecondChartControl.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, CustomMenu)
         End If
