@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class AnalysisForm
         End If
         If Val(Trim(SeriesComboBox.Text)) < 1 Or Val(Trim(SeriesComboBox.Text)) > MaxValue Then
             MsgBox(LMax)
-            AxisComboBox.Focus()
+            SeriesComboBox.Focus()
             FileClose(2)
             Exit Sub
         End If
@@ -170,8 +170,8 @@ Partial Friend NotInheritable Class AnalysisForm
             End If
         End If
 
-        ' These arrays are 1-based here (index 0 stays unused), so they hold at most 300 rows. A
-        ' larger result from the query at 163 would go past the upper bound.
+        ' These arrays are 1-based here (index 0 stays unused), so they hold 300 rows at first. A
+        ' larger result from the query at 163 resizes them to the row count.
         Dim cox(300), coy(300), coz(300) As Double
         Dim DLG(300) As String
 
@@ -179,6 +179,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Dim dt As DataTable
         dt = cn.Righe(cn.CurrentCommand)
         _eleventhIntValue = dt.Rows.Count
+        If _eleventhIntValue > 300 Then ReDim cox(_eleventhIntValue), coy(_eleventhIntValue), coz(_eleventhIntValue), DLG(_eleventhIntValue)
         _fifthIntValue = 0
         For _rowIndex = 1 To _eleventhIntValue
             DLG(_rowIndex) = CStr(dt.Rows(_rowIndex - 1)(1))
@@ -277,7 +278,7 @@ Partial Friend NotInheritable Class AnalysisForm
                     Me.SecondChartControl.PeAnnotation.Graph.Type(PointIndex) = 37
                     Me.SecondChartControl.PeAnnotation.Graph.Text(PointIndex) = DLG(_rowIndex).ToUpper
                     'FontSize Variabile ln base al Peso
-                    Dim mpd1 As Double = ((coz(_rowIndex) - am) / (fr - am)) * 3.8 + 1.2
+                    Dim mpd1 As Double = If(fr <> am, (coz(_rowIndex) - am) / (fr - am), 0) * 3.8 + 1.2
                     Me.SecondChartControl.PeAnnotation.Graph.InFront(PointIndex) = CType(2, AnnotationInFront)
                     Me.SecondChartControl.PeAnnotation.Graph.FontSize(PointIndex) = CSng(mpd1)
                     Me.SecondChartControl.PeAnnotation.Graph.Bold(PointIndex) = True
@@ -330,7 +331,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
         ' The axis numbers also index cn.AxisValues, so they must fall within the range checked at
         ' 16 and 22.
-        Me.SecondChartControl.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(Me.AxisComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), cn.AxisValues(CInt(CDbl(AxisComboBox.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(Me.SeriesComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), cn.AxisValues(CInt(CDbl(SeriesComboBox.Text)))) & StringTable.GetString(-1927854651)
+        Me.SecondChartControl.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(Me.AxisComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), cn.AxisValues(CInt(Val(Trim(AxisComboBox.Text))))) & StringTable.GetString(-1927855064) & Str(Val(Trim(Me.SeriesComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), cn.AxisValues(CInt(Val(Trim(SeriesComboBox.Text))))) & StringTable.GetString(-1927854651)
 
 
         Me.SecondChartControl.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
