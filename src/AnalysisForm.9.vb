@@ -258,11 +258,11 @@ Partial Friend NotInheritable Class AnalysisForm
 
         ' elenco filtro del caso attivo vuoto --> avvisa e elimina filtro da comboNet
         If elenco.Rows.Count < 2 Then
-            MsgBox(GetString(-1927942415) + LanguageCodes(3) & GetString(-1927838482) & GetString(-1927841309) & GetString(-1927942499) & StatusLabel.Text & GetString(-1927942486) & GetString(-1927841309) & GetString(-1927942585) & GetString(-1927841309) & GetString(-1927942539) + elenco.Rows(num)(0), MsgBoxStyle.OkOnly)
+            MsgBox(GetString(-1927942415) + LanguageCodes(3) & GetString(-1927838482) & GetString(-1927841309) & GetString(-1927942499) & StatusLabel.Text & GetString(-1927942486) & GetString(-1927841309) & GetString(-1927942585) & GetString(-1927841309) & GetString(-1927942539) + If(elenco.Rows.Count > 0, elenco.Rows(num)(0), String.Empty), MsgBoxStyle.OkOnly)
             '-----------------------------------
             '   elimina il filtro da comboNet
             '-----------------------------------
-            GridComboBox.Items.RemoveAt(ThemeComboBox.SelectedIndex)
+            If GridComboBox.SelectedIndex >= 0 Then GridComboBox.Items.RemoveAt(GridComboBox.SelectedIndex)
 
         Else   ' nella tabella esiste almeno un filtro 
 
@@ -556,9 +556,9 @@ Partial Friend NotInheritable Class AnalysisForm
 
                             ' Math.Round uses banker's rounding, so 2.5 gives 2; this check lifts
                             ' it to 3, so halves round up. A value of 3.7 rounds to 4 and is left
-                            ' alone. From 999.5 upward the cap gives 999 and this step adds one,
-                            ' so those values print as 1000.
-                            If summaryTable.Rows(row)(_rowIndex) - count >= 0.5 Then count += 1
+                            ' alone. From 999.5 upward the cap gives 999 and this step leaves it
+                            ' there, so those values print as 999.
+                            If count < 999 AndAlso summaryTable.Rows(row)(_rowIndex) - count >= 0.5 Then count += 1
                             ' Str puts a leading space before non-negative numbers, hence the
                             ' Trim.
                             outputLine &= Trim(Str(count))
