@@ -47,8 +47,11 @@ Friend Class CellGrid
     ''' </summary>
     Sub Save(ByVal ff As String)
         Dim fp As New System.IO.StreamWriter(ff)
-        MatriceParallela(chi).scri(fp, MatriceParallela)
-        fp.Close()
+        Try
+            MatriceParallela(chi).scri(fp, MatriceParallela)
+        Finally
+            fp.Close()
+        End Try
     End Sub
     Dim MatriceParallela() As Cell
     Dim NumeroParole As Integer
