@@ -7,8 +7,8 @@ Partial Module ChartConfigurator
     ''' </summary>
     Sub GenerateUniqueRandomValues(ByRef itemCount As Integer, ByRef nbuf1 As Short, ByRef nbuf2 As Short, ByRef nbuf3 As Short)
         Dim lastii, ii As Integer
-        ' These arrays are new and zero-filled on each call, so the scans reject only 0.
-        Dim ib1(500), ib2(500), ib3(500) As Short
+        ' These arrays keep their contents between calls, so the scans reject values recorded earlier.
+        Static ib1(500), ib2(500), ib3(500) As Short
         Dim i As Short
 
         lastii = 0
