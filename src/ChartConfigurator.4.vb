@@ -41,10 +41,10 @@ Partial Module ChartConfigurator
         minY = 9999
 
         Dim pointIndex As Integer
-        ' This pass runs 0 To pointCount and reads index pointIndex + 1, which covers elements 1
-        ' through pointCount + 1. Each array must therefore reach index pointCount + 1, or an
-        ' IndexOutOfRangeException is thrown. With pointCount = 0 it still reads element 1.
-        For pointIndex = 0 To pointCount
+        ' This pass runs 0 To pointCount - 1 and reads index pointIndex + 1, which covers elements
+        ' 1 through pointCount. Each array must therefore reach index pointCount, or an
+        ' IndexOutOfRangeException is thrown. With pointCount = 0 it reads nothing.
+        For pointIndex = 0 To pointCount - 1
             If xValues(pointIndex + 1) > maxX Then maxX = xValues(pointIndex + 1)
             If xValues(pointIndex + 1) < minX Then minX = xValues(pointIndex + 1)
             If zValues(pointIndex + 1) > maxZ Then maxZ = zValues(pointIndex + 1)
@@ -75,7 +75,7 @@ Partial Module ChartConfigurator
         ' Each point uses four consecutive annotation slots, so point p occupies slots 4p through
         ' 4p + 3. For example, the third point (p = 2) uses 8 to 11.
         Dim nextAnnotation As Integer = 0
-        ' Unlike the range pass, this loop stops at pointCount - 1, so it reads elements 1 through
+        ' Like the range pass, this loop stops at pointCount - 1, so it reads elements 1 through
         ' pointCount. With pointCount = 0 it writes nothing.
         For pointIndex = 0 To pointCount - 1
             CallByName(CallByName(chart, StringTable.bst(-1927424766), CallType.Get), StringTable.bst(-1928022294), CallType.Let, subsetIndex, pointIndex, xValues(pointIndex + 1))
@@ -150,6 +150,7 @@ Partial Module ChartConfigurator
         For subset = 0 To subsetCount - 1
             For pointIndex = 0 To pointCount - 1
                 CallByName(CallByName(chart, StringTable.bst(-1928114830), CallType.Get), StringTable.bst(-1927422375), CallType.Let, subset, pointIndex, PointType.DotSolid)
+                red = 0 : green = 0 : blue = 0
                 If xValues(pointIndex + 1) > 0 And zValues(pointIndex + 1) > 0 Then red = 0 : green = 0 : blue = 200
                 If xValues(pointIndex + 1) > 0 And zValues(pointIndex + 1) < 0 Then red = 0 : green = 100 : blue = 0
                 If xValues(pointIndex + 1) < 0 And zValues(pointIndex + 1) > 0 Then red = 200 : green = 0 : blue = 0
