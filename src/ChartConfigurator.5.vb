@@ -30,8 +30,8 @@ Partial Module ChartConfigurator
         If DataTools.RestrictedMode >= 1 Then
             DataTools.ItemCount = 20
         End If
-        ' Slots 1 to 50 hold one link row each and slot 0 stays unused, so at most fifty link rows
-        ' fit.
+        ' Slots 1 to 50 hold one link row each and slot 0 stays unused; the arrays are widened
+        ' below when more link rows or a larger walk limit need them.
         ReDim sources(50)
         ReDim targets(50)
         ReDim visited(50)
@@ -104,6 +104,11 @@ Partial Module ChartConfigurator
         ' the same way.
         DataTools.CurrentCommand = StringTable.GetString(-1928160544)
         linkTable = DataTools.GetDataTable(DataTools.CurrentCommand)
+        If linkTable.Rows.Count > 50 Or itemLimit > 50 Then
+            ReDim sources(Math.Max(linkTable.Rows.Count, itemLimit))
+            ReDim targets(Math.Max(linkTable.Rows.Count, itemLimit))
+            ReDim visited(Math.Max(linkTable.Rows.Count, itemLimit))
+        End If
         For r = 0 To linkTable.Rows.Count - 1
             sources(r + 1) = CShort(linkTable.Rows(r)(StringTable.GetString(-1927422764)))
             targets(r + 1) = CShort(linkTable.Rows(r)(StringTable.GetString(-1927422754)))
@@ -122,14 +127,13 @@ Partial Module ChartConfigurator
         pos = 1
         ' The walk starts from the source of the first link row.
         DataTools.SequenceOrder(pos) = sources(1)
-        visited(1) = 1
         current = sources(1)
         finished = False
         pending = String.Empty
         Do
             matched = 0
             For j = 1 To itemLimit
-                If sources(j) = current Then
+                If sources(j) = current And visited(j) = 0 Then
                     matched = 1
                     visited(j) = 1
                     ' Each target is padded to exactly two characters, so Right(pending, 2) pops
@@ -138,6 +142,9 @@ Partial Module ChartConfigurator
                 End If
             Next
             ' Popping the newest target first makes the walk go deep before it goes wide.
+            Do While pending <> String.Empty AndAlso IsAlreadyOrdered(CInt(Val(Right(pending, 2))), pos)
+                pending = Left(pending, Len(pending) - 2)
+            Loop
             If pending <> String.Empty Then
                 pos += 1
                 DataTools.SequenceOrder(pos) = CInt(Val(Right(pending, 2)))
@@ -197,5 +204,15 @@ Partial Module ChartConfigurator
             Next
         Next
     End Sub
+
+    Private Function IsAlreadyOrdered(item As Integer, count As Integer) As Boolean
+        Dim idx As Integer
+        For idx = 1 To count
+            If DataTools.SequenceOrder(idx) = item Then
+                Return True
+            End If
+        Next
+        Return False
+    End Function
 
 End Module
