@@ -79,7 +79,7 @@ Partial Module ChartConfigurator
             CallByName(CallByName(chart, StringTable.bst(-1928023653), CallType.Get), StringTable.bst(-1928023638), CallType.Let, StringTable.bst(-1927847983))
         Else
             CallByName(CallByName(chart, StringTable.bst(-1928023653), CallType.Get), StringTable.bst(-1928023621), CallType.Let, "")
-            CallByName(CallByName(chart, StringTable.bst(-1928023653), CallType.Get), StringTable.bst(-1928023621), CallType.Let, "")
+            CallByName(CallByName(chart, StringTable.bst(-1928023653), CallType.Get), StringTable.bst(-1928023638), CallType.Let, "")
             CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1927424725), CallType.Get), StringTable.bst(-1927423308), CallType.Let, CType(5, ShowAxis))
             CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1927424725), CallType.Get), StringTable.bst(-1927423420), CallType.Let, CType(5, ShowAxis))
         End If
@@ -185,13 +185,13 @@ Partial Module ChartConfigurator
             End If
 
             ' This margin is a percentage, so it grows with the data. With maxX = 10 the upper
-            ' bound is 10 + 10 * 20 / 100 = 12. With minX = -5 the lower bound is -5 - (-5 * 20 /
-            ' 100 * -1) = -6.
+            ' bound is 10 + 10 * 20 / 100 = 12. With minX = -5 the lower bound is -5 - (Abs(-5) *
+            ' 20 / 100) = -6.
             If graphType = StringTable.bst(-1927937227) Then
                 CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1927423516), CallType.Let, maxX + maxX * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1927423499), CallType.Let, minX - minX * 20 / 100 * -1)
+                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1927423499), CallType.Let, minX - Math.Abs(minX) * 20 / 100)
                 CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1928115175), CallType.Let, maxY + maxY * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1928115192), CallType.Let, minY - minY * 20 / 100 * -1)
+                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1928115192), CallType.Let, minY - Math.Abs(minY) * 20 / 100)
             End If
 
             ' This sets the same 0.25 margin as the default branch above. It takes effect only
@@ -208,9 +208,9 @@ Partial Module ChartConfigurator
             ' upper y bound of 60.
             If graphType = StringTable.bst(-1927423610) Then
                 CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1927423516), CallType.Let, maxX + maxX * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1927423499), CallType.Let, minX - minX * 20 / 100 * -1)
+                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1927423499), CallType.Let, minX - Math.Abs(minX) * 20 / 100)
                 CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1928115175), CallType.Let, maxY + maxY * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1928115192), CallType.Let, minY - minY * 20 / 100 * -1)
+                CallByName(CallByName(CallByName(chart, StringTable.bst(-1928023707), CallType.Get), StringTable.bst(-1928115098), CallType.Get), StringTable.bst(-1928115192), CallType.Let, minY - Math.Abs(minY) * 20 / 100)
             End If
         End If
 
