@@ -75,6 +75,7 @@ Partial Friend NotInheritable Class ChartForm
         ' ShowDialog is modal, so nothing below runs until the options dialog is closed.
         Dim options_form As OptionsDialog = New OptionsDialog()
         options_form.ShowDialog()
+        options_form.Dispose()
 
         '------------------------------------------------------------------
         Dim col As Integer, k As Integer, lastCol As Integer
@@ -108,11 +109,11 @@ Partial Friend NotInheritable Class ChartForm
             ' Labels run from 1 to ItemCount, and rows are zero-based, hence the -1.
             For _currentIndex = 1 To ItemCount
 
-                If Len(Str(dT_CA.Rows(_currentIndex - 1)(2))) <> 0 Then
+                If Len(Convert.ToString(dT_CA.Rows(_currentIndex - 1)(0))) <> 0 Then
 
                     ' Val reads only the leading number ("12abc" gives 12, text with no number
                     ' gives 0). Values above 32767 overflow Int16.
-                    kb = CType(Val(dT_CA.Rows(_currentIndex - 1)(2)), Int16)
+                    kb = CType(Val(dT_CA.Rows(_currentIndex - 1)(0)), Int16)
                     cols = kb
 
                     If cases_are_selected = 1 Then
@@ -132,7 +133,7 @@ Partial Friend NotInheritable Class ChartForm
                         _categories(_currentIndex) = conn '----------<<<<<<<<<<
                     Else
                         '---------------------------------------------------------
-                        _categories(_currentIndex) = "doc" & Str(dT_CA.Rows(_currentIndex - 1)(2))
+                        _categories(_currentIndex) = "doc" & Str(dT_CA.Rows(_currentIndex - 1)(0))
                         '---------------------------------------------------------
                     End If            'If cases_are_selected = 1 Then -------------------->
 
