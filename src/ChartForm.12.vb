@@ -53,7 +53,8 @@ Partial Friend NotInheritable Class ChartForm
             Next _currentIndex
 
             SelectionIds(1) = 1
-            ' Q2 needs at least one row here, even when onc is zero.
+            ' With no rows in Q2 there is no group to mark.
+            If onw = 0 Then Exit Sub
             b = Q2.Rows(0).Item(2)
             rg = Q2.Rows(0).Item(2)
             r = 1
@@ -75,7 +76,7 @@ Partial Friend NotInheritable Class ChartForm
 
                     ' More value changes than the counted groups means the two queries disagree,
                     ' so the list is reset to its single default entry.
-                    If r > onc And _currentIndex < onw Then
+                    If r > onc Then
                         Select Case CShort(DataTools.LanguageIndex)
                             Case 1
                                 MsgBox(StringTable.bst(-1928020740) & DataTools.LanguageCodes(11) & StringTable.bst(-1928021746))
@@ -97,7 +98,7 @@ Partial Friend NotInheritable Class ChartForm
                 End If
             Next _currentIndex
             ' The final group has no following change, so it always ends at the last row.
-            SelectionCounts(onc) = onw
+            SelectionCounts(r) = onw
         End If
     End Sub
 End Class
