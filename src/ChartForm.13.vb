@@ -581,6 +581,7 @@ Partial Friend NotInheritable Class ChartForm
 
                     writer.WriteLine(StringTable.bst(-1927914015))
                     writer.WriteLine(StringTable.bst(-1927920770))
+                    writer.Close()
                     FileClose(3)
                     FormHost.fbc().fdb.Close()
                     Process.Start(saveDialog.FileName)
