@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' Each value is the count divided by the case total, times ln((CASI + 1) /
                     ' cases where the document is nonzero). Example: CASI = 4, count 6, total 2,
                     ' nonzero in 2 cases gives 3 × ln(2.5) ≈ 2.75.
-                    tfidf(_currentIndex, ic + 1) = tfidf(_currentIndex, ic + 1) + (DTT.Rows(ic).Item(_currentIndex + 1) / VETT_K(_currentIndex)) * Math.Log((CASI + 1) / DOC_TOT(ic + 1))
+                    If DOC_TOT(ic + 1) > 0 Then tfidf(_currentIndex, ic + 1) = tfidf(_currentIndex, ic + 1) + (DTT.Rows(ic).Item(_currentIndex + 1) / VETT_K(_currentIndex)) * Math.Log((CASI + 1) / DOC_TOT(ic + 1))
                 Next
             Next
             '------------------------------------------------------------------
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.CurrentCommand = (StringTable.Lookup(-1928028364))
             Dim DwZ As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
             ' F now becomes the DwZ row count and keeps it for the share loops below, which index
-            ' NEW_MM, SOMMA and CLUSTER_PAROLA, all sized by CO, so this count must not exceed CO.
+            ' NEW_MM, SOMMA and CLUSTER_PAROLA, all sized by at least CO, so this count must not exceed CO.
             F = DwZ.Rows.Count
 
             Try
@@ -510,13 +510,13 @@ Partial Friend NotInheritable Class ChartForm
 
             CIT = (StringTable.Lookup(-1928064631)) : DataTools.SaveTable(DtD19, CIT)
 
-            ' Positive MW1 values are packed to the front in key order, so NEW_MM(case, j) holds
-            ' the j-th positive key of that case, not key j, and the rest of the row stays 0.
-            Dim NEW_MM(CASI, CO) As Double
+            ' Positive MW1 values stay in their key's column, so NEW_MM(case, j) holds key j, and
+            ' the other cells of the row stay 0.
+            Dim NEW_MM(CASI, Math.Max(CO, K2)) As Double
             For _currentIndex = 1 To CASI
                 j = 0
                 For i = 1 To K2
-                    If MW1(_currentIndex, i) > 0 Then j = j + 1 : NEW_MM(_currentIndex, j) = MW1(_currentIndex, i)
+                    If MW1(_currentIndex, i) > 0 Then j = j + 1 : NEW_MM(_currentIndex, i) = MW1(_currentIndex, i)
                 Next
             Next
 
