@@ -116,10 +116,10 @@ Partial Friend NotInheritable Class ChartForm
                 For x5 = 0 To an.Rows.Count - 1 : If Trim(an.Rows(x5).Item(1)) = Trim(ComboBox03.Text) Then Exit For
                 Next
 
-                DataTools.CurrentCommand = StringTable.bst(-1928028792) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Trim(ComboBox03.Text) + StringTable.bst(-1928028886)
+                DataTools.CurrentCommand = StringTable.bst(-1928028792) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Replace(Trim(ComboBox03.Text), "'", "''") + StringTable.bst(-1928028886)
 
                 b = 0 : DataTools.dup(DataTools.CurrentCommand, b)
-                DataTools.CurrentCommand = StringTable.bst(-1928027846) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026396) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026489) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928035601) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Trim(ComboBox03.Text) + StringTable.bst(-1928035751) + Trim(Str(DataTools.dpb)) + ""
+                DataTools.CurrentCommand = StringTable.bst(-1928027846) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026396) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026489) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928035601) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Replace(Trim(ComboBox03.Text), "'", "''") + StringTable.bst(-1928035751) + Trim(Str(DataTools.dpb)) + ""
                 s2 = DataTools.fao(DataTools.CurrentCommand)
                 For _currentIndex = 1 To DataTools.dpb
                     PesgoViewer.PeData.Z(0, _currentIndex - 1) = 0
