@@ -151,7 +151,10 @@ Partial Friend NotInheritable Class ChartForm
                 ' The table is rebuilt with one row per group using a different query, and it is
                 ' saved under the same name the active mode reads.
                 If cnt < GroupCount Then
-                    DropTable(Paths(1))
+                    If UseLegacyConfig = False Then
+                        DropTable(StringTable.GetString(-1927926511))
+                    Else : DropTable(StringTable.GetString(-1928055731))
+                    End If
                     If UseLegacyConfig = False Then
                         CurrentCommand = StringTable.GetString(-1928027647)
                     Else : CurrentCommand = StringTable.GetString(-1928024782)
@@ -306,9 +309,8 @@ Partial Friend NotInheritable Class ChartForm
         Dim Scelta As Short
         Dim kf As Short
 
-        ' GroupCount takes the pending value even if the user declines below. Only a confirmed or
-        ' absent table clears PendingGroupCount.
-        GroupCount = PendingGroupCount
+        ' GroupCount takes the pending value only when the user confirms below or no table exists.
+        ' Only a confirmed or absent table clears PendingGroupCount.
         kf = 0
         If TableExists(Paths(1)) = True Then kf = 1
         If kf = 1 Then
