@@ -126,7 +126,7 @@ Partial NotInheritable Class ChartForm
                 Pe3doViewer.PeAnnotation.Table.Show = True
                 Pe3doViewer.PeAnnotation.Table.BackColor = Color.FromArgb(255, 255, 255, 255)
                 Pe3doViewer.PeAnnotation.Table.ForeColor = Color.FromArgb(255, 0, 0, 0)
-                Pe3doViewer.PeAnnotation.Table.Color(0, 0) = Color.FromArgb(255, 255, 255, 255)
+                Pe3doViewer.PeAnnotation.Table.Color(0, 0) = Color.FromArgb(255, 0, 0, 0)
                 Pe3doViewer.PeAnnotation.Table.Color(1, 0) = Color.FromArgb(255, 0, 127, 255)
                 Pe3doViewer.PeAnnotation.Table.Color(2, 0) = Color.FromArgb(255, 229, 43, 80)
 
