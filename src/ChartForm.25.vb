@@ -323,8 +323,8 @@ Partial Friend NotInheritable Class ChartForm
                 ' kept.
                 Using sw As New IO.StreamWriter(saveFileDialog1.FileName, True, System.Text.Encoding.UTF8)
 
-                    ' The loop stops at the first document with no rows, so later documents are
-                    ' never written even if they have rows.
+                    ' A document with no rows is skipped, and the loop goes on with the later
+                    ' documents.
                     For i = 1 To SubsetCount
                         Dim rowText As String = Str(i)
                         If UseLegacyConfig = False Then
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class ChartForm
                                     ' Math.Round rounds halves to even, and this step turns that
                                     ' into halves up. For example, 2.5 rounds to 2, the remainder
                                     ' 0.5 adds one, and 3 is written; 3.5 rounds to 4 and stays 4.
-                                    If Val(ds3.Rows(k).Item(1)) - jj >= 0.5 Then
+                                    If Val(ds3.Rows(k).Item(1)) - jj >= 0.5 And jj < 999 Then
                                         jj += 1
                                     End If
                                     pSWord = pSWord & Trim(Str(jj))
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class ChartForm
                                 End If
                             Next
                         Else
-                            Exit For
+                            Continue For
                         End If
                     Next
 
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class ChartForm
                                 End If
                             Next
                         Else
-                            Exit For
+                            Continue For
                         End If
                     Next
                 End Using
