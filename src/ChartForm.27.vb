@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub LoadSelectedTable(sender As Object, e As System.EventArgs) Handles ComboBox04.SelectedIndexChanged
         ' This flag is cleared on every call, even when the early exit below is taken, so the cell
-        ' click and mouse handlers are active again after a table load.
+        ' click and mouse handlers are active again after a non-transposed table load.
         DataTools.IsTransposed = False
 
         If DataTools.FormReady = False Then Exit Sub
@@ -61,6 +61,8 @@ Partial Friend NotInheritable Class ChartForm
                     Me.DataGridView01.Visible = True
 
                     Call FormatGridColumns()
+
+                    DataTools.IsTransposed = True
 
                     ' The transposed table is complete here; leaving stops the numbered-column
                     ' loading below from replacing it.
