@@ -107,9 +107,8 @@ Partial Friend NotInheritable Class ChartForm
 
             Cursor.Current = Cursors.WaitCursor
 
-            ' The writer appends, so saving twice to the same file puts a second report after the
-            ' first.
-            Using writer As New StreamWriter(saveDialog.FileName, True)
+            ' The writer overwrites, so saving to an existing file replaces its previous content.
+            Using writer As New StreamWriter(saveDialog.FileName, False)
                 With writer
                     .WriteLine(StringTable.GetString(-1927913312))
                     .WriteLine(StringTable.GetString(-1928119614))
@@ -360,10 +359,9 @@ ByRef lowerLimits() As Double, ByRef classes() As Integer, ByRef mean As Double)
             End If
         Next
 
-        ' The range adds absolute values, so it equals maxValue minus minValue only while minValue
-        ' is at most 0 and maxValue at least 0. Example: min -1.4, max 2.1 gives range 3.5 and
+        ' The range is maxValue minus minValue. Example: min -1.4, max 2.1 gives range 3.5 and
         ' step 0.5, so the bands start at -1.4, -0.9, -0.4 and so on.
-        range = Math.Abs(minValue) + Math.Abs(maxValue)
+        range = maxValue - minValue
         stepSize = range / classCount
         lowerLimits(1) = minValue
         upperLimits(1) = (minValue + stepSize)
