@@ -66,6 +66,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim dialog As New DetailsDialog
         dialog.ShowDialog()
+        dialog.Dispose()
 
         ' An empty code after the dialog means nothing was chosen. The view reverts to top values
         ' and the method exits before any table is touched.
@@ -159,7 +160,7 @@ Partial Friend NotInheritable Class ChartForm
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         If DataTools.UseLegacyConfig = False Then
             Dim checkTable As String = StringTable.GetText(-1927926511)
-            If DataTools.TableExists(checkTable) Then DataTools.CurrentCommand = StringTable.GetText(-1928009873)
+            If DataTools.TableExists(checkTable) Then hasVariables = True : DataTools.CurrentCommand = StringTable.GetText(-1928009873)
 
         ElseIf DataTools.UseLegacyConfig Then
             Dim checkTable As String = StringTable.GetText(-1928055731)
