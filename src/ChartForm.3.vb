@@ -648,7 +648,7 @@ Partial Class ChartForm
                     saveDialog.Title = StringTable.GetString(-1927826984)
                     saveDialog.InitialDirectory = DataTools.InitialDirectory
                     If DataTools.UseLegacyConfig = False Then
-                        If saveDialog.ShowDialog() = DialogResult.OK Or saveDialog.FileName <> String.Empty Then
+                        If saveDialog.ShowDialog() = DialogResult.OK AndAlso saveDialog.FileName <> String.Empty Then
                             Try
                                 exportPath = saveDialog.FileName
                                 DataTools.PrepareOutputFile(exportPath)
@@ -673,7 +673,7 @@ Partial Class ChartForm
                     Else
                         DataTools.CurrentCommand = StringTable.GetString(-1928057178)
                         exportTable = DataTools.QueryTable(DataTools.CurrentCommand)
-                        If saveDialog.ShowDialog() = DialogResult.OK Or saveDialog.FileName <> String.Empty Then
+                        If saveDialog.ShowDialog() = DialogResult.OK AndAlso saveDialog.FileName <> String.Empty Then
                             Try
                                 legacyPath = saveDialog.FileName
                                 DataTools.PrepareOutputFile(legacyPath)
@@ -700,7 +700,7 @@ Partial Class ChartForm
                     summaryDialog.InitialDirectory = DataTools.InitialDirectory
 
                     ' The summary file is offered whether or not the first export was written.
-                    If summaryDialog.ShowDialog() = DialogResult.OK Or summaryDialog.FileName <> String.Empty Then
+                    If summaryDialog.ShowDialog() = DialogResult.OK AndAlso summaryDialog.FileName <> String.Empty Then
                         If DataTools.UseLegacyConfig = False Then
                             DataTools.CurrentCommand = StringTable.GetString(-1928057296)
                         Else
