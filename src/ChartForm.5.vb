@@ -614,6 +614,7 @@ Partial Friend NotInheritable Class ChartForm
         For _currentIndex = 1 To ComboBox02.Items.Count
             ComboBox02.Items.RemoveAt(0)
         Next
+        itemCount = classTotal
         For _currentIndex = 1 To itemCount
             ComboBox02.Items.Add(Trim(Str(_currentIndex)))
         Next
