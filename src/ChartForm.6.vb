@@ -98,7 +98,7 @@ Partial Friend NotInheritable Class ChartForm
             ComboBox03.Items.Clear()
             ComboBox03.Items.Add(StringTable.GetString(-1927844832))
             ' EventsEnabled stays False through the ComboBox03 text change and RunAnalysis, and is
-            ' set back to True only after RunAnalysis returns.
+            ' set back to True after RunAnalysis returns or on the early exit below.
             DataTools.EventsEnabled = False
             ComboBox03.Text = StringTable.GetString(-1927844832)
             ' Only a result from 50 to 300000 inclusive goes on: 49 or 300001 shows the warning,
@@ -111,6 +111,7 @@ Partial Friend NotInheritable Class ChartForm
                 FormHost.Forms.WaitForm.Close()
                 Cursor.Current = Cursors.Default
                 DataTools.Progress = 69
+                DataTools.EventsEnabled = True
                 Me.Close()
                 Exit Sub
             End If
