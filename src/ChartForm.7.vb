@@ -142,7 +142,7 @@ Partial Class ChartForm
                             If Not IsDBNull(valuesTable.Rows(j - 1)(_currentIndex)) Then
                                 ' Each cell is divided by its row's positive-only total, so a row
                                 ' whose cells are 2, 3 and 5 plots 0.2, 0.3 and 0.5.
-                                ratio = CSng(valuesTable.Rows(j - 1)(_currentIndex) / rowTotals(j))
+                                ratio = If(rowTotals(j) = 0, 0, CSng(valuesTable.Rows(j - 1)(_currentIndex) / rowTotals(j)))
                                 PegoViewer.PeData.Y(_currentIndex - 1, j - 1) = ratio
                             End If
                         Next
@@ -347,7 +347,11 @@ Partial Class ChartForm
 
                     writer.WriteLine(StringTable.GetString(-1928008986))
                     If hasLabels = 1 Then
-                        DataTools.CurrentCommand = StringTable.GetString(-1928009071)
+                        If Not DataTools.UseLegacyConfig Then
+                            DataTools.CurrentCommand = StringTable.GetString(-1928009071)
+                        Else
+                            DataTools.CurrentCommand = StringTable.GetString(-1928009197)
+                        End If
                         percentHeaderTable = DataTools.OpenTable(DataTools.CurrentCommand)
                         labelRows = percentHeaderTable.Rows.Count
                         For j = 1 To labelRows
@@ -391,9 +395,9 @@ Partial Class ChartForm
                     writer.WriteLine(StringTable.GetString(-1928008793) + Str(100) + StringTable.GetString(-1928009256))
                     writer.WriteLine(StringTable.GetString(-1927916393))
                     writer.WriteLine(StringTable.GetString(-1927913175))
-
-                    Process.Start(saveDialog.FileName)
                 End Using
+
+                Process.Start(saveDialog.FileName)
 
                 ' This is reached only after the file is written and opened.
                 DataTools.AnalysisState = 3
