@@ -75,8 +75,12 @@ Partial Friend NotInheritable Class ChartForm
             For c5 = 2 To DataTools.SubsetCount + 1
                 ' Each bar is this subset's share of the row's total absolute value. For example,
                 ' values 3, -1 and 4 give e = 8 and shares 0.375, 0.125 and 0.5. A row whose
-                ' subset columns are all zero gives 0/0, which is NaN in Double division.
-                da = Math.Abs(dt.Rows(_currentIndex - 1).Item(c5)) / e
+                ' subset columns are all zero gives a share of 0 for every subset.
+                If e <> 0 Then
+                    da = Math.Abs(dt.Rows(_currentIndex - 1).Item(c5)) / e
+                Else
+                    da = 0
+                End If
                 PegoViewer.PeData.Y(c5 - 2, _currentIndex - 1) = da
             Next
         Next _currentIndex
@@ -211,6 +215,7 @@ Partial Friend NotInheritable Class ChartForm
             ' Button18 is enabled again.
             _isBusy = True
 
+            Dim prevCode As String = DataTools.LanguageCodes(5)
             DataTools.LanguageCodes(5) = ComboBox03.Text
 
             Dim r0 As Int16
@@ -239,7 +244,7 @@ Partial Friend NotInheritable Class ChartForm
                 Next
             End If
 
-            If DataTools.LanguageCodes(5) <> ComboBox03.Text Then
+            If prevCode <> ComboBox03.Text Then
                 DataTools.LanguageCodes(5) = ComboBox03.Text
                 GroupCount = 0
                 For _currentIndex = 1 To DataTools.PointCount
