@@ -119,8 +119,8 @@ Partial Friend Class ChartForm
                 Else
                     groupCode = Format(Trim(Str(i)), "")
                 End If
-                ' A group with no rows ends the whole loop through the jump below, so groups after
-                ' it are not read at all.
+                ' A group with no rows is skipped, and the loop goes on with the groups after
+                ' it.
                 If rowCount > 0 Then
                     For j = 0 To rowCount - 1
 
@@ -147,7 +147,7 @@ Partial Friend Class ChartForm
                         End If
 
                     Next j
-                Else : GoTo jumpnext5
+                Else : Continue For
                 End If
             Next i
 jumpnext5:
@@ -194,7 +194,7 @@ jumpnext5:
                         End If
 
                     Next j
-                Else : GoTo jumpnext6
+                Else : Continue For
                 End If
             Next i
 jumpnext6:
