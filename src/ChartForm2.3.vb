@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class ChartForm2
 
         ' PLOT SUBSETS
 
-        Me.SecondaryChart.PeString.SubTitle = "Frequency of words Vs. N.Of Characters (" & Str(CDbl(AxisCombo.Text)) & ", " & Str(CDbl(SeriesCombo.Text)) & ")"
+        Me.SecondaryChart.PeString.SubTitle = "Frequency of words Vs. N.Of Characters (" & Str(Val(Trim(AxisCombo.Text))) & ", " & Str(Val(Trim(SeriesCombo.Text))) & ")"
         Me.SecondaryChart.PeFont.SubTitle.Font = "Times New Roman"
         Me.SecondaryChart.PeColor.Desk = Color.FromArgb(255, 255, 255, 204) ' color of border BEYOND the graph bitmap, if any  
         Me.SecondaryChart.PeColor.GraphBackground = Color.FromArgb(255, 255, 255, 255)
