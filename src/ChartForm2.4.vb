@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class ChartForm2
             End If
 
             ' Entries are stored from index 1, so index 0 stays empty. Each array holds rows 1 to
-            ' 300.
+            ' 300, and grows below when the query returns more rows.
             ReDim xValues(300)
             ReDim yValues(300)
             ReDim labels(300)
@@ -134,6 +134,12 @@ Partial Friend NotInheritable Class ChartForm2
             ' Table row i - 1 goes to array index i. Column 1 is the label, column 2 is x, column
             ' 3 is y, and column 0 is checked for the marker.
             _rowCount = pointsTable.Rows.Count
+            If _rowCount > 300 Then
+                ReDim Preserve xValues(_rowCount)
+                ReDim Preserve yValues(_rowCount)
+                ReDim Preserve labels(_rowCount)
+                ReDim Preserve weights(_rowCount)
+            End If
             _iterationCount = 0
             For _rowIndex = 1 To _rowCount
                 labels(_rowIndex) = CStr(pointsTable.Rows(_rowIndex - 1)(1))
@@ -266,7 +272,11 @@ Partial Friend NotInheritable Class ChartForm2
                         ' Weights are mapped linearly onto font sizes from 1.2 to 5.0. For
                         ' example, with weights from 10 to 30, a weight of 20 gives 0.5 * 3.8 +
                         ' 1.2 = 3.1.
-                        fontSize = (weights(_rowIndex) - minWeight) / (maxWeight - minWeight) * 3.8 + 1.2
+                        If maxWeight > minWeight Then
+                            fontSize = (weights(_rowIndex) - minWeight) / (maxWeight - minWeight) * 3.8 + 1.2
+                        Else
+                            fontSize = 1.2
+                        End If
                         SecondaryChart.PeAnnotation.Graph.InFront(annotationIndex) = AnnotationInFront.Top
                         SecondaryChart.PeAnnotation.Graph.FontSize(annotationIndex) = CSng(fontSize)
                         SecondaryChart.PeAnnotation.Graph.Bold(annotationIndex) = True
@@ -305,16 +315,16 @@ Partial Friend NotInheritable Class ChartForm2
                 ' Str prefixes non-negative numbers with a space, which separates each axis number
                 ' from the text before it. Each axis is shown with its inertia formatted by the
                 ' same pattern.
-                SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AxisCombo.Text)) & StringTable.GetString(-1927855088) &
-                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(AxisCombo.Text)))) &
-                    StringTable.GetString(-1927855064) & Str(CDbl(SeriesCombo.Text)) & StringTable.GetString(-1927855088) &
-                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(SeriesCombo.Text)))) &
+                SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(AxisCombo.Text))) & StringTable.GetString(-1927855088) &
+                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(AxisCombo.Text))))) &
+                    StringTable.GetString(-1927855064) & Str(Val(Trim(SeriesCombo.Text))) & StringTable.GetString(-1927855088) &
+                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(SeriesCombo.Text))))) &
                     StringTable.GetString(-1927854651)
             Else
-                SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927854642) & Str(CDbl(AxisCombo.Text)) & StringTable.GetString(-1927855088) &
-                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(AxisCombo.Text)))) &
-                    StringTable.GetString(-1927854627) & Str(CDbl(SeriesCombo.Text)) & StringTable.GetString(-1927855088) &
-                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(SeriesCombo.Text)))) &
+                SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927854642) & Str(Val(Trim(AxisCombo.Text))) & StringTable.GetString(-1927855088) &
+                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(AxisCombo.Text))))) &
+                    StringTable.GetString(-1927854627) & Str(Val(Trim(SeriesCombo.Text))) & StringTable.GetString(-1927855088) &
+                    String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(SeriesCombo.Text))))) &
                     StringTable.GetString(-1927854651)
             End If
 
