@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class ChartForm2
             If _maxValue > 50 Then _maxValue = 50
         End If
         'controllo coerenza variabili per calcoli statistici (modoc 0)
-        If Val(Trim(AxisCombo.Text)) < 1 Or Val(Trim(AxisCombo.Text)) > _maxValue Then
+        If Trim(AxisCombo.Text) Like "*[!0-9]*" Or Val(Trim(AxisCombo.Text)) < 1 Or Val(Trim(AxisCombo.Text)) > _maxValue Then
             MsgBox(DataTools.Messages(835))
             AxisCombo.Focus()
             ' File number 2 is closed on this exit as well as on the series check below. Any new
@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class ChartForm2
             Exit Sub
         End If
 
-        If Val(Trim(SeriesCombo.Text)) < 1 Or Val(Trim(SeriesCombo.Text)) > _maxValue Then
+        If Trim(SeriesCombo.Text) Like "*[!0-9]*" Or Val(Trim(SeriesCombo.Text)) < 1 Or Val(Trim(SeriesCombo.Text)) > _maxValue Then
             MsgBox(DataTools.Messages(919))
             SeriesCombo.Focus()
             FileClose(2)
@@ -271,8 +271,8 @@ Partial Friend NotInheritable Class ChartForm2
 
 
         Dim m As Integer
-        ' Rows are stored from index 1, so index 0 is never filled. These arrays hold at most 300
-        ' rows, and a query returning more raises an IndexOutOfRangeException in the loop below.
+        ' Rows are stored from index 1, so index 0 is never filled. These arrays start with room
+        ' for 300 rows and are enlarged below when the query returns more.
         Dim labx(300) As Double, laby(300) As Double
         Dim labz As String() = New String(300) {}
         Dim labza(300) As Double
@@ -297,6 +297,7 @@ Partial Friend NotInheritable Class ChartForm2
         End If
         Dim dtCases As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
         _rowCount = dtCases.Rows.Count
+        If _rowCount > 300 Then ReDim labx(_rowCount), laby(_rowCount), labz(_rowCount), labza(_rowCount)
 
         ' This must be reset to 0 before the loop, because the loop only takes the first matching
         ' row while the value is still 0. A leftover value from an earlier render would move the
