@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class ChartForm2
         Dim colX, colY, colZ As Short
 
         If Val(Trim(AxisCombo.Text)) >= Val(Trim(SeriesCombo.Text)) Then Exit Sub
-        If CDbl(SeriesCombo.Text) = 10 Then Exit Sub
+        If Val(Trim(SeriesCombo.Text)) = 10 Then Exit Sub
 
         ' Allowed factors run from 1 to _defaultMax here. BuildAnnotatedPlot uses
         ' DataTools.FactorCount instead.
@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class ChartForm2
             FileClose(2)
         ElseIf Val(Trim(SeriesCombo.Text)) < 1 Or Val(Trim(SeriesCombo.Text)) > _maxValue Then
             MsgBox(DataTools.Messages(919), MsgBoxStyle.OkOnly)
-            AxisCombo.Focus()
+            SeriesCombo.Focus()
             FileClose(2)
         Else
             tableFlag = 0
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class ChartForm2
             ReDim labels(300)
             ReDim zValues(300)
 
-            For _rowIndex = 1 To table.Rows.Count
+            For _rowIndex = 1 To Min(table.Rows.Count, 300)
                 ' Column 0 holds the label and factor n sits in column n+1. For example, axis 2
                 ' reads column 3, and series 3 reads column 4 for Y and column 5 for Z.
                 colX = CShort(1 + Val(Trim(AxisCombo.Text)))
@@ -141,9 +141,9 @@ Partial Friend NotInheritable Class ChartForm2
                 ' Str puts a leading space before positive numbers, so 2 becomes " 2". The third
                 ' number is the series factor plus one, which matches the Z column.
                 Chart3D.PeString.SubTitle = StringTable.GetString(-1927848409) & _
-                    Str(CDbl(AxisCombo.Text)) & _
+                    Str(Val(Trim(AxisCombo.Text))) & _
                     StringTable.GetString(-1927848393) & _
-                    Str(CDbl(SeriesCombo.Text)) & _
+                    Str(Val(Trim(SeriesCombo.Text))) & _
                     StringTable.GetString(-1927858805) & _
                     Str(Val(SeriesCombo.Text) + 1)
                 Chart3D.Refresh()
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class ChartForm2
             FileClose(2)
         ElseIf Val(Trim(SeriesCombo.Text)) < 1 Or Val(Trim(SeriesCombo.Text)) > _maxValue Then
             MsgBox(DataTools.Messages(919), MsgBoxStyle.OkOnly)
-            AxisCombo.Focus()
+            SeriesCombo.Focus()
             FileClose(2)
         Else
             ' This stays False for the whole of this method.
@@ -216,10 +216,10 @@ Partial Friend NotInheritable Class ChartForm2
             End If
 
             table = DataTools.LoadTable(DataTools.CurrentCommand)
-            ReDim xValues(300)
-            ReDim yValues(300)
-            ReDim labels(300)
-            ReDim zValues(300)
+            ReDim xValues(Max(300, table.Rows.Count))
+            ReDim yValues(Max(300, table.Rows.Count))
+            ReDim labels(Max(300, table.Rows.Count))
+            ReDim zValues(Max(300, table.Rows.Count))
 
             For _rowIndex = 1 To table.Rows.Count
                 colX = CShort(1 + Val(Trim(AxisCombo.Text)))
@@ -253,12 +253,12 @@ Partial Friend NotInheritable Class ChartForm2
             SecondaryChart.PeAnnotation.InFront = True
             SecondaryChart.PeUserInterface.Menu.AnnotationControl = True
 
-            For _rowIndex = 0 To _pointCount
-                SecondaryChart.PeAnnotation.Graph.X(_rowIndex) = xValues(_pointCount + 1 + _rowIndex)
-                SecondaryChart.PeAnnotation.Graph.Y(_rowIndex) = yValues(_pointCount + 1 + _rowIndex)
+            For _rowIndex = 0 To _pointCount - 1
+                SecondaryChart.PeAnnotation.Graph.X(_rowIndex) = xValues(_rowIndex + 1)
+                SecondaryChart.PeAnnotation.Graph.Y(_rowIndex) = yValues(_rowIndex + 1)
                 SecondaryChart.PeAnnotation.Graph.Type(_rowIndex) = 37
                 SecondaryChart.PeAnnotation.Graph.Color(_rowIndex) = Color.FromArgb(255, 0, 0, 255)
-                SecondaryChart.PeAnnotation.Graph.Text(_rowIndex) = labels(_pointCount + 1 + _rowIndex)
+                SecondaryChart.PeAnnotation.Graph.Text(_rowIndex) = labels(_rowIndex + 1)
                 SecondaryChart.PeAnnotation.Graph.InFront(_rowIndex) = AnnotationInFront.Top
             Next
 
@@ -272,9 +272,8 @@ Partial Friend NotInheritable Class ChartForm2
             minX = 9999
             maxY = -9999
             minY = 9999
-            ' The loop reads slots 1 to count+1. The last of these is an unfilled slot that ReDim
-            ' set to 0, so when there are fewer than 300 rows the range always takes in 0.
-            For i = 0 To _pointCount
+            ' The loop reads the filled slots 1 to count.
+            For i = 0 To _pointCount - 1
                 If xValues(i + 1) > maxX Then
                     maxX = CSng(xValues(i + 1))
                 End If
@@ -304,13 +303,13 @@ Partial Friend NotInheritable Class ChartForm2
             ' Each factor number is followed by its value from DataTools.FactorValues, formatted
             ' by the format string taken from StringTable.
             SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & _
-                Str(CDbl(AxisCombo.Text)) & _
+                Str(Val(Trim(AxisCombo.Text))) & _
                 StringTable.GetString(-1927855088) & _
-                String.Format(StringTable.GetString(-1927855079), DataTools.FactorValues(CInt(CDbl(AxisCombo.Text)))) & _
+                String.Format(StringTable.GetString(-1927855079), DataTools.FactorValues(CInt(Val(Trim(AxisCombo.Text))))) & _
                 StringTable.GetString(-1927855064) & _
-                Str(CDbl(SeriesCombo.Text)) & _
+                Str(Val(Trim(SeriesCombo.Text))) & _
                 StringTable.GetString(-1927855088) & _
-                String.Format(StringTable.GetString(-1927855079), DataTools.FactorValues(CInt(CDbl(SeriesCombo.Text)))) & _
+                String.Format(StringTable.GetString(-1927855079), DataTools.FactorValues(CInt(Val(Trim(SeriesCombo.Text))))) & _
                 StringTable.GetString(-1927854651)
 
             SecondaryChart.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
