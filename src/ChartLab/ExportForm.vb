@@ -214,6 +214,7 @@ Imports System.IO
                     If DataTools.DendroMode = 3 Then
                         Dim DendroForm As New GalleFen.FormTabDendro
                         DendroForm.ShowDialog()
+                        DendroForm.Dispose()
                         DataTools.DendroMode = 0
                         DataTools.SelectionLevel = 0
                         Exit Sub
@@ -495,7 +496,7 @@ Imports System.IO
                             MyFile += StringTable.GetString(-1927846139) + StringTable.GetString(-1927808203) + Trim(TabH.Rows(_itemCount).Item(0)) + Chr(34)
                         Next
                         MyFile += StringTable.GetString(-1928081363)
-                        For _itemCount = 0 To ntr - 2
+                        For _itemCount = 0 To ntr - 1
                             MyFile += "" + Str(TabV.Rows(_itemCount).Item(1))
                             MyFile += "" + Str(TabV.Rows(_itemCount).Item(3))
                             MyFile += "" + Str(TabV.Rows(_itemCount).Item(4)) + StringTable.GetString(-1927841309)
