@@ -20,7 +20,7 @@ Partial Module DataTools
     Function DetectFileEncoding(fileName As String) As Text.Encoding
         Dim result As Text.Encoding = Text.Encoding.Default
         Dim isUtf8 As Integer
-        Dim stream As FileStream = New FileStream(fileName, FileMode.Open)
+        Dim stream As FileStream = New FileStream(fileName, FileMode.Open, FileAccess.Read)
         Dim bom() As Byte = New Byte(4) {}
         ' A file shorter than five bytes leaves the remaining slots at 0. An empty file matches no
         ' mark and returns Encoding.Default.
@@ -50,7 +50,7 @@ Partial Module DataTools
                     isUtf32 = 0
                 End If
                 If (isUtf32) Then
-                    result = Text.Encoding.UTF32
+                    result = New UTF32Encoding(True, True)
                 Else
                     Dim isUtf7 As Integer
                     If (bom(0) = &H2B AndAlso bom(1) = &H2F AndAlso bom(2) = &H76) Then
@@ -186,7 +186,7 @@ Partial Module DataTools
 
         For sottoV = 0 To ObsNumber - 1
             For i = 1 To VarNumber
-                If IsDBNull(TheGrid.Rows(sottoV).Cells(i).Value) Or TheGrid.Rows(sottoV).Cells(i).Value < 0 Then
+                If IsDBNull(TheGrid.Rows(sottoV).Cells(i).Value) OrElse TheGrid.Rows(sottoV).Cells(i).Value < 0 Then
                     x(c) = 0
                 Else
                     x(c) = TheGrid.Rows(sottoV).Cells(i).Value
@@ -288,9 +288,9 @@ Partial Module DataTools
         c = 0
         For sottoV = 0 To ObsNumber - 1
             For i = 1 To VarNumber
-                ' Only positive cells in bands 2 to 7 are recoloured. Band 1 cells and zero or
-                ' negative cells keep their current BackColor.
-                If TheGrid.Rows(sottoV).Cells(i).Value > 0 Then
+                ' Only positive cells in bands 2 to 7 are recoloured. Band 1 cells and zero,
+                ' negative or empty cells keep their current BackColor.
+                If Not IsDBNull(TheGrid.Rows(sottoV).Cells(i).Value) AndAlso TheGrid.Rows(sottoV).Cells(i).Value > 0 Then
                     If CLASSE(c) = 7 Then
                         TheGrid.Rows(sottoV).Cells(i).Style.BackColor = Color.RoyalBlue
                     ElseIf CLASSE(c) = 6 Then
@@ -319,6 +319,9 @@ Partial Module DataTools
     End Function
     Function CreateDataTableFromRow(values As Object()) As DataTable
         Dim result As DataTable = New DataTable()
+        For Each value As Object In values
+            result.Columns.Add()
+        Next
         result.LoadDataRow(values, True)
         Return result
     End Function
@@ -344,6 +347,7 @@ Partial Module DataTools
         Dim result As DataTable
         Dim i As Integer = 0
         Dim reader As System.IO.StreamReader = New System.IO.StreamReader(fileName)
+        Try
         Dim separator As String = Nothing
         Dim headers As String() = Nothing
 
@@ -370,8 +374,8 @@ Partial Module DataTools
             For Each header As String In headers
                 If Not headers(i) = System.String.Empty Then
                     headers(i) = StringTable.GetString(-1928329722) + Trim(Str(i))
-                    i += 1
                 End If
+                i += 1
 
             Next header
 
@@ -437,12 +441,16 @@ Partial Module DataTools
             dt.Rows.Add(dr)
         End While
         result = dt
+        Finally
+            reader.Close()
+        End Try
         Return result
     End Function
     Public Function ReadFixedWidthFile(fileName As String) As DataTable
         Dim i As Integer = 20
 
         Dim reader As System.IO.StreamReader = New System.IO.StreamReader(fileName)
+        Try
         Dim line As String = Nothing
         Dim headers As String() = Nothing
 
@@ -496,6 +504,9 @@ Partial Module DataTools
         End While
 
         Return dt
+        Finally
+            reader.Close()
+        End Try
     End Function
     ' Two things stood under the name ExportTableToFile. Its callers (about a hundred) store a
     ' DataTable as the database table title and then query it, so under that name the table is
