@@ -262,9 +262,12 @@ Partial Module DataTools
         p.StartInfo.CreateNoWindow = True
         p.Start()
 
+        Dim output As String = p.StandardOutput.ReadToEnd()
         ' This blocks the calling thread until the child process exits.
         p.WaitForExit()
+        p.Dispose()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        Return output
     End Function
     Public Sub RunSqlStatement(ByRef statementPart As String)
 
@@ -319,6 +322,7 @@ Partial Module DataTools
             ' Only SqlException is caught, so any other failure propagates.
             CurrentCommand = StringTable.bst(-1928319170) + statementPart + StringTable.bst(-1928319797)
             dut(CurrentCommand)
+            Return True
         Catch ex As SqlException
             MessageBox.Show(ex.Message)
         End Try
@@ -331,6 +335,7 @@ Partial Module DataTools
             ' Only SqlException is caught, so any other failure propagates.
             CurrentCommand = StringTable.bst(-1928319772) + statementPart + StringTable.bst(-1928319866)
             dut(CurrentCommand)
+            Return True
         Catch ex As SqlException
             MessageBox.Show(ex.Message)
         End Try
