@@ -63,9 +63,13 @@ Partial Module DatabaseSetup
                         con.Open()
                     End If
                 Catch ex As Exception
-                    ' Closing after a failed Open resets the connection to Closed, so the next
-                    ' pass calls Open from a clean state.
+                    ' Closing after a failed Open resets the connection to Closed. The error is
+                    ' shown and the run ends here with ImportCode 991, so the caller restores its
+                    ' view.
                     con.Close()
+                    MessageBox.Show(ex.Message)
+                    DataTools.ImportCode = 991 : DataTools.FailLog(DataTools.LicenseKey)
+                    Exit Sub
                 End Try
             Loop Until con.State = Data.ConnectionState.Open
 
