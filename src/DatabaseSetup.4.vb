@@ -115,6 +115,11 @@ Partial Module DatabaseSetup
             MsgBox(ex.ToString)
         Finally
 
+            If fileWriter IsNot Nothing Then fileWriter.Close()
+            If streamWriter IsNot Nothing Then streamWriter.Close()
+            If fileReader IsNot Nothing Then fileReader.Close()
+            If streamReader IsNot Nothing Then streamReader.Close()
+
             fileWriter = Nothing
             streamWriter = Nothing
 
