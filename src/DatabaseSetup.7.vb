@@ -41,8 +41,9 @@ Partial Module DatabaseSetup
         End If
         Dim table As New DataTable
         Dim rowCount As Integer = 0
+        Dim reader As System.IO.StreamReader = Nothing
         Try
-            Dim reader As System.IO.StreamReader = New System.IO.StreamReader(csvPath)
+            reader = New System.IO.StreamReader(csvPath)
             Dim lineIndex As Long = 0
             ' The first line is a header and is not stored. An empty file gives Nothing here, so
             ' Split throws and the Catch exits.
@@ -65,6 +66,7 @@ Partial Module DatabaseSetup
             Loop Until line = String.Empty
             reader.Dispose()
         Catch ex As Exception
+            If reader IsNot Nothing Then reader.Dispose()
             MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
             ' Returning here leaves the database table as it was, because the reset below has not
             ' run yet.
