@@ -145,7 +145,7 @@ Partial Module DatabaseSetup
 
     ''' <summary>
     ''' Replaces characters and words in the selected file using tables from the database. Files
-    ''' under 5,000,000 bytes are handled in memory. Larger files are split into chunks, processed
+    ''' up to 5,000,000 bytes are handled in memory. Larger files are split into chunks, processed
     ''' one at a time, and merged into the same output path.
     ''' </summary>
     Public Sub RunReplacementPipeline()
@@ -191,7 +191,7 @@ Partial Module DatabaseSetup
         Dim partWordIndex As Integer
         Dim chunkFile As String
         '
-        If fileLength < 5000000 Then
+        If fileLength <= 5000000 Then
             sizeClass = StringTable.bst(-1927383631)
         ElseIf fileLength > 5000000 And fileLength < 30000000 Then
             '
@@ -211,6 +211,7 @@ Partial Module DatabaseSetup
         Dim connectionString As String = (connectionPrefix + connectionCatalog + connectionServer)
         connection = New SqlConnection(connectionString)
         '
+        Try
         If Not (connection.State = ConnectionState.Open) Then
             connection.Open()
         End If
@@ -443,6 +444,9 @@ Partial Module DatabaseSetup
             MsgBox(StringTable.bst(-1927381836))
         End If
         '
+        Finally
+            connection.Dispose()
+        End Try
     End Sub
     '
 End Module
