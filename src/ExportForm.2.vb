@@ -34,9 +34,10 @@ Partial Friend NotInheritable Class ExportForm
         If saveFileDialog_041.ShowDialog() = DialogResult.OK Then
             Dim or_ As String = saveFileDialog_041.FileName
             DataTools.duq(or_)
-            Dim aFileStrm = New IO.StreamWriter(saveFileDialog_041.FileName)
-            aFileStrm.Write(by)
-            aFileStrm.Close()
+            Using aFileStrm As New IO.StreamWriter(saveFileDialog_041.FileName)
+                aFileStrm.Write(by)
+                aFileStrm.Close()
+            End Using
         End If
 
         ' This runs whether or not the list file above was saved, because cancelling that dialog
@@ -116,12 +117,9 @@ Partial Friend NotInheritable Class ExportForm
                     Next
                     ktau.Close()
                 End Using
+                MessageBox.Show(DataTools.Messages(1709))
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
-            Finally
-                ' This runs on success and on failure, so after an error the user sees the
-                ' exception text and then this message as well.
-                MessageBox.Show(DataTools.Messages(1709))
             End Try
 
             syntax = StringTable.bst(-1927808295)
@@ -272,11 +270,9 @@ Partial Friend NotInheritable Class ExportForm
                         Next
                         ktau.Close()
                     End Using
-
+                    MessageBox.Show(DataTools.Messages(1709))
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
-                Finally
-                    MessageBox.Show(DataTools.Messages(1709))
                 End Try
 
                 syntax = StringTable.bst(-1928088865)
