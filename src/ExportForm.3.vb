@@ -523,7 +523,10 @@ Partial Friend NotInheritable Class ExportForm
                         If DataTools.ErrorCode = 77 Then
                             MsgBox(StringTable.GetString(-1928086613), MsgBoxStyle.OkOnly)
                             DataTools.ErrorCode = 0
-                            Exit Sub
+                            DataTools.Flags(15) = 0
+                            DataTools.IsBusy = False
+                            Cursor.Current = Cursors.Default
+                            GoTo DropWorkTables
                         End If
                         clusters = New Integer(CInt(nodeCount), CInt(nodeCount)) {}
                         query = StringTable.GetString(-1928086703)
@@ -691,7 +694,7 @@ Partial Friend NotInheritable Class ExportForm
                 labelCount = nodesTable.Rows.Count
                 query = StringTable.GetString(-1928085875)
                 rangeTable = DataTools.QueryTable(query)
-                midpoint = CDbl(rangeTable.Rows(0)(0) + rangeTable.Rows(0)(1) / 2)
+                midpoint = CDbl((rangeTable.Rows(0)(0) + rangeTable.Rows(0)(1)) / 2)
                 query = StringTable.GetString(-1928085928) & Str(midpoint) & StringTable.GetString(-1928085684)
                 edgesTable = DataTools.QueryTable(query)
                 pairCount = edgesTable.Rows.Count
@@ -793,7 +796,10 @@ Partial Friend NotInheritable Class ExportForm
                         If DataTools.ErrorCode = 77 Then
                             MsgBox(StringTable.GetString(-1928086613), MsgBoxStyle.OkOnly)
                             DataTools.ErrorCode = 0
-                            Exit Sub
+                            DataTools.Flags(15) = 0
+                            DataTools.IsBusy = False
+                            Cursor.Current = Cursors.Default
+                            GoTo DropWorkTables
                         End If
                         DataTools.Flags(15) = 0
                         DataTools.IsBusy = False
@@ -1026,6 +1032,11 @@ Partial Friend NotInheritable Class ExportForm
                         DataTools.DeleteFile(gridFile)
                     Catch clusteringError As hierarchical_clustering_error
                         Console.WriteLine(StringTable.GetString(-1927973614) & clusteringError.ToString())
+                        MsgBox(clusteringError.Message, MsgBoxStyle.Critical)
+                        ada_multidendrograms_pkg.adafinal()
+                        ada_multidendrograms_pkg.adainit()
+                        Cursor.Current = Cursors.Default
+                        GoTo DropWorkTables
                     End Try
                     ' Finalizes and re-initializes the library runtime, leaving it initialized for
                     ' the next export.
@@ -1101,6 +1112,7 @@ Partial Friend NotInheritable Class ExportForm
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
+DropWorkTables:
             ' Runs even when writing failed, because the Catch above only shows the message. The
             ' tables dropped under ProcessLevel < 3 are the ones created only in that case.
             tableName = StringTable.GetString(-1927824300)
