@@ -225,6 +225,7 @@ Partial Friend Class ExportForm
             DataTools.ClusterSource = 1
             Dim dendroForm As New GalleFen.FormTabDendro
             dendroForm.ShowDialog()
+            dendroForm.Dispose()
             ' ShowDialog blocks until the view closes, so ClusterSource returns to 0 only
             ' afterwards. The ExportReport branch leaves it at 3.
             DataTools.ClusterSource = 0
@@ -232,6 +233,7 @@ Partial Friend Class ExportForm
             DataTools.ClusterSource = 4
             Dim otherDendroForm As New GalleFen.FormTabDendro
             otherDendroForm.ShowDialog()
+            otherDendroForm.Dispose()
             DataTools.ClusterSource = 0
         End If
         '
@@ -320,11 +322,13 @@ Partial Friend Class ExportForm
             DataTools.ClusterSource = 1
             Dim dendroForm As New GalleFen.FormTabDendro
             dendroForm.ShowDialog()
+            dendroForm.Dispose()
             DataTools.ClusterSource = 0
         Else
             DataTools.ClusterSource = 4
             Dim otherDendroForm As New GalleFen.FormTabDendro
             otherDendroForm.ShowDialog()
+            otherDendroForm.Dispose()
             DataTools.ClusterSource = 0
         End If
 
