@@ -392,9 +392,9 @@ Partial Friend NotInheritable Class ChartForm
                         Dim firstUnits As New DataTable
                         firstUnits.Columns.Add(StringTable.GetString(-1928053015))
                         Try
-                            ' Filling the preview needs at least 51 unit rows. With fewer, the
-                            ' index exception is shown and the rows already added stay.
-                            For _currentIndex = 0 To 50
+                            ' The preview shows at most 51 unit rows, fewer when the unit table
+                            ' is shorter.
+                            For _currentIndex = 0 To Math.Min(50, unitTable.Rows.Count - 1)
                                 Dim unitRow As DataRow = firstUnits.NewRow()
                                 unitRow(StringTable.GetString(-1928053015)) = unitTable.Rows(_currentIndex)(0)
                                 firstUnits.Rows.Add(unitRow)
@@ -463,6 +463,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' When this file exists, saved results are shown and the method returns
                         ' before any weighting or clustering.
                         If fileFlag = 1 Then
+                            ProgressForm.Close()
                             LoadOptions()
                             RefreshDisplay()
                             HiddenCategoriesItem.Visible = False
@@ -483,14 +484,15 @@ Partial Friend NotInheritable Class ChartForm
                         unitCount = rowsTable.Rows.Count
                         ReDim DataTools.ResultRows(unitCount)
                         For rowIndex As Integer = 1 To unitCount
-                            DataTools.ResultRows(rowIndex) = Trim(CStr(rowsTable.Rows(0)(0)))
+                            DataTools.ResultRows(rowIndex) = Trim(CStr(rowsTable.Rows(rowIndex - 1)(0)))
                         Next
 
                         DataTools.CurrentCommand = StringTable.GetString(-1928059810)
                         Dim namesTable As DataTable = DataTools.ReadTable(DataTools.CurrentCommand)
                         itemCount = namesTable.Rows.Count
+                        ReDim DataTools.Labels(itemCount)
                         For labelIndex As Integer = 1 To itemCount
-                            DataTools.Labels(labelIndex) = Trim(CStr(namesTable.Rows(0)(0)))
+                            DataTools.Labels(labelIndex) = Trim(CStr(namesTable.Rows(labelIndex - 1)(0)))
                         Next
                     End If
 
@@ -512,8 +514,8 @@ Partial Friend NotInheritable Class ChartForm
                     previewTable.Columns.Add(StringTable.GetString(-1928052998))
                     Try
                         ' The preview shows column 1 first and column 0 second, and stops at 51
-                        ' rows. A shorter table raises the caught exception.
-                        For _currentIndex = 0 To 50
+                        ' rows, fewer when the table is shorter.
+                        For _currentIndex = 0 To Math.Min(50, _resultTable.Rows.Count - 1)
                             Dim previewRow As DataRow = previewTable.NewRow()
                             previewRow(StringTable.GetString(-1928053015)) = _resultTable.Rows(_currentIndex)(1)
                             previewRow(StringTable.GetString(-1928052998)) = _resultTable.Rows(_currentIndex)(0)
@@ -586,6 +588,7 @@ Partial Friend NotInheritable Class ChartForm
                         Button04.Enabled = False
                         DataTools.IsBusy = False
                         Button10.Enabled = False
+                        ProgressForm.Close()
                         RefreshDisplay()
                         Exit Sub
                     End If
@@ -664,7 +667,7 @@ Partial Friend NotInheritable Class ChartForm
                     exportDialog.InitialDirectory = DataTools.InitialDirectory
 
                     If Not DataTools.UseLegacyConfig Then
-                        If exportDialog.ShowDialog() = DialogResult.OK Or exportDialog.FileName <> String.Empty Then
+                        If exportDialog.ShowDialog() = DialogResult.OK AndAlso exportDialog.FileName <> String.Empty Then
                             Try
                                 Dim outputName As String = exportDialog.FileName
                                 DataTools.RegisterOutputFile(outputName)
@@ -688,7 +691,7 @@ Partial Friend NotInheritable Class ChartForm
                     Else
                         DataTools.CurrentCommand = StringTable.GetString(-1928057178)
                         Dim reducedTable As DataTable = DataTools.ReadTable(DataTools.CurrentCommand)
-                        If exportDialog.ShowDialog() = DialogResult.OK Or exportDialog.FileName <> String.Empty Then
+                        If exportDialog.ShowDialog() = DialogResult.OK AndAlso exportDialog.FileName <> String.Empty Then
                             Try
                                 Dim outputName As String = exportDialog.FileName
                                 DataTools.RegisterOutputFile(outputName)
@@ -712,7 +715,7 @@ Partial Friend NotInheritable Class ChartForm
                     frequencyDialog.Filter = StringTable.GetString(-1927827005)
                     frequencyDialog.Title = StringTable.GetString(-1927826984)
                     frequencyDialog.InitialDirectory = DataTools.InitialDirectory
-                    If frequencyDialog.ShowDialog() = DialogResult.OK Or frequencyDialog.FileName <> String.Empty Then
+                    If frequencyDialog.ShowDialog() = DialogResult.OK AndAlso frequencyDialog.FileName <> String.Empty Then
                         If Not DataTools.UseLegacyConfig Then
                             DataTools.CurrentCommand = StringTable.GetString(-1928057296)
                         Else
@@ -744,9 +747,9 @@ Partial Friend NotInheritable Class ChartForm
                     unitsTable.Columns.Add(StringTable.GetString(-1928057846))
                     unitsTable.Columns.Add(StringTable.GetString(-1928052998))
                     Try
-                        ' Same 51-row limit as the other previews. Fewer rows raise the exception,
-                        ' which is shown in a message box.
-                        For _currentIndex = 0 To 50
+                        ' Same 51-row limit as the other previews, fewer when the table is
+                        ' shorter.
+                        For _currentIndex = 0 To Math.Min(50, _resultTable.Rows.Count - 1)
                             Dim unitsRow As DataRow = unitsTable.NewRow()
                             unitsRow(StringTable.GetString(-1928057846)) = _resultTable.Rows(_currentIndex)(1)
                             unitsRow(StringTable.GetString(-1928052998)) = _resultTable.Rows(_currentIndex)(0)
