@@ -306,6 +306,8 @@ Partial Public Class FormBuilder
                         zAssignedMeanings = zAssignedMeanings + 1
 
                         Dim zNewText As String = String.Empty
+                        z_Y = String.Empty
+                        z_RIfIDoc = String.Empty
                         If GetCheckOption().Checked Then
                             sText.Append(StringTable.GetString(-1927921024) & zAssignedMeanings.ToString(StringTable.GetString(-1927973098)))
                             z_X &= StringTable.GetString(-1927921024) & zAssignedMeanings.ToString(StringTable.GetString(-1927973098))
@@ -565,7 +567,7 @@ Partial Public Class FormBuilder
                         ' The default button is No. LongToken is cleared whatever the answer. Yes
                         ' repeats the display rules above, marks the token accepted and resets
                         ' bMemoTruncated, which lets the tutorial prompt below appear.
-                        Dim z_Answer As Short = MsgBox(StringTable.GetString(-1927972312) & DataTools.LongToken & StringTable.GetString(-1927912003) & UCase(StringTable.GetString(-1927971984)) & StringTable.GetString(-1927972046), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2)
+                        Dim z_Answer As Short = MsgBox(StringTable.GetString(-1927972312) & DataTools.LongToken & StringTable.GetString(-1927912003) & UCase(StringTable.GetString(-1927971984)) & StringTable.GetString(-1927972046), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2)
                         DataTools.LongToken = String.Empty
                         If z_Answer = MsgBoxResult.Yes Then
                             Cursor.Current = Cursors.WaitCursor
@@ -630,6 +632,12 @@ Partial Public Class FormBuilder
 
             End If
         Catch ex As Exception
+            If _workingForm IsNot Nothing Then
+                b_CancelWork = False
+                _workingForm.Close()
+                _workingForm = Nothing
+                GetPanelToolbar().Enabled = True
+            End If
             MessageBox.Show(GetLocalizedText(StringTable.GetString(-1927903386), StringTable.GetString(-1927903487)), StringTable.GetString(-1927903322), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             txtOutput.ForeColor = Color.Red
             txtOutput.Text = ex.Message
