@@ -29,9 +29,12 @@ Partial Public Class FormBuilder
         ' Opens the file just long enough to read up to five leading bytes. Bytes past the end of
         ' a shorter file stay zero, so a file under three bytes never matches a byte order mark
         ' and keeps the default.
-        Dim file As New IO.FileStream(srcFile, IO.FileMode.Open)
-        file.Read(buffer, 0, 5)
-        file.Close()
+        Dim file As New IO.FileStream(srcFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+        Try
+            file.Read(buffer, 0, 5)
+        Finally
+            file.Close()
+        End Try
 
         ' *** Write the detected encoding
         If buffer(0) = &HEF AndAlso _
@@ -41,13 +44,13 @@ Partial Public Class FormBuilder
             enc = System.Text.Encoding.UTF8
         ElseIf buffer(0) = &HFE AndAlso _
              buffer(1) = &HFF Then
-            enc = System.Text.Encoding.Unicode
+            enc = System.Text.Encoding.BigEndianUnicode
 
         ElseIf buffer(0) = 0 AndAlso _
              buffer(1) = 0 AndAlso _
              buffer(2) = &HFE AndAlso _
              buffer(3) = &HFF Then
-            enc = System.Text.Encoding.UTF32
+            enc = New System.Text.UTF32Encoding(True, True)
         ElseIf buffer(0) = &H2B AndAlso _
              buffer(1) = &H2F AndAlso _
              buffer(2) = &H76 Then
@@ -637,9 +640,9 @@ Partial Public Class FormBuilder
                 Next
             End If
             If bselcoltext AndAlso IsNothing(gvExcel.Rows(gvExcel.CurrentCell.RowIndex).Cells(iselcoltext).Value) = False Then
-                ' This reads the grid cell, which holds at most 2500 characters with line breaks
-                ' flattened, not the full text in m_MyTextStrings.
-                txtCorpusDetail.Text = gvExcel.Rows(gvExcel.CurrentCell.RowIndex).Cells(iselcoltext).Value.ToString
+                ' This reads the full text in m_MyTextStrings, not the grid cell, which holds at
+                ' most 2500 characters with line breaks flattened.
+                txtCorpusDetail.Text = m_MyTextStrings(gvExcel.CurrentCell.RowIndex)
             Else
                 txtCorpusDetail.Text = String.Empty
             End If
