@@ -117,10 +117,10 @@ Partial Public Class FormTabCharts
                         dr_AffRows(StringTable.GetString(-1927923582)) = dt_Original.Rows(i).Item(0)
                         dr_AffRows(StringTable.GetString(-1928166098)) = varName(j)
                         dr_AffRows(StringTable.GetString(-1927832923)) = dt_Original.Rows(i).Item(j)
-                        dr_AffRows(StringTable.GetString(-1928166083)) = mat(j, i)
+                        dr_AffRows(StringTable.GetString(-1928166083)) = mat(j, i + 1)
                         ' With a normalized value of 0 the score is 2.15 / (2 * 3.14159) ≈ 0.342.
                         ' With 1 it is that times e^-0.5 ≈ 0.208.
-                        Dim argument As Double = Math.Pow(mat(j, i), 2) * -1 / 2
+                        Dim argument As Double = Math.Pow(mat(j, i + 1), 2) * -1 / 2
                         dr_AffRows(StringTable.GetString(-1928164672)) = 1 / (2 * MaxFreq) * Math.Exp(argument) * 2.15
                         ds_AffRows.Rows.Add(dr_AffRows)
                     Next
@@ -195,7 +195,7 @@ Partial Public Class FormTabCharts
             GetPegoControl().PeColor.QuickStyle = QuickStyle.MediumInset
 
             GetPegoControl().PeGrid.LineControl = GridLineControl.None
-            GetPesgoControl().PeUserInterface.Cursor.PromptTracking = False
+            GetPegoControl().PeUserInterface.Cursor.PromptTracking = False
             GetPegoControl().PeGrid.InFront = False
             GetPegoControl().PeFunction.ReinitializeResetImage()
             ' The graph rectangle is read after ReinitializeResetImage so it matches the final
