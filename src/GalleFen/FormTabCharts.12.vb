@@ -75,7 +75,7 @@ Partial Public Class FormTabCharts
         PieChart.Visible = False
 
         ' ***** INITIALIZE THE DATA ARRAY *****
-        PieChart.PeData.Subsets = 0
+        PieChart.PeData.Subsets = 1
         ' A pie has a single data row, so every slice goes into X(0, point).
         PieChart.PeData.Points = nTR
 
