@@ -12,9 +12,8 @@ Partial Public Class FormTabCharts
         GetPieButton().Visible = True
         Dim pointIndex As Integer
         Dim i As Integer
-        ' Slots are 1-based (slot 0 is never read), so the stored-table path holds at most 50 rows
-        ' before values overflows.
-        Dim values(50) As Single
+        ' Slots are 1-based (slot 0 is never read), and values has at least as many slots as labels.
+        Dim values(Math.Max(50, DataTools.CategoryCount)) As Single
         ' This gives slots 0 to CategoryCount. The stored table must not have more rows than
         ' CategoryCount, because labels(i + 1) would then go out of range.
         Dim labels(DataTools.CategoryCount) As String
