@@ -293,7 +293,7 @@ Partial Public Class FormTabCharts
 
             ' This is the share of rows carrying code DvF, in percent. For example, 3 matches out
             ' of 12 rows gives 3 / 12 * 100 = 25.
-            CounF(DvF) = RecFound / Np * 100
+            If Np > 0 Then CounF(DvF) = RecFound / Np * 100
         Next
 
         If ModeFlag = 1 Then
@@ -350,9 +350,9 @@ Partial Public Class FormTabCharts
             ' Either a cancelled dialog or an empty file name ends the handler without writing
             ' anything.
             If SD.ShowDialog() <> System.Windows.Forms.DialogResult.OK Or SD.FileName = String.Empty Then Return
-            ' The file is opened for appending, so choosing an existing file adds this report
-            ' after its current contents.
-            Using MyWriter As New StreamWriter(SD.FileName, True)
+            ' The file is opened for writing, so choosing an existing file replaces its current
+            ' contents with this report.
+            Using MyWriter As New StreamWriter(SD.FileName, False)
                 MyWriter.WriteLine(StringTable.GetString(-1927913312))
                 MyWriter.WriteLine(StringTable.GetString(-1928236120) & UCase(DataTools.Messages(1474)) & StringTable.GetString(-1927990956))
                 MyWriter.WriteLine(StringTable.GetString(-1927914015))
