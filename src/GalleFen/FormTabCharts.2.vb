@@ -139,7 +139,7 @@ Partial Public Class FormTabCharts
 
             Me.GetPegoControl.PeColor.QuickStyle = QuickStyle.MediumInset
             Me.GetPegoControl.PeGrid.LineControl = GridLineControl.None
-            Me.GetPesgoControl.PeUserInterface.Cursor.PromptTracking = False
+            Me.GetPegoControl.PeUserInterface.Cursor.PromptTracking = False
 
             Me.GetPegoControl.PeGrid.InFront = False
 
