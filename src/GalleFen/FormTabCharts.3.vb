@@ -41,6 +41,7 @@ Partial Public Class FormTabCharts
 
         'check errori 
         If dov.Rows.Count = 0 Then Exit Sub
+        If corpus_frequency = 0 Then Exit Sub
 
         Dim N As Integer = 3
         GetPepcoControl().PeData.Subsets = 0
