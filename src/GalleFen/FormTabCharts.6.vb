@@ -272,7 +272,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeString.YAxisLabel = "."
         GetPegoControl().PeColor.QuickStyle = QuickStyle.MediumInset
         GetPegoControl().PeGrid.LineControl = GridLineControl.None
-        GetPesgoControl().PeUserInterface.Cursor.PromptTracking = False
+        GetPegoControl().PeUserInterface.Cursor.PromptTracking = False
         GetPegoControl().PeGrid.InFront = False
         GetPegoControl().PeFunction.ReinitializeResetImage()
         Dim rect As Rectangle = GetPegoControl().PeFunction.GetRectGraph()
@@ -333,6 +333,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeColor.GraphBackground = Color.FromArgb(255, 255, 255, 255)
         BackColor = ColorTranslator.FromOle(RGB(255, 255, 255))
         GetPegoControl().PeFont.SizeTitleCntl = 0.9F
+        GetPegoControl().PeFunction.ReinitializeResetImage()
         GetPegoControl().Visible = True
         Cursor.Current = Cursors.Default
 
