@@ -47,7 +47,7 @@ Partial Public Class FormTabCharts
         Next J
         L = 0
         For J = 1 To DataTools.intRows
-            L = Box.Rows(J - 1)(1)
+            L = Val(Box.Rows(J - 1)(1))
             ' Each count's share in percent, e.g. counts 30 and 10 give a total of 40 and shares
             ' 75 and 25. The value passes through Format and back to Double, so it is stored
             ' rounded by that format.
