@@ -84,8 +84,8 @@ Partial Public Class FormTabCharts
         fig = 1
         For i3 = 1 To n_lbs
             angleRADIANTI = arr_X(fig)
-            arr_X(fig) = arr_X(fig) * Math.Cos((i3 * 18))
-            arr_Y(fig) = angleRADIANTI * Math.Sin((i3 * 18))
+            arr_X(fig) = arr_X(fig) * Math.Cos((i3 * 18) * Math.PI / 180)
+            arr_Y(fig) = angleRADIANTI * Math.Sin((i3 * 18) * Math.PI / 180)
             If arr_X(fig) <> 0 Then
                 If Math.Abs(arr_X(fig)) > MAX_X Then MAX_X = Math.Abs(arr_X(fig))
             End If
