@@ -66,6 +66,7 @@ Partial Public Class FormTabCharts
         ' ReDim without Preserve clears the array. Nothing is lost, because rows 1 to KK are
         ' filled right after.
         If KK > 50 Then ReDim NdetT(KK)
+        If KK > 300 Then ReDim LABEL(KK), AXX(KK), AYY(KK), PERC2(KK)
 
         For i = 1 To KK
             NdetT(i) = DFFF.Rows(i - 1).Item(1)
@@ -199,16 +200,16 @@ Partial Public Class FormTabCharts
 
         GetPesgoControl().PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
 
-        ' The Y range is padded after the helper sets it: max grows by a tenth, then min drops by
-        ' a tenth of the already enlarged max. Example: max 5, min -2 become max 5.5, min -2.55.
+        ' The Y range is padded after the helper sets it: max grows by a tenth of its size, then min
+        ' drops by a tenth of the already enlarged max's size. Example: max 5, min -2 become max 5.5, min -2.55.
         ' The X range below follows the same order.
-        GetPesgoControl().PeGrid.Configure.ManualMaxY = GetPesgoControl().PeGrid.Configure.ManualMaxY + (GetPesgoControl().PeGrid.Configure.ManualMaxY * 1 / 10)
-        GetPesgoControl().PeGrid.Configure.ManualMinY = GetPesgoControl().PeGrid.Configure.ManualMinY - (GetPesgoControl().PeGrid.Configure.ManualMaxY * 1 / 10)
+        GetPesgoControl().PeGrid.Configure.ManualMaxY = GetPesgoControl().PeGrid.Configure.ManualMaxY + (Math.Abs(GetPesgoControl().PeGrid.Configure.ManualMaxY) * 1 / 10)
+        GetPesgoControl().PeGrid.Configure.ManualMinY = GetPesgoControl().PeGrid.Configure.ManualMinY - (Math.Abs(GetPesgoControl().PeGrid.Configure.ManualMaxY) * 1 / 10)
 
         GetPesgoControl().PeGrid.Configure.ManualScaleControlX = ManualScaleControl.MinMax
 
-        GetPesgoControl().PeGrid.Configure.ManualMaxX = GetPesgoControl().PeGrid.Configure.ManualMaxX + (GetPesgoControl().PeGrid.Configure.ManualMaxX * 1 / 10)
-        GetPesgoControl().PeGrid.Configure.ManualMinX = GetPesgoControl().PeGrid.Configure.ManualMinX - (GetPesgoControl().PeGrid.Configure.ManualMaxX * 1 / 10)
+        GetPesgoControl().PeGrid.Configure.ManualMaxX = GetPesgoControl().PeGrid.Configure.ManualMaxX + (Math.Abs(GetPesgoControl().PeGrid.Configure.ManualMaxX) * 1 / 10)
+        GetPesgoControl().PeGrid.Configure.ManualMinX = GetPesgoControl().PeGrid.Configure.ManualMinX - (Math.Abs(GetPesgoControl().PeGrid.Configure.ManualMaxX) * 1 / 10)
 
         GetHistogramButton().Visible = False
         GetPieButton().Visible = False
