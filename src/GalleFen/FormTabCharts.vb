@@ -206,11 +206,11 @@ Partial Public Class FormTabCharts
             ' becomes 'O''NEIL'.
             DataTools.CurrentCommand = "SELECT * FROM Tabella WHERE Parola = '" + Replace(UCase(DataTools.LanguageCodes(4)), "'", "''") + "'"
             Dim tavola1 As Data.DataTable = DataTools.RunQuery(DataTools.CurrentCommand)
-            ' MAX is the last row index; with no rows it is -1 and Rows(0) below throws before the
-            ' loop is reached.
+            ' MAX is the last row index; with no rows it is -1, the heading is skipped and the loop
+            ' writes no rows.
             Dim MAX As Integer = tavola1.Rows.Count - 1
             Scrittore.WriteLine("<BODY>")
-            Scrittore.WriteLine("<H1> " & UCase(tavola1.Rows(0).Item(0)) & " </H1>")
+            If MAX >= 0 Then Scrittore.WriteLine("<H1> " & UCase(tavola1.Rows(0).Item(0)) & " </H1>")
             Scrittore.WriteLine("<BODY>")
             Scrittore.WriteLine("<TABLE border=1>")
             Scrittore.WriteLine("<TH>Parola</TH> <TH>Frequenza</TH> <TH>Percentuale</TH>")
