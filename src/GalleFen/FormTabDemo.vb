@@ -326,6 +326,7 @@ Public Class FormTabDemo
                 Catch
 
                     InputText = String.Empty
+                    MessageBox.Show(NamePDFfile & "  -  " & callResErr("Read error", "FormBuilder"))
 
                 End Try
 
@@ -356,6 +357,7 @@ Public Class FormTabDemo
                 ' with the system ANSI code page.
                 Dim reader As StreamReader = New StreamReader(NamePDFfile, System.Text.Encoding.Default)
                 InputText = reader.ReadToEnd
+                reader.Close()
 
             End If
 
@@ -614,6 +616,7 @@ Public Class FormTabDemo
                     Catch ex As Exception
                         MessageBox.Show(MyCorpiFolder & "\" & txtCorpusName.Text.Trim & "  :  " & callResErr("FolderRemErr", "FormBuilder"))
                         Me.Close()
+                        Exit Sub
                     End Try
 
                 Else
@@ -650,6 +653,7 @@ Public Class FormTabDemo
             Catch ex As Exception
 
                 MessageBox.Show("Reading File Error!   > " & ex.Message)
+                Exit Sub
 
             End Try
 
@@ -686,6 +690,8 @@ Public Class FormTabDemo
                     Exit Sub
                 End If
             End If
+
+            rdr.Dispose()
 
             ' Close and Dispose run only after the write and the date check succeed.
             Me.Close()
@@ -918,6 +924,7 @@ Public Class FormTabDemo
                     Catch ex As Exception
                         MessageBox.Show(myFolder & "\" & txtCorpusName.Text.Trim & "  :  " & callResErr("FolderRemErr", "FormBuilder"))
                         Me.Close()
+                        Exit Sub
                     End Try
 
                 Else
