@@ -67,7 +67,7 @@ Partial Public Class FormTabTables
 
             ' In this case DataGridView5 got no table in this call, so it is hidden rather than
             ' showing stale rows.
-            If DataTools.dqg(49) = StringTable.bst(-1927942825) Then DataGridView5.Visible = False
+            If DataTools.dqg(49) = StringTable.bst(-1927942825) Then DataGridView5.Visible = False Else DataGridView5.Visible = True
 
         Else
             Dim TabVar As DataTable
