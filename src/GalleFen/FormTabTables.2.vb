@@ -29,8 +29,6 @@ Partial Public Class FormTabTables
         ' any other code that reads it sees 0 once this form has started closing.
         DataTools.dpd(50) = 0
 
-        Me.Dispose()
-
     End Sub
 
 End Class
