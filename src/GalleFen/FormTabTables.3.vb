@@ -218,7 +218,7 @@ Namespace GalleFen
                     GetTabControl1().SelectedIndex = 0
                     If DataTools.UseLegacyConfig Then
                         If GetTabControl1().TabPages.Count = 2 Then
-                            GetTabControl1().TabPages.Add(GetTabControl1().TabPages(3))
+                            GetTabControl1().TabPages.Add(GetTabPage3())
                         End If
                         GetTabControl1().TabPages(2).Text = DataTools.Messages(1360)
                     ElseIf GetTabControl1().TabPages.Count = 3 Then
