@@ -151,11 +151,10 @@ Namespace GalleFen
                                     Sr.WriteLine(StringTable.GetString(-1927914015))
                                     FileClose(3)
                                 End Using
-                            Catch ex As Exception
-                                MessageBox.Show(ex.Message)
-                            Finally
                                 MessageBox.Show(DataTools.Messages(1709))
                                 System.Diagnostics.Process.Start(filestosave.FileName)
+                            Catch ex As Exception
+                                MessageBox.Show(ex.Message)
                             End Try
                             Cursor.Current = Cursors.Default
                         End If
@@ -310,11 +309,10 @@ Namespace GalleFen
                                     Cursor.Current = Cursors.Default
                                     DataTools.Progress = 711
                                 End Using
-                            Catch ex As Exception
-                                MessageBox.Show(ex.Message)
-                            Finally
                                 MessageBox.Show(DataTools.Messages(1709))
                                 System.Diagnostics.Process.Start(filestosave.FileName)
+                            Catch ex As Exception
+                                MessageBox.Show(ex.Message)
                             End Try
                         End If
                     End If
@@ -333,7 +331,7 @@ Namespace GalleFen
                 AA.Label2.Text = StringTable.GetString(-1928253429) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF2 & StringTable.GetString(-1927825932)
                 AA.Label3.Text = StringTable.GetString(-1928253402) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF1 & StringTable.GetString(-1928253390) & nTAF2 & StringTable.GetString(-1927821506)
                 AA.CL_RESPONSES.Text = StringTable.GetString(-1928252990) : AA.CL_VARIABLE.Text = StringTable.GetString(-1928252976) : AA.CL_COLUMN.Text = StringTable.GetString(-1928252954)
-                AA.Label3.Visible = True : AA.Label1.Visible = True : AA.Label2.Visible = True : AA.CL_RESPONSES.Visible = True : AA.CL_VARIABLE.Visible = True : AA.CL_COLUMN.Visible = True : AA.GroupBox1.Visible = False : AA.GroupBox2.Visible = False : AA.DigitHigh.Visible = True : AA.ShowDialog() : AA.Close()
+                AA.Label3.Visible = True : AA.Label1.Visible = True : AA.Label2.Visible = True : AA.CL_RESPONSES.Visible = True : AA.CL_VARIABLE.Visible = True : AA.CL_COLUMN.Visible = True : AA.GroupBox1.Visible = False : AA.GroupBox2.Visible = False : AA.DigitHigh.Visible = True : AA.ShowDialog() : AA.Close() : AA.Dispose()
                 ' In a single-line If every statement after Then is conditional: code 4 is cleared
                 ' and the method leaves without exporting.
                 If DataTools.ErrorCode = 4 Then DataTools.ErrorCode = 0 : GoTo z5074
@@ -342,7 +340,7 @@ Namespace GalleFen
                 ' NWR(3) is below 1. Code 3 with NWR(3) of 1 or more goes on to the export.
                 If DataTools.ErrorCode = 3 Then If NWR(3) < 1 Then MsgBox(DataTools.Messages(728), MsgBoxStyle.OkOnly, Nothing) : GoTo uscita
 
-                If DataTools.ErrorCode = 0 Then
+                If DataTools.ErrorCode = 0 Or DataTools.ErrorCode = 1 Or DataTools.ErrorCode = 2 Then
                     Select Case DataTools.ErrorCode
                         Case 1
                             ris1 = MsgBox(DataTools.Messages(1207) & StringTable.GetString(-1927841309) & DataTools.Messages(507) & StringTable.GetString(-1928252939) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928252933) & nTAF1 & StringTable.GetString(-1928253041) & DataTools.Messages(969), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing)
@@ -355,7 +353,7 @@ Namespace GalleFen
 
                     End Select
                 Else
-                    ' A non-zero code skips the confirmation and goes straight to the export.
+                    ' Any other code skips the confirmation and goes straight to the export.
                     ris1 = 6
                 End If
 
@@ -478,6 +476,7 @@ Namespace GalleFen
                                 End Select
                                 tvar = tT1.Rows(_binIndex)(StringTable.GetString(-1927911545))
                                 DataTools.CurrentCommand = StringTable.GetString(-1927911544) & tvar & ""
+                                Dim tT2 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
                                 DataTools.ScalarResult = 0
                                 DataTools.CountRows(DataTools.CurrentCommand, DataTools.ScalarResult)
                                 recCount = CInt(DataTools.ScalarResult)
@@ -489,7 +488,6 @@ Namespace GalleFen
                                 DataTools.ScalarResult = 0
                                 DataTools.CountRows(DataTools.CurrentCommand, DataTools.ScalarResult)
                                 multiCount = CInt(DataTools.ScalarResult)
-                                Dim tT2 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
                                 ' Each header part gets its own line here, while the
                                 ' single-variable export joins them into one line.
                                 If multiCount > 1 Then
@@ -508,11 +506,10 @@ Namespace GalleFen
                             Sr.WriteLine(StringTable.GetString(-1927913175))
                             Cursor.Current = Cursors.Default
                         End Using
-                    Catch ex As Exception
-                        MessageBox.Show(ex.Message)
-                    Finally
                         MessageBox.Show(DataTools.Messages(1709))
                         System.Diagnostics.Process.Start(filestosave.FileName)
+                    Catch ex As Exception
+                        MessageBox.Show(ex.Message)
                     End Try
                     Cursor.Current = Cursors.Default
                 End If
