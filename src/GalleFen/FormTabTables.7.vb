@@ -592,7 +592,7 @@ Partial Public Class FormTabTables
 
                 ' EXTRACT TABLES DES.OBJ.
                 Dim dt1 As New DataTable
-                dt1 = TryCast(DataGridView4.DataSource, DataTable)
+                dt1 = TryCast(DataGridView5.DataSource, DataTable)
                 Dim sSaveDT1 As New SaveFileDialog
                 sSaveDT1.Filter = StringTable.GetString(-1927869090)
                 sSaveDT1.Title = StringTable.GetString(-1927869077)
