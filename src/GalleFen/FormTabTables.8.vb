@@ -106,7 +106,7 @@ Partial Public Class FormTabTables
                 End If
             Else
                 If GetTabControl1().TabPages.Count = 2 Then
-                    GetTabControl1().TabPages.Add(GetTabControl1().TabPages(2))
+                    GetTabControl1().TabPages.Add(GetTabPage3())
                 End If
                 If Val(NumWords) < 10 Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928255496) & DataTools.KeyField &
