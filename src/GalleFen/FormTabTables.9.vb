@@ -87,10 +87,10 @@ Partial Public Class FormTabTables
                     ' Appending a Short with & uses its ToString, which adds no leading space, so
                     ' no trim is needed. Because of SQL null logic, rows with a null cagrf value
                     ' fall into neither this list nor the next.
-                    DataTools.CurrentCommand = "select caser,tgsname from d_ana01 where cagrf" & kAnaCat & "<>'*' order by tgsname;"
+                    DataTools.CurrentCommand = "select caser,tgsname,cagrf" & kAnaCat & " from d_ana01 where cagrf" & kAnaCat & "<>'*' order by tgsname;"
                     dvTopLevel = DataTools.GetDataTable(DataTools.CurrentCommand)
 
-                    DataTools.CurrentCommand = "select caser,tlsname from d_ana01 where cagrf" & kAnaCat & "='*' order by tlsname;"
+                    DataTools.CurrentCommand = "select caser,tlsname,cagrf" & kAnaCat & " from d_ana01 where cagrf" & kAnaCat & "='*' order by tlsname;"
                     dvFiltered = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     ' This branch shows the first page, while the OptionValues(15)=1 branch above
@@ -153,45 +153,42 @@ Partial Public Class FormTabTables
                     DataTools.CurrentCommand = "SELECT  " & AuxTot & " AS IdCase, " & AuxTot & " AS CatCode,d_ana02.TgrCode AS AnaCode," _
                                     & " d_ana01.AnaName, SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & ") AS TQAna" & Trim(Str(TopLevel)) _
                                     & " FROM d_ana01 INNER JOIN d_ana02 ON d_ana01.TgrCode = d_ana02.TgrCode GROUP BY d_ana02.TgrCode, " _
-                                    & "d_ana01.AnaName, d_ana01.AnaCat" & AuxTot & " AS IdCase, " & AuxTot & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) _
-                                    & ")<> '*')) ORDER BY SUM(d_ana02.FqAna" & AuxTot & " AS IdCase, " & AuxTot & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) & ") DESC;"
+                                    & "d_ana01.AnaName, d_ana01.AnaCat" & Trim(Str(TopLevel)) & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) _
+                                    & ")<> '*')) ORDER BY SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & ") DESC;"
                     dvTopLevelFiltered = DataTools.GetDataTable(DataTools.CurrentCommand)
                     TopLevelCount = dvTopLevelFiltered.Rows.Count
 
                     DataTools.CurrentCommand = "SELECT " & AuxTot & " AS IdCase, " & AuxTot & " AS CatCode,d_ana02.TgrCode AS AnaCode," _
-                                & " d_ana01.AnaName, SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & ", FqAna" & Trim(Str(TopLevel)) _
+                                & " d_ana01.AnaName, d_ana02.FqAna" & Trim(Str(TopLevel)) _
                                 & " FROM d_ana01 INNER JOIN d_ana02 ON d_ana01.AnaCode = d_ana02.AnaCode WHERE d_ana01.AnaCat" _
-                                & AuxTot & " AS IdCase, " & AuxTot & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) & " <> '*' ORDER BY FqAna" _
-                                & AuxTot & " AS IdCase, " & AuxTot & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) & " DESC;"
+                                & Trim(Str(TopLevel)) & " <> '*' ORDER BY FqAna" _
+                                & Trim(Str(TopLevel)) & " DESC;"
                     dvFilteredTopLevel = DataTools.GetDataTable(DataTools.CurrentCommand)
                     FilteredCount = dvFilteredTopLevel.Rows.Count
                 Else
 
-                    AuxSql = "delete from tblscanner;"
-                    DataTools.TryExecute(AuxSql)
+                    AuxSql = "tblscanner"
+                    DataTools.DropTable(AuxSql)
                     DataTools.CurrentCommand = "create table tblscanner (IdCase long,Cat1 long, Cat0 long, qta0 long);"
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     '       enter a super-category
-                    DataTools.CurrentCommand = "INSERT INTO tblscanner (IdCase,Cat1,Cat0,qta0) SELECT (" & AuxTot & " AS IdCase, " & AuxTot & ") as Cat1,d_ana02.TgrCode AS Cat0," _
+                    DataTools.CurrentCommand = "INSERT INTO tblscanner (IdCase,Cat1,Cat0,qta0) SELECT " & AuxTot & " AS IdCase, " & AuxTot & " as Cat1,d_ana02.TgrCode AS Cat0," _
                                     & " SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & ") AS qta0" _
                                     & " FROM d_ana01 INNER JOIN d_ana02 ON d_ana01.TgrCode = d_ana02.TgrCode GROUP BY d_ana02.TgrCode, " _
-                                    & "d_ana01.AnaName, d_ana01.AnaCat" & Trim(Str(TopLevel)) & " HAVING(((d_ana01.AnaCat" & AuxTot & " AS IdCase, " & AuxTot _
-                                    & ") as Cat1,d_ana02.TgrCode AS Cat0, SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) _
-                                    & ")<> '*')) ORDER BY SUM(d_ana02.FqAna" & AuxTot & " AS IdCase, " & AuxTot _
-                                    & ") as Cat1,d_ana02.TgrCode AS Cat0, SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & ") DESC;"
-                    dvTopLevelFiltered = DataTools.GetDataTable(DataTools.CurrentCommand)
+                                    & "d_ana01.AnaName, d_ana01.AnaCat" & Trim(Str(TopLevel)) & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) & ")<> '*'));"
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
+                    dvTopLevelFiltered = DataTools.GetDataTable("select Cat0,qta0 from tblscanner order by qta0 desc;")
                     TopLevelCount = dvTopLevelFiltered.Rows.Count
 
                     '       enter a sup-category
-                    DataTools.CurrentCommand = "INSERT INTO tblscanner (IdCase,Cat1,Cat0,qta0) SELECT (" & AuxTot & " AS IdCase, " & AuxTot & ") as Cat1,d_ana02.TgrCode AS Cat0," _
+                    DataTools.ExecuteCommand("delete from tblscanner;")
+                    DataTools.CurrentCommand = "INSERT INTO tblscanner (IdCase,Cat1,Cat0,qta0) SELECT " & AuxTot & " AS IdCase, " & AuxTot & " as Cat1,d_ana02.TgrCode AS Cat0," _
                                     & " SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & ") AS qta0" _
                                     & " FROM d_ana01 INNER JOIN d_ana02 ON d_ana01.TgrCode = d_ana02.TgrCode GROUP BY d_ana02.TgrCode, " _
-                                    & "d_ana01.AnaName, d_ana01.AnaCat" & Trim(Str(TopLevel)) & " HAVING(((d_ana01.AnaCat" & AuxTot & " AS IdCase, " & AuxTot _
-                                    & ") as Cat1,d_ana02.TgrCode AS Cat0, SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) _
-                                    & " <> '*' ORDER BY FqAna" & AuxTot & " AS IdCase, " & AuxTot _
-                                    & ") as Cat1,d_ana02.TgrCode AS Cat0, SUM(d_ana02.FqAna" & Trim(Str(TopLevel)) & " DESC;"
-                    dvFilteredTopLevel = DataTools.GetDataTable(DataTools.CurrentCommand)
+                                    & "d_ana01.AnaName, d_ana01.AnaCat" & Trim(Str(TopLevel)) & " HAVING(((d_ana01.AnaCat" & Trim(Str(TopLevel)) & ")<> '*'));"
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
+                    dvFilteredTopLevel = DataTools.GetDataTable("select Cat0,qta0 from tblscanner order by qta0 desc;")
                     FilteredCount = dvFilteredTopLevel.Rows.Count
 
                 End If
