@@ -70,6 +70,7 @@ Partial Friend NotInheritable Class MainForm7
                 'TEXT OR ABSTRACT 
                 If Len(table.Rows(j).Item(3)) > 80 Then
                     cut = InStr(40, table.Rows(j).Item(3), StringTable.Lookup(-1927846139))
+                    If cut = 0 Then cut = 80
                 Else
                     cut = Len(table.Rows(j).Item(3))
                 End If
@@ -86,9 +87,9 @@ Partial Friend NotInheritable Class MainForm7
             writer.WriteLine(StringTable.Lookup(-1927914015))
             writer.WriteLine(StringTable.Lookup(-1927920770))
 
-            Process.Start(saveDialog.FileName)
-
         End Using
+
+        Process.Start(saveDialog.FileName)
 
 
         Cursor.Current = Cursors.Default
@@ -150,6 +151,8 @@ Partial Friend NotInheritable Class MainForm7
         '< -----  CHECK PATH ----- >
 
         If saveDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Or saveDialog.FileName = String.Empty Then
+            FormHost.Forms().ProgressForm().Close()
+            Cursor.Current = Cursors.Default
             GoTo goto1
         End If
 
@@ -297,9 +300,10 @@ Partial Friend NotInheritable Class MainForm7
 
 
             Cursor.Current = Cursors.Default
-            Process.Start(saveDialog.FileName)
 
         End Using
+
+        Process.Start(saveDialog.FileName)
 
 
         FormHost.Forms().ProgressForm().Close()
