@@ -590,6 +590,7 @@ Partial Friend NotInheritable Class MainForm7
         Catch ex As Exception
 
             Windows.Forms.MessageBox.Show(ex.Message)
+            Exit Sub
 
         End Try
 
