@@ -73,7 +73,7 @@ Partial Class MainForm9
             End If
             If Strings.Left(GetResultsGrid().Columns(0).Name, 4) = StringTable.GetText(-1927912036) Or Strings.Left(GetResultsGrid().Columns(0).Name, 4) = StringTable.GetText(-1927912025) Then Exit Sub
             If e.RowIndex < 0 Then Exit Sub
-            Dim markerText As String = CStr(GetResultsGrid().Rows(2).Cells(1).Value)
+            Dim markerText As String = CStr(GetResultsGrid().Rows(e.RowIndex).Cells(1).Value)
             If IsDBNull(GetResultsGrid().Rows(e.RowIndex).Cells(e.ColumnIndex).Value) Then Exit Sub
             If markerText.Contains(StringTable.GetText(-1927843413)) Then
                 Dim cellText As String = CStr(GetResultsGrid().Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
