@@ -49,6 +49,7 @@ Partial Friend NotInheritable Class MainForm9
             frm.udnCoordinates.Visible = False
             frm.udnContextMin.Visible = False
             frm.ShowDialog(Me)
+            frm.Dispose()
 
             DataTools.dpq = StringTable.bst(-1927824837)
             ' ImportCode is read after the modal dialog closes, so it reflects what the dialog
