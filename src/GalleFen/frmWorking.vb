@@ -46,7 +46,7 @@ Public Class frmWorking
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         ' Only raises the flag; nothing in this form stops the work.
-        cur_FormBuilder.b_CancelWork = True
+        If cur_FormBuilder IsNot Nothing Then cur_FormBuilder.b_CancelWork = True
 
     End Sub
 
@@ -54,6 +54,8 @@ Public Class frmWorking
     Private Sub tmrWorking_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrWorking.Tick
 
         Dim fPercentage As Integer
+
+        If cur_FormBuilder Is Nothing Then Return
 
         If cur_FormBuilder.g_sErrors <> String.Empty Then
 
