@@ -7,6 +7,11 @@ Public NotInheritable Class HtmlEntityDecoder
     Private Sub New()
     End Sub
 
+    Private Shared Function CodeToText(ByVal code As Integer) As String
+        If code > &HFFFF Then Return Char.ConvertFromUtf32(code)
+        Return Convert.ToChar(code).ToString()
+    End Function
+
     ''' <summary>
     ''' Runs in a fixed order: the rewrite rules, then the decimal, hexadecimal and named reference
     ''' passes, then one final removal. Each step works on the output of the step before, so a
@@ -347,10 +352,10 @@ New ItemInfo(StringTable.bst(-1927433021), StringTable.bst(-1927433008), Owner.R
 
             ' Drops the first two characters and the last one of the match, so a 6-character match
             ' parses its middle 3. Integer.Parse throws on non-digits or Int32 overflow, and
-            ' Convert.ToChar throws OverflowException above 65535. Either exception propagates out
+            ' CodeToText throws above 10FFFF. Either exception propagates out
             ' of this method.
             result = result.Substring(0, matches(numIndex).Index) &
-                Convert.ToChar(Integer.Parse(matchText.Substring(2, matchText.Length - 3))) &
+                CodeToText(Integer.Parse(matchText.Substring(2, matchText.Length - 3))) &
                 result.Substring(matches(numIndex).Index + matches(numIndex).Length)
 
         Next
@@ -364,9 +369,9 @@ New ItemInfo(StringTable.bst(-1927433021), StringTable.bst(-1927433008), Owner.R
 
             ' Drops the first three characters and the last one. AllowHexSpecifier takes bare hex
             ' digits with no prefix, in either case, so "E9" and "e9" both give 233. A value above
-            ' FFFF, or one that parses as negative, makes Convert.ToChar throw OverflowException.
+            ' 10FFFF, or one that parses as negative, makes CodeToText throw.
             result = result.Substring(0, matches(hexIndex).Index) &
-                Convert.ToChar(Integer.Parse(matchText.Substring(3, matchText.Length - 4),
+                CodeToText(Integer.Parse(matchText.Substring(3, matchText.Length - 4),
                 System.Globalization.NumberStyles.AllowHexSpecifier)) &
                 result.Substring(matches(hexIndex).Index + matches(hexIndex).Length)
 
