@@ -150,6 +150,7 @@ Public NotInheritable Class LanguageForm
                     MessageBox.Show(vDir & "\" & txtCorpusName.Text.Trim & " " & _
                                xString("OVERWRITE_PRJ_ERROR", "is in use. The project cannot be overwritten."))
                     Me.Close()
+                    Exit Sub
                 End Try
             End If
             Dim CorpusPath As String = vDir & "\" & txtCorpusName.Text.Trim & "\" & txtCorpusName.Text.Trim & "_corp.txt"
@@ -171,6 +172,7 @@ Public NotInheritable Class LanguageForm
 
             Catch dd As Exception
                 MessageBox.Show(dd.Message)
+                Exit Sub
 
             End Try
 
