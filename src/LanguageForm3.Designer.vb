@@ -225,7 +225,7 @@ Partial NotInheritable Class LanguageForm3
         Me.LabEn.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.LabEn.Size = New System.Drawing.Size(89, 20)
         Me.LabEn.TabIndex = 4
-        Me.LabEn.Text = "ATTENTION please: The language you chose now will be the system language"
+        Me.LabEn.Text = "English"
         '
         'LabExit
         '
