@@ -24,7 +24,7 @@ Public NotInheritable Class ListViewHelper
             Dim pathOK As String = pathFileXLS
             Call DataTools.pathUserGALLEFEN(pathOK)
 
-            Dim fs As New System.IO.StreamWriter(pathFileXLS)
+            Using fs As New System.IO.StreamWriter(pathFileXLS)
 
             'intestazione
             For c As Integer = 0 To Lv.Columns.Count - 1
@@ -47,7 +47,7 @@ Public NotInheritable Class ListViewHelper
             Next
 
             'chiusura
-            fs.Close()
+            End Using
 
         Catch ex As Exception
             ' Any failure, such as a locked path or a short row, is reported only as False. Lines
@@ -92,8 +92,8 @@ Public NotInheritable Class ListViewHelper
         idx = 0
         For Each item As ListViewItem In Lv.Items
             Dim myRow As DataRow = myDataTable.NewRow()
-            ' Copies sub-items 0 through Count-2, so the last sub-item of each item is not copied.
-            For c As Integer = 0 To item.SubItems.Count - 2
+            ' Copies every sub-item that has a matching column.
+            For c As Integer = 0 To Math.Min(item.SubItems.Count, myDataTable.Columns.Count) - 1
                 myRow(c) = item.SubItems(c).Text
             Next
             myDataTable.Rows.Add(myRow)
@@ -133,10 +133,12 @@ Public NotInheritable Class ListViewHelper
         Try
             For Each item As ListViewItem In Lv.Items
                 ' Each item needs a second sub-item. The first item without one throws, and the
-                ' empty Catch keeps only the lines built before it.
+                ' Catch reports the error and nothing is saved.
                 strEXP &= item.Text & vbTab & item.SubItems(1).Text & vbCrLf
             Next
         Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
 
         Dim sfdExportFile As New SaveFileDialog With {.Filter = My.Resources.CommonText.FILE_FILTER_TXT,
@@ -355,7 +357,7 @@ Public NotInheritable Class ListViewHelper
                 ' Numbers are compared by value, so "10" comes after "9". If only one side is
                 ' numeric or a date, both are compared as text.
                 If (IsNumeric(string_x) And IsNumeric(string_y)) Then
-                    Return Val(string_x).CompareTo(Val(string_y))
+                    Return CDbl(string_x).CompareTo(CDbl(string_y))
                 ElseIf (IsDate(string_x) And IsDate(string_y)) Then
                     Return DateTime.Parse(string_x).CompareTo(DateTime.Parse(string_y))
                 Else
@@ -367,7 +369,7 @@ Public NotInheritable Class ListViewHelper
                 ' Descending order uses the same three rules as ascending, with the operands
                 ' swapped.
                 If (IsNumeric(string_x) And IsNumeric(string_y)) Then
-                    Return Val(string_y).CompareTo(Val(string_x))
+                    Return CDbl(string_y).CompareTo(CDbl(string_x))
                 ElseIf (IsDate(string_x) And IsDate(string_y)) Then
                     Return DateTime.Parse(string_y).CompareTo(DateTime.Parse(string_x))
                 Else
