@@ -273,8 +273,10 @@ Partial Friend NotInheritable Class MainForm
                         If DataTools.AnalysisType = 4 Then
                             DataTools.CurrentCommand = StringTable.GetString(-1927982474) & Rsp & StringTable.GetString(-1927982139)
                         End If
+                        If DataTools.AnalysisType >= 1 And DataTools.AnalysisType <= 4 Then
+                            DataTools.RunCommand(DataTools.CurrentCommand)
+                        End If
                     End If
-                    DataTools.RunCommand(DataTools.CurrentCommand)
                 End If
             Else
                 If DataTools.DistanceSource = 1 Then
@@ -291,7 +293,9 @@ Partial Friend NotInheritable Class MainForm
                         If DataTools.AnalysisType = 4 Then
                             DataTools.CurrentCommand = StringTable.GetString(-1927982474) & Rsp & StringTable.GetString(-1927982981)
                         End If
-                        DataTools.RunCommand(DataTools.CurrentCommand)
+                        If DataTools.AnalysisType >= 1 And DataTools.AnalysisType <= 4 Then
+                            DataTools.RunCommand(DataTools.CurrentCommand)
+                        End If
                     End If
                 End If
             End If
