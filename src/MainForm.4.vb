@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class MainForm
         Me.MainChart.PeColor.QuickStyle = QuickStyle.MediumInset
         Me.MainChart.PeGrid.LineControl = GridLineControl.None
         'non ci sono curors
-        Me.GraphChart.PeUserInterface.Cursor.PromptTracking = False
+        Me.MainChart.PeUserInterface.Cursor.PromptTracking = False
         Me.MainChart.PeGrid.InFront = False
         Me.MainChart.PeTable.Show = GraphPlusTable.Both
         'LOCAZIONE ETICHETTE
