@@ -208,7 +208,7 @@ Partial Friend NotInheritable Class MainForm2
             If Me.AscendingRadio.Checked = False Then
 
                 Dim key As String = Me.ExportGrid.CurrentRow.Cells(0).Value.ToString
-                If key = String.Empty Then MsgBox(StringTable.GetString(-1927995122))
+                If key = String.Empty Then MsgBox(StringTable.GetString(-1927995122)) : Exit Sub
 
 
                 Dim ast As String = Me.AnalysisTextBox.Text '----------------------------- TESTO DELLA ANALISI
