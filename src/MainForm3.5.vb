@@ -89,24 +89,28 @@ Partial Friend NotInheritable Class MainForm3
     Private Sub PaintSteelBorder(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.PaintEventArgs) Handles TwitterGroupBox.Paint
         Dim dj As System.Drawing.Graphics = eventArgs.Graphics
         Dim iy As New System.Drawing.Pen(System.Drawing.Color.LightSteelBlue, 3)
-        ' Sizes come from ClipRectangle, not the control bounds, so a partial repaint draws the
-        ' frame to the invalidated area.
-        dj.DrawLine(iy, 0, 5, 0, eventArgs.ClipRectangle.Height - 2)
+        Dim rc As System.Drawing.Rectangle = CType(eventSender, System.Windows.Forms.Control).ClientRectangle
+        ' Sizes come from the control's client area, so a partial repaint draws the
+        ' full frame in place.
+        dj.DrawLine(iy, 0, 5, 0, rc.Height - 2)
         dj.DrawLine(iy, 0, 5, 10, 5)
         ' The top edge is left open between x=10 and x=62 (10*6+2).
-        dj.DrawLine(iy, 10 * 6 + 2, 5, eventArgs.ClipRectangle.Width - 2, 5)
-        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, 5, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2)
-        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2, 0, eventArgs.ClipRectangle.Height - 2)
+        dj.DrawLine(iy, 10 * 6 + 2, 5, rc.Width - 2, 5)
+        dj.DrawLine(iy, rc.Width - 2, 5, rc.Width - 2, rc.Height - 2)
+        dj.DrawLine(iy, rc.Width - 2, rc.Height - 2, 0, rc.Height - 2)
+        iy.Dispose()
     End Sub
 
     Private Sub PaintSteelBorderAlt(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.PaintEventArgs) Handles AutomaticGroupBox.Paint
         Dim dj As System.Drawing.Graphics = eventArgs.Graphics
         Dim iy As New System.Drawing.Pen(System.Drawing.Color.LightSteelBlue, 3)
-        dj.DrawLine(iy, 0, 5, 0, eventArgs.ClipRectangle.Height - 2)
+        Dim rc As System.Drawing.Rectangle = CType(eventSender, System.Windows.Forms.Control).ClientRectangle
+        dj.DrawLine(iy, 0, 5, 0, rc.Height - 2)
         dj.DrawLine(iy, 0, 5, 10, 5)
-        dj.DrawLine(iy, 10 * 6 + 2, 5, eventArgs.ClipRectangle.Width - 2, 5)
-        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, 5, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2)
-        dj.DrawLine(iy, eventArgs.ClipRectangle.Width - 2, eventArgs.ClipRectangle.Height - 2, 0, eventArgs.ClipRectangle.Height - 2)
+        dj.DrawLine(iy, 10 * 6 + 2, 5, rc.Width - 2, 5)
+        dj.DrawLine(iy, rc.Width - 2, 5, rc.Width - 2, rc.Height - 2)
+        dj.DrawLine(iy, rc.Width - 2, rc.Height - 2, 0, rc.Height - 2)
+        iy.Dispose()
     End Sub
 
     Private Sub HandleReloadRequested(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles ShowMoreButton.Click
