@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class MainForm5
                 Exit Sub
             End If
             selectedword = UCase(notesTextBox.Text)
-            DataTools.CurrentCommand = StringTable.GetString(-1928191231) & selectedword & StringTable.GetString(-1927866227)
+            DataTools.CurrentCommand = StringTable.GetString(-1928191231) & Replace(selectedword, "'", "''") & StringTable.GetString(-1927866227)
             DataTools.ScalarResult = 0
             DataTools.QueryCount(DataTools.CurrentCommand, DataTools.ScalarResult)
             x_S = Strings.Left(DataTools.Messages(54), Len(DataTools.Messages(54)) - 1) & StringTable.GetString(-1928191778)
@@ -165,11 +165,11 @@ Partial Friend NotInheritable Class MainForm5
 
                 DataTools.CurrentCommand = StringTable.GetString(-1928191514)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.GetString(-1928191684) & pastedword & StringTable.GetString(-1927866227)
+                DataTools.CurrentCommand = StringTable.GetString(-1928191684) & Replace(pastedword, "'", "''") & StringTable.GetString(-1927866227)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928190214)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.GetString(-1928189989) & pastedword & StringTable.GetString(-1927866227)
+                DataTools.CurrentCommand = StringTable.GetString(-1928189989) & Replace(pastedword, "'", "''") & StringTable.GetString(-1927866227)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 secondModeRadio.Checked = False
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class MainForm5
                 If choiceCombo.Items.Count < 1 Then Exit Sub
                 _lastSearch = notesTextBox.Text
                 upperword = UCase(notesTextBox.Text)
-                DataTools.CurrentCommand = StringTable.GetString(-1928191231) & upperword & StringTable.GetString(-1927866227)
+                DataTools.CurrentCommand = StringTable.GetString(-1928191231) & Replace(upperword, "'", "''") & StringTable.GetString(-1927866227)
                 DataTools.ScalarResult = 0
                 DataTools.QueryCount(DataTools.CurrentCommand, DataTools.ScalarResult)
                 notFound = Strings.Left(DataTools.Messages(54), Len(DataTools.Messages(54)) - 1) & StringTable.GetString(-1928191778)
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class MainForm5
                     MsgBox(DataTools.Messages(531) & StringTable.GetString(-1927846139) & UCase(_lastSearch) & DataTools.Messages(54), vbInformation, StringTable.GetString(-1927846943))
                     Exit Sub
                 End If
-                DataTools.CurrentCommand = StringTable.GetString(-1928190132) & _lastSearch & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928190132) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1927843274)
                 DataTools.ScalarResult = 0
                 DataTools.QueryCount(DataTools.CurrentCommand, DataTools.ScalarResult)
                 rsta = CInt(DataTools.ScalarResult)
@@ -239,15 +239,15 @@ Partial Friend NotInheritable Class MainForm5
                 If answer = vbNo Then Exit Sub
                 RestoreWords()
 
-                DataTools.CurrentCommand = StringTable.GetString(-1928190779) & _lastSearch & StringTable.GetString(-1928190843) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928190779) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1928190843) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.GetString(-1928190795) & _lastSearch & StringTable.GetString(-1928190877) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928190795) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1928190877) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.GetString(-1928190954) & _lastSearch & StringTable.GetString(-1928190510) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928190954) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1928190510) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.GetString(-1928190580) & _lastSearch & StringTable.GetString(-1928190644) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928190580) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1928190644) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.GetString(-1928190596) & _lastSearch & StringTable.GetString(-1928190658) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928190596) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1928190658) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
                 _lastSearch = notesTextBox.Text
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm5
                 propnoun = Trim(_lastSearch)
                 codedtextfile = 0
                 DataTools.ScalarResult = 0
-                DataTools.CurrentCommand = StringTable.GetString(-1928189201) & _lastSearch & StringTable.GetString(-1927843274)
+                DataTools.CurrentCommand = StringTable.GetString(-1928189201) & Replace(_lastSearch, "'", "''") & StringTable.GetString(-1927843274)
                 DataTools.QueryCount(DataTools.CurrentCommand, DataTools.ScalarResult)
                 If DataTools.ScalarResult > 0 Then
                     codedtextfile = 0
