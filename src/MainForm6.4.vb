@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class MainForm6
 
             ' Val reads leading digits and returns 0 for non-numeric text: "2000 parole" gives
             ' 2000, while empty text never triggers the limit.
-            If GetRadioButton3().Checked = True And Val(GetTextBox2().Text) > 1500 Then
+            If GetRadioButton3().Checked = True And Val(If(GetRadioButton1().Checked, GetTextBox2().Text, GetWordsTextBox().Text)) > 1500 Then
                 GetRadioButton4().Checked = True
                 Exit Sub
             End If
@@ -153,7 +153,7 @@ Partial Friend NotInheritable Class MainForm6
                     GetRadioButton3().Checked = False
                 End If
                 If GetRadioButton2().Checked = True And GetRadioButton3().Enabled = True And Val(GetWordsTextBox().Text) > 1500 Then
-                    PiuBassaDimensione_Str = New String() {DataTools.Messages(552), GetTextBox2().Text, DataTools.Messages(1108), DataTools.Messages(408), Str(1500), vbLf, DataTools.Messages(862)}
+                    PiuBassaDimensione_Str = New String() {DataTools.Messages(552), GetWordsTextBox().Text, DataTools.Messages(1108), DataTools.Messages(408), Str(1500), vbLf, DataTools.Messages(862)}
                     MsgBox(String.Concat(PiuBassaDimensione_Str), MsgBoxStyle.Information)
                     GetRadioButton4().Checked = True
                     GetRadioButton3().Checked = False
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class MainForm6
             If GetRadioButton6().Checked = True And GetRadioButton3().Checked = True Then
                 GetComboBox3().Text = String.Empty
                 ' Unlike Val, CDbl throws on empty or non-numeric text.
-                If GetRadioButton1().Checked = True And CDbl(GetTextBox2().Text) > 1500 Then
+                If GetRadioButton1().Checked = True AndAlso CDbl(GetTextBox2().Text) > 1500 Then
                     MsgBox(DataTools.Messages(931) & Str(CDbl(GetTextBox2().Text)) & DataTools.Messages(158))
                     GetRadioButton1().Checked = False
                     GetRadioButton2().Checked = True
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class MainForm6
 
             If GetRadioButton5().Checked = True And GetRadioButton3().Checked = True Then
                 GetComboBox3().Text = String.Empty
-                If GetRadioButton1().Checked = True And CDbl(GetTextBox2().Text) > 1500 Then
+                If GetRadioButton1().Checked = True AndAlso CDbl(GetTextBox2().Text) > 1500 Then
                     GetRadioButton1().Checked = False
                     GetRadioButton2().Checked = True
                 End If
