@@ -21,10 +21,12 @@ Partial Class MainForm6
                 If Me.GetComboBox3.Enabled = False Or Me.GetComboBox2.Enabled = False Or Me.GetComboBox1.Enabled = False Then
                     MsgBox("No Windows length or slice length  or Number of T partitions selected..!!", MsgBoxStyle.OkOnly)
                     Me._Clusters_cooccurrence_adj_matrix.Enabled = False : Me._Similarity_form.Enabled = False
+                    Exit Sub
                 End If
                 If Me.GetComboBox3.Text = String.Empty Or Me.GetComboBox2.Text = String.Empty Or Me.GetComboBox1.Text = String.Empty Then
                     MsgBox("No Windows length or slice length  or Number of T partitions selected..!!", MsgBoxStyle.OkOnly)
                     Me._Clusters_cooccurrence_adj_matrix.Enabled = False : Me._Similarity_form.Enabled = False
+                    Exit Sub
                 End If
                 If Me.GetRadioButton2.Checked = True Then matrixKind = "odx_segm" Else matrixKind = "drx_segm"
 
@@ -82,10 +84,12 @@ Partial Class MainForm6
                 If Me.GetComboBox3.Enabled = False Or Me.GetComboBox2.Enabled = False Then
                     MsgBox("No Windows length or slice length  or Number of T partitions selected..!!", MsgBoxStyle.OkOnly)
                     Me._Clusters_cooccurrence_adj_matrix.Enabled = False : Me._Similarity_form.Enabled = False
+                    Exit Sub
                 End If
                 If Me.GetComboBox3.Text = String.Empty Or Me.GetComboBox2.Text = String.Empty Then
                     MsgBox("No Windows length or slice length  or Number of T partitions selected..!!", MsgBoxStyle.OkOnly)
                     Me._Clusters_cooccurrence_adj_matrix.Enabled = False : Me._Similarity_form.Enabled = False
+                    Exit Sub
                 End If
                 If Me.GetRadioButton2.Checked = True Then matrixKind = "UNREADABLE_TEXT_2" Else matrixKind = "UNREADABLE_TEXT_3"
 
@@ -111,9 +115,13 @@ Partial Class MainForm6
                     Dim labels As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand) : Dim columnNames(labels.Rows.Count) As String
                     For _rowIndex = 0 To labels.Rows.Count - 1
                         ' Columns are named by the first character of each label. A first
-                        ' character already in use gets "_" appended, so "apple" and "avocado"
-                        ' become "a" and "a_".
-                        If columnNames.Contains(Strings.Left(labels.Rows(_rowIndex).Item(0), 1)) Then columnNames(_rowIndex) = Strings.Left(labels.Rows(_rowIndex).Item(0), 1) + "_" Else columnNames(_rowIndex) = Strings.Left(labels.Rows(_rowIndex).Item(0), 1)
+                        ' character already in use gets "_" appended until the name is unused,
+                        ' so "apple" and "avocado" become "a" and "a_".
+                        Dim columnName As String = Strings.Left(labels.Rows(_rowIndex).Item(0), 1)
+                        Do While columnNames.Contains(columnName)
+                            columnName = columnName + "_"
+                        Loop
+                        columnNames(_rowIndex) = columnName
                     Next
 
                     Dim matrixTable As New DataTable : matrixTable.Columns.Add("Context_Units")
@@ -137,8 +145,9 @@ Partial Class MainForm6
                     Me.GetDataGridView1.DataSource = matrixTable
 
                 Catch ex As Exception
-                    ' After an error the formatting below still runs on whatever the grid holds.
+                    ' After an error the handler stops before the formatting below.
                     MessageBox.Show(ex.Message)
+                    Exit Sub
                 End Try
 
                 Me.GetDataGridView1.Columns(0).Width = 250
