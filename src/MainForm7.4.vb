@@ -217,6 +217,7 @@ Partial Friend NotInheritable Class MainForm7
                     Me.ResultsGrid.Visible = True
                     dialog = New DetailsDialog
                     dialog.ShowDialog()
+                    dialog.Dispose()
                 Else
                     MsgBox(DataTools.Messages(571), MsgBoxStyle.OkOnly, Nothing)
                     Me.ThesaurusRadio.Checked = True
