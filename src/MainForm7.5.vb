@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class MainForm7
             DataTools.Labels(g) = dt_num.Columns(g).ColumnName
         Next
 
-        If DataTools.AnalysisMode > 100 Then
+        If DataTools.AnalysisMode > 0 Then
             If AnnoConsiderato = 1 And DataTools.AnalysisMode <> 10 Then
                 If DataTools.AnalysisMode = 1 Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928210708)
@@ -226,6 +226,7 @@ Partial Friend NotInheritable Class MainForm7
         Dim ff As New AnalysisForm
         ' ShowDialog blocks, so the restore steps below run only after the analysis window closes.
         ff.ShowDialog()
+        ff.Dispose()
 
         DataTools.FormsLocked = False ' riabilita parzialmemte Form e parte grafica
 
