@@ -400,6 +400,7 @@ Partial Friend NotInheritable Class MainForm7
             DataTools.CurrentCommand = StringTable.GetString(-1927977658)
             languageTable = DataTools.GetTable(DataTools.CurrentCommand)
             rowCount = languageTable.Rows.Count
+            If rowCount > 0 Then selectedLanguage = languageTable.Rows(0)(0)
             i = 0
             For i = 0 To rowCount - 1
                 LanguageComboBox.Items.Add(languageTable.Rows(i)(0))
