@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class MainForm7
         'DETERMINA IL NUMERO DI RECORD
         ScalarResult = 0 : QueryScalar(CurrentCommand, ScalarResult)
         Dim Tot_Rec As Integer = ScalarResult
-        CurrentCommand = "SELECT WORD FROM ROWCATEGORIES ORDER BY WORD ASC"
+        CurrentCommand = "SELECT WORD,F1Gr,F2Gr,F3Gr,F4Gr,CHI2 FROM ROWCATEGORIES ORDER BY WORD ASC"
         Dim tblW As DataTable = QueryTable(CurrentCommand)
         Dim N_Rec As Integer = tblW.Rows.Count
         Try
@@ -211,7 +211,12 @@ Partial Friend NotInheritable Class MainForm7
 
             Dim oc As New SaveFileDialog With {.FileName = _FileN, .Filter = _dph(850), .Title = _dph(110)}
 
-            If oc.ShowDialog <> Windows.Forms.DialogResult.OK Or oc.FileName = String.Empty Then Exit Sub
+            If oc.ShowDialog <> Windows.Forms.DialogResult.OK Or oc.FileName = String.Empty Then
+                ToolsPanel.Visible = True
+                Cursor.Current = Cursors.Default
+                ResultTextBox.Enabled = True
+                Exit Sub
+            End If
             Cursor.Current = Cursors.WaitCursor
             Dim ReportFile As String = oc.FileName
             PrepareFile(ReportFile)
@@ -259,8 +264,13 @@ Partial Friend NotInheritable Class MainForm7
                 ResultTextBox.Text = String.Empty
                 For I = 0 To Num_R - 1
                     SearchColW = tblW.Rows(I)(0)
-                    ' ROW_IND is inserted unquoted, so it must be numeric.
-                    CurrentCommand = "SELECT * FROM WORDS WHERE ROW_IND = " & SearchColW & ""
+                    ' The grouped rows carry ROW_ORIG, quoted here; ROW_IND is inserted unquoted, so it
+                    ' must be numeric.
+                    If LanguageCodes(9) = String.Empty Then
+                        CurrentCommand = "SELECT * FROM WORDS WHERE ROW_ORIG = '" & Replace(CStr(SearchColW), "'", "''") & _dpp
+                    Else
+                        CurrentCommand = "SELECT * FROM WORDS WHERE ROW_IND = " & SearchColW & ""
+                    End If
                     Dim tblR As DataTable = QueryTable(CurrentCommand)
                     Dim NC As Integer = tblR.Rows.Count
                     ' With the name field present, the row key leads the label.
@@ -280,7 +290,7 @@ Partial Friend NotInheritable Class MainForm7
                     ' Only the first occurrence is replaced.
                     _rtw.WriteLine(_dpr(85) & Replace(Format(tblW.Rows(I)(2), _dty(75)), _dpr(20), _dpr(18), 1) & _dfs(35))
                     Dim boldFont As New Font(_dph(298), 9, FontStyle.Regular)
-                    ResultTextBox.Font = boldFont
+                    If ResultTextBox.Font.Equals(boldFont) Then boldFont.Dispose() Else ResultTextBox.Font = boldFont
                     ResultTextBox.Text = ResultTextBox.Text & _dfs(79) & SCW & _dph(281)
                     ResultTextBox.Text = ResultTextBox.Text & _dpr(85) & Replace(Format(tblW.Rows(I)(2), _dty(75)), _dpr(20), _dpr(18), 1) & _dpr(58)
                     ResultTextBox.Text = ResultTextBox.Text & HH4 & _dph(281)
