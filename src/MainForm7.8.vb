@@ -268,7 +268,10 @@ Partial Friend NotInheritable Class MainForm7
 
             ' Cancel or an empty name returns before the file is touched. "Or" evaluates both
             ' sides, which is harmless here.
-            If xSF.ShowDialog() <> Windows.Forms.DialogResult.OK Or xSF.FileName = String.Empty Then Exit Sub
+            If xSF.ShowDialog() <> Windows.Forms.DialogResult.OK Or xSF.FileName = String.Empty Then
+                ToolsPanel.Visible = True
+                Exit Sub
+            End If
 
             Cursor.Current = Cursors.WaitCursor
 
@@ -398,11 +401,12 @@ Partial Friend NotInheritable Class MainForm7
                         xContext = StringTable.GetString(-1927921006) & xWord & StringTable.GetString(-1927920964)
                     Else
                         xContext = StringTable.GetString(-1928231258) + xPAR_table.Rows(j)(0) + StringTable.GetString(-1927920964)
+                        xWriter.WriteLine(xContext)
                         xWriter.WriteLine(StringTable.GetString(-1927913175))
                         xContext = StringTable.GetString(-1927921006) & xWord & StringTable.GetString(-1927920964)
                     End If
 
-                    ' For CorpusSource 2 an extra separator line comes before the item line.
+                    ' For CorpusSource 2 the label line and a separator come before the item line.
                     xWriter.WriteLine(xContext)
                     xWriter.WriteLine(StringTable.GetString(-1927913175))
 
