@@ -66,6 +66,7 @@ Partial Friend NotInheritable Class MainForm7
         End If
         Dim SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         DataTools.ExportTableData(DGV, fileName)
+        DGV.Dispose()
 
         Cursor.Current = Cursors.Default
     End Sub
