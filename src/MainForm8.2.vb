@@ -94,7 +94,7 @@ Partial Friend NotInheritable Class MainForm8
         ' written before the registration check. CheckRegistrationValue runs on both paths.
         RegKey = My.Computer.Registry.CurrentUser.OpenSubKey(StringTable.GetText(-1927963321), True)
         If RegKey Is Nothing Then
-            My.Computer.Registry.CurrentUser.CreateSubKey(StringTable.GetText(-1927963321))
+            RegKey = My.Computer.Registry.CurrentUser.CreateSubKey(StringTable.GetText(-1927963321))
             My.Computer.Registry.SetValue(StringTable.GetText(-1927896812),
                                           StringTable.GetText(-1927963303),
                                           StringTable.GetText(-1927862557), Microsoft.Win32.RegistryValueKind.String)
@@ -102,6 +102,7 @@ Partial Friend NotInheritable Class MainForm8
         Else
             DataTools.CheckRegistrationValue()
         End If
+        If RegKey IsNot Nothing Then RegKey.Close()
         DataTools.ApplySettings()
 
         HelpTips.UseFading = True
