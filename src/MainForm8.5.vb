@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class MainForm8
                         ' False for it and the folder becomes the file's parent plus the suffix
                         ' string.
                         If Not di.Exists = True Then DataTools.ProjectFolder = di.Parent.FullName + StringTable.GetString(-1928044099)
-                        Dim ds3 As String = Nothing
+                        Dim ds3 As String = dss1
                         Dim logPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + StringTable.GetString(-1928044219)
                         If IO.File.Exists(logPath) = False Then
                             '' il file di LOG non esiste
@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class MainForm8
                             ' The prefix compared is ds3, so its length decides how many leading
                             ' characters of each log line are tested.
                             If VB.Left(ds0, Len(ds3)) = ds3 Then
-                                dui1 = dui0 '' = riga del file dov'è il progetto
+                                dui1 = dui0 + 1 '' = riga del file dov'è il progetto
                                 Exit Do
                             End If
                             dui0 = dui0 + 1
@@ -153,10 +153,9 @@ Partial Friend NotInheritable Class MainForm8
                         re.Close()
                         re.Dispose()
                         ' A line is appended only when dui1 is still 0 after the scan. The project
-                        ' name and path are part of the format string, so a { or } in either makes
-                        ' String.Format throw FormatException.
-                        If dui1 = 0 Then IO.File.AppendAllText(logPath, String.Format(dss1 & StringTable.GetString(-1927825843) _
-                                + DataTools.ResultPath + StringTable.GetString(-1928044185), Environment.NewLine))
+                        ' name and path are part of the format string, so their braces are doubled.
+                        If dui1 = 0 Then IO.File.AppendAllText(logPath, String.Format(dss1.Replace("{", "{{").Replace("}", "}}") & StringTable.GetString(-1927825843) _
+                                + DataTools.ResultPath.Replace("{", "{{").Replace("}", "}}") + StringTable.GetString(-1928044185), Environment.NewLine))
                         DataTools.ResetState()
                         MsgBox(StringTable.GetString(-1928044183))
 
@@ -422,7 +421,7 @@ Partial Friend NotInheritable Class MainForm8
                     If DataTools.IsBusy = False Then FormHost.Instance().ProgressForm().Close() : Exit Select
 
                     FormHost.Instance().ProgressForm().Close() : DataTools.DialogOpen = False
-                    Dim dah As MainForm = New MainForm() : dah.ShowDialog(Me)
+                    Dim dah As MainForm = New MainForm() : dah.ShowDialog(Me) : dah.Dispose()
 
                     Me.Show() : Me.WindowState = FormWindowState.Maximized : DataTools.DialogOpen = False
                     DataTools.ResetState()
