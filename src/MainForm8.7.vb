@@ -234,6 +234,8 @@ Partial Friend NotInheritable Class MainForm8
                                 DataTools.Progress = 0
                                 DataTools.SegmentStep = 0
                                 DataTools.SegmentsActive = False
+                                DataTools.ResumeUpdates()
+                                DataTools.IsIdle = True
                                 Exit Sub
                             End If
 
@@ -280,6 +282,8 @@ Partial Friend NotInheritable Class MainForm8
 
                         If DataTools.ErrorCode = 991 Then
                             DataTools.ErrorCode = 0
+                            DataTools.ResumeUpdates()
+                            DataTools.IsIdle = True
                             Exit Sub
                         End If
 
@@ -478,7 +482,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 x = GetDataGrid.CurrentRow.Cells(1).Value
                 Dim OX As Integer
-                OX = MsgBox(StringTable.GetString(-1928041196), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, StringTable.GetString(-1927846943))
+                OX = MsgBox(StringTable.GetString(-1928041196), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, StringTable.GetString(-1927846943))
                 If OX = 7 Then
                     Exit Sub
                 Else
@@ -619,8 +623,8 @@ Partial Friend NotInheritable Class MainForm8
 
     ''' <summary>
     ''' Copies SourceDir into TargetDir recursively. A source folder that cannot be listed is
-    ''' skipped silently, and errors while deleting old files or copying subfolders are caught and
-    ''' ignored, so a copy can stop partway with no message.
+    ''' skipped silently, and errors while deleting old files are caught and ignored. Errors while
+    ''' copying files or subfolders are passed on to the caller.
     ''' </summary>
     Private Sub CopyDirectoryTree(SourceDir As String, TargetDir As String)
 
@@ -661,6 +665,7 @@ Partial Friend NotInheritable Class MainForm8
                 CopyDirectoryTree(di.FullName, TargetDir & StringTable.GetString(-1928044099) & di.FullName.Substring(SourceDir.Length))
             Next
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
