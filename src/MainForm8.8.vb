@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class MainForm8
 
         ' Files under 5000 bytes need confirmation. vbDefaultButton2 makes No the default answer.
         If temp_old < 5 Then
-            rispo = MsgBox(DataTools.Messages(515) & vbCrLf & DataTools.Messages(711) & vbCrLf & DataTools.Messages(1189), vbYesNo + vbCritical + vbQuestion + vbDefaultButton2, StringTable.GetString(-1927846943))
+            rispo = MsgBox(DataTools.Messages(515) & vbCrLf & DataTools.Messages(711) & vbCrLf & DataTools.Messages(1189), vbYesNo + vbQuestion + vbDefaultButton2, StringTable.GetString(-1927846943))
             If rispo = vbNo Then
                 DataTools.ErrorCode = 999
                 Exit Sub
