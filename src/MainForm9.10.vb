@@ -60,6 +60,8 @@ Partial Friend NotInheritable Class MainForm9
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
 
 
@@ -229,7 +231,7 @@ Partial Friend NotInheritable Class MainForm9
         ' is selected.
         If ComboWords_6_1.Text <> ComboWords_6_1.Items(5).ToString And ComboVar_6_1.Text <> [UCase](DataTools.Messages(322)) Then
             PEtable_6_1.PeGrid.Configure.ManualScaleControlY = 2
-            PEtable_6_1.PeGrid.Configure.ManualScaleControlY = 1
+            PEtable_6_1.PeGrid.Configure.ManualScaleControlY = Gigasoft.ProEssentials.Enums.ManualScaleControl.MinMax
             PEtable_6_1.PeGrid.Configure.ManualMinY = 0.0#
             PEtable_6_1.PeGrid.Configure.ManualMaxY = 0.999
         End If
