@@ -74,8 +74,8 @@ Partial Friend NotInheritable Class MainForm9
                         If FirstWordBox.Text = "" Or SecondWordBox.Text = "" Then
                             Exit Sub
                         End If
-                        firstWord = FirstWordBox.Text
-                        secondWord = SecondWordBox.Text
+                        firstWord = Replace(FirstWordBox.Text, "'", "''")
+                        secondWord = Replace(SecondWordBox.Text, "'", "''")
                         DataTools.CurrentCommand = StringTable.GetString(-1927807601) & firstWord & StringTable.GetString(-1927843274)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.GetString(-1927807736) & secondWord & StringTable.GetString(-1927843274)
