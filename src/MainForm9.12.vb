@@ -55,6 +55,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
         DataTools.ExecuteStatement(StringTable.GetString(-1927810220))
         DataTools.ExecuteStatement(StringTable.GetString(-1927810437))
+        targetName = Replace(targetName, "'", "''")
         DataTools.CurrentCommand = StringTable.GetString(-1927818026) & targetName & StringTable.GetString(-1927843274)
         DataTools.ExecuteQuery(DataTools.CurrentCommand)
 
