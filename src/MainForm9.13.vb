@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class MainForm9
 
         Cursor.Current = Cursors.WaitCursor
 
-        DataTools.CurrentCommand = StringTable.GetString(-1927822947) & GetFirstWordBox().Text & StringTable.GetString(-1927823027) & GetSecondWordBox().Text & StringTable.GetString(-1927823004)
+        DataTools.CurrentCommand = StringTable.GetString(-1927822947) & Replace(GetFirstWordBox().Text, "'", "''") & StringTable.GetString(-1927823027) & Replace(GetSecondWordBox().Text, "'", "''") & StringTable.GetString(-1927823004)
         DataTools.ScalarResult = 0
         DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
