@@ -548,6 +548,7 @@ Partial Friend NotInheritable Class MainForm9
                         DataTools.RedrawCode = 88
                         DataTools.ErrorCode = 0
                         BuildChart3()
+                        DataTools.RedrawCode = 0
                     Else
                         Exit Sub
                     End If
@@ -567,15 +568,15 @@ Partial Friend NotInheritable Class MainForm9
         GetGraph().PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
         Select Case ScaleMode
             Case 1
-                GetGraph().PeGrid.Configure.ManualMaxX = -1.2
-                GetGraph().PeGrid.Configure.ManualMinX = 0.5
+                GetGraph().PeGrid.Configure.ManualMaxX = 0.5
+                GetGraph().PeGrid.Configure.ManualMinX = -1.2
                 GetGraph().PeGrid.Configure.ManualMaxY = 1.2
                 GetGraph().PeGrid.Configure.ManualMinY = -0.2
             Case 2
                 GetGraph().PeGrid.Configure.ManualMaxX = 1.2
                 GetGraph().PeGrid.Configure.ManualMinX = -0.5
-                GetGraph().PeGrid.Configure.ManualMaxY = -1.2
-                GetGraph().PeGrid.Configure.ManualMinY = 0.2
+                GetGraph().PeGrid.Configure.ManualMaxY = 0.2
+                GetGraph().PeGrid.Configure.ManualMinY = -1.2
         End Select
     End Sub
 End Class
