@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class MainForm9
             End If
         Else
             Dim AppcvsTterms As DataGridView = GetDgvCorrelazioniTermini()
-            Dim Terms As String = AppcvsTterms.CurrentRow.Cells(1).Value
+            Dim Terms As String = If(AppcvsTterms.CurrentRow Is Nothing, String.Empty, AppcvsTterms.CurrentRow.Cells(1).Value)
             If AppcvsTterms.RowCount < 10 Then
                 MsgBox(StringTable.GetString(-1927827437))
                 Exit Sub
@@ -60,10 +60,9 @@ Partial Friend NotInheritable Class MainForm9
                         Next
                         Call out.Close()
                     End Using
+                    System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                 Catch exc As Exception
                     System.Windows.Forms.MessageBox.Show(exc.Message)
-                Finally
-                    System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                 End Try
                 System.Windows.Forms.Cursor.Current = Cursors.Default
             ElseIf Selezione = StringTable.GetString(-1927827367) Then
@@ -115,10 +114,9 @@ Partial Friend NotInheritable Class MainForm9
                         Next
                         Call out.Close()
                     End Using
+                    System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                 Catch exc As Exception
                     System.Windows.Forms.MessageBox.Show(exc.Message)
-                Finally
-                    System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                 End Try
             ElseIf Selezione = DataTools.Messages(1728) Then
                 Dialog.FileName = "CoPresenzeTermini-Termini.txt"
@@ -140,7 +138,7 @@ Partial Friend NotInheritable Class MainForm9
                         out.WriteLine(Terms)
                         Terms = String.Empty
                         For _rowIndex = 0 To RecordCount - 1
-                            For _columnIndex = 1 To RecordCount - 1
+                            For _columnIndex = 1 To Dt.Columns.Count - 1
                                 If Not IsDBNull(Dt.Rows(_rowIndex).Item(_columnIndex)) Then
                                     If Dt.Rows(_rowIndex).Item(_columnIndex) > 0 Then
                                         Terms = Dt.Rows(_rowIndex).Item(0) + Chr(9) + Dt.Columns(_columnIndex).ColumnName.ToString() + Chr(9) + Str(Dt.Rows(_rowIndex).Item(_columnIndex))
@@ -151,10 +149,9 @@ Partial Friend NotInheritable Class MainForm9
                         Next
                         Call out.Close()
                     End Using
+                    System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                 Catch exc As Exception
                     System.Windows.Forms.MessageBox.Show(exc.Message)
-                Finally
-                    System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                 End Try
             ElseIf Selezione = DataTools.Messages(1729) Then
                 If DataTools.ViewMode <> 4 Then
@@ -187,9 +184,10 @@ Partial Friend NotInheritable Class MainForm9
                             Dim AxisX As Single, AxisY As Object
                             ReDim Ar(5000, 5000)
                             If DataTools.Dimension = 1 Then
-                                Call ReportExporter.BuildTermMatrix(UCase(GetTextBox7().Text), AxisX, AxisY, Ar)
                                 DataTools.CurrentCommand = "SELECT DocID FROM TextPreserved;"
                                 Dim Dta As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
+                                If Dta.Rows.Count > 5000 Then ReDim Ar(Dta.Rows.Count, Dta.Rows.Count)
+                                Call ReportExporter.BuildTermMatrix(UCase(GetTextBox7().Text), AxisX, AxisY, Ar)
                                 Dim ArrDocId(Dta.Rows.Count) As String
                                 For _rowIndex = 0 To Dta.Rows.Count - 1
                                     ArrDocId(_rowIndex + 1) = Dta.Rows(_rowIndex).Item(0)
@@ -226,10 +224,9 @@ Partial Friend NotInheritable Class MainForm9
                                 Next
                             End If
                         End Using
+                        MessageBox.Show(DataTools.Messages(1709))
                     Catch exc As Exception
                         MessageBox.Show(exc.Message)
-                    Finally
-                        MessageBox.Show(DataTools.Messages(1709))
                     End Try
                 Else
                     Dialog.FileName = "CoPresenzeTermini-Termini.txt"
@@ -251,7 +248,7 @@ Partial Friend NotInheritable Class MainForm9
                             out.WriteLine(Terms)
                             Terms = String.Empty
                             For _rowIndex = 0 To RecordCount - 1
-                                For _columnIndex = 1 To RecordCount - 1
+                                For _columnIndex = 1 To Dt.Columns.Count - 1
                                     If Not IsDBNull(Dt.Rows(_rowIndex).Item(_columnIndex)) Then
                                         If Dt.Rows(_rowIndex).Item(_columnIndex) > 0 Then
                                             Terms = Dt.Rows(_rowIndex).Item(0) + Chr(9) + Dt.Columns(_columnIndex).ColumnName.ToString() + Chr(9) + Str(Dt.Rows(_rowIndex).Item(_columnIndex))
@@ -262,10 +259,9 @@ Partial Friend NotInheritable Class MainForm9
                             Next
                             Call out.Close()
                         End Using
+                        System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                     Catch exc As Exception
                         System.Windows.Forms.MessageBox.Show(exc.Message)
-                    Finally
-                        System.Windows.Forms.MessageBox.Show(DataTools.Messages(1709))
                     End Try
                 End If
                 System.Windows.Forms.Cursor.Current = Cursors.Default
