@@ -10,11 +10,11 @@ Partial Friend NotInheritable Class MainForm9
         Dim countA As Integer
         Dim firstCount, secondCount As Integer
         Dim fl As String = UCase(DataTools.LanguageCodes(4))
-        DataTools.CurrentCommand = StringTable.GetString(-1927824425) + fl + StringTable.GetString(-1927824585)
+        DataTools.CurrentCommand = StringTable.GetString(-1927824425) + Replace(fl, "'", "''") + StringTable.GetString(-1927824585)
         DataTools.ScalarResult = 0
         DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         firstCount = CInt(DataTools.ScalarResult)
-        DataTools.CurrentCommand = StringTable.GetString(-1927825231) + fl + StringTable.GetString(-1927825076)
+        DataTools.CurrentCommand = StringTable.GetString(-1927825231) + Replace(fl, "'", "''") + StringTable.GetString(-1927825076)
         DataTools.ScalarResult = 0
         DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         secondCount = CInt(DataTools.ScalarResult)
@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         fl = UCase(DataTools.LanguageCodes(4))
-        DataTools.CurrentCommand = StringTable.GetString(-1927823630) + fl + StringTable.GetString(-1927824585)
+        DataTools.CurrentCommand = StringTable.GetString(-1927823630) + Replace(fl, "'", "''") + StringTable.GetString(-1927824585)
         Dim ExpConc As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         ft = ExpConc.Rows.Count
         If ft > 10 Then
@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm9
             row.Item(StringTable.GetString(-1927840419)) = ExpConc.Rows(_rowIndex).Item(0)
             tablel.Rows.Add(row)
         Next
-        DataTools.CurrentCommand = StringTable.GetString(-1927823364) + fl + StringTable.GetString(-1927825076)
+        DataTools.CurrentCommand = StringTable.GetString(-1927823364) + Replace(fl, "'", "''") + StringTable.GetString(-1927825076)
         Dim ExpConcR As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         countA = ExpConcR.Rows.Count
         If countA > 10 Then
@@ -127,9 +127,9 @@ Partial Friend NotInheritable Class MainForm9
             testa = testa + StringTable.GetString(-1927829848)
             DataTools.CurrentCommand = StringTable.GetString(-1927829922)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.CurrentCommand = StringTable.GetString(-1927829970) + fl + StringTable.GetString(-1927843274)
+            DataTools.CurrentCommand = StringTable.GetString(-1927829970) + Replace(fl, "'", "''") + StringTable.GetString(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.CurrentCommand = StringTable.GetString(-1927829619) + fl + StringTable.GetString(-1927843274)
+            DataTools.CurrentCommand = StringTable.GetString(-1927829619) + Replace(fl, "'", "''") + StringTable.GetString(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1927829656)
             Dim Dis As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
@@ -154,11 +154,11 @@ Partial Friend NotInheritable Class MainForm9
             '--- X = Raggio * COS. base-- Y = Raggio * Sen base---
             For _columnIndex = 1 To sfs
                 radius = X(_columnIndex)
-                X(_columnIndex) = X(_columnIndex) * Math.Cos(_columnIndex * 9)
+                X(_columnIndex) = X(_columnIndex) * Math.Cos(_columnIndex * 9 * Math.PI / 180)
                 If X(_columnIndex) > 0 Then
                     X(_columnIndex) = X(_columnIndex) * -1
                 End If
-                Y(_columnIndex) = radius * Math.Sin(_columnIndex * 9)
+                Y(_columnIndex) = radius * Math.Sin(_columnIndex * 9 * Math.PI / 180)
                 If Y(_columnIndex) > 0 Then
                     Y(_columnIndex) = Y(_columnIndex) * -1
                 End If
@@ -214,11 +214,11 @@ Partial Friend NotInheritable Class MainForm9
             '--- X = Raggio * COS. base-- Y = Raggio * Sen base---
             For _columnIndex = 1 To sfs
                 radius = X(_columnIndex)
-                X(_columnIndex) = X(_columnIndex) * Math.Cos(_columnIndex * 9)
+                X(_columnIndex) = X(_columnIndex) * Math.Cos(_columnIndex * 9 * Math.PI / 180)
                 If X(_columnIndex) < 0 Then
                     X(_columnIndex) = X(_columnIndex) * -1
                 End If
-                Y(_columnIndex) = radius * Math.Sin(_columnIndex * 9)
+                Y(_columnIndex) = radius * Math.Sin(_columnIndex * 9 * Math.PI / 180)
                 If Y(_columnIndex) < 0 Then
                     Y(_columnIndex) = Y(_columnIndex) * -1
                 End If
@@ -304,9 +304,9 @@ Partial Friend NotInheritable Class MainForm9
             testa = testa + StringTable.GetString(-1927828995)
             testa = testa + StringTable.GetString(-1927829097)
             testa = testa + StringTable.GetString(-1927829087)
-            DataTools.CurrentCommand = StringTable.GetString(-1927829070) + fl + StringTable.GetString(-1927843274)
+            DataTools.CurrentCommand = StringTable.GetString(-1927829070) + Replace(fl, "'", "''") + StringTable.GetString(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.CurrentCommand = StringTable.GetString(-1927829237) + fl + StringTable.GetString(-1927843274)
+            DataTools.CurrentCommand = StringTable.GetString(-1927829237) + Replace(fl, "'", "''") + StringTable.GetString(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             Dim totale As Integer
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class MainForm9
             Dim wordQ As String
             For _rowIndex = 0 To (Dis1.Rows.Count - 1)
                 totale = totale + 1
-                wordQ = CStr(Dis1.Rows(_rowIndex).Item(0))
+                wordQ = Replace(CStr(Dis1.Rows(_rowIndex).Item(0)), "'", "''")
                 DataTools.CurrentCommand = StringTable.GetString(-1927827841) + CStr(totale) + StringTable.GetString(-1927827927) + wordQ + StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Next
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class MainForm9
             Dim wordA As String
             For _rowIndex = 0 To (Dis11.Rows.Count - 1)
                 totale = totale + 1
-                wordA = CStr(Dis11.Rows(_rowIndex).Item(1))
+                wordA = Replace(CStr(Dis11.Rows(_rowIndex).Item(1)), "'", "''")
                 DataTools.CurrentCommand = StringTable.GetString(-1927827597) + CStr(totale) + StringTable.GetString(-1927827665) + wordA + StringTable.GetString(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Next
