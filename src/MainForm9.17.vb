@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     Private Sub HandleMenuItemClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cms3.ItemClicked
-        Dim Rw As Int16 = GetMainGrid().CurrentCell.RowIndex
+        Dim Rw As Integer = GetMainGrid().CurrentCell.RowIndex
         Dim Row As String = e.ClickedItem.ToString
         Dim Wrd As String = GetMainGrid().CurrentRow.Cells(0).Value
 
