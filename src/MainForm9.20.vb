@@ -51,6 +51,7 @@ Partial Class MainForm9
             ' Drawing continues after an error. If the query fails, Nb stays 0 and every point
             ' loop is skipped.
             MessageBox.Show(ex.Message)
+            If Nb > 300 Then Nb = 300
         End Try
         Dim bj As Short = 1
         PointCount = Nb
@@ -84,7 +85,7 @@ Partial Class MainForm9
             PeX.PeAnnotation.Graph.Y(_rowIndex - 1) = Y(_rowIndex)
             ' Maps the share linearly onto a font size from 1.2 (smallest share) to 5.0 (largest).
             ' With shares from 2 to 10, a share of 6 gives 4 / 8 * 3.8 + 1.2 = 3.1.
-            Contribution = (Perc(_rowIndex) - PercMin) / (PercMax - PercMin) * 3.8 + 1.2
+            If PercMax > PercMin Then Contribution = (Perc(_rowIndex) - PercMin) / (PercMax - PercMin) * 3.8 + 1.2 Else Contribution = 1.2
 
             PeX.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
 
@@ -187,15 +188,15 @@ Partial Class MainForm9
         PeX.PeUserInterface.Menu.IncludeDataLabels = MenuControl.Hide
         PeX.PeUserInterface.Menu.DataShadow = MenuControl.Hide
         PeX.PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
-        PeX.PeGrid.Configure.ManualMaxY = PeX.PeGrid.Configure.ManualMaxY + PeX.PeGrid.Configure.ManualMaxY * 1 / 10
+        PeX.PeGrid.Configure.ManualMaxY = PeX.PeGrid.Configure.ManualMaxY + Math.Abs(PeX.PeGrid.Configure.ManualMaxY) * 1 / 10
         ' This runs after the maximum was widened, so the lower margin is a tenth of the new
-        ' maximum rather than of the range. For example, -2..4 becomes -2.44..4.4.
-        PeX.PeGrid.Configure.ManualMinY = PeX.PeGrid.Configure.ManualMinY - PeX.PeGrid.Configure.ManualMaxY * 1 / 10
+        ' maximum's size rather than of the range. For example, -2..4 becomes -2.44..4.4.
+        PeX.PeGrid.Configure.ManualMinY = PeX.PeGrid.Configure.ManualMinY - Math.Abs(PeX.PeGrid.Configure.ManualMaxY) * 1 / 10
 
         PeX.PeGrid.Configure.ManualScaleControlX = ManualScaleControl.MinMax
-        PeX.PeGrid.Configure.ManualMaxX = PeX.PeGrid.Configure.ManualMaxX + PeX.PeGrid.Configure.ManualMaxX * 1 / 10
+        PeX.PeGrid.Configure.ManualMaxX = PeX.PeGrid.Configure.ManualMaxX + Math.Abs(PeX.PeGrid.Configure.ManualMaxX) * 1 / 10
         ' Same ordering as for Y: the new ManualMaxX sets the left margin.
-        PeX.PeGrid.Configure.ManualMinX = PeX.PeGrid.Configure.ManualMinX - PeX.PeGrid.Configure.ManualMaxX * 1 / 10
+        PeX.PeGrid.Configure.ManualMinX = PeX.PeGrid.Configure.ManualMinX - Math.Abs(PeX.PeGrid.Configure.ManualMaxX) * 1 / 10
 
         PeX.PeUserInterface.Cursor.PromptTracking = False
 
