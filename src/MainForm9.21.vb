@@ -53,9 +53,6 @@ Partial Class MainForm9
             ' The flag is checked again after the duu call rather than reusing the result from the
             ' outer test.
             If Not (equivalenceFlag = 1) Then
-                DataTools.CurrentCommand = "drop table word_age_rip_dat_ti_tab_"
-                DataTools.dut(DataTools.CurrentCommand)
-
                 Dim exportTable As New DataTable
                 exportTable.Columns.Add("id")
                 exportTable.Columns.Add("word")
@@ -65,7 +62,7 @@ Partial Class MainForm9
                 If DataTools.drl = 1 Then
                     DataTools.CurrentCommand = "select * from word_age_rip_dat_ti_tab_"
                 Else
-                    DataTools.CurrentCommand = "select id," & DataTools.dpg & "," & secondColumn & " from word_age_rip_dat_ti_tab_"
+                    DataTools.CurrentCommand = "select id,word," & DataTools.dpg & "," & secondColumn & " from word_age_rip_dat_ti_tab_"
                 End If
 
 
@@ -82,6 +79,8 @@ Partial Class MainForm9
 
                     exportTable.Rows.Add(newRow)
                 Next
+                DataTools.CurrentCommand = "drop table word_age_rip_dat_ti_tab_"
+                DataTools.dut(DataTools.CurrentCommand)
                 DataTools.dul(exportTable, "word_word_tp_dat_")
 
 
@@ -166,7 +165,7 @@ Partial Class MainForm9
         End If
 
         ' The coordinate, label and percentage arrays are 1-based. Slot 0 is unused and words fill
-        ' 1 to 300, so no more than 300 rows fit.
+        ' 1 to 300; the arrays are enlarged below when more rows are loaded.
         Dim word_age_word1(300) As Double
         Dim word_age_word2(300) As Double
 
@@ -196,6 +195,13 @@ Partial Class MainForm9
             End If
             Dim wordTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
             wordCount = wordTable.Rows.Count
+            If wordCount > 300 Then
+                ReDim word_age_word1(wordCount)
+                ReDim word_age_word2(wordCount)
+                ReDim labels(wordCount)
+                ReDim prc(wordCount)
+                If _pointLabels.Length <= wordCount Then ReDim Preserve _pointLabels(wordCount)
+            End If
             ' The loaded word count is published on DataTools as well as kept locally.
             DataTools.dqj = wordCount
             Dim tot_wo As Single = -999999
@@ -248,8 +254,6 @@ Partial Class MainForm9
         ScatterChart.PeFunction.Reset()
         ScatterChart.PeUserInterface.Dialog.Modal = False
         DataTools.dun(ScatterChart)
-
-        _statusText = "0"
 
         ChartConfigurator.ConfigureGraph(ScatterChart, labels, word_age_word1, word_age_word2, prc, PointCount, chartMode, _statusText)
 
@@ -461,8 +465,6 @@ Partial Class MainForm9
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_cor_ana a"
             Else
                 DataTools.duu("")
-                DataTools.CurrentCommand = "drop table word_hie_dis_cla_for_bp_plo"
-                DataTools.dut(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_bp_plo a"
             End If
 
@@ -497,6 +499,8 @@ Partial Class MainForm9
                 End If
 
             Next
+            DataTools.CurrentCommand = "drop table word_hie_dis_cla_for_bp_plo"
+            DataTools.dut(DataTools.CurrentCommand)
             DataTools.duu("drop table word_hie_dis_cla_for_bp_plo")
         Else
             For _rowIndex = 1 To wordCount
@@ -509,7 +513,7 @@ Partial Class MainForm9
 
                     ' Font size maps prc linearly onto 1.2 to 5.0 between the smallest and largest
                     ' percentage. With min 2, max 12 and prc 7, this gives 0.5 * 3.8 + 1.2 = 3.1.
-                    Dim labelSize As Single = (prc(_rowIndex) - min) / (max - min) * 3.8 + 1.2
+                    Dim labelSize As Single = If(max > min, (prc(_rowIndex) - min) / (max - min), 0) * 3.8 + 1.2
 
                     ScatterChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
                     ScatterChart.PeAnnotation.Graph.Text(_rowIndex - 1) = labels(_rowIndex).ToUpper
@@ -836,14 +840,14 @@ Partial Class MainForm9
         ScatterChart.PeUserInterface.Menu.IncludeDataLabels = MenuControl.Hide
         ScatterChart.PeUserInterface.Menu.DataShadow = MenuControl.Hide
         ScatterChart.PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
-        ' Each axis is widened by a tenth of its maximum. The minimum line runs after the maximum
+        ' Each axis is widened by a tenth of its maximum's size. The minimum line runs after the maximum
         ' has already grown, so it uses the enlarged value. For example, Y from -1.5 to 2.0
         ' becomes -1.72 to 2.2.
-        ScatterChart.PeGrid.Configure.ManualMaxY = ScatterChart.PeGrid.Configure.ManualMaxY + ScatterChart.PeGrid.Configure.ManualMaxY * 1 / 10
-        ScatterChart.PeGrid.Configure.ManualMinY = ScatterChart.PeGrid.Configure.ManualMinY - ScatterChart.PeGrid.Configure.ManualMaxY * 1 / 10
+        ScatterChart.PeGrid.Configure.ManualMaxY = ScatterChart.PeGrid.Configure.ManualMaxY + Math.Abs(ScatterChart.PeGrid.Configure.ManualMaxY) * 1 / 10
+        ScatterChart.PeGrid.Configure.ManualMinY = ScatterChart.PeGrid.Configure.ManualMinY - Math.Abs(ScatterChart.PeGrid.Configure.ManualMaxY) * 1 / 10
         ScatterChart.PeGrid.Configure.ManualScaleControlX = ManualScaleControl.MinMax
-        ScatterChart.PeGrid.Configure.ManualMaxX = ScatterChart.PeGrid.Configure.ManualMaxX + ScatterChart.PeGrid.Configure.ManualMaxX * 1 / 10
-        ScatterChart.PeGrid.Configure.ManualMinX = ScatterChart.PeGrid.Configure.ManualMinX - ScatterChart.PeGrid.Configure.ManualMaxX * 1 / 10
+        ScatterChart.PeGrid.Configure.ManualMaxX = ScatterChart.PeGrid.Configure.ManualMaxX + Math.Abs(ScatterChart.PeGrid.Configure.ManualMaxX) * 1 / 10
+        ScatterChart.PeGrid.Configure.ManualMinX = ScatterChart.PeGrid.Configure.ManualMinX - Math.Abs(ScatterChart.PeGrid.Configure.ManualMaxX) * 1 / 10
         ScatterChart.PeUserInterface.Cursor.PromptTracking = False
         ScatterChart.PeUserInterface.Allow.Maximization = True
 
