@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetText(-1927908231)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        cb05.Items.Clear()
+        cb03.Items.Clear() : cb04.Items.Clear() : cb05.Items.Clear()
         For _rowIndex = 1 To DataTools.ItemCount
             cb03.Items.Add(Str(_rowIndex)) : cb04.Items.Add(Str(_rowIndex)) : cb05.Items.Add(Str(_rowIndex))
         Next
