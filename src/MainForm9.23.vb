@@ -127,8 +127,8 @@ Partial Friend NotInheritable Class MainForm9
                 k = 1
                 For _columnIndex = 1 To numAssoc
                     raggio = CSng(coordX(k))
-                    coordX(k) = coordX(k) * Math.Cos(_columnIndex * 18)
-                    coordY(k) = raggio * Math.Sin(_columnIndex * 18)
+                    coordX(k) = coordX(k) * Math.Cos(_columnIndex * 18 * Math.PI / 180)
+                    coordY(k) = raggio * Math.Sin(_columnIndex * 18 * Math.PI / 180)
                     If coordX(k) <> 0 Then
                         If Math.Abs(coordX(k)) > maxX Then
                             maxX = CSng(Math.Abs(coordX(k)))
