@@ -163,17 +163,15 @@ Partial Class MainForm9
                 textFile.WriteLine("--------------------------------------------------------------------------------")
                 Cursor.Current = Cursors.Default
             End Using
+            ' The completion message and the file are shown only when the report was written.
+            MessageBox.Show(DataTools.Messages(1709))
+            System.Diagnostics.Process.Start(name.FileName)
 
 
         Catch ex As Exception
 
             MessageBox.Show(ex.Message)
-        Finally
-            ' Finally runs after an error too, so the message is shown and the file is opened
-            ' either way.
-            MessageBox.Show(DataTools.Messages(1709))
-            System.Diagnostics.Process.Start(name.FileName)
-
+            Exit Sub
         End Try
         GetPreviewBrowser().Navigate(name.FileName)
         DataTools.WriteLog(StringTable.GetString(-1927810215))
