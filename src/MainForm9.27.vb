@@ -219,6 +219,7 @@ Partial Friend NotInheritable Class MainForm9
             With O01_FileOutPut
                 .WriteLine(StringTable.GetString(-1927914015))
                 .WriteLine(StringTable.GetString(-1927920770))
+                .Flush()
                 FileClose(3)
             End With
 
