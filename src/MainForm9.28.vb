@@ -302,7 +302,7 @@ Friend NotInheritable Partial Class MainForm9
                                     ' inside a longer word is skipped. Positions found here are
                                     ' used directly on contesto, which lines up only while the
                                     ' wrapper adds exactly one character in front.
-                                    ii = InStr(1, StringTable.GetString(-1927846139) & UCase(contesto) & StringTable.GetString(-1927846139), StringTable.GetString(-1927846139) & LCase(DT12.Rows(DetailRowIndex - 1)(0)) & StringTable.GetString(-1927846139), CompareMethod.Binary)
+                                    ii = InStr(1, StringTable.GetString(-1927846139) & UCase(contesto) & StringTable.GetString(-1927846139), StringTable.GetString(-1927846139) & UCase(DT12.Rows(DetailRowIndex - 1)(0)) & StringTable.GetString(-1927846139), CompareMethod.Binary)
 
                                     If ii > 0 Then
 
@@ -318,7 +318,7 @@ Friend NotInheritable Partial Class MainForm9
                                         ' place markers at stale offsets.
                                         myvar = StringTable.GetString(-1927846139) & UCase(contesto) & StringTable.GetString(-1927846139)
 
-                                        ii = InStr(ii, myvar, StringTable.GetString(-1927846139) & LCase(DT12.Rows(DetailRowIndex - 1)(0)) & StringTable.GetString(-1927846139), CompareMethod.Binary)
+                                        ii = InStr(ii, myvar, StringTable.GetString(-1927846139) & UCase(DT12.Rows(DetailRowIndex - 1)(0)) & StringTable.GetString(-1927846139), CompareMethod.Binary)
 
                                     End If
 
