@@ -267,12 +267,15 @@ Partial Friend NotInheritable Class MainForm9
         ' The square sits at x = 2 whatever Bounds.X is. Example: an item 16 high gives a 16 x 12
         ' square starting 2 below the top.
         marker = New Rectangle((2), (e.Bounds.Top + 2), (e.Bounds.Height), (e.Bounds.Height - 4))
-        e.Graphics.FillRectangle(New System.Drawing.SolidBrush(markerColor), marker) 'background
+        Using markerBrush As New System.Drawing.SolidBrush(markerColor)
+            e.Graphics.FillRectangle(markerBrush, marker) 'background
+        End Using
 
         itemFont = New Font(family, fontSize, FontStyle.Bold)
         ' Text starts 5 pixels past the square, at Bounds.X + Height + 5.
         textBounds = New RectangleF(e.Bounds.X + marker.Width + 5, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         e.Graphics.DrawString((itemText), itemFont, Brushes.Black, textBounds)
+        itemFont.Dispose()
         e.DrawFocusRectangle()
 
     End Sub
@@ -320,11 +323,14 @@ Partial Friend NotInheritable Class MainForm9
         e.DrawBackground()
 
         marker = New Rectangle((2), (e.Bounds.Top + 2), (e.Bounds.Height), (e.Bounds.Height - 4))
-        e.Graphics.FillRectangle(New System.Drawing.SolidBrush(markerColor), marker) 'background 
+        Using markerBrush As New System.Drawing.SolidBrush(markerColor)
+            e.Graphics.FillRectangle(markerBrush, marker) 'background 
+        End Using
 
         itemFont = New Font(family, fontSize, FontStyle.Bold)
         textBounds = New RectangleF(e.Bounds.X + marker.Width + 5, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         e.Graphics.DrawString((itemText), itemFont, Brushes.Black, textBounds)
+        itemFont.Dispose()
         e.DrawFocusRectangle()
 
     End Sub
@@ -392,11 +398,14 @@ Partial Friend NotInheritable Class MainForm9
         e.DrawBackground()
 
         marker = New Rectangle((2), (e.Bounds.Top + 2), (e.Bounds.Height), (e.Bounds.Height - 4))
-        e.Graphics.FillRectangle(New System.Drawing.SolidBrush(markerColor), marker) 'background 
+        Using markerBrush As New System.Drawing.SolidBrush(markerColor)
+            e.Graphics.FillRectangle(markerBrush, marker) 'background 
+        End Using
 
         itemFont = New Font(family, fontSize, FontStyle.Bold)
         textBounds = New RectangleF(e.Bounds.X + marker.Width + 5, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         e.Graphics.DrawString((itemText), itemFont, Brushes.Black, textBounds)
+        itemFont.Dispose()
         e.DrawFocusRectangle()
 
     End Sub
@@ -471,11 +480,14 @@ Partial Friend NotInheritable Class MainForm9
         e.DrawBackground()
 
         marker = New Rectangle(2, e.Bounds.Top + 2, e.Bounds.Height, e.Bounds.Height - 4)
-        e.Graphics.FillRectangle(New System.Drawing.SolidBrush(markerColor), marker) 'background 
+        Using markerBrush As New System.Drawing.SolidBrush(markerColor)
+            e.Graphics.FillRectangle(markerBrush, marker) 'background 
+        End Using
 
         itemFont = New Font(family, fontSize, FontStyle.Bold)
         textBounds = New RectangleF(e.Bounds.X + marker.Width + 5, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         e.Graphics.DrawString((itemText), itemFont, Brushes.Black, textBounds)
+        itemFont.Dispose()
         e.DrawFocusRectangle()
 
     End Sub
