@@ -127,8 +127,8 @@ Partial Friend NotInheritable Class MainForm9
                     Next
                 Next
                 writer.WriteLine(StringTable.bst(-1927916378))
-                Process.Start(o.FileName)
             End Using
+            Process.Start(o.FileName)
         End If
     End Sub
     '
@@ -150,6 +150,7 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.LanguageCodes(10) = selected
             dialog = New AnnotationDetailsDialog()
             dialog.ShowDialog()
+            dialog.Dispose()
             DataTools.LanguageCodes(8) = String.Empty
             '
             If DataTools.ErrorCode = 623 Then
@@ -415,6 +416,7 @@ Partial Friend NotInheritable Class MainForm9
                 If tableFound = 1 Then
                     DataTools.CurrentCommand = StringTable.bst(-1927924507)
                     DataTools.ScalarResult = 0
+                    DataTools.QueryRecordCount(DataTools.CurrentCommand, DataTools.ScalarResult)
                     recordCount = CInt(DataTools.ScalarResult)
                 End If
                 hasHistory = 0
