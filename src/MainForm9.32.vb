@@ -56,6 +56,7 @@ Partial Friend NotInheritable Class MainForm9
                     If DataTools.LanguageCodes(2) = String.Empty And GetResultsGrid().Visible = False Then
                         Dim A As New DetailsDialog()
                         A.ShowDialog()
+                        A.Dispose()
                     End If
                     If DataTools.LanguageCodes(2) = String.Empty Then DataTools.ErrorCode = 0 : GoTo Fine
                     ShowCrossTabGrid()
@@ -213,6 +214,7 @@ Partial Friend NotInheritable Class MainForm9
                                 DataTools.ClearTable(StringTable.GetText(-1927850051))
                                 Dim TabDendro As New GalleFen.FormTabDendro()
                                 TabDendro.ShowDialog()
+                                TabDendro.Dispose()
                                 DataTools.DendroMode = 0
                                 DataTools.LanguageCodes(7) = String.Empty
                                 DataTools.ProfileMode = False
@@ -314,7 +316,7 @@ Fine:
             DataTools.CurrentCommand = StringTable.GetText(-1927936571) & Document & StringTable.GetText(-1927936634)
             Dim DataTable1 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
             Dim Row As DataRow = save_input_1.NewRow
-            Row(StringTable.GetText(-1927851933)) = DataTable1.Rows(_rowIndex).Item(0)
+            Row(StringTable.GetText(-1927851933)) = Document
             For _columnIndex = 0 To DataTable1.Rows.Count - 1
                 Dim CallArgs() As Object = {DataTable1.Rows(_columnIndex).Item(1)}
                 Dim CopyBack() As Boolean = {True}
