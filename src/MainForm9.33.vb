@@ -550,8 +550,8 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.ScalarCount = 0
                 DataTools.ReadScalarLong(DataTools.CurrentCommand, DataTools.ScalarCount)
                 Dim ncol As Integer = CInt(DataTools.ScalarCount)
-                Dim num(ncol) As Double
-                Dim contab(ncol, ncol) As Double
+                Dim num(length) As Double
+                Dim contab(length, length) As Double
                 For _rowIndex = 1 To length
                     For _columnIndex = 1 To ncol
                         If DataTools.WeightMatrix(myVector(_rowIndex), _columnIndex) > 0 Then
