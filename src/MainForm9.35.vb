@@ -127,6 +127,7 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.ScalarResult = 0
             DataTools.ReadScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             NumWords = CShort(DataTools.ScalarResult)
+            If NumWords > 300 Then ReDim w_MediaX(NumWords), w_MediaY(NumWords), w_DevX(NumWords), w_DevY(NumWords)
 
             ReportExporter.ComputeCirclePoints(NumWords, 200, w_MediaX, w_MediaY)
             ReportExporter.ComputeCirclePoints(NumWords, 7, w_DevX, w_DevY)
@@ -198,6 +199,7 @@ Partial Friend NotInheritable Class MainForm9
 
             DT500 = DataTools.QueryTable(DataTools.CurrentCommand)
             QTY = DT500.Rows.Count
+            If QTY > 300 Then ReDim Preserve w_MediaX(QTY), w_MediaY(QTY), w_DevX(QTY), w_DevY(QTY), WordList(QTY), w_annotation(QTY), _pointLabels(QTY)
 
             DataTools.ProgressValue = CShort(QTY)
 
@@ -429,8 +431,10 @@ Partial Friend NotInheritable Class MainForm9
             pctRank(_rowIndex) = dtPairs.Rows(_rowIndex)(2)
         Next
 
+        Dim rawValues() As Single = CType(pctRank.Clone(), Single())
+
         For _rowIndex = 0 To dtPairs.Rows.Count - 1
-            pctRank(_rowIndex) = Convert.ToSingle(ReportExporter.PercentileRank(pctRank, pctRank(_rowIndex)))
+            pctRank(_rowIndex) = Convert.ToSingle(ReportExporter.PercentileRank(rawValues, rawValues(_rowIndex)))
         Next
 
         AnnotationIndex = QTY - 1
