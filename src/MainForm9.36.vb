@@ -24,8 +24,8 @@ Partial Friend NotInheritable Class MainForm9
         Dim YVariable As String = UCase(Me.txt_Cases.Text)
         Dim mode1 As String = DataTools.LanguageCodes(4)
 
-        ' Points are numbered from 1, so slot 0 is unused and at most 300 points fit. A higher
-        ' index raises IndexOutOfRangeException.
+        ' Points are numbered from 1, so slot 0 is unused. The arrays hold 300 points at first and
+        ' are enlarged below when more points are read.
         Dim X(300), Y(300) As Double
         Dim variableIndex, caseIndex, rowCount As Integer
 
@@ -95,6 +95,7 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.ScalarResult = 0
             DataTools.QueryScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             pointTotal = DataTools.ScalarResult
+            If pointTotal > 300 Then ReDim X(pointTotal), Y(pointTotal)
             ReportExporter.ComputeRingPoints(pointTotal, X, Y)
             DataTools.DropTable(StringTable.GetString(-1927879342))
             DataTools.CurrentCommand = StringTable.GetString(-1927838578)
@@ -152,6 +153,8 @@ Partial Friend NotInheritable Class MainForm9
             Dim pointsTable As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
             rowCount = pointsTable.Rows.Count
             DataTools.ChartPointTotal = rowCount
+            If rowCount > 300 Then ReDim X(rowCount), Y(rowCount), labels(rowCount), weights(rowCount)
+            If _pointLabels.Length <= rowCount Then ReDim Preserve _pointLabels(rowCount)
             Dim maxWeight As Single = -999999
             For _rowIndex = 0 To rowCount - 1
                 If pointsTable.Rows(_rowIndex)(4) > maxWeight Then
@@ -203,6 +206,7 @@ Partial Friend NotInheritable Class MainForm9
             X(caseIndex) = minValue - minValue * 40 / 100
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
         Dim chartMode As Short = 1
@@ -303,17 +307,17 @@ Partial Friend NotInheritable Class MainForm9
         For _rowIndex = 0 To linkTable.Rows.Count - 1
             ranks(_rowIndex) = linkTable.Rows(_rowIndex)(2)
         Next
+        Dim strengths() As Single = CType(ranks.Clone(), Single())
         For _rowIndex = 0 To linkTable.Rows.Count - 1
-            ' Each strength is replaced in place by its percentile rank within ranks. The bands
-            ' below read these values as 0 to 100.
-            ranks(_rowIndex) = Convert.ToSingle(ReportExporter.PercentileRank(ranks, ranks(_rowIndex)))
+            ' Each strength is replaced in place by its percentile rank within the original
+            ' strengths. The bands below read these values as 0 to 100.
+            ranks(_rowIndex) = Convert.ToSingle(ReportExporter.PercentileRank(strengths, ranks(_rowIndex)))
         Next
 
-        ' Link annotations start at slot rowCount, which now holds the count read by QueryCount,
-        ' not the number of points. Each link fills two slots, and the extra step at the end skips
-        ' a third. With a count of 50, the first link fills 50 and 51 and the next fills 53 and
-        ' 54.
-        AnnotationIndex = rowCount - 1
+        ' Link annotations start at slot PointCount, just after the point labels. Each link fills
+        ' two slots, and the extra step at the end skips a third. With 50 points, the first link
+        ' fills 50 and 51 and the next fills 53 and 54.
+        AnnotationIndex = PointCount - 1
         For _rowIndex = 0 To linkTable.Rows.Count - 1
             AnnotationIndex += 1
             ' Columns 0 and 1 hold 1-based point numbers, used directly as indexes into X and Y.
@@ -387,21 +391,24 @@ Partial Friend NotInheritable Class MainForm9
 
         Dim weight As Double
         ' This only widens the range already found; it never resets it.
-        For _rowIndex = 1 To rowCount
+        For _rowIndex = 1 To PointCount
             weight = weights(_rowIndex)
             minValue = Math.Min(minValue, weight)
             maxValue = Math.Max(maxValue, weight)
         Next
 
         Dim fontSize As Double
-        For _rowIndex = 1 To rowCount
+        For _rowIndex = 1 To PointCount
             ScatterChart.PeAnnotation.Graph.X(_rowIndex - 1) = X(_rowIndex)
             ScatterChart.PeAnnotation.Graph.Y(_rowIndex - 1) = Y(_rowIndex)
             ScatterChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
             ' Scales weights linearly into font sizes from 1.2 to 3.0. With weights from 2 to 10,
-            ' a weight of 6 gives 2.1. When every weight is equal the divisor is zero and the
-            ' Double result is NaN.
-            fontSize = (weights(_rowIndex) - minValue) / (maxValue - minValue) * 1.8 + 1.2
+            ' a weight of 6 gives 2.1. When every weight is equal the size is 1.2.
+            If maxValue > minValue Then
+                fontSize = (weights(_rowIndex) - minValue) / (maxValue - minValue) * 1.8 + 1.2
+            Else
+                fontSize = 1.2
+            End If
             ScatterChart.PeAnnotation.Graph.FontSize(_rowIndex - 1) = fontSize
             ' Labels above the X axis get one prefix and those below get the other; the sign of X
             ' does not change the choice.
