@@ -235,10 +235,9 @@ Partial Friend NotInheritable Class MainForm9
                     writer.WriteLine(ECs)
                 Next
             End Using
+            MessageBox.Show(Messages(1709))
         Catch ex As Exception
             MessageBox.Show(ex.Message)
-        Finally
-            MessageBox.Show(Messages(1709))
         End Try
 
         Cursor.Current = Cursors.Default
@@ -419,9 +418,11 @@ Partial Friend NotInheritable Class MainForm9
         GetResultsGrid().Columns(3).Width = 1500
         GetResultsGrid().Refresh()
 
-        GetResultsGrid().Rows(0).Cells(0).Style.BackColor = Color.Yellow
-        GetResultsGrid().Rows(0).Cells(3).Style.BackColor = Color.Yellow
-        GetResultsGrid().Rows(0).Cells(3).Value = GetResultsGrid().Rows(0).Cells(3).Value.ToString().ToUpper()
+        If result.Rows.Count > 0 Then
+            GetResultsGrid().Rows(0).Cells(0).Style.BackColor = Color.Yellow
+            GetResultsGrid().Rows(0).Cells(3).Style.BackColor = Color.Yellow
+            GetResultsGrid().Rows(0).Cells(3).Value = GetResultsGrid().Rows(0).Cells(3).Value.ToString().ToUpper()
+        End If
 
         For _rowIndex = 1 To GetResultsGrid().Rows.Count - 1
             If GetResultsGrid().Rows(_rowIndex).Cells(0).Value <> GetResultsGrid().Rows(_rowIndex - 1).Cells(0).Value Then
