@@ -179,8 +179,8 @@ Partial Friend Class MainForm9
         End If
 
         DataTools.ErrorCode = 0
-        ' Rows are stored from index 1, and slot 0 of each array is never filled. Only cata is
-        ' resized to fit the row count.
+        ' Rows are stored from index 1, and slot 0 of each array is never filled. All arrays are
+        ' resized when the row count exceeds their initial size.
         Dim x(300) As Double
         Dim b(300) As Double
         Dim z(300) As String
@@ -202,6 +202,7 @@ Partial Friend Class MainForm9
         ' ReDim without Preserve clears cata. That is harmless because every slot from 1 to lu is
         ' filled next.
         If lu > 50 Then ReDim cata(lu)
+        If lu > 300 Then ReDim x(lu), b(lu), z(lu), q(lu)
         ReDim AnnotationTexts(lu)
         Dim c As Single
         Dim cc As Single
@@ -254,8 +255,8 @@ Partial Friend Class MainForm9
                 Pegasus.PeAnnotation.Graph.Y(_rowIndex - 1) = b(_rowIndex)
                 ' This maps q linearly onto a font size from 1.2 to 5.0. For example, with mn
                 ' 0.01, mr 0.05 and q 0.03: 0.02 / 0.04 * 3.8 + 1.2 = 3.1. If every q is equal, mr
-                ' - mn is 0 and the result is NaN.
-                ffx = (q(_rowIndex) - mn) / (mr - mn) * 3.8 + 1.2
+                ' - mn is 0 and every label gets the smallest size, 1.2.
+                ffx = If(mr > mn, (q(_rowIndex) - mn) / (mr - mn), 0) * 3.8 + 1.2
                 Pegasus.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
                 Pegasus.PeAnnotation.Graph.Text(_rowIndex - 1) = cata(_rowIndex).ToUpper
                 Pegasus.PeAnnotation.Graph.InFront(_rowIndex - 1) = CType(2, AnnotationInFront)
@@ -390,15 +391,15 @@ Partial Friend Class MainForm9
         Pegasus.PeUserInterface.Allow.Maximization = True
         Pegasus.Visible = True
         Pegasus.PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
-        ' Each axis is widened by a tenth of its maximum. The maximum is widened first, so the
-        ' minimum is lowered by a tenth of the widened maximum. For example, max 100 and min 0
-        ' become 110 and -11. A negative maximum moves the bounds the other way: max -10 and min
-        ' -20 become -11 and -18.9.
-        Pegasus.PeGrid.Configure.ManualMaxY = Pegasus.PeGrid.Configure.ManualMaxY + Pegasus.PeGrid.Configure.ManualMaxY * 1 / 10
-        Pegasus.PeGrid.Configure.ManualMinY = Pegasus.PeGrid.Configure.ManualMinY - Pegasus.PeGrid.Configure.ManualMaxY * 1 / 10
+        ' Each axis is widened by a tenth of the size of its maximum. The maximum is widened first,
+        ' so the minimum is lowered by a tenth of the widened maximum's size. For example, max 100
+        ' and min 0 become 110 and -11. A negative maximum also widens outward: max -10 and min
+        ' -20 become -9 and -20.9.
+        Pegasus.PeGrid.Configure.ManualMaxY = Pegasus.PeGrid.Configure.ManualMaxY + Abs(Pegasus.PeGrid.Configure.ManualMaxY) * 1 / 10
+        Pegasus.PeGrid.Configure.ManualMinY = Pegasus.PeGrid.Configure.ManualMinY - Abs(Pegasus.PeGrid.Configure.ManualMaxY) * 1 / 10
         Pegasus.PeGrid.Configure.ManualScaleControlX = ManualScaleControl.MinMax
-        Pegasus.PeGrid.Configure.ManualMaxX = Pegasus.PeGrid.Configure.ManualMaxX + Pegasus.PeGrid.Configure.ManualMaxX * 1 / 10
-        Pegasus.PeGrid.Configure.ManualMinX = Pegasus.PeGrid.Configure.ManualMinX - Pegasus.PeGrid.Configure.ManualMaxX * 1 / 10
+        Pegasus.PeGrid.Configure.ManualMaxX = Pegasus.PeGrid.Configure.ManualMaxX + Abs(Pegasus.PeGrid.Configure.ManualMaxX) * 1 / 10
+        Pegasus.PeGrid.Configure.ManualMinX = Pegasus.PeGrid.Configure.ManualMinX - Abs(Pegasus.PeGrid.Configure.ManualMaxX) * 1 / 10
         Cluster_Report.Visible = False
         GetSidePanel.Visible = False
         Pegasus.Visible = True
