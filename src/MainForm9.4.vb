@@ -3,6 +3,8 @@ Partial Friend NotInheritable Class MainForm9
 
 #Region "Private variables"
 
+    Private Shared _scaleFactorApplied As Boolean
+
 #End Region
 
 #Region "Commands"
@@ -356,9 +358,12 @@ Partial Friend NotInheritable Class MainForm9
         Randomize(0)
         sammon = New GalleFen.SammonBis(samples, 2, 1000)
         sammon.Run()
-        ' The shared factor is multiplied on every call, so it compounds: 1 becomes 10 after one
-        ' map and 100 after two.
-        DataTools.ScaleFactor *= 10
+        ' The shared factor is multiplied on the first call only, so 1 becomes 10 after one
+        ' map and stays 10 after later maps.
+        If Not _scaleFactorApplied Then
+            DataTools.ScaleFactor *= 10
+            _scaleFactorApplied = True
+        End If
 
         ' Only rows 1 and 2 are used. When the mode is neither 3 nor 4, every coordinate stays 0.
         coordinates = New Double(2, lastIndex) {}
