@@ -231,7 +231,9 @@ Partial Class MainForm9
             MessageBox.Show(SqlEx.Message)
         End Try
 
-        LanguageCodes(4) = DataGridView_DATABASE.Rows(0).Cells(0).Value.ToString
+        If DataGridView_DATABASE.Rows.Count > 0 AndAlso DataGridView_DATABASE.Rows(0).Cells(0).Value IsNot Nothing Then
+            LanguageCodes(4) = DataGridView_DATABASE.Rows(0).Cells(0).Value.ToString
+        End If
 
         TextBox1.Visible = True
         TextBoxC.Visible = True
@@ -245,14 +247,16 @@ Partial Class MainForm9
 
         DataGridView_DATABASE.Refresh()
         ' The widths are 75% and 20% of the grid width, leaving 5% spare. A 400-pixel grid gives
-        ' 300 and 80. The result must have at least two columns.
-        DataGridView_DATABASE.Columns(0).Width = DataGridView_DATABASE.Width * 75 / 100
-        DataGridView_DATABASE.Columns(1).Width = DataGridView_DATABASE.Width * 20 / 100
-        ' Both columns are read-only, so the grid only shows the counts.
-        DataGridView_DATABASE.Columns(0).ReadOnly = True
-        DataGridView_DATABASE.Columns(1).ReadOnly = True
-        DataGridView_DATABASE.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        DataGridView_DATABASE.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        ' 300 and 80. A failed query leaves the grid without columns, and the layout is skipped.
+        If DataGridView_DATABASE.Columns.Count > 1 Then
+            DataGridView_DATABASE.Columns(0).Width = DataGridView_DATABASE.Width * 75 / 100
+            DataGridView_DATABASE.Columns(1).Width = DataGridView_DATABASE.Width * 20 / 100
+            ' Both columns are read-only, so the grid only shows the counts.
+            DataGridView_DATABASE.Columns(0).ReadOnly = True
+            DataGridView_DATABASE.Columns(1).ReadOnly = True
+            DataGridView_DATABASE.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            DataGridView_DATABASE.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        End If
         DataGridView_DATABASE.Cursor = Cursors.Hand
 
         FormHost.fbc.fdb.Dispose()
