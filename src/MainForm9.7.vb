@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' These three resets happen before the branch, so they apply in every data mode.
         Logo_T = 0
-        Thesaurus_Loaded = True
+        Thesaurus_Loaded = False
         Argomenti_Modificati = False
 
         Dim Response As Integer
