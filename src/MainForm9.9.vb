@@ -130,11 +130,11 @@ Partial Friend NotInheritable Class MainForm9
                 ' The radius is kept here because PX is overwritten on the next line, and PY still
                 ' needs the original value.
                 PreviousX = PX(ValueIndex)
-                ' System.Math.Cos and Sin take radians, so word n sits at an angle of 18*n
-                ' radians, not 18*n degrees. For example, n = 1 gives cos(18) ≈ 0.66 and sin(18) ≈
-                ' -0.75.
-                PX(ValueIndex) = PX(ValueIndex) * System.Math.Cos(_columnIndex * 18)
-                PY(ValueIndex) = PreviousX * System.Math.Sin(_columnIndex * 18)
+                ' System.Math.Cos and Sin take radians, so the angle of 18*n degrees for word n is
+                ' converted to radians first. For example, n = 1 gives cos(18°) ≈ 0.95 and sin(18°) ≈
+                ' 0.31.
+                PX(ValueIndex) = PX(ValueIndex) * System.Math.Cos(_columnIndex * 18 * System.Math.PI / 180)
+                PY(ValueIndex) = PreviousX * System.Math.Sin(_columnIndex * 18 * System.Math.PI / 180)
 
                 If PX(ValueIndex) <> 0 Then
                     If System.Math.Abs(PX(ValueIndex)) > MaxAbsX Then MaxAbsX = System.Math.Abs(PX(ValueIndex))
