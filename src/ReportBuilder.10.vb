@@ -137,6 +137,7 @@ Partial Module ReportBuilder
             DataTools.ShowStatus(StringTable.GetString(-1927810544))
             outfile.WriteLine(StringTable.GetString(-1927920770))
             Cursor.Current = Cursors.Default
+            outfile.Close()
             Process.Start(saveDialog.FileName)
         End Using
     End Sub
@@ -256,6 +257,7 @@ Partial Module ReportBuilder
                 DataTools.ShowStatus(StringTable.GetString(-1927810544))
                 outfile.WriteLine(StringTable.GetString(-1927920770))
                 Cursor.Current = Cursors.Default
+                outfile.Close()
                 Process.Start(saveDialog.FileName)
             End Using
         End If
