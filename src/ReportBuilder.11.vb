@@ -288,11 +288,10 @@ Partial Module ReportBuilder
                 End If
                 Dim classTotalTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
                 For rowIndex As Integer = 0 To classTotalTable.Rows.Count - 1
-                    ' Totals are stored by class number but added to totalCount by row position.
-                    ' totalCount therefore matches the stored totals only when the rows run 1, 2,
-                    ' 3 and so on with no gap.
+                    ' Totals are stored by class number, and each row's total is added to
+                    ' totalCount, so a class missing from the query adds nothing.
                     classTotals(CInt(classTotalTable.Rows(rowIndex)(0))) = CInt(classTotalTable.Rows(rowIndex)(1))
-                    totalCount = totalCount + classTotals(rowIndex + 1)
+                    totalCount = totalCount + CInt(classTotalTable.Rows(rowIndex)(1))
                 Next
             End If
 
@@ -317,13 +316,17 @@ Partial Module ReportBuilder
                 Next
             Next
 
-            ' The overall mean is the plain average of the class means, not weighted by class
-            ' size. Class means 2 and 6 give 4 whether the classes hold 1 item or 100.
+            ' The overall mean is the average of the class means, weighted by class frequency.
+            ' Class means 2 and 6 with frequencies 1 and 3 give 5.
+            Dim frequencyTotal As Double = 0
+            For classIndex As Double = 1 To Val(classCountText)
+                frequencyTotal += classFrequencies(classIndex)
+            Next
             For variableIndex As Integer = 1 To DataTools.drb
                 For classIndex As Double = 1 To Val(classCountText)
-                    overallMeans(variableIndex) = overallMeans(variableIndex) + classMeans(classIndex, variableIndex)
+                    overallMeans(variableIndex) = overallMeans(variableIndex) + classMeans(classIndex, variableIndex) * classFrequencies(classIndex)
                 Next
-                overallMeans(variableIndex) = overallMeans(variableIndex) / Val(classCountText)
+                overallMeans(variableIndex) = overallMeans(variableIndex) / frequencyTotal
             Next
 
             Dim betweenSS As Double = 0
