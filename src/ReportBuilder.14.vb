@@ -400,8 +400,8 @@ Partial Module ReportBuilder
                         If DataTools.ParamDocuments = 9999 Then
                             FormHost.Forms.ProgressForm.Hide()
                             FormHost.Forms.ProgressForm.Refresh()
-                            DataTools.ParamDocuments = modelTermCount
-                            DataTools.ParamWords = modelDocCount
+                            DataTools.ParamDocuments = modelDocCount
+                            DataTools.ParamWords = modelTermCount
                             DataTools.ParamTokens = itemCount
                             DataTools.ParamTopics = topicCount
                             DataTools.ParamAlpha = alpha
@@ -886,7 +886,7 @@ Partial Module ReportBuilder
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.DropTable(StringTable.GetString(-1927418329))
                         FormHost.Forms.ProgressForm.Close()
-                        Cursor.Current = Cursors.WaitCursor
+                        Cursor.Current = Cursors.Default
                     End If
                 End If
             End If
