@@ -94,7 +94,7 @@ Partial Module ReportBuilder
                                 Else
                                     SQR = Int(Math.Round(Val(Null1.Rows(h).Item(j))))
                                 End If
-                                If (Null1.Rows(h).Item(j) - SQR) >= 0.5 Then
+                                If SQR < 999 And (Null1.Rows(h).Item(j) - SQR) >= 0.5 Then
                                     SQR = SQR + 1
                                 End If
                             Else
@@ -133,8 +133,8 @@ Partial Module ReportBuilder
 
                 If Not (iNum4 = 1) Then
                     Try
-                        ' The loop stops at the first variable whose query returns no rows.
-                        ' Higher-numbered variables are not read, even if they have rows.
+                        ' A variable whose query returns no rows is skipped, and the loop goes
+                        ' on with the higher-numbered variables.
                         For i2 = 1 To DataTools.VariableCount
                             ' Str puts a leading space before a non-negative number, so every use
                             ' of Ka below is trimmed.
@@ -167,7 +167,7 @@ Partial Module ReportBuilder
                                             Else
                                                 dNum2 = Int(Math.Round(Val(tOcc.Rows(i3)(1))))
                                             End If
-                                            If Val(tOcc.Rows(i3)(1)) - dNum2 >= 0.5 Then
+                                            If dNum2 < 999 And Val(tOcc.Rows(i3)(1)) - dNum2 >= 0.5 Then
                                                 dNum2 = dNum2 + 1
                                             End If
                                         Else
@@ -182,7 +182,7 @@ Partial Module ReportBuilder
                                     End If
                                 Next
                             Else
-                                Exit For
+                                Continue For
                             End If
                         Next
                     Catch ex As Exception
@@ -232,7 +232,7 @@ Partial Module ReportBuilder
                                     End If
                                 Next
                             Else
-                                Exit For
+                                Continue For
                             End If
                         Next
                     Catch ex As Exception
@@ -317,7 +317,7 @@ Partial Module ReportBuilder
                             dNum = Int(Math.Round(Val(sNum)))
                         End If
 
-                        If Val(sNum) - dNum >= 0.5 Then
+                        If dNum < 999 And Val(sNum) - dNum >= 0.5 Then
                             dNum = dNum + 1
                         End If
                     Else
