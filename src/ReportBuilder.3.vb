@@ -35,7 +35,7 @@ Partial Module ReportBuilder
             End If
         Next
 
-        nft(n) = rif
+        nft(n) = rif + 1
         ' nft holds running start offsets into ig and vmi, so pts must be ordered by column 0 for
         ' each segment's rows to lie together.
         For kk = 0 To n - 1
@@ -115,6 +115,9 @@ Partial Module ReportBuilder
             Next jj
         Next kk
         nft(k + 1) = m + 1
+        For kk = k To 1 Step -1
+            If nft(kk) = 0 Then nft(kk) = nft(kk + 1)
+        Next kk
 
         ' Moves every entry down one slot and makes column indexes 0-based. Example: k = 2 and mi
         ' = {{3, 0}, {1, 2}} end as ig = {0, 0, 1} and vmi = {3, 1, 2}.
@@ -214,6 +217,9 @@ Partial Module ReportBuilder
             Next jj
         Next kk
         nft(k + 1) = m + 1
+        For kk = k To 1 Step -1
+            If nft(kk) = 0 Then nft(kk) = nft(kk + 1)
+        Next kk
 
         For kk = 0 To n - 1
             ig(kk) = ig(kk + 1) - 1
@@ -430,6 +436,7 @@ Partial Module ReportBuilder
             If docCount < 10 Then
                 MsgBox(DataTools.Messages(542), MsgBoxStyle.Exclamation, StringTable.GetString(-1927846943))
                 DataTools.ErrorCode = 999
+                progress.Close()
                 Exit Sub
             End If
         End If
