@@ -149,6 +149,8 @@ Partial Module ReportBuilder
                 soglia_ChiQh = 3.84F
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                DataTools.ErrorCode = 999
+                Exit Sub
             End Try
 
             DataTools.duu(StringTable.bst(-1927869384))
@@ -403,6 +405,8 @@ Partial Module ReportBuilder
             DataTools.ExportTableToFile(dtMatrice, StringTable.bst(-1927809437))
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            DataTools.ErrorCode = 999
+            Exit Sub
         End Try
 
         DataTools.duu(StringTable.bst(-1927379739))
