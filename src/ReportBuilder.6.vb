@@ -74,6 +74,7 @@ Module ReportBuilder
         ' ShowDialog blocks until the dialog closes. ErrorCode is read only after that, and the
         ' value 999 skips the final commands.
         FrmTemp.ShowDialog()
+        FrmTemp.Dispose()
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         If DataTools.ErrorCode <> 999 Then
@@ -284,6 +285,17 @@ Module ReportBuilder
                 End If
                 DataTools.dul(StringTable.bst(-1927809207))
                 BuildGroupTable()
+                If DataTools.ErrorCode = 881 Then
+                    DataTools.duu(StringTable.bst(-1927869218))
+                    DataTools.duu(StringTable.bst(-1927810946))
+                    DataTools.duu(StringTable.bst(-1927869289))
+                    DataTools.duu(StringTable.bst(-1927809207))
+                    DataTools.CurrentCommand = StringTable.bst(-1927826451)
+                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.duu(StringTable.bst(-1927810744))
+                    Progress.Dispose()
+                    Exit Sub
+                End If
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927941384)
