@@ -34,7 +34,7 @@ Partial Module ReportBuilder
         pairedTable = New System.Data.DataTable
         pairedTable.Columns.Add(StringTable.GetText(-1927820605))
 
-        For rowIndex = 0 To rowCount - 2
+        For rowIndex = 0 To rowCount - 1
             newRow = pairedTable.NewRow
             If sourceTable.Rows(rowIndex)(1) = expectedIndex Then
                 newRow(StringTable.GetText(-1927820605)) = sourceTable.Rows(rowIndex)(0)
@@ -45,7 +45,7 @@ Partial Module ReportBuilder
                 pairedTable.Rows.Add(newRow)
                 expectedIndex += 2
                 nextRow = pairedTable.NewRow
-                nextRow(StringTable.GetText(-1927820605)) = sourceTable.Rows(rowIndex + 1)(0)
+                nextRow(StringTable.GetText(-1927820605)) = sourceTable.Rows(rowIndex)(0)
                 pairedTable.Rows.Add(nextRow)
             End If
         Next
@@ -182,6 +182,10 @@ Partial Module ReportBuilder
             Catch readException
 
                 System.Windows.Forms.MessageBox.Show(readException.ToString)
+
+            Finally
+
+                reader.Close()
 
             End Try
 
@@ -478,6 +482,7 @@ Partial Module ReportBuilder
             Catch loadException As Exception
 
                 MessageBox.Show(loadException.Message)
+                Cursor.Current = Cursors.Default : IsBusy = False : Exit Sub
 
             End Try
 
