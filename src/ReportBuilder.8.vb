@@ -455,10 +455,12 @@ Partial Module ReportBuilder
                     objForm4.ShowDialog()
                     If DataTools.ErrorCode = 3 Then
                         objForm4.Close()
+                        objForm4.Dispose()
                         GoTo f2
                     End If
 
                     objForm4.Close()
+                    objForm4.Dispose()
                     ' ErrorCode 2 opens the column selector. The run ends if the selector leaves
                     ' LanguageCodes(1) empty, or sets the marker without a value in
                     ' LanguageCodes(3).
@@ -536,6 +538,7 @@ Partial Module ReportBuilder
                 Else
                     f3 = New OptionsDialog2
                     f3.ShowDialog()
+                    f3.Dispose()
                     DataTools.OptionsChanged = False
                     ' Cancelling the options here ends the run, unlike the legacy branch, which
                     ' only clears the values.
