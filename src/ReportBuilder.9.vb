@@ -72,10 +72,10 @@ Partial Module ReportBuilder
             position = position - 1
         Loop
 
-        Dim baseName As String = Left(selectedFile, dotPosition - 1)
+        Dim baseName As String = Left(selectedFile, If(dotPosition > 0, dotPosition - 1, Len(selectedFile)))
         ' For example, a 20-character path whose part before the last match has 15 characters
         ' yields 20 - 15 - 1 = 4 extension characters.
-        Dim upperExtension As String = UCase(Right(CType(selectedFile, String), Len(selectedFile) - Len(baseName) - 1))
+        Dim upperExtension As String = UCase(Right(CType(selectedFile, String), Math.Max(Len(selectedFile) - Len(baseName) - 1, 0)))
 
         Dim extensionText As String
         extensionText = upperExtension
@@ -215,8 +215,8 @@ Partial Module ReportBuilder
         Dim ws4 As String()
         dv_x1 = New DataTable()
         dv_x1.Columns.Add(StringTable.GetString(-1927881433)) : dv_x1.Columns.Add(StringTable.GetString(-1927917366)) : dv_x1.Columns.Add(StringTable.GetString(-1927832923))
-        ' Any exception here is only shown to the user. The commands and table drops that follow
-        ' still run.
+        ' Any exception here is shown to the user and cancels the import before the commands and
+        ' table drops that follow.
         Try
             dv = New System.IO.StreamReader(filePath, System.Text.Encoding.UTF8)
             Dim dv_fz1 As String = dv.ReadLine()
@@ -235,7 +235,7 @@ Partial Module ReportBuilder
             dvtx2.Rows.Add(dv_row1)
             Do
                 dv_row2 = dvtx2.NewRow()
-                dv_fz1 = dv.ReadLine()
+                dv_fz1 = Trim(dv.ReadLine())
                 ' This pass also stops at the first empty line, so it loads exactly the lines the
                 ' validation pass accepted.
                 If dv_fz1 <> String.Empty Then
@@ -263,6 +263,10 @@ Partial Module ReportBuilder
             Next
             cmg = StringTable.GetString(-1927809653) : DataTools.SaveTable(dv_x1, cmg)
         Catch ex As Exception : MsgBox(ex.ToString)
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            DataTools.FormatCode = 99 : Exit Sub
+        Finally
+            If dv IsNot Nothing Then dv.Close()
         End Try
         ' These tables are dropped both before and after the commands below, so the commands start
         ' without them and leave none behind.
@@ -365,7 +369,7 @@ Partial Module ReportBuilder
             tableName = StringTable.GetString(-1927809994) : DataTools.DropTable(tableName)
             tableName = StringTable.GetString(-1927809637) : DataTools.DropTable(tableName)
             tableName = StringTable.GetString(-1927809653) : DataTools.DropTable(tableName)
-            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             DataTools.FormatCode = 99 : Exit Sub
         End If
         DataTools.CurrentCommand = StringTable.GetString(-1927460992)
@@ -387,7 +391,7 @@ Partial Module ReportBuilder
                 tableName = StringTable.GetString(-1927809994) : DataTools.DropTable(tableName)
                 tableName = StringTable.GetString(-1927809637) : DataTools.DropTable(tableName)
                 tableName = StringTable.GetString(-1927809653) : DataTools.DropTable(tableName)
-                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 DataTools.FormatCode = 99 : Exit Sub
             End If
         Else
