@@ -243,6 +243,7 @@ Partial Module ReportBuilder
                     Next i
                     htmlWriter.WriteLine(StringTable.GetString(-1927916393))
                     htmlWriter.WriteLine(StringTable.GetString(-1927916378))
+                    htmlWriter.Close()
                     FileClose(3)
                     FormHost.GetMainForm().GetProgressForm().Close()
                     MsgBox(DataTools.Messages(1709), MsgBoxStyle.OkOnly)
