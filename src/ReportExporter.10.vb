@@ -137,11 +137,11 @@ Partial Module ReportExporter
             If (QMOD2_new - QMOD2_Old) / QMOD2_new < 0.0001 Then
                 Exit For
             End If
-            ' Reaching the limit exits before the restore below, so the loadings are then left
-            ' row-normalised.
+            ' Reaching the limit leaves the loop, so the restore below still runs and the
+            ' loadings get their scale back.
             If Iter = MaxIter Then
                 MsgBox(StringTable.GetString(-1927300501))
-                Exit Sub
+                Exit For
             End If
             QMOD2_Old = QMOD2_new
             QMOD2_Old = nRows * QMOD2_D - D
@@ -198,7 +198,7 @@ Partial Module ReportExporter
         Dim WindowName As String
 
         For r As Integer = 0 To Source.Rows.Count - 1
-            For c As Integer = 1 To Source.Columns.Count - 1
+            For c As Integer = 0 To 0
                 ' Labels take column 0 of each source row.
                 Labels(r) = CStr(Source.Rows(r)(0))
             Next c
@@ -312,7 +312,7 @@ Partial Module ReportExporter
                 If Prop(i, j) > 0 Then
                     k += 1
                     ' RowStart(i) keeps the 1-based position of the first entry of row i. Rows
-                    ' without entries keep 0.
+                    ' without entries keep 0 until they take the next row's start below.
                     If RowStart(i) = 0 Then RowStart(i) = k
                     EntryCol(k) = j
                     EntryValue(k) = Prop(i, j)
@@ -323,23 +323,37 @@ Partial Module ReportExporter
 
         ' This is a sentinel, so row r's entries run from RowStart(r) to RowStart(r + 1) − 1.
         RowStart(nUnits + 1) = k + 1
+        For i = nUnits To 1 Step -1
+            If RowStart(i) = 0 Then RowStart(i) = RowStart(i + 1)
+        Next i
         ' ReDim without Preserve gives fresh zeroed arrays, so Prop is reused as an accumulator.
         ReDim Work(nUnits, nUnits), Prop(nUnits, nUnits) : nEntries = 0
 
         For r As Integer = 1 To nUnits - 1
             For p = RowStart(r) To RowStart(r + 1) - 1
                 For q = RowStart(r + 1) To nPositive
-                    If q = nPositive Then Exit For
+                    If q > nPositive Then Exit For
                     If EntryCol(p) = EntryCol(q) Then
-                        Prop(r, EntryRow(q)) = Prop(r, EntryRow(q)) + ((Math.Sqrt(EntryValue(p)) - Math.Sqrt(EntryValue(q))) ^ 2)
+                        Prop(r, EntryRow(q)) = Prop(r, EntryRow(q)) - 2 * Math.Sqrt(CDbl(EntryValue(p)) * EntryValue(q))
                     End If
                 Next q
             Next p
         Next r
+        Dim RowSum(nUnits) As Double
+        For i = 1 To nUnits
+            For n As Integer = CInt(RowStart(i)) To CInt(RowStart(i + 1)) - 1
+                RowSum(i) += EntryValue(n)
+            Next n
+        Next i
+        For i = 1 To nUnits - 1
+            For j = i + 1 To nUnits
+                Prop(i, j) += RowSum(i) + RowSum(j)
+            Next j
+        Next i
         nEntries = 0
         For i = 1 To nUnits
             For j = 1 To nUnits
-                Prop(j, i) = 1 / Math.Sqrt(2) * Prop(j, i)
+                If j > i Then Prop(i, j) = 1 / Math.Sqrt(2) * Prop(i, j)
                 Prop(j, i) = Prop(i, j)
                 If Prop(i, j) > 0 Or CLng(Prop(j, i)) <> 0 Then
                     nEntries += 1
@@ -361,6 +375,9 @@ Partial Module ReportExporter
             Next j
         Next i
         RowStart(nUnits + 1) = k + 1
+        For i = nUnits To 1 Step -1
+            If RowStart(i) = 0 Then RowStart(i) = RowStart(i + 1)
+        Next i
         Dimension = nUnits
         '''''''''''''''''''''''''''''''''''''
         '   S V D Call
