@@ -273,9 +273,8 @@ Friend Partial Module ReportExporter
         ' Index maxNode is an extra end entry numbered maxNode + 1. Nodes with no recorded link
         ' point to it.
         nodes(maxNode) = maxNode + 1
-        For m As Integer = 1 To links.Length - 1
-            ' A zero link means no child was written for this slot. The loop starts at 1, so
-            ' links(0) keeps whatever the rows gave it.
+        For m As Integer = 0 To links.Length - 1
+            ' A zero link means no child was written for this slot.
             If links(m) = 0 Then
                 links(m) = maxNode + 1
             End If
