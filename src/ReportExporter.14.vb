@@ -296,13 +296,15 @@ Partial Module ReportExporter
         Next
 
         ' Last edge
-        html = html & StringTable.bst(-1927872865) & _
-            Str(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {edgesTable.Rows(i)(1) - 1}, Nothing, Nothing, Nothing)) & _
-            StringTable.bst(-1927872844) & _
-            Str(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {edgesTable.Rows(i)(3) - 1}, Nothing, Nothing, Nothing)) & _
-            StringTable.bst(-1927872955) & _
-            Str(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {edgesTable.Rows(i)(4)}, Nothing, Nothing, Nothing)) & _
-            StringTable.bst(-1927913051)
+        If edgeCount > 0 Then
+            html = html & StringTable.bst(-1927872865) & _
+                Str(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {edgesTable.Rows(i)(1) - 1}, Nothing, Nothing, Nothing)) & _
+                StringTable.bst(-1927872844) & _
+                Str(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {edgesTable.Rows(i)(3) - 1}, Nothing, Nothing, Nothing)) & _
+                StringTable.bst(-1927872955) & _
+                Str(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {edgesTable.Rows(i)(4)}, Nothing, Nothing, Nothing)) & _
+                StringTable.bst(-1927913051)
+        End If
 
         html &= StringTable.bst(-1927872936)
         footerText = ImageResources.fbu()
