@@ -594,7 +594,11 @@ Partial Module ReportExporter
         End If
         docNamesTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         For i As Integer = 0 To docNamesTable.Rows.Count - 1
-            docNames(i) = Str(docNamesTable.Rows(i)(0))
+            If DataTools.CooccurrenceMode Then
+                docNames(i) = CStr(docNamesTable.Rows(i)(0))
+            Else
+                docNames(i) = Str(docNamesTable.Rows(i)(0))
+            End If
         Next
         For i As Integer = 0 To nDocs - 1
             docRow = docScoresTable.NewRow()
