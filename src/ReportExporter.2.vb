@@ -411,6 +411,8 @@ Partial Module ReportExporter
             adapter.Fill(frequencyTable)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            connection.Dispose()
         End Try
 
         For i = 1 To frequencyTable.Rows.Count
