@@ -262,7 +262,7 @@ Partial Friend Module ReportExporter
                     sparseTable = DataTools.GetDataTable(sql)
                     rowCount = sparseTable.Rows.Count
                     For j = 0 To rowCount - 1
-                        If sparseTable.Rows(j)(2) > 2 Then
+                        If sparseTable.Rows(j)(2) > 0 Then
                             rowTotals(CInt(sparseTable.Rows(j)(0))) = CDbl(rowTotals(CInt(sparseTable.Rows(j)(0))) + sparseTable.Rows(j)(2))
                         End If
                     Next
