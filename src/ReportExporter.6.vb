@@ -42,7 +42,7 @@ Partial Module ReportExporter
             If deviations(i) > maxValue Then maxValue = deviations(i)
             If deviations(i) < minValue Then minValue = deviations(i)
         Next i
-        range = minValue + Math.Abs(maxValue)
+        range = maxValue - minValue
         classWidth = range / classCount
         For i = 1 To classCount
             classes(i) = 2
@@ -109,7 +109,7 @@ Partial Module ReportExporter
                 If standardized(i, j) < minValue Then minValue = standardized(i, j)
             Next j
         Next i
-        range = minValue + Math.Abs(maxValue)
+        range = maxValue - minValue
         classWidth = range / classCount
         '
         lowerBounds(1) = minValue
