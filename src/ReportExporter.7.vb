@@ -76,7 +76,7 @@ Partial Module ReportExporter
             ' cell.
             sequence(i) = contextItems(i)
         Next i
-        lastIndex = contextLength - 1
+        lastIndex = contextLength
         For i = 1 To itemCount
             firstCounts(i) = 0
             For j = 1 To itemCount
@@ -88,7 +88,7 @@ Partial Module ReportExporter
         For i = 2 To lastIndex
             ' Row index is the later element and column the earlier one. For the sequence 5,7 the
             ' cell (7,5) gains 1. firstCounts tallies how often each index appears as the earlier
-            ' element. The loop covers positions 2 through contextLength-1.
+            ' element. The loop covers positions 2 through contextLength.
             pairMatrix(CInt(sequence(i)), CInt(sequence(i - 1))) = pairMatrix(CInt(sequence(i)), CInt(sequence(i - 1))) + 1
             firstCounts(CInt(sequence(i - 1))) = firstCounts(CInt(sequence(i - 1))) + 1
         Next i
