@@ -447,7 +447,7 @@ Public Class ChartFormsTests
                        ChartConfigurator.ApplyDefaultStyle(flat)
                        Assert.Equal(DataShadows.Shadows, CType(Member(flat, -1928114830, -1927423252), DataShadows))
 
-                       ' The 3D scatter reads one point past the count, as its callers size it.
+                       ' The 3D scatter takes arrays larger than its count, as its callers size them.
                        Dim labels() As String = {"", "a", "b", "c", ""}
                        Dim x() As Double = {0, 1, 2, 3, 0}
                        Dim z() As Double = {0, 4, 5, 6, 0}
@@ -455,6 +455,28 @@ Public Class ChartFormsTests
                        ChartConfigurator.ConfigureChart(solid, labels, x, y, z, 3, 1S)
                        Assert.Equal(3, CInt(Member(solid, -1927424766, -1927424745)))
                        Assert.Equal(1, CInt(Member(solid, -1927424766, -1927984813)))
+                   End Using
+               End Sub)
+    End Sub
+
+    ' The axis limits keep every point inside: the percentage margin (MainForm9.39's map) goes below
+    ' a positive minimum, and the 3D scatter reads only its own points, from arrays sized to them.
+    <Fact>
+    Public Sub ChartAxisLimitsStayAroundThePoints()
+        Ui.Run(Sub()
+                   Using bubbles As New Pesgo(), solid As New Pe3do()
+                       Dim labels() As String = {"", "a", "b", "c"}
+                       Dim x() As Double = {0, 5, 6, 7}
+                       Dim y() As Double = {0, 2, 3, 4}
+                       Dim size() As Double = {0, 1, 1, 1}
+                       ChartConfigurator.ConfigureGraph(bubbles, labels, x, y, size, 3, 1, StringTable.GetString(-1927937227))
+                       Dim limits As Object = Member(bubbles, -1928023707, -1928115098)
+                       Assert.Equal(4.0, CDbl(CallByName(limits, StringTable.bst(-1927423499), CallType.Get)), 3)
+                       Assert.Equal(1.6, CDbl(CallByName(limits, StringTable.bst(-1928115192), CallType.Get)), 3)
+
+                       Dim z() As Double = {0, 4, 5, 6}
+                       ChartConfigurator.ConfigureChart(solid, labels, x, y, z, 3, 1S)
+                       Assert.Equal(4.75, CDbl(CallByName(Member(solid, -1928023707, -1928115098), StringTable.bst(-1927423499), CallType.Get)), 3)
                    End Using
                End Sub)
     End Sub

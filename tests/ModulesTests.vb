@@ -248,6 +248,29 @@ Public Class ModulesTests
                End Sub)
     End Sub
 
+    ' Numbers written with a thousands separator sort by their whole value.
+    <Fact>
+    Public Sub ListViewSortReadsNumbersWithThousandsSeparators()
+        Ui.Run(Sub()
+                   Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                   Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+                   Try
+                       Dim list As New ListView With {.View = View.Details}
+                       list.Columns.Add("Word") : list.Columns.Add("Freq")
+                       list.Items.Add(New ListViewItem({"cat", "1,500"}))
+                       list.Items.Add(New ListViewItem({"dog", "200"}))
+                       list.Items.Add(New ListViewItem({"ant", "30"}))
+                       list.CreateControl()
+                       Dim helper As New ListViewHelper
+                       helper.SortListViewByColumn(list, list, New ColumnClickEventArgs(1), list.Columns(1))
+                       Assert.Equal({"30", "200", "1,500"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
+                       list.Dispose()
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
+               End Sub)
+    End Sub
+
     ' ---------------------------------------------------------- rules of the DataTools helpers
 
     <Fact>
