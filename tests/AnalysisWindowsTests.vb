@@ -391,6 +391,29 @@ Public Class AnalysisWindowsTests
                End Sub)
     End Sub
 
+    ' A results grid of one row (analysis type 3): the click reads the marker of the clicked row,
+    ' here a decimal value, and asks about its cell.
+    <Fact>
+    Public Sub ClickOnTheOnlyRowOfTheResultsAsksAboutItsValue()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   Dim kind As Integer = DataTools.AnalysisType
+                   Try
+                       DataTools.AnalysisType = 3
+                       Using f As New MainForm9()
+                           For Each c As String In {"A", "B", "C", "D"}
+                               f.ResultsGrid.Columns.Add(c, c)
+                           Next
+                           f.ResultsGrid.Rows.Add("casa", "0" & StringTable.GetText(-1927843413) & "5", "x", "y")
+                           Dim seen = Ui.CloseDialogs(Sub() Fire(f.ResultsGrid, "OnCellClick", New DataGridViewCellEventArgs(2, 0)))
+                           Assert.Single(seen)
+                       End Using
+                   Finally
+                       DataTools.AnalysisType = kind
+                   End Try
+               End Sub)
+    End Sub
+
     ' ---------------------------------------------------------------- rules the jobs rest on
 
     <Fact>

@@ -216,6 +216,23 @@ Public Class CorpusBuilderTests
                End Sub)
     End Sub
 
+    ' Without numbering, each document still takes one line of the table file beside the workbook.
+    <Fact>
+    Public Sub ExportWithoutNumberingWritesEachDocumentOnceToTheTable()
+        Ui.FreshDatabase()
+        Dim file As String = MakeWorkbook()
+        Ui.Run(Sub()
+                   Dim fb As GalleFen.FormBuilder = OpenBuilderOn(file)
+                   fb.gvSelCols.Rows(0).Cells(1).Value = "Doc_Label"
+                   CType(Member(fb, "CheckOption"), CheckBox).Checked = False
+                   Ui.CloseDialogs(Sub() fb.btnExportExcel.PerformClick())
+                   Assert.Equal(String.Empty, fb.g_sErrors)
+                   Dim table As String = IO.File.ReadAllText(file.Substring(0, file.Length - 4) & StringTable.GetString(-1927972996))
+                   Assert.Equal(1, (table.Length - table.Replace("document 1 tells", "").Length) \ "document 1 tells".Length)
+                   fb.Close()
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub ExportWithoutADocumentLabelColumnListsTheErrorAndWritesNothing()
         Ui.FreshDatabase()
