@@ -155,10 +155,10 @@ Partial Public Class FormTabTables
                             DataTools.CurrentCommand = StringTable.GetString(-1928245664) & strTitle & StringTable.GetString(-1927837004)
                             DataTools.ScalarResult = 0 : DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
                             nRows = DataTools.ScalarResult
+                            Dim dfx_1 As DataTable = DataTools.FfnTable_4(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.GetString(-1928245744)
                             DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
                             nT2 = DataTools.ScalarResult
-                            Dim dfx_1 As DataTable = DataTools.FfnTable_4(DataTools.CurrentCommand)
 
                             '------------------------------------------------
                             If nT2 > 1 Then
@@ -181,14 +181,11 @@ Partial Public Class FormTabTables
                         sw.WriteLine(StringTable.GetString(-1927913175))
                         '------------------------------------------------------------
                     End Using
-                Catch ex As Exception
-                    MessageBox.Show(ex.Message)
-                Finally
                     '----------------------------------------------------------
                     MessageBox.Show(DataTools.Messages(1709))
-                    ' This sits in Finally, so the message is shown and the file is opened with
-                    ' its associated program even after a write error.
                     System.Diagnostics.Process.Start(.FileName)
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message)
                 End Try
             End With
             '------------------------------------------------------------
