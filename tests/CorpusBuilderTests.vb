@@ -398,6 +398,36 @@ Public Class CorpusBuilderTests
                End Sub)
     End Sub
 
+    ' The category tables at the simplified interface level: both grids get the category totals
+    ' of the chosen level, categories marked '*' left out, the largest first.
+    <Fact>
+    Public Sub TablesFormSimplifiedLevelListsTheCategoryTotals()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   For Each sql As String In New String() {"create table tblselect (x integer)",
+                           "create table d_ana01 (TgrCode integer, AnaName text, AnaCat1 text)",
+                           "insert into d_ana01 values (1, 'alpha', 'a'), (2, 'beta', '*'), (3, 'gamma', 'b')",
+                           "create table d_ana02 (TgrCode integer, FqAna1 integer)",
+                           "insert into d_ana02 values (1, 4), (1, 3), (2, 9), (3, 5)"}
+                       DataTools.ExecuteCommand(sql)
+                   Next
+                   DataTools.LanguageCodes(12) = StringTable.GetString(-1927850072)
+                   DataTools.InterfaceLevel = 1 : DataTools.OptionFlags(16) = 0
+                   DataTools.GroupMode = 1 : DataTools.IntSettings(16) = 1
+                   Dim t As New GalleFen.FormTabTables()
+                   Try
+                       t.Show()
+                       For Each grid As DataGridView In New DataGridView() {t.DataGridView4, t.DataGridView5}
+                           Dim totals = CType(grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CLng(r(0)) & "=" & CLng(r(1))).ToArray()
+                           Assert.Equal(New String() {"1=7", "3=5"}, totals)
+                       Next
+                   Finally
+                       DataTools.InterfaceLevel = 0 : DataTools.GroupMode = 0 : DataTools.IntSettings(16) = 0
+                       t.Dispose()
+                   End Try
+               End Sub)
+    End Sub
+
     ' The comparison chart: Load labels the tool buttons and the window, marks the chart window
     ' open, then stops at the chart's hidden query.
     <Fact>

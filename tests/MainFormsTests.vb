@@ -573,6 +573,25 @@ Public Class MainFormsTests
     End Sub
 
     <Fact>
+    Public Sub MainForm6SegmentModeWithTheSecondCountSkipsTheEmptyFirstCount()
+        Ui.Run(Sub()
+                   Ui.FreshDatabase()
+                   DataTools.IsFormOpen = False
+                   Using f As New MainForm6()
+                       Open(f)
+                       DataTools.IsFormOpen = False
+                       f.RadioButton6.Checked = True : f.RadioButton2.Checked = True : f.RadioButton4.Checked = True
+                       f.TextBox2.Text = String.Empty
+                       DataTools.IsFormOpen = True
+                       ' Option 2 is chosen, so the empty count box of option 1 is not read.
+                       f.RadioButton3.Checked = True
+                       Assert.True(f.RadioButton2.Checked)
+                       Assert.Equal(String.Empty, f.ComboBox3.Text)
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MainForm6GridMenusToggleTheHeatMapAndRefuseAnEmptyExport()
         Ui.Run(Sub()
                    Ui.FreshDatabase()
