@@ -59,8 +59,8 @@ Partial Module ReportBuilder
                     For n As Integer = 0 To tbPP.Rows.Count - 1 Step +1
                         If Val(tbPP.Rows(n).Item(c)) >= soglia_fissa Then
                             Dim contadoc As Integer
-                            ' The value is rounded and capped at 999. The midpoint step below runs
-                            ' after the cap, so any score of 999.5 or more ends as 1000.
+                            ' The value is rounded and capped at 999. The midpoint step below skips
+                            ' a capped value, so any score of 999.5 or more ends as 999.
                             If Int(Round(Val(tbPP.Rows(n).Item(c)))) > 999 Then
                                 contadoc = 999
                             Else
@@ -68,7 +68,7 @@ Partial Module ReportBuilder
                             End If
                             ' Round uses banker's rounding, so 2.5 gives 2. This step lifts it to
                             ' 3, so halves always round up for positive scores.
-                            If tbPP.Rows(n).Item(c) - contadoc >= 0.5 Then
+                            If contadoc < 999 And tbPP.Rows(n).Item(c) - contadoc >= 0.5 Then
                                 contadoc = contadoc + 1
                             End If
 
@@ -105,8 +105,8 @@ Partial Module ReportBuilder
                 If Not (tableFound = 1) Then
 
                     Try
-                        ' The loop stops at the first item whose query returns no rows, so later
-                        ' items are skipped even if they have data.
+                        ' An item whose query returns no rows is skipped, and the loop goes on
+                        ' with the later items.
                         For x As Integer = 1 To DataTools.ItemCount
 
                             ' Str puts a leading space before positive numbers, so every use of
@@ -146,7 +146,7 @@ Partial Module ReportBuilder
                                         Else
                                             contadoc = Int(Round(Val(tbPPx.Rows(n).Item(1))))
                                         End If
-                                        If Val(tbPPx.Rows(n).Item(1)) - contadoc >= 0.5 Then
+                                        If contadoc < 999 And Val(tbPPx.Rows(n).Item(1)) - contadoc >= 0.5 Then
                                             contadoc = contadoc + 1
                                         End If
 
@@ -159,7 +159,7 @@ Partial Module ReportBuilder
                                 Next
 
                             Else
-                                Exit For
+                                Continue For
                             End If
 
                         Next
@@ -218,7 +218,7 @@ Partial Module ReportBuilder
                                 Next
 
                             Else
-                                Exit For
+                                Continue For
                             End If
 
                         Next
@@ -312,7 +312,7 @@ Partial Module ReportBuilder
                     Else
                         contadoc = Int(Round(Val(soglia_fissa)))
                     End If
-                    If Val(soglia_fissa) - contadoc >= 0.5 Then
+                    If contadoc < 999 And Val(soglia_fissa) - contadoc >= 0.5 Then
                         contadoc = contadoc + 1
                     End If
 
