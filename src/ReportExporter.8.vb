@@ -177,6 +177,8 @@ Partial Module ReportExporter
             adapter.Fill(rowSumTable)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            connessione.Dispose()
         End Try
 
         ' This assumes the rows come ordered by item code from 1, one per code, with no more than
@@ -253,6 +255,8 @@ Partial Module ReportExporter
             adapter.Fill(Table_vettoreNumerosita)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            connessione.Dispose()
         End Try
 
         ReDim numerosita(numcols)
