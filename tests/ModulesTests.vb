@@ -350,4 +350,29 @@ Public Class ModulesTests
         Assert.False(DataTools.WriteDataTableToFile(Path.Combine(file & ".missing", "x.txt"), table, ";", DataTools.Messages(1744)))
     End Sub
 
+    ' ---------------------------------------------------------------- ReportExporter and ReportBuilder jobs
+
+    ' ClassifyMatrixIntervals (as ChartForm.28 calls it): seven equal intervals span min to max of
+    ' the standardized cells, so the smallest cell is class 7 and the largest class 1, also when
+    ' the minimum lies further from the mean than the maximum.
+    <Fact>
+    Public Sub MatrixIntervalsPutTheSmallestCellInTheLowestClass()
+        Dim saved As Integer = DataTools.VariableCount
+        DataTools.VariableCount = 2
+        Try
+            Dim data(2, 2) As Double
+            data(1, 1) = 10 : data(1, 2) = 9 : data(2, 1) = 8 : data(2, 2) = 0
+            Dim standardized(2, 2) As Double, classes(2, 2) As Short
+            Dim upper(7), lower(7) As Double
+            Dim divisor As Double = 0, mean As Double = 0
+            Dim classCount As Short = 7
+
+            ReportExporter.ClassifyMatrixIntervals(data, divisor, standardized, classCount, upper, lower, classes, mean)
+
+            Assert.Equal({1S, 1S, 2S, 7S}, {classes(1, 1), classes(1, 2), classes(2, 1), classes(2, 2)})
+        Finally
+            DataTools.VariableCount = saved
+        End Try
+    End Sub
+
 End Class
