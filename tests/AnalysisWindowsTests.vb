@@ -291,6 +291,53 @@ Public Class AnalysisWindowsTests
     End Sub
 
     <Fact>
+    Public Sub CoOccurrenceOfAnApostrophisedWordDoublesItsQuote()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   Using f = WordGrid()
+                       f.dg4.Rows(0).Cells(0).Value = "l'anima"
+                       DataTools.ViewMode = 2
+                       DataTools.SelectionStep = 0
+                       ClickWord(f, 0)
+                       StopsAtSql(Sub() ClickWord(f, 1))
+                       Assert.Equal("S1927807601L''ANIMAS1927843274", DataTools.CurrentCommand)
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExportMenuOnAnEmptyWordListOnlyAsksForMoreRows()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   Using f As New MainForm9()
+                       DataTools.ViewMode = 1
+                       Dim item As New ToolStripMenuItem("M1728")
+                       Assert.Single(Ui.CloseDialogs(Sub() Fire(f.cms10, "OnItemClicked", New ToolStripItemClickedEventArgs(item))))
+                   End Using
+               End Sub)
+    End Sub
+
+    ' A correspondence map of more than 300 words (the arrays start at 300 slots).
+    <Fact>
+    Public Sub CorrespondenceGraphOfMoreThan300WordsLabelsEveryWord()
+        Ui.FreshDatabase()
+        DataTools.ExecuteCommand("CREATE TABLE doc_cod_dw_equ (id INTEGER)")
+        DataTools.ExecuteCommand("CREATE TABLE word_rip_dat_for_import_A (id INTEGER)")
+        DataTools.ExecuteCommand("CREATE TABLE word_word_hgr_lev_1 (code INTEGER, word TEXT, w_c1 REAL, w_c2 REAL, prc REAL)")
+        For i = 1 To 301
+            DataTools.ExecuteCommand("INSERT INTO word_word_hgr_lev_1 VALUES (" & i & ", 'w" & i & "', " & (i - 150) & ", 0.5, 0.01)")
+        Next
+        Ui.Run(Sub()
+                   Using f As New MainForm9()
+                       DataTools.drl = 0 : DataTools.drm = 0
+                       Assert.Empty(Ui.CloseDialogs(Sub() f.InitializeGraph()))
+                       Assert.Equal(301, DataTools.dqj)
+                       Assert.Equal("[W301", f.ScatterChart.PeAnnotation.Graph.Text(300))
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClusteringOfTheKeywordProfilesSavesTheMergesNearestFirst()
         Ui.FreshDatabase()
         ' Three profiles: the first two lie 1 apart, the third far from both.
