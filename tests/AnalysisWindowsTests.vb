@@ -408,6 +408,22 @@ Public Class AnalysisWindowsTests
         IO.File.Delete(file)
     End Sub
 
+    ' The corpus screen whose word-count query fails (the column its test finds is there) goes on
+    ' after the error to the end, where the chart asks for a variable.
+    <Fact>
+    Public Sub CorpusScreenGoesOnAfterItsCountQueryFails()
+        Ui.FreshDatabase()
+        DataTools.ExecuteCommand("CREATE TABLE " & ChrW(65) & ChrW(66) & ChrW(67) & " (" & ChrW(84) & " TEXT)")
+        DataTools.drh = 0 : DataTools.Phase = 1 : DataTools.LanguageCodes(4) = String.Empty
+        Ui.Run(Sub()
+                   Using f As New MainForm9()
+                       Dim init = f.GetType().GetMethod("InitializeScreen", BindingFlags.NonPublic Or BindingFlags.Instance)
+                       Dim seen = Ui.CloseDialogs(Sub() init.Invoke(f, Nothing))
+                       Assert.Equal({"MessageBoxForm: ", "MessageBoxForm: App"}, seen)
+                   End Using
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub BayesianClassificationAsksBeforeReplacingAndStopsAtItsFirstTable()
         Ui.FreshDatabase()
