@@ -162,13 +162,9 @@ Partial Class ChartForm
                     writer.Close()
                 End Using
 
-
+                MessageBox.Show(DataTools.dom(1709))
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
-            Finally
-                ' This message appears whether the write succeeded or failed, after any error
-                ' message.
-                MessageBox.Show(DataTools.dom(1709))
             End Try
         End If
 
@@ -342,12 +338,9 @@ Partial Class ChartForm
 
                 End Using
 
-
+                MessageBox.Show(DataTools.dom(1709))
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
-            Finally
-                MessageBox.Show(DataTools.dom(1709))
-
             End Try
         End If
 
