@@ -70,7 +70,8 @@ Partial Friend NotInheritable Class ChartForm
             Exit Sub
         End If
 
-        ' There is room for 300 rows at indices 1 to 300; index 0 stays unused.
+        ' There is room for 300 rows at indices 1 to 300, and more below when the query returns
+        ' more; index 0 stays unused.
         ReDim ArrayX(300), ArrayY(300), Etichette(300), ArrayZ(300)
         '
         Contatore = 0
@@ -111,6 +112,7 @@ Partial Friend NotInheritable Class ChartForm
         '
         tBanane = DataTools.Read_Dataset(DataTools.CurrentCommand)
         NumeroRighe = tBanane.Rows.Count
+        If NumeroRighe > 300 Then ReDim ArrayX(NumeroRighe), ArrayY(NumeroRighe), Etichette(NumeroRighe), ArrayZ(NumeroRighe)
         '
         FlagUci = 0
         If DataTools.FileExists(Paths(1)) Then FlagUci = 1
@@ -320,10 +322,10 @@ Partial Friend NotInheritable Class ChartForm
 
         ' This replaces the subtitle set above with one that names both axes and their column
         ' labels.
-        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(TopLevelComboBox.Text)) & StringTable.GetString(-1927855088) & _
-            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(CDbl(TopLevelComboBox.Text)))) & _
-            StringTable.GetString(-1927855064) & Str(CDbl(LowLevelComboBox.Text)) & StringTable.GetString(-1927855088) & _
-            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(CDbl(LowLevelComboBox.Text)))) & _
+        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(TopLevelComboBox.Text))) & StringTable.GetString(-1927855088) & _
+            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(Val(Trim(TopLevelComboBox.Text))))) & _
+            StringTable.GetString(-1927855064) & Str(Val(Trim(LowLevelComboBox.Text))) & StringTable.GetString(-1927855088) & _
+            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(Val(Trim(LowLevelComboBox.Text))))) & _
             StringTable.GetString(-1927854651)
         '
         u = 0
@@ -385,7 +387,7 @@ Partial Friend NotInheritable Class ChartForm
         ' Y axis is the last one, or when there are 49 or more data rows, since NumeroRighe
         ' already includes the extra one.
         If Val(Trim(TopLevelComboBox.Text)) >= Val(Trim(LowLevelComboBox.Text)) Or _
-            CDbl(LowLevelComboBox.Text) = DataTools.TotalRows Or _
+            Val(Trim(LowLevelComboBox.Text)) = DataTools.TotalRows Or _
             NumeroRighe >= 50 Then
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, Gigasoft.ProEssentials.Enums.CustomMenu)
             PesgoViewer.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, Gigasoft.ProEssentials.Enums.CustomMenu)
