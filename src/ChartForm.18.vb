@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class ChartForm
         ' stop here.
         If Val(Trim(Me.TopLevelComboBox.Text)) >= Val(Trim(Me.LowLevelComboBox.Text)) Then Exit Sub
         ' The vertical axis reads factor second+1, so the second factor cannot be the last one.
-        If Me.LowLevelComboBox.Text = DataTools.FactorCount Then Exit Sub
+        If Val(Trim(Me.LowLevelComboBox.Text)) = DataTools.FactorCount Then Exit Sub
         Dim NC As Integer = DataTools.FactorCount
         If Val(Trim(Me.TopLevelComboBox.Text)) < 1 Or Val(Trim(Me.TopLevelComboBox.Text)) > NC Then
             MsgBox(DataTools.Messages(835)) : Me.TopLevelComboBox.Focus() : FileClose(2) : Exit Sub
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class ChartForm
             .PeFont.MainTitle.Font = StringTable.GetString(-1927844875)
             .PeFont.MainTitle.Bold = False
             ' The subtitle names all three plotted factors: first, second and second+1.
-            .PeString.SubTitle = StringTable.GetString(-1927848409) + Str(CDbl(Me.TopLevelComboBox.Text)) + StringTable.GetString(-1927848393) + Str(CDbl(Me.LowLevelComboBox.Text)) + StringTable.GetString(-1927858805) + Str(Val(Me.LowLevelComboBox.Text) + 1)
+            .PeString.SubTitle = StringTable.GetString(-1927848409) + Str(Val(Trim(Me.TopLevelComboBox.Text))) + StringTable.GetString(-1927848393) + Str(Val(Trim(Me.LowLevelComboBox.Text))) + StringTable.GetString(-1927858805) + Str(Val(Me.LowLevelComboBox.Text) + 1)
 
             .PePlot.Method = CType(2, ThreeDGraphPlottingMethod)
 
