@@ -153,8 +153,8 @@ Partial Friend NotInheritable Class ChartForm
         PesgoViewer.Visible = True
 
         With PesgoViewer.PeString
-            ' CDbl, unlike the Val used for the query, throws on text that is not a number.
-            .SubTitle = StringTable.GetString(-1927848409) + Str(CDbl(TopLevelComboBox.Text)) + StringTable.GetString(-1927848393) + Str(CDbl(LowLevelComboBox.Text)) + StringTable.GetString(-1927846139)
+            ' Val, as for the query, reads the leading number of the text.
+            .SubTitle = StringTable.GetString(-1927848409) + Str(Val(Trim(TopLevelComboBox.Text))) + StringTable.GetString(-1927848393) + Str(Val(Trim(LowLevelComboBox.Text))) + StringTable.GetString(-1927846139)
         End With
 
         With PesgoViewer.PeFont
