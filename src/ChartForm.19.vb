@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
         ' Axis n is read from column n+1, and the size value from the column after the second
         ' axis. That is why the second axis cannot be the last column.
-        If (LowLevelComboBox.Text = DataTools.ColumnCount) Then Exit Sub
+        If (Val(Trim(LowLevelComboBox.Text)) = DataTools.ColumnCount) Then Exit Sub
         Dim soloconteggi As Int16 = 0
         Dim s0 As String
         s0 = "conteggi"
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class ChartForm
             Pe3doViewer.PeString.MainTitle = DataTools.Messages(1362) + UCase(ClassificationComboBox.Text) + DataTools.Messages(981)
             ' The third number shown is the second axis plus one, matching the size column read
             ' above.
-            Pe3doViewer.PeString.SubTitle = DataTools.Messages(1358) & Str(CDbl(TopLevelComboBox.Text)) & DataTools.Messages(1360) & Str(CDbl(LowLevelComboBox.Text)) & DataTools.Messages(1359) & Str(Val(LowLevelComboBox.Text) + 1.0)
+            Pe3doViewer.PeString.SubTitle = DataTools.Messages(1358) & Str(Val(Trim(TopLevelComboBox.Text))) & DataTools.Messages(1360) & Str(Val(Trim(LowLevelComboBox.Text))) & DataTools.Messages(1359) & Str(Val(LowLevelComboBox.Text) + 1.0)
             Pe3doViewer.Visible = True
             PesgoViewer.Visible = False
             Pe3doViewer.PeUserInterface.AutoRotation = True
