@@ -39,8 +39,8 @@ Partial Friend NotInheritable Class MainForm
 
         Else
 
-            ' Index 0 is never used and row n goes to index n, so these arrays hold at most 300
-            ' rows.
+            ' Index 0 is never used and row n goes to index n, so these arrays start with room
+            ' for 300 rows and are enlarged below when the query returns more.
             ReDim MyNX(300)
             ReDim MyNY(300)
             ReDim Mynames(300)
@@ -217,6 +217,7 @@ Partial Friend NotInheritable Class MainForm
             End If
 
             Dim DFr1 As DataTable = DataTools.OpenTable(DataTools.CurrentCommand)
+            If DFr1.Rows.Count > 300 Then ReDim MyNX(DFr1.Rows.Count), MyNY(DFr1.Rows.Count), Mynames(DFr1.Rows.Count) : ReDim Preserve fplo(DFr1.Rows.Count)
 
             r_ord = 1
 
