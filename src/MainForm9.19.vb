@@ -102,15 +102,13 @@ Partial Friend NotInheritable Class MainForm9
                         ' The pre-rotation value is held here so the Y line below multiplies the
                         ' same radius that X did.
                         ValoreTmp = firstAxisX(ValueIndex)
-                        ' The angle step is 9 radians, not degrees. Point 1 uses cos(9) ≈ -0.911
-                        ' and sin(9) ≈ 0.412, and point 2 uses cos(18) ≈ 0.660 and sin(18) ≈
-                        ' -0.751, so the points scatter round the origin instead of sweeping an
-                        ' arc.
-                        firstAxisX(ValueIndex) = firstAxisX(ValueIndex) * Math.Cos(_columnIndex * 9)
+                        ' The angle step is 9 degrees, turned into radians for Cos and Sin, so
+                        ' point 1 sits at 9 degrees, point 2 at 18, and the points sweep an arc.
+                        firstAxisX(ValueIndex) = firstAxisX(ValueIndex) * Math.Cos(_columnIndex * 9 * Math.PI / 180)
                         ' Flipping signs pushes every group 1 point into the quadrant with X at or
                         ' below 0 and Y at or above 0. Group 2 uses the opposite quadrant.
                         If firstAxisX(ValueIndex) > 0 Then firstAxisX(ValueIndex) = firstAxisX(ValueIndex) * -1
-                        firstAxisY(ValueIndex) = ValoreTmp * Math.Sin(_columnIndex * 9)
+                        firstAxisY(ValueIndex) = ValoreTmp * Math.Sin(_columnIndex * 9 * Math.PI / 180)
                         If firstAxisY(ValueIndex) < 0 Then firstAxisY(ValueIndex) = firstAxisY(ValueIndex) * -1
                         ' The maxima are taken before the 0.03 substitute and before the aspect
                         ' scaling, so neither affects the divisor used in the next loop.
@@ -170,12 +168,12 @@ Partial Friend NotInheritable Class MainForm9
                     ValueIndex = 1
                     For _columnIndex = 1 To NumSoggetti
                         ValoreTmp = firstAxisX(ValueIndex)
-                        firstAxisX(ValueIndex) = firstAxisX(ValueIndex) * Math.Cos(_columnIndex * 9)
+                        firstAxisX(ValueIndex) = firstAxisX(ValueIndex) * Math.Cos(_columnIndex * 9 * Math.PI / 180)
                         ' These are the group 2 mirrors of the group 1 sign rules, giving X at or
                         ' above 0 and Y at or below 0. The 0 substitute for Y is -0.03 to stay on
                         ' that side.
                         If firstAxisX(ValueIndex) < 0 Then firstAxisX(ValueIndex) = firstAxisX(ValueIndex) * -1
-                        firstAxisY(ValueIndex) = ValoreTmp * Math.Sin(_columnIndex * 9)
+                        firstAxisY(ValueIndex) = ValoreTmp * Math.Sin(_columnIndex * 9 * Math.PI / 180)
                         If firstAxisY(ValueIndex) > 0 Then firstAxisY(ValueIndex) = firstAxisY(ValueIndex) * -1
                         If Math.Abs(firstAxisX(ValueIndex)) > MaxAbsX Then MaxAbsX = Math.Abs(firstAxisX(ValueIndex))
                         If Math.Abs(firstAxisY(ValueIndex)) > MaxAbsY Then MaxAbsY = Math.Abs(firstAxisY(ValueIndex))
