@@ -50,7 +50,7 @@ Partial Public Class FormBuilder
 
             ' SE SELEZIONATA MOSTRA TESTO 
             If bTextColumnSelected = True AndAlso Not gvExcel.Rows(gvExcel.CurrentCell.RowIndex).Cells(iColumnOfTextCorpus).Value Is Nothing Then
-                txtCorpusDetail.Text = gvExcel.Rows(gvExcel.CurrentCell.RowIndex).Cells(iColumnOfTextCorpus).Value.ToString()
+                txtCorpusDetail.Text = m_MyTextStrings(gvExcel.CurrentCell.RowIndex)
             Else
                 ' The preview is cleared when no column is marked "Text" or the cell on the new
                 ' row is empty.
