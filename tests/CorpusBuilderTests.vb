@@ -142,6 +142,25 @@ Public Class CorpusBuilderTests
                End Sub)
     End Sub
 
+    ' A saved text with a line break (the grid shows it flattened) comes back whole on the next row.
+    <Fact>
+    Public Sub BuilderShowsTheWholeSavedTextWhenSteppingOntoItsRow()
+        Ui.FreshDatabase()
+        Dim file As String = MakeWorkbook()
+        Ui.Run(Sub()
+                   Dim fb As GalleFen.FormBuilder = OpenBuilderOn(file)
+                   Dim text As String = "a first line" & vbCrLf & "a second line"
+                   fb.gvExcel.CurrentCell = fb.gvExcel.Rows(1).Cells(1)
+                   fb.txtCorpusDetail.Text = text
+                   fb.ButtonDetail.PerformClick()
+                   fb.PrintButton.PerformClick()
+                   fb.CloseButton.PerformClick()
+                   Assert.Equal(1, fb.gvExcel.CurrentCell.RowIndex)
+                   Assert.Equal(text, fb.txtCorpusDetail.Text)
+                   fb.Close()
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub RenamedColumnTakesItsNewNameInTheGridAndTheVariables()
         Ui.FreshDatabase()
