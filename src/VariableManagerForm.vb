@@ -609,7 +609,9 @@ Public NotInheritable Class VariableManagerForm
                     bc = Color.Yellow
                 End If
             End If
-            g.FillRectangle(New SolidBrush(bc), e.Bounds)
+            Using backBrush As New SolidBrush(bc)
+                g.FillRectangle(backBrush, e.Bounds)
+            End Using
             g.DrawString(s, e.Font, If(isSel, Brushes.White, Brushes.Black), lbVarsManager.GetItemRectangle(idx).Location)
 
         End If
@@ -667,7 +669,9 @@ Public NotInheritable Class VariableManagerForm
                     bc = Color.White
                 End If
 
-                g.FillRectangle(New SolidBrush(bc), e.Bounds)
+                Using backBrush As New SolidBrush(bc)
+                    g.FillRectangle(backBrush, e.Bounds)
+                End Using
                 g.DrawString(idxLanguage, e.Font, If(isSel, Brushes.White, Brushes.Black), lbModesManager.GetItemRectangle(idx).Location)
 
             End If
