@@ -1117,16 +1117,6 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.duu(xu)
             xu = StringTable.bst(-1927840474)
             DataTools.duu(xu)
-            If DataTools.ImportCode = 3 Then
-                xu = StringTable.bst(-1928054418)
-                DataTools.duu(xu)
-                xu = StringTable.bst(-1928054442)
-                DataTools.duu(xu)
-                xu = StringTable.bst(-1928054528)
-                DataTools.duu(xu)
-                xu = StringTable.bst(-1928055731)
-                DataTools.duu(xu)
-            End If
             xu = StringTable.bst(-1928064529)
             DataTools.duu(xu)
             xu = StringTable.bst(-1927850512)

@@ -237,19 +237,6 @@ Module ReportBuilder
 
             If DataTools.LanguageCodes(1) <> StringTable.bst(-1927868844) Then
                 BuildGroupTable()
-                ' 881 comes only from the Catch in BuildGroupTable. In that case this call exports
-                ' no pair, triple or numbering file.
-                If DataTools.ErrorCode = 881 Then
-                    DataTools.duu(StringTable.bst(-1927869218))
-                    DataTools.duu(StringTable.bst(-1927810946))
-                    DataTools.duu(StringTable.bst(-1927869289))
-                    DataTools.duu(StringTable.bst(-1927809207))
-                    DataTools.CurrentCommand = StringTable.bst(-1927826451)
-                    DataTools.dut(DataTools.CurrentCommand)
-                    DataTools.duu(StringTable.bst(-1927810744))
-                    Progress.Dispose()
-                    Exit Sub
-                End If
             Else
                 If DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
                     DataTools.duu(StringTable.bst(-1927869218))
@@ -285,17 +272,19 @@ Module ReportBuilder
                 End If
                 DataTools.dul(StringTable.bst(-1927809207))
                 BuildGroupTable()
-                If DataTools.ErrorCode = 881 Then
-                    DataTools.duu(StringTable.bst(-1927869218))
-                    DataTools.duu(StringTable.bst(-1927810946))
-                    DataTools.duu(StringTable.bst(-1927869289))
-                    DataTools.duu(StringTable.bst(-1927809207))
-                    DataTools.CurrentCommand = StringTable.bst(-1927826451)
-                    DataTools.dut(DataTools.CurrentCommand)
-                    DataTools.duu(StringTable.bst(-1927810744))
-                    Progress.Dispose()
-                    Exit Sub
-                End If
+            End If
+            ' 881 comes only from the Catch in BuildGroupTable. In that case this call exports
+            ' no pair, triple or numbering file.
+            If DataTools.ErrorCode = 881 Then
+                DataTools.duu(StringTable.bst(-1927869218))
+                DataTools.duu(StringTable.bst(-1927810946))
+                DataTools.duu(StringTable.bst(-1927869289))
+                DataTools.duu(StringTable.bst(-1927809207))
+                DataTools.CurrentCommand = StringTable.bst(-1927826451)
+                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.duu(StringTable.bst(-1927810744))
+                Progress.Dispose()
+                Exit Sub
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927941384)
