@@ -102,7 +102,7 @@ Partial Module ReportExporter
             DataTools.dut(DataTools.CurrentCommand)
         End If
         If stat6 > Cy Then
-            DataTools.CurrentCommand = StringTable.bst(-1927337052) & nazu & StringTable.bst(-1927337430) & naxu & StringTable.bst(-1927847559)
+            DataTools.CurrentCommand = StringTable.bst(-1927337052) & nazu & StringTable.bst(-1927337430) & nazu & StringTable.bst(-1927847559)
             DataTools.dut(DataTools.CurrentCommand)
         End If
 
@@ -256,7 +256,7 @@ Partial Module ReportExporter
 
             For i = 0 To cols
                 For j = 0 To cols
-                    matrix(i, j) = matrix(i, j) / (Math.Sqrt(CDbl(matrix(i, i))) * Math.Sqrt(CDbl(matrix(j, j))))
+                    matrix(i, j) = CSng(cov(i, j) / (Math.Sqrt(cov(i, i)) * Math.Sqrt(cov(j, j))))
                 Next
             Next
         End If
