@@ -28,9 +28,7 @@ Friend NotInheritable Class SelectionDialog
                 ' is what ends up in LanguageCodes(19).
                 ComboInput.Items.Add(SQLDataset.Rows(K).Item(0))
             Next
-            ' The query must return at least one row; Rows(0) on an empty table raises an
-            ' exception and Load stops there.
-            ComboInput.Text = SQLDataset.Rows(0).Item(0)
+            If SQLDataset.Rows.Count > 0 Then ComboInput.Text = SQLDataset.Rows(0).Item(0)
 
         ElseIf DataTools.SchedaF9 = 5 Then
             ' ErrorCode 544 on entry is the only case where the first option can be picked on
@@ -47,7 +45,7 @@ Friend NotInheritable Class SelectionDialog
             For K = 0 To SQLDataset.Rows.Count - 1
                 ComboInput.Items.Add(SQLDataset.Rows(K).Item(0))
             Next
-            ComboInput.Text = SQLDataset.Rows(0).Item(0)
+            If SQLDataset.Rows.Count > 0 Then ComboInput.Text = SQLDataset.Rows(0).Item(0)
 
         Else
             For K = 1 To DataTools.Top_Numbers
@@ -189,7 +187,7 @@ Friend NotInheritable Class SelectionDialog
 
                 Dim V3 As String = Strings.Left(DataTools.Messages(600), Len(DataTools.Messages(600)) - 1)
 
-                Me.FirstOption.Text = DicSearchText & DataTools.S_Search_num_records
+                Me.FirstOption.Text = DataTools.S_Search_num_records
 
                 DataTools.ScalarResult = 0
             End If
@@ -233,7 +231,7 @@ Friend NotInheritable Class SelectionDialog
                 ' With 320 rows the label reads S_Show_All1 & "320" & S_Show_All2, and Trim drops
                 ' the leading space that Str adds.
                 If IsNumD > 500 Then
-                    Me.FirstOption.Text = StopSearchText & DataTools.S_Search_num_records
+                    Me.FirstOption.Text = DataTools.S_Search_num_records
                 Else
                     Me.FirstOption.Text = StopShowText & DataTools.S_Show_All1 & Trim(Str(IsNumD)) & DataTools.S_Show_All2
                 End If
