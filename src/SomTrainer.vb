@@ -166,13 +166,13 @@ Module SomTrainer
                 Next
             Next
         Next
-        ' Row 3 and column 4 give "34".
-        For ir = 1 To roweff : iromer(ir) = win1(ir) & win2(ir)
+        ' Row 3 and column 4 give "34" when the map has fewer than 10 columns; wider maps pad the column with zeros.
+        For ir = 1 To roweff : iromer(ir) = win1(ir) & win2(ir).ToString(New String("0"c, Len(CStr(q2))))
         Next
         FileClose(2) : FileOpen(2, DataTools.dpp & StringTable.bst(-1927331338), OpenMode.Output)
         ir = 0
         For ir = 1 To roweff
-            riga = Right(StringTable.bst(-1927843541) & iromer(ir), 3) : Print(2, riga) : PrintLine(2, StringTable.bst(-1927846139))
+            riga = Right(StringTable.bst(-1927843541) & iromer(ir), Math.Max(3, Len(iromer(ir)))) : Print(2, riga) : PrintLine(2, StringTable.bst(-1927846139))
         Next
         PrintLine(2, StringTable.bst(-1927846139)) : FileClose(2)
         DataTools.duu(StringTable.bst(-1927861486))
