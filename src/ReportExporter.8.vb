@@ -177,6 +177,7 @@ Partial Module ReportExporter
             adapter.Fill(rowSumTable)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         Finally
             connessione.Dispose()
         End Try
@@ -236,6 +237,8 @@ Partial Module ReportExporter
             adapter.Fill(Table_CODE)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            connessione.Close()
+            Throw
         End Try
         numrows = Table_CODE.Rows.Count
 
