@@ -411,6 +411,7 @@ Partial Module ReportExporter
             adapter.Fill(frequencyTable)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         Finally
             connection.Dispose()
         End Try
