@@ -593,6 +593,29 @@ Public Class CorpusBuilderTests
                End Sub)
     End Sub
 
+    ' Screen 5 lists the books' short titles; with no book yet it opens with an empty list, and
+    ' Cancel gives its exit code.
+    <Fact>
+    Public Sub SelectionDialogOpensOnAnEmptyBookList()
+        Ui.FreshDatabase()
+        Dim books As New DataTable
+        books.Columns.Add("shorttitle")
+        DataTools.SaveTable(books, "Books")
+        Ui.Run(Sub()
+                   DataTools.SchedaF9 = 5
+                   DataTools.ErrorCode = 0
+                   Ui.CloseDialogs(Sub() ShowModal(New SelectionDialog()),
+                                   Sub(f)
+                                       If TypeOf f Is SelectionDialog Then
+                                           Dim d As SelectionDialog = CType(f, SelectionDialog)
+                                           Assert.Empty(d.ComboInput.Items)
+                                           d.CancelButton.PerformClick()
+                                       End If
+                                   End Sub)
+                   Assert.Equal(3, DataTools.ErrorCode)
+               End Sub)
+    End Sub
+
     ' Five points of a plane can be laid out in two dimensions exactly: the map finds their distances.
     <Fact>
     Public Sub SammonMapKeepsTheDistancesOfPointsOfAPlane()
