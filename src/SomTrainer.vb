@@ -166,7 +166,8 @@ Module SomTrainer
                 Next
             Next
         Next
-        ' Row 3 and column 4 give "34" when the map has fewer than 10 columns; wider maps pad the column with zeros.
+        ' Row 3 and column 4 give "34" when the map has fewer than 10 columns; wider maps pad the
+        ' column with zeros.
         For ir = 1 To roweff : iromer(ir) = win1(ir) & win2(ir).ToString(New String("0"c, Len(CStr(q2))))
         Next
         FileClose(2) : FileOpen(2, DataTools.dpp & StringTable.bst(-1927331338), OpenMode.Output)
