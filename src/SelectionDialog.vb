@@ -10,8 +10,6 @@ Friend NotInheritable Class SelectionDialog
     Private Sub SelectionDialog_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim K As Integer
         Dim max As Integer
-        Dim DicSearchText As String = Nothing
-        Dim StopSearchText As String = Nothing
         Dim StopShowText As String = Nothing
 
         ' The designer hides the combo. It is shown here for every case and hidden again only for
@@ -163,19 +161,15 @@ Friend NotInheritable Class SelectionDialog
                 Select Case DataTools.LanguageIndex
                     Case 1
                         Me.SecondOption.Text = DataTools.V412
-                        DicSearchText = "Select Col3, Col4, Col5 "
 
                     Case 2
                         Me.SecondOption.Text = DataTools.V411
-                        DicSearchText = "Select Col3, Col5, Col4 "
 
                     Case 3
                         Me.SecondOption.Text = DataTools.V413
-                        DicSearchText = "Select Col3, Col6, Col4 "
 
                     Case 4
                         Me.SecondOption.Text = DataTools.V414
-                        DicSearchText = "Select Col3, Col7, Col4 "
 
                 End Select
 
@@ -205,19 +199,15 @@ Friend NotInheritable Class SelectionDialog
                 Select Case DataTools.LanguageIndex
                     Case 1
                         Me.SecondOption.Text = DataTools.V311
-                        StopSearchText = "Select Col3, Col4, Col5 "
                         StopShowText = ""
                     Case 2
                         Me.SecondOption.Text = DataTools.V312
-                        StopSearchText = "Select Col3, Col5, Col4 "
                         StopShowText = ""
                     Case 3
                         Me.SecondOption.Text = DataTools.V313
-                        StopSearchText = "Select Col3, Col6, Col4 "
                         StopShowText = ""
                     Case 4
                         Me.SecondOption.Text = DataTools.V314
-                        StopSearchText = "Select Col3, Col7, Col4 "
                         StopShowText = ""
                 End Select
 
