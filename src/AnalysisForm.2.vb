@@ -590,7 +590,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Me.CorTreeButton.Cursor = System.Windows.Forms.Cursors.Default
         Me.CorTreeButton.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.25!, System.Drawing.FontStyle.Bold)
         Me.CorTreeButton.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CorTreeButton.Image = ImageResources.ok_24_ok_24__1_
+        Me.CorTreeButton.Image = My.Resources.ok_24_ok_24__1_
         Me.CorTreeButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CorTreeButton.Location = New System.Drawing.Point(7, 193)
         Me.CorTreeButton.Name = StringTable.GetString(-1927992281)
@@ -731,7 +731,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Me.OverTreeButton.Enabled = False
         Me.OverTreeButton.Font = New System.Drawing.Font(StringTable.GetString(-1927844875), 6.25!, System.Drawing.FontStyle.Bold)
         Me.OverTreeButton.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.OverTreeButton.Image = ImageResources.ok_24_ok_24__1_
+        Me.OverTreeButton.Image = My.Resources.ok_24_ok_24__1_
         Me.OverTreeButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.OverTreeButton.Location = New System.Drawing.Point(6, 153)
         Me.OverTreeButton.Name = StringTable.GetString(-1927868139)
@@ -912,7 +912,7 @@ Partial Friend NotInheritable Class AnalysisForm
         'ToolStripButton2
         '
         Me.ToolStripButton2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton2.Image = ImageResources.BackImage
+        Me.ToolStripButton2.Image = My.Resources.BackImage
         Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripButton2.Name = StringTable.GetString(-1927850255)
         Me.ToolStripButton2.Size = New System.Drawing.Size(23, 60)

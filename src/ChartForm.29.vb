@@ -431,10 +431,10 @@ Partial Friend NotInheritable Class ChartForm
         ' is collapsed.
         If InfoPanel.Height < 30 Then
             Call ExpandInfoPanel(Me, New EventArgs)
-            ToggleInfoButton.Image = ImageResources.CollapseImage()
+            ToggleInfoButton.Image = My.Resources.CollapseImage()
         Else
             Call CollapseInfoPanel(Me, New EventArgs)
-            ToggleInfoButton.Image = ImageResources.ExpandImage()
+            ToggleInfoButton.Image = My.Resources.ExpandImage()
         End If
 
     End Sub

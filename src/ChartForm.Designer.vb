@@ -276,7 +276,7 @@ Partial Friend NotInheritable Class ChartForm
         Me.InfoToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.InfoToolStrip.Name = "InfoToolStrip"
         Me.ToggleInfoButton.Name = "ToggleInfoButton"
-        Me.ToggleInfoButton.Image = ImageResources.ExpandImage
+        Me.ToggleInfoButton.Image = My.Resources.ExpandImage
         Me.ToggleInfoButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.InfoSplitButton.Name = "InfoSplitButton"
         Me.InfoSplitButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text

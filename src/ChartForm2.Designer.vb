@@ -642,7 +642,7 @@ Partial Friend NotInheritable Class ChartForm2
         'Btn_save
         '
         Me.ActionButtonItem.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ActionButtonItem.Image = ImageResources.lemma_arrows1
+        Me.ActionButtonItem.Image = My.Resources.lemma_arrows1
         Me.ActionButtonItem.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ActionButtonItem.Name = "Btn_save"
         Me.ActionButtonItem.Size = New System.Drawing.Size(23, 60)

@@ -548,7 +548,7 @@ Partial Module DataTools
             SS += StringTable.GetString(-1928329404)
             SS += StringTable.GetString(-1928329384)
             SS += StringTable.GetString(-1928092546)
-            header = ImageResources.ChartHeader
+            header = My.Resources.ChartHeader
             SS &= StringTable.GetString(-1927841309) & header & StringTable.GetString(-1927841309)
             ' ExportBuffer is module state. It is rebuilt here and emptied once copied into the
             ' page.
@@ -568,7 +568,7 @@ Partial Module DataTools
             SS += ExportBuffer
             ExportBuffer = String.Empty
 
-            footer = ImageResources.ChartFooter
+            footer = My.Resources.ChartFooter
             SS += StringTable.GetString(-1927841309) & footer
 
 

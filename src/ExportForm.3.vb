@@ -561,7 +561,7 @@ Partial Friend NotInheritable Class ExportForm
                         html &= StringTable.GetString(-1927874553)
                         html &= StringTable.GetString(-1928086749)
                         html &= StringTable.GetString(-1927874203)
-                        networkHeader = ImageResources.NetworkGraphScript()
+                        networkHeader = My.Resources.NetworkGraphScript()
                         html = html & StringTable.GetString(-1927841309) & networkHeader & StringTable.GetString(-1927841309)
                         html &= StringTable.GetString(-1928087351)
                         html &= StringTable.GetString(-1927874249)
@@ -588,7 +588,7 @@ Partial Friend NotInheritable Class ExportForm
                             Next
                         Next
                         html &= StringTable.GetString(-1927872936)
-                        networkFooter = ImageResources.NetworkGraphFooter()
+                        networkFooter = My.Resources.NetworkGraphFooter()
                         html = html & StringTable.GetString(-1927841309) & networkFooter
                         tableName = StringTable.GetString(-1927809371)
                         DataTools.DropTable(tableName)
@@ -710,7 +710,7 @@ Partial Friend NotInheritable Class ExportForm
                     html &= StringTable.GetString(-1928085748)
                     html = html & StringTable.GetString(-1927874077) & DataTools.ReportTitle & StringTable.GetString(-1927874163)
                     html &= StringTable.GetString(-1927874203)
-                    treeHeader = ImageResources.TreeGraphScript()
+                    treeHeader = My.Resources.TreeGraphScript()
                     html = html & StringTable.GetString(-1927841309) & treeHeader & StringTable.GetString(-1927841309)
                     html &= StringTable.GetString(-1927874279)
                     html &= StringTable.GetString(-1927874249)
@@ -749,7 +749,7 @@ Partial Friend NotInheritable Class ExportForm
                         html = html & StringTable.GetString(-1927872865) & Str(UCase(CStr(firstIndex(_itemCount) - 1))) & StringTable.GetString(-1927872844) & Str(UCase(CStr(secondIndex(_itemCount) - 1))) & StringTable.GetString(-1927872955) & Str(UCase(CStr(values(_itemCount)))) & StringTable.GetString(-1927913051)
                         html &= StringTable.GetString(-1927872936)
                     End If
-                    treeFooter = ImageResources.TreeGraphFooter()
+                    treeFooter = My.Resources.TreeGraphFooter()
                     html = html & StringTable.GetString(-1927841309) & treeFooter
                 Case 2
                     ' For other selection modes, Case 2 writes the page already built in the
@@ -820,7 +820,7 @@ Partial Friend NotInheritable Class ExportForm
                         html &= StringTable.GetString(-1928086749)
                         html = html & StringTable.GetString(-1927874077) & DataTools.ReportTitle & StringTable.GetString(-1927874163)
                         html &= StringTable.GetString(-1927874203)
-                        mapHeader = ImageResources.NetworkGraphScript()
+                        mapHeader = My.Resources.NetworkGraphScript()
                         html = html & StringTable.GetString(-1927841309) & mapHeader & StringTable.GetString(-1927841309)
                         html &= StringTable.GetString(-1928087351)
                         html &= StringTable.GetString(-1927874249)
@@ -842,7 +842,7 @@ Partial Friend NotInheritable Class ExportForm
                             Next
                         Next
                         html &= StringTable.GetString(-1927872936)
-                        mapFooter = ImageResources.NetworkGraphFooter()
+                        mapFooter = My.Resources.NetworkGraphFooter()
                         html = html & StringTable.GetString(-1927841309) & mapFooter
                         tableName = StringTable.GetString(-1927809371)
                         DataTools.DropTable(tableName)
@@ -1071,25 +1071,25 @@ Partial Friend NotInheritable Class ExportForm
                     End If
                     html &= StringTable.GetString(-1928092546)
                     If DataTools.OutputType = 3 Then
-                        headerScript = ImageResources.DendrogramScript()
+                        headerScript = My.Resources.DendrogramScript()
                     End If
                     If DataTools.OutputType = 4 Then
-                        headerScript = ImageResources.RadialTreeScript()
+                        headerScript = My.Resources.RadialTreeScript()
                     End If
                     If DataTools.OutputType = 5 Then
-                        headerScript = ImageResources.ClusterTreeScript()
+                        headerScript = My.Resources.ClusterTreeScript()
                     End If
                     html = html & StringTable.GetString(-1927841309) & headerScript & StringTable.GetString(-1927841309)
                     html &= DataTools.ExportBuffer
                     DataTools.ExportBuffer = String.Empty
                     If DataTools.OutputType = 3 Then
-                        footerScript = ImageResources.DendrogramFooter()
+                        footerScript = My.Resources.DendrogramFooter()
                     End If
                     If DataTools.OutputType = 4 Then
-                        footerScript = ImageResources.RadialTreeFooter()
+                        footerScript = My.Resources.RadialTreeFooter()
                     End If
                     If DataTools.OutputType = 5 Then
-                        footerScript = ImageResources.ClusterTreeFooter()
+                        footerScript = My.Resources.ClusterTreeFooter()
                     End If
                     html = html & StringTable.GetString(-1927841309) & footerScript
                     tableName = StringTable.GetString(-1927809371)

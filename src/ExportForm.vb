@@ -596,7 +596,7 @@ Partial Friend NotInheritable Class ExportForm
         Me.ImageBox6.BackColor = System.Drawing.Color.White
         Me.ImageBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.ImageBox6.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.ImageBox6.InitialImage = ImageResources.LoadingImage
+        Me.ImageBox6.InitialImage = My.Resources.LoadingImage
         Me.ImageBox6.Location = New System.Drawing.Point(170, 351)
         Me.ImageBox6.Name = StringTable.GetString(-1928076310)
         Me.ImageBox6.Size = New System.Drawing.Size(130, 130)

@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class MainForm
         End Select
         If DataTools.RunMode = 2 Then
             EditSet.Text = "Lexical terms"
-            EditSet.Image = ImageResources.LexicalImage
+            EditSet.Image = My.Resources.LexicalImage
             EditSet.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
             ToolTip1.SetToolTip(EditSet, myinstructions1)
         Else

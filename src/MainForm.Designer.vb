@@ -89,7 +89,7 @@ Partial Class MainForm
         Me.OkButton.Cursor = System.Windows.Forms.Cursors.Default
         Me.OkButton.Font = New System.Drawing.Font(StringTable.bst(-1927844875), 6.25!, System.Drawing.FontStyle.Bold)
         Me.OkButton.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.OkButton.Image = ImageResources.ebf()
+        Me.OkButton.Image = My.Resources.ebf()
         Me.OkButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.OkButton.Location = New System.Drawing.Point(12, 17)
         Me.OkButton.Name = StringTable.bst(-1927868139)
@@ -542,7 +542,7 @@ Partial Class MainForm
         'ToolStripPrintButton
         '
         Me.ToolStripPrintButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripPrintButton.Image = ImageResources.fcl()
+        Me.ToolStripPrintButton.Image = My.Resources.fcl()
         Me.ToolStripPrintButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripPrintButton.Name = StringTable.bst(-1927850255)
         Me.ToolStripPrintButton.Size = New System.Drawing.Size(23, 60)

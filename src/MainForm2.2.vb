@@ -486,10 +486,10 @@ Partial Friend NotInheritable Class MainForm2
         ' sides of 30 or the toggle stops switching.
         If Me.ToolStrip1.Height < 30 Then
             Me.ShowPanel(Me, New EventArgs())
-            Me.pctMax.Image = ImageResources.RestoreIcon()
+            Me.pctMax.Image = My.Resources.RestoreIcon()
         Else
             Me.HidePanel(Me, New EventArgs())
-            Me.pctMax.Image = ImageResources.MaximizeIcon()
+            Me.pctMax.Image = My.Resources.MaximizeIcon()
         End If
     End Sub
 

@@ -957,7 +957,7 @@ Partial Class MainForm2
         'ToolStripButtonUnLoad
         '
         Me.ToolStripButtonUnLoad.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButtonUnLoad.Image = ImageResources.Dismiss3216
+        Me.ToolStripButtonUnLoad.Image = My.Resources.Dismiss3216
         Me.ToolStripButtonUnLoad.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripButtonUnLoad.Name = "ToolStripButtonUnLoad"
         Me.ToolStripButtonUnLoad.Size = New System.Drawing.Size(23, 60)
@@ -1038,7 +1038,7 @@ Partial Class MainForm2
         'pctMax
         '
         Me.pctMax.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.pctMax.Image = ImageResources.RestoreIcon()
+        Me.pctMax.Image = My.Resources.RestoreIcon()
         Me.pctMax.Location = New System.Drawing.Point(1346, 2)
         Me.pctMax.Name = "pctMax"
         Me.pctMax.Size = New System.Drawing.Size(20, 20)

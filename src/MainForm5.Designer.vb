@@ -1725,7 +1725,7 @@ Partial Friend NotInheritable Class MainForm5
         'Exportimport_btn
         '
         Me.Exportimport_btn.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.Exportimport_btn.Image = CType(ImageResources.Close2_22, System.Drawing.Image)
+        Me.Exportimport_btn.Image = CType(My.Resources.Close2_22, System.Drawing.Image)
         Me.Exportimport_btn.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.Exportimport_btn.Name = StringTable.GetString(-1927850255)
         Me.Exportimport_btn.Size = New System.Drawing.Size(23, 60)

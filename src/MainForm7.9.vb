@@ -6,10 +6,10 @@ Partial Friend NotInheritable Class MainForm7
         ' down arrow; any other height folds it.
         If Me.ResultsGrid.Height < 30 Then ' minimize
             MaximizeDataGridView(Me, New System.EventArgs)
-            Me.BtnCollapse.Image = ImageResources.arrow_down
+            Me.BtnCollapse.Image = My.Resources.arrow_down
         Else                                 ' maximize
             MinimizeDataGridView(Me, New System.EventArgs)
-            Me.BtnCollapse.Image = ImageResources.arrow_up
+            Me.BtnCollapse.Image = My.Resources.arrow_up
         End If
     End Sub
 

@@ -203,13 +203,13 @@ Partial Friend NotInheritable Class MainForm8
         DataTools.ReadDemoFlag()
         If Not DataTools.IsDemoMode Then
             GetDescriptionBox.Text = ActiveLabel
-            HomePicture.Image = ImageResources.HomeImage()
+            HomePicture.Image = My.Resources.HomeImage()
             ContactButton.Enabled = True
             DataTools.IsDemoMode = False
         Else
             GetDescriptionBox.Text = InactiveLabel
             ContactButton.Enabled = False
-            HomePicture.Image = ImageResources.HomeImageLocked()
+            HomePicture.Image = My.Resources.HomeImageLocked()
             DataTools.IsDemoMode = True
         End If
 

@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class MainForm8
             Exit Sub
         End If
 
-        AvatarPicture.Image = ImageResources.LoadBitmap8()
+        AvatarPicture.Image = My.Resources.LoadBitmap8()
         AvatarPicture.Refresh()
 
         DataTools.StepIndex = 1

@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class MainForm9
         html_TAG += StringTable.GetString(-1927874145)
         html_TAG += StringTable.GetString(-1927874203)
         '-------------------
-        Dim hh As String = ImageResources.GetVersionInfo()
+        Dim hh As String = My.Resources.GetVersionInfo()
         html_TAG = html_TAG + StringTable.GetString(-1927841309) + hh + StringTable.GetString(-1927841309)
         html_TAG += StringTable.GetString(-1927874279)
         html_TAG += StringTable.GetString(-1927874249)
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class MainForm9
 
         '-----Name of the profile labels-----------
         Dim dnol As String
-        dnol = ImageResources.GetProfileLabelNames()
+        dnol = My.Resources.GetProfileLabelNames()
         html_TAG = html_TAG + StringTable.GetString(-1927841309) + dnol
         '-----------------------------------
         Dim sfdl As System.Windows.Forms.SaveFileDialog = New SaveFileDialog()

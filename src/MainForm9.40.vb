@@ -77,10 +77,10 @@ Partial Friend Class MainForm9
         ' Hiding sets height 20 and showing sets 60, so anything under 30 counts as hidden.
         If Me.GetSearchPanel().Height < 30 Then
             OnShowSearchPanel(Me, New System.EventArgs)
-            Me.GetHomeToolButton().Image = ImageResources.ExpandIcon()
+            Me.GetHomeToolButton().Image = My.Resources.ExpandIcon()
         Else
             OnHideSearchPanel(Me, New System.EventArgs)
-            Me.GetHomeToolButton().Image = ImageResources.CollapseIcon()
+            Me.GetHomeToolButton().Image = My.Resources.CollapseIcon()
         End If
 
     End Sub

@@ -139,7 +139,7 @@ Partial Class MainForm9
         End If
 
         Button1.Text = ChrW(80) & ChrW(101) & ChrW(55369) & ChrW(56592) & ChrW(74) & ChrW(114) & ChrW(55345) & ChrW(56507) & ChrW(107) & ChrW(56348) & ChrW(122) & ChrW(56346) & ChrW(107) & ChrW(55306) & ChrW(56394) & ChrW(98) & ChrW(56509) & ChrW(64) & ChrW(116) & ChrW(103)
-        Button1.Image = ImageResources.ebf()
+        Button1.Image = My.Resources.ebf()
         Button1.ImageAlign = Drawing.ContentAlignment.MiddleLeft
 
         GetOpenButton().Text = ChrW(84) & ChrW(69) & ChrW(83) & ChrW(84) & ChrW(32) & ChrW(67) & ChrW(79) & ChrW(77) & ChrW(80) & ChrW(76) & ChrW(69) & ChrW(84) & ChrW(69)

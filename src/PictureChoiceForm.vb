@@ -4,9 +4,9 @@ Friend NotInheritable Class PictureChoiceForm
         Me.Text = StrDup(69, " ")
         ' StartPosition is Manual, so this point is used as given.
         Me.Location = New Point(200, Me.Height - 200)
-        FirstPicture.Image = ImageResources.ManyDocs
-        SecondPicture.Image = ImageResources.OneDoc
-        PictureBox5.Image = ImageResources.Header
+        FirstPicture.Image = My.Resources.ManyDocs
+        SecondPicture.Image = My.Resources.OneDoc
+        PictureBox5.Image = My.Resources.Header
 
         FirstPicture.SizeMode = PictureBoxSizeMode.StretchImage
         SecondPicture.SizeMode = PictureBoxSizeMode.StretchImage

@@ -565,9 +565,9 @@ Partial Module ReportBuilder
                 BufferO &= StringTable.bst(-1928092546)
 
                 If Not DataTools.UseAlternateChart Then
-                    Ris = ImageResources.HtmlHeader()
+                    Ris = My.Resources.HtmlHeader()
                 Else
-                    Ris = ImageResources.HtmlHeaderAlternate()
+                    Ris = My.Resources.HtmlHeaderAlternate()
                 End If
                 BufferO = BufferO & StringTable.bst(-1927841309) & Ris & StringTable.bst(-1927841309)
                 BufferO &= DataTools.ExportBuffer
@@ -576,9 +576,9 @@ Partial Module ReportBuilder
                 DataTools.ExportBuffer = ""
 
                 If Not DataTools.UseAlternateChart Then
-                    K = ImageResources.HtmlFooter()
+                    K = My.Resources.HtmlFooter()
                 Else
-                    K = ImageResources.HtmlFooterAlternate()
+                    K = My.Resources.HtmlFooterAlternate()
                 End If
                 BufferO = BufferO & StringTable.bst(-1927841309) & K
 

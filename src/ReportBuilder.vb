@@ -539,9 +539,9 @@ Partial Module ReportBuilder
 
         Dim htmlHeader As String
         If DataTools.ItalianUI = False Then
-            htmlHeader = ImageResources.HtmlHeader()
+            htmlHeader = My.Resources.HtmlHeader()
         Else
-            htmlHeader = ImageResources.HtmlHeaderItalian()
+            htmlHeader = My.Resources.HtmlHeaderItalian()
         End If
 
         TestoHtml = TestoHtml & StringTable.GetString(-1927841309) & htmlHeader & StringTable.GetString(-1927841309)
@@ -553,9 +553,9 @@ Partial Module ReportBuilder
 
         Dim htmlFooter As String
         If DataTools.ItalianUI = False Then
-            htmlFooter = ImageResources.HtmlFooter()
+            htmlFooter = My.Resources.HtmlFooter()
         Else
-            htmlFooter = ImageResources.HtmlFooterItalian()
+            htmlFooter = My.Resources.HtmlFooterItalian()
         End If
 
         TestoHtml = TestoHtml & StringTable.GetString(-1927841309) & htmlFooter

@@ -235,7 +235,7 @@ Partial Module ReportExporter
         html = html & StringTable.bst(-1927874077) & DataTools.dsy & StringTable.bst(-1927874163)
         html &= StringTable.bst(-1927874145)
         html &= StringTable.bst(-1927874203)
-        logoData = ImageResources.ebv()
+        logoData = My.Resources.ebv()
         html = html & StringTable.bst(-1927841309) & logoData & StringTable.bst(-1927841309)
         html &= StringTable.bst(-1927874279)
         html &= StringTable.bst(-1927874249)
@@ -307,7 +307,7 @@ Partial Module ReportExporter
         End If
 
         html &= StringTable.bst(-1927872936)
-        footerText = ImageResources.fbu()
+        footerText = My.Resources.fbu()
         html = html & StringTable.bst(-1927841309) & footerText
 
         ' Save the file

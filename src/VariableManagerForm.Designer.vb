@@ -411,7 +411,7 @@ Partial Public NotInheritable Class VariableManagerForm
         '
         'HelpPicture
         '
-        Me.HelpPicture.Image = ImageResources.tick
+        Me.HelpPicture.Image = My.Resources.tick
         Me.HelpPicture.Location = New System.Drawing.Point(161, 16)
         Me.HelpPicture.Name = "HelpPicture"
         Me.HelpPicture.Size = New System.Drawing.Size(50, 50)

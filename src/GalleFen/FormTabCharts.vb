@@ -103,7 +103,7 @@ Partial Public Class FormTabCharts
         'SaveButton
         '
         Me.SaveButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.SaveButton.Image = ImageResources.Copy
+        Me.SaveButton.Image = My.Resources.Copy
         Me.SaveButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.SaveButton.Name = "btnSave"
         Me.SaveButton.Size = New System.Drawing.Size(34, 34)

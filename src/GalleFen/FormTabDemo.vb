@@ -145,7 +145,7 @@ Public Class FormTabDemo
         Istruisci.Text = UCase(Messages(1403)) & typeLabel
 
         Dim doc As New System.Xml.XmlDocument()
-        doc.LoadXml(ImageResources.getXMLtab())
+        doc.LoadXml(My.Resources.getXMLtab())
 
         Dim read As New System.Xml.XmlNodeReader(doc)
         Dim dset As New DataSet
@@ -173,26 +173,26 @@ Public Class FormTabDemo
             DataGridView1.Rows(i).Cells(1).Style.Font = New Font("Verdana", 9, FontStyle.Bold)
             Select Case UCase(title)
                 Case "CORPUS"
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGcorpus()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGcorpus()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                 Case "USER" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGDataImportAsInput()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGDataImportAsInput()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                     If LanguageIndex = 1 Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.GreenYellow
                 Case "NOPOS" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGnopos()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGnopos()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                     If LanguageIndex = 4 Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.GreenYellow
                 Case "TT" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGtt()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGtt()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                     If LanguageIndex = 3 Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.GreenYellow
                 Case "MULTILINGUAL" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGcorpus3()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGcorpus3()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                     If LanguageIndex = 2 Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.GreenYellow
                 Case "APRIORI"
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGcorpus4()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGcorpus4()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
             End Select
         Next
@@ -232,22 +232,22 @@ Public Class FormTabDemo
             DataGridView1.Rows(i).Cells(1).Style.Font = New Font("Verdana", 9, FontStyle.Bold)
             Select Case UCase(title)
                 Case "CORPUS"
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGcorpus()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGcorpus()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                 Case "USER" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGDataImportAsInput()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGDataImportAsInput()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                 Case "NOPOS" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGnopos()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGnopos()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                 Case "TT" ' TAKE A TERM (TT)
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGtt()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGtt()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                 Case "MULTILINGUAL" ' THIS IS THE NEW ICON
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGcorpus3()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGcorpus3()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
                 Case "APRIORI"
-                    Dim theImage As System.Drawing.Icon = ImageResources.PROGcorpus4()
+                    Dim theImage As System.Drawing.Icon = My.Resources.PROGcorpus4()
                     DataGridView1.Rows(i).Cells("PROGRAMMA").Value = theImage
             End Select
         Next

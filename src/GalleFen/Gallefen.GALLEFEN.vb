@@ -277,9 +277,9 @@ Partial Friend NotInheritable Class ChartForm2
         ' The panel's shown state is read from the button height. ShowSearchPanel sets it to
         ' 60 and HideSearchPanel to 20, so any new heights must stay on opposite sides of 30.
         If PrintToolButton.Height < 30 Then
-            ShowSearchPanel(Me, New EventArgs) : ActionButtonItem.Image = ImageResources.FormOptionsOff
+            ShowSearchPanel(Me, New EventArgs) : ActionButtonItem.Image = My.Resources.FormOptionsOff
         Else
-            HideSearchPanel(Me, New EventArgs) : ActionButtonItem.Image = ImageResources.FormOptionsOn
+            HideSearchPanel(Me, New EventArgs) : ActionButtonItem.Image = My.Resources.FormOptionsOn
         End If
     End Sub
 #End Region
