@@ -1,6 +1,6 @@
-' DECISION (DTA, for DTB): QueryText = String variable (DTB declares it; its 7 method-style calls now call ExecuteScalar); QueryValue, ExecuteQuery and CheckQuery = procedures declared here (QueryValue's 9 variable uses in ReportExporter.4 now use ScalarResult, CheckQuery's 4 variable uses in ReportBuilder.7 now use QueryText). Declare none of QueryValue/ExecuteQuery/CheckQuery.
+' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue, ExecuteQuery and CheckQuery are procedures (DataTools.Helpers2.vb; QueryValue's 9 variable uses in ReportExporter.4 use ScalarResult, CheckQuery's 4 variable uses in ReportBuilder.7 use QueryText).
 '
-' The helpers the forms and modules call on DataTools under many names (gaps S3 §2). Each kind of
+' The helpers the forms and modules call on DataTools under many names. Each kind of
 ' call has its one body here; every other name the callers use for it is a one-line member in
 ' DataTools.Helpers2.vb that hands on to the body.
 ' The SQL runs on DataTools.Connection, the project's System.Data.SqlClient connection (made from

@@ -1,4 +1,4 @@
-' The other names the callers use for the DataTools helpers of DataTools.Helpers.vb (gaps S3 §2):
+' The other names the callers use for the DataTools helpers of DataTools.Helpers.vb:
 ' each member hands on to its family's one body. Names called in more than one form have one
 ' overload per form. pulisci_mt (TBL), QueryHasRows (EXIST) and RunCountQuery (SCAL) are declared in
 ' DataTools.Procedures.vb, handing on to the same bodies.

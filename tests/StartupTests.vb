@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
 
-' The start of the program (issue 2): the first-run language choice, the main window MainForm8 with
+' The start of the program: the first-run language choice, the main window MainForm8 with
 ' its sections, the confirmation on closing, the About box, and the licence check the start rests on.
 ' MainForm8 is never shown here: its Load stops at the hidden registry key, so its handlers are
 ' driven through the events their Handles clauses join.
