@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class ChartForm
         onc = CInt(DataTools.ScalarResult)
         ' Only 20 group slots exist, so a larger count is refused.
         If onc > 20 Then
-            Select Case CShort(DataTools.LanguageIndex)
+            Select Case DataTools.LanguageIndex
                 Case 1
                     MsgBox(StringTable.bst(-1928021572) & Str(onc) & StringTable.bst(-1928021662) & DataTools.LanguageCodes(11) & StringTable.bst(-1928021746))
                 Case 2
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' More value changes than the counted groups means the two queries disagree,
                     ' so the list is reset to its single default entry.
                     If r > onc Then
-                        Select Case CShort(DataTools.LanguageIndex)
+                        Select Case DataTools.LanguageIndex
                             Case 1
                                 MsgBox(StringTable.bst(-1928020740) & DataTools.LanguageCodes(11) & StringTable.bst(-1928021746))
                             Case 2

@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             ' The & operator converts ActiveCount without Str's leading space, so 5 is inserted as
             ' "5".
-            DataTools.CurrentCommand = StringTable.GetString(-1928011275) & CInt(DataTools.ActiveCount) & StringTable.GetString(-1927847559)
+            DataTools.CurrentCommand = StringTable.GetString(-1928011275) & DataTools.ActiveCount & StringTable.GetString(-1927847559)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 

@@ -514,7 +514,7 @@ Partial Module DatabaseSetup
                 For x = 0 To id.Columns.Count - 1
                     ' Every column, including the last, is followed by the Messages(2107)
                     ' separator.
-                    sb.Append(id.Rows(y)(CInt(x)).ToString + DataTools.Messages(2107))
+                    sb.Append(id.Rows(y)(x).ToString + DataTools.Messages(2107))
                 Next x
                 writer.WriteLine(sb.ToString)
             Next y

@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class MainForm
             Next
         Else
             '* mm in case frequency tables
-            Me.MainChart.PeData.Subsets = CInt(DataTools.ColumnCount) : Me.MainChart.PeData.Points = CInt(DataTools.RowCount)
+            Me.MainChart.PeData.Subsets = DataTools.ColumnCount : Me.MainChart.PeData.Points = CInt(DataTools.RowCount)
             For _rowIndex = 1 To DataTools.RowCount
                 Me.MainChart.PeString.PointLabels(_rowIndex - 1) = "Coltura " + Trim(Str(CDbl(Trim(_rowIndex))))
             Next

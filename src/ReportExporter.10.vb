@@ -482,7 +482,7 @@ Partial Module ReportExporter
         ' Ties count half. For example, values 1, 2, 2, 3 with value 2 give (1 + 0.5·2)·100/4 =
         ' 50. An empty sequence makes Total 0, and the Decimal division then throws
         ' DivideByZeroException.
-        Dim Rank As Decimal = CDec((((Below + (CDec(CDbl(0.5)) * Equal))) * 100) / Total)
+        Dim Rank As Decimal = CDec((((Below + (CDec(0.5) * Equal))) * 100) / Total)
         Return Rank
     End Function
 

@@ -33,9 +33,9 @@ Partial Module ReportExporter
         If DataTools.CategorizationType = 5 Then
             DataTools.CurrentCommand = StringTable.GetString(-1927296861)
         ElseIf Not DataTools.UseLegacyConfig Then
-            DataTools.CurrentCommand = StringTable.GetString(-1927296635) & Trim(CStr(DataTools.SelectedCode)) & StringTable.GetString(-1927296703)
+            DataTools.CurrentCommand = StringTable.GetString(-1927296635) & Trim(DataTools.SelectedCode) & StringTable.GetString(-1927296703)
         Else
-            DataTools.CurrentCommand = StringTable.GetString(-1927295421) & Trim(CStr(DataTools.SelectedCode)) & StringTable.GetString(-1927295479)
+            DataTools.CurrentCommand = StringTable.GetString(-1927295421) & Trim(DataTools.SelectedCode) & StringTable.GetString(-1927295479)
         End If
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 

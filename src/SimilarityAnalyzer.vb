@@ -154,7 +154,7 @@ Module SimilarityAnalyzer
         duu("HSimVoci")
         If dpk(16) = 1 Then
             Try
-                CurrentCommand = CStr("Truncate Table HSimVoci")
+                CurrentCommand = "Truncate Table HSimVoci"
                 dut(CurrentCommand)
                 Dim myDatax As New DataTable
 
@@ -174,10 +174,10 @@ Module SimilarityAnalyzer
                         ' above 0.15 are written.
                         If Indice(i, j) > 0.15 Then
                             Dim myDatax1 As DataRow = myDatax.NewRow()
-                            myDatax1.Item(StringTable.bst(-1927840598)) = CStr(FC(i))
-                            myDatax1.Item(StringTable.bst(-1927840578)) = CStr(FC(j))
-                            myDatax1.Item(StringTable.bst(-1927334980)) = CInt(i)
-                            myDatax1.Item(StringTable.bst(-1927335097)) = CInt(j)
+                            myDatax1.Item(StringTable.bst(-1927840598)) = FC(i)
+                            myDatax1.Item(StringTable.bst(-1927840578)) = FC(j)
+                            myDatax1.Item(StringTable.bst(-1927334980)) = i
+                            myDatax1.Item(StringTable.bst(-1927335097)) = j
                             myDatax1.Item(StringTable.bst(-1927862206)) = Indice(i, j)
                             myDatax1.Item(StringTable.bst(-1927876764)) = StringTable.bst(-1927844009)
                             myDatax.Rows.Add(myDatax1)
@@ -189,7 +189,7 @@ Module SimilarityAnalyzer
                 ' With three or fewer pairs nothing is exported, and HSimVoci stays empty after
                 ' the truncate.
                 If SommaNeg > 3 Then
-                    Dim Nome_Tabella1 As String = CStr("HSimVoci")
+                    Dim Nome_Tabella1 As String = "HSimVoci"
                     ExportTableToFile(myDatax, Nome_Tabella1)
                 End If
             Catch myError As Exception
@@ -238,7 +238,7 @@ Module SimilarityAnalyzer
                 Next
                 myData.Rows.Add(myDatax)
             Next
-            Dim Nome_Tabella As String = CStr("HMatVoci")
+            Dim Nome_Tabella As String = "HMatVoci"
             ExportTableToFile(myData, Nome_Tabella)
         Catch myError As Exception
             MessageBox.Show(myError.Message)
@@ -246,7 +246,7 @@ Module SimilarityAnalyzer
 
         '....per trigrammi
         If drm = 1 Then
-            CurrentCommand = CStr("Select * from FreqGruppiVoci1")
+            CurrentCommand = "Select * from FreqGruppiVoci1"
             Dim myDatax1 As DataTable
             Dim myDatax As DataTable
             myDatax1 = fao(CurrentCommand)
@@ -264,7 +264,7 @@ Module SimilarityAnalyzer
                     If Not i = j And myDatax1.Rows(i)(j) <> 0 Then
                         Dim myDatax1y As DataRow = myDatax.NewRow()
                         myDatax1y(StringTable.bst(-1927863541)) = myDatax1.Rows(i)(0)
-                        myDatax1y(StringTable.bst(-1927863521)) = CStr(myDatax1.Columns(j).ColumnName.ToString)
+                        myDatax1y(StringTable.bst(-1927863521)) = myDatax1.Columns(j).ColumnName.ToString
                         myDatax1y(StringTable.bst(-1927335154)) = myDatax1.Rows(i)(j)
                         myDatax.Rows.Add(myDatax1y)
                     End If
@@ -335,7 +335,7 @@ Module SimilarityAnalyzer
         OptimizeWeights(Nc, Ndim, Indice_originale, Coordinate, "Lingua")
         AppendDistanceTable(Nc, Ndim, Coordinate, FC)
 
-        Dim nome_file_CSV As String = CStr("CtxCount_" & File_Name_No_Ext & ".csv")
+        Dim nome_file_CSV As String = "CtxCount_" & File_Name_No_Ext & ".csv"
 
         duq(dpp & LicenseKey & nome_file_CSV)
         ' Encoding.UTF8 writes a byte order mark at the start of the file.

@@ -211,7 +211,7 @@ Partial Public Class FormTabCharts
             Next
             ' The point count is taken from CategoryCount, not from the row count, so the query
             ' should return exactly that many rows.
-            nTR = CInt(DataTools.CategoryCount)
+            nTR = DataTools.CategoryCount
         Else
             MyComputeRepert(valori, EtichettaCategoria, nTR)
         End If
@@ -249,7 +249,7 @@ Partial Public Class FormTabCharts
         PegoControl.PeColor.QuickStyle = QuickStyle.MediumInset
 
         ' Sizes the table to CategoryCount points so that every category gets a column.
-        PegoControl.PeGrid.Configure.TargetPointsToTable = CInt(DataTools.CategoryCount)
+        PegoControl.PeGrid.Configure.TargetPointsToTable = DataTools.CategoryCount
         PegoControl.PeGrid.LineControl = Gigasoft.ProEssentials.Enums.GridLineControl.None
 
         PegoControl.PeGrid.InFront = False
