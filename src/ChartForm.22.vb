@@ -403,8 +403,7 @@ Partial Friend NotInheritable Class ChartForm
                     '
                     DataTools.dut(DataTools.CurrentCommand)
                     '
-                    Dim vbtm1 As String = StringTable.bst(-1927926415)
-                    DataTools.dul(sp102t, vbtm1)  ' S T A M P A    T A B E L L A  sp102
+                    DataTools.dul(sp102t, StringTable.bst(-1927926415))  ' S T A M P A    T A B E L L A  sp102
                     '
                     Exit Select
 

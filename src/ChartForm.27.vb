@@ -221,8 +221,7 @@ Partial Friend NotInheritable Class ChartForm
                                DataTools.Messages(1207) & StringTable.bst(-1927841309) & DataTools.Messages(1466) & StringTable.bst(-1927846139) &
                                LCase(DataTools.Messages(313)) & StringTable.bst(-1927912105), vbYesNo + vbQuestion)
         If rispostaBox = vbYes Then
-            Dim xsql3 As String = StringTable.bst(-1928055699)
-            ReportBuilder.ExportRecordsToFile(xsql3, colName, r1)
+            ReportBuilder.ExportRecordsToFile(StringTable.bst(-1928055699), colName, r1)
         End If
 
     End Sub
@@ -305,8 +304,7 @@ Partial Friend NotInheritable Class ChartForm
                 DataTools.CopyGridToClipboard(tab, hel)
             Case DataTools.Messages(1734)
 
-                Dim xh As String = (StringTable.bst(-1927943838))
-                DataTools.SaveGridToFile(tab, xh)
+                DataTools.SaveGridToFile(tab, StringTable.bst(-1927943838))
 
         End Select
 

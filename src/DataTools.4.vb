@@ -145,8 +145,7 @@ Partial Friend Module DataTools
         ' near-repeats of triples.
         ratio = Math.Log(pairMean / tripleMean)
 
-        Dim result As Double = ratio
-        Return result
+        Return ratio
     End Function
 
     Partial Public NotInheritable Class ArrayComparer(Of T0)

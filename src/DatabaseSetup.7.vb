@@ -22,8 +22,7 @@ Partial Module DatabaseSetup
     Function ReverseText(ByVal text As String) As String
         Dim chars As Char() = text.ToCharArray()
         Array.Reverse(chars)
-        Dim reversed As String = New String(chars)
-        Return reversed
+        Return New String(chars)
     End Function
 
     Public Sub LoadCsvTables()
@@ -119,8 +118,7 @@ Partial Module DatabaseSetup
 
     Private Function HasNoPrefix(ByVal text As String) As Boolean
         ' StartsWith(String) compares using the current culture.
-        Dim result As Boolean = Not text.StartsWith(StringTable.GetString(-1927991726))
-        Return result
+        Return Not text.StartsWith(StringTable.GetString(-1927991726))
     End Function
 
 End Module

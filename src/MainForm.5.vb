@@ -148,8 +148,7 @@ Partial Friend NotInheritable Class MainForm
             rowtop.Rows.Add(rowTV)
         Next
 
-        Dim dbr As String = StringTable.GetText(-1927976193)
-        DataTools.add_tab(rowtop, dbr)
+        DataTools.add_tab(rowtop, StringTable.GetText(-1927976193))
 
 #End Region
 

@@ -99,10 +99,9 @@ Partial Friend NotInheritable Class MainForm5
                 dt.Columns.Add(StringTable.GetString(-1927820605))
 
                 ' nuovo ingresso 
-                Dim source As String = fileName
                 ' The file is read a second time, now decoded as code page 1252, and each line
                 ' becomes one row of the single-column table.
-                Dim strum As New StreamReader(source, System.Text.Encoding.GetEncoding(1252))
+                Dim strum As New StreamReader(fileName, System.Text.Encoding.GetEncoding(1252))
                 Dim count As Long = 0
                 Do
                     txt = strum.ReadLine

@@ -312,8 +312,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' The form runs minimized and modal; the main form is reloaded and maximized only
                 ' after it closes.
                 pa.WindowState = FormWindowState.Minimized : pa.ShowDialog(Me)
-                Dim e1 As System.EventArgs = New EventArgs
-                ReloadMainForm(Me, e1)
+                ReloadMainForm(Me, New EventArgs)
                 Me.WindowState = FormWindowState.Maximized
                 DataTools.AnalysisStage = 0 : DataTools.ResetState()
             Case 4

@@ -78,8 +78,7 @@ Partial Class MainForm9
         ComboBoxA.Items.Add(UCase(_labels(9)))
 
         give = 0
-        Dim op1 As String = ChrW(34) & ChrW(34)
-        If fan(op1) Then give = 1
+        If fan(ChrW(34) & ChrW(34)) Then give = 1
         Dim lang As Integer = ComboBoxA.Items.Count
         ' The five extra analysis types are added only when drh is 0 and fan returned True.
         ' Otherwise the list keeps its three base entries.

@@ -394,10 +394,9 @@ Partial Module ReportBuilder
 
         '-------------------------------------SELEZIONE DEI DATI DA ESPORTARE----------------------------------------------
 
-        Dim bc As String = StringTable.GetString(-1927861464)
         ' Within this method, d is passed only to DisplayTable. The chart data below is read back
         ' through fresh queries.
-        DataTools.DisplayTable(d, bc)
+        DataTools.DisplayTable(d, StringTable.GetString(-1927861464))
 
         '----------------------------------definizioni frequenti---- START
         Dim Titolo As String = StringTable.GetString(-1927913316)

@@ -202,10 +202,9 @@ Partial Module ReportExporter
                 tb.Rows.Add(tf)
             Next
 
-            Dim r = StringTable.GetString(-1927808383)
 
 
-            DataTools.StoreTable(tb, r)
+            DataTools.StoreTable(tb, StringTable.GetString(-1927808383))
 
 
             MsgBox(StringTable.GetString(-1927299250) + Trim(Str(DataTools.ProbeSize)) + StringTable.GetString(-1927299326) + Str(an(dend.Length - 1)) + StringTable.GetString(-1927299290) + td)
@@ -287,9 +286,8 @@ Partial Module ReportExporter
                 DataTools.CurrentCommand = StringTable.GetString(-1927299670)
                 DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
 
-                Dim z0 As Integer = c.Rows.Count + 1
 
-                DataTools.CurrentCommand = StringTable.GetString(-1927299729) + CStr(z0) + StringTable.GetString(-1927846139)
+                DataTools.CurrentCommand = StringTable.GetString(-1927299729) + CStr(c.Rows.Count + 1) + StringTable.GetString(-1927846139)
                 DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
 
 
