@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 ' MsgBox returns 7 for No. No sets Flags(13) to False and returns without
                 ' resetting the charts, while Yes sets it to 3.
-                If SL = 7 Then
+                If SL = MsgBoxResult.No Then
                     DataTools.Flags(13) = False : Exit Sub
                 Else
                     DataTools.Flags(13) = 3

@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class ChartForm
 
             ' 7 is the value MsgBox returns for No. Declining resets the step without storing
             ' anything.
-            If vWM = 7 Then
+            If vWM = MsgBoxResult.No Then
                 DataTools.StepStatus(13) = 0
                 Exit Sub
             End If

@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.Question + _
                                    MsgBoxStyle.DefaultButton2)
                         ' 7 is No. The workspace is left as it was and the form stays open.
-                        If a = 7 Then Exit Sub   ' voleva solo vedere se era aperto un database
+                        If a = MsgBoxResult.No Then Exit Sub   ' voleva solo vedere se era aperto un database
                         '
                         '  Cancella contenuti di tutte le precedenti elaborazioni
                         '
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.Question, _
                                    Nothing)
                         ' 2 is Cancel. Nothing has been cleared yet when this exits.
-                        If a = 2 Then Exit Sub
+                        If a = MsgBoxResult.Cancel Then Exit Sub
                         ' e=6 :  si', ' e=7 :   no, cancel  fine
                     End If
                     'NB:  dqk=.F.
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' ImportCode chooses between add (1) and replace (3).
                     DataTools.duu(xu)       '  Clear del Workspace Previous Data
                     '
-                    If a = 6 Then
+                    If a = MsgBoxResult.Yes Then
                         ' 6 is Yes. Any other result falls through to 3.
                         DataTools.ImportCode = 1  '  dovevi solo aggiungere
 
@@ -687,7 +687,7 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.YesNo + _
                                    MsgBoxStyle.Question + _
                                    MsgBoxStyle.DefaultButton2)
-                        If a = 7 Then Exit Sub   ' voleva solo vedere se era aperto un database
+                        If a = MsgBoxResult.No Then Exit Sub   ' voleva solo vedere se era aperto un database
                         '
                         DataTools.ImportCode = 3
                         Call OnCloseClick()      '   full Workspace 1 ( sp200, sp201, sp202 )
@@ -730,12 +730,12 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.Question, _
                                    Nothing)
                         ' 2 is Cancel.
-                        If a = 2 Then Exit Sub
+                        If a = MsgBoxResult.Cancel Then Exit Sub
                         ' e=6 :  si', ' e=7 :   no, cancel  fine
                     End If
                     'NB:  dqk=.F.
 
-                    If a = 6 Then
+                    If a = MsgBoxResult.Yes Then
                         ' 6 is Yes. Any other result gives 3.
                         DataTools.ImportCode = 1  '  dovevi solo aggiungere
 
@@ -779,7 +779,7 @@ Partial Friend NotInheritable Class ChartForm
                         j = MsgBox(DataTools.Messages(1133) & StringTable.bst(-1927841309) & DataTools.Messages(1209), _
                                    MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                         ' 6 is Yes. The three commands below run before the insertion.
-                        If j = 6 Then ' si, sono sicuro :
+                        If j = MsgBoxResult.Yes Then ' si, sono sicuro :
 
                             DataTools.CurrentCommand = StringTable.bst(-1928117013)
                             DataTools.dut(DataTools.CurrentCommand)

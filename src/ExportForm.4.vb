@@ -57,7 +57,7 @@ Partial Friend Class ExportForm
             answer = MsgBox(String.Concat(prompt), MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
             ' 7 is the No result. DefaultButton2 makes No the default, so pressing Enter cancels
             ' without drawing anything.
-            If answer = 7 Then Exit Sub
+            If answer = MsgBoxResult.No Then Exit Sub
             Dim itemNames() As String
             Dim xValues() As Single
             Dim yValues() As Single

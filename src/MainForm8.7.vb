@@ -414,7 +414,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 OX = MsgBox(S70, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, StringTable.GetString(-1927846943))
                 ' 7 is the No result. DefaultButton2 makes No the default choice.
-                If OX = 7 Then Exit Sub
+                If OX = MsgBoxResult.No Then Exit Sub
 
                 Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class MainForm8
                 x = GetDataGrid.CurrentRow.Cells(1).Value
                 Dim OX As Integer
                 OX = MsgBox(StringTable.GetString(-1928041196), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, StringTable.GetString(-1927846943))
-                If OX = 7 Then
+                If OX = MsgBoxResult.No Then
                     Exit Sub
                 Else
                     DataTools.RunSqlStatement(x)

@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.Somme(1) = ReportExporter.GetBinScore(I)
             End If
             ' 7 is MsgBoxResult.No. Any other answer starts the analysis.
-            If R <> 7 Then
+            If R <> MsgBoxResult.No Then
                 DataTools.NumLoop = 7
                 DataTools.Writing = 4
                 ReportBuilder.RunAnalysisWorkflow()

@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class MainForm9
                     If hasColumn = 1 Then
                         TextsList.Close()
                         answer = MsgBox(DataTools.Messages(1133) & StringTable.bst(-1927841309) & DataTools.Messages(1209), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
-                        If answer = 6 Then
+                        If answer = MsgBoxResult.Yes Then
                             DataTools.CurrentCommand = StringTable.bst(-1927931278)
                             DataTools.dut(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.bst(-1927930928)
@@ -429,7 +429,7 @@ Partial Friend NotInheritable Class MainForm9
             End If
 
             ' 7 is the MsgBox result for No. The jump skips all rebuilding.
-            If j = 7 Then 'No
+            If j = MsgBoxResult.No Then 'No
                 GoTo fineShowClick
             End If
 

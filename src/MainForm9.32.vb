@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class MainForm9
                     ' MsgBox returns a MsgBoxResult, and 7 is No. Answering No ends the handler,
                     ' but AnalysisName has already been set.
                     CapoSel = CShort(MsgBox(StringTable.GetText(-1927936187) + DataTools.LanguageCodes(2) + StringTable.GetText(-1927936210), MsgBoxStyle.YesNo, StringTable.GetText(-1927846943)))
-                    If CapoSel = 7 Then ForceStem = True : GoTo Fine
+                    If CapoSel = MsgBoxResult.No Then ForceStem = True : GoTo Fine
                 End If
 
             End If

@@ -130,7 +130,7 @@ Partial Module ReportExporter
 
                         ' 7 is the No answer of a Yes/No box. Leaving here happens before the
                         ' progress form, wait cursor or any drop, so nothing has changed yet.
-                        If respuesta = 7 Then
+                        If respuesta = MsgBoxResult.No Then
                             DataTools.ProcessStatus = 99
                             Exit Sub
                         End If
@@ -442,7 +442,7 @@ Partial Module ReportExporter
 
                         respuesta_derecatear = MsgBox(DataTools.Messages(1133) + StringTable.GetString(-1927841309) + DataTools.Messages(1209), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
 
-                        If respuesta_derecatear = 6 Then
+                        If respuesta_derecatear = MsgBoxResult.Yes Then
 
                             DataTools.CurrentCommand = StringTable.GetString(-1927283871)
                             DataTools.ExecuteCommand(DataTools.CurrentCommand)

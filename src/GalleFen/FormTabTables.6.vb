@@ -48,7 +48,7 @@ Namespace GalleFen
                         ris1 = MsgBox(StringTable.GetString(-1928245400) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928245453) & conOVE & StringTable.GetString(-1928193830), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing)
                         ' 6 is the value MsgBox returns for Yes; any other answer leaves without
                         ' exporting.
-                        If ris1 = 6 Then
+                        If ris1 = MsgBoxResult.Yes Then
 
                             _fileStem = UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1927842872) & conOVE & StringTable.GetString(-1928246078)
                             Dim nTA11 As String = UCase(DataTools.LanguageCodes(4))
@@ -160,7 +160,7 @@ Namespace GalleFen
                         End If
                     Else
                         ris1 = MsgBox(DataTools.Messages(1207) & StringTable.GetString(-1927841309) & DataTools.Messages(507) & StringTable.GetString(-1927912163) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1927912159) & DataTools.Messages(1254) & StringTable.GetString(-1927912163) & conOVE & StringTable.GetString(-1927912159) & DataTools.Messages(969), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing)
-                        If ris1 = 6 Then
+                        If ris1 = MsgBoxResult.Yes Then
                             Cursor.Current = Cursors.WaitCursor
                             'SCRITTURA ANALISI SENZA TM
                             Dim nRVD61 As String = UCase(Trim(conOVE))
@@ -354,10 +354,10 @@ Namespace GalleFen
                     End Select
                 Else
                     ' Any other code skips the confirmation and goes straight to the export.
-                    ris1 = 6
+                    ris1 = MsgBoxResult.Yes
                 End If
 
-                If ris1 = 6 Then
+                If ris1 = MsgBoxResult.Yes Then
                     Cursor.Current = Cursors.WaitCursor
                     Dim nRVD51 As String = DataTools.LanguageCodes(4)
                     Dim nRVD52 As String = nTAF1

@@ -311,7 +311,7 @@ Partial Public Class FormTabTables
                         ' Only Yes (result 6) goes on to the text export. No leaves the already
                         ' written table file as it is.
                         Dim k As Integer = MsgBox(DataTools.Messages(1196) & StringTable.GetString(-1928250608) & Trim(Combo1.Text) & StringTable.GetString(-1927847559), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-                        If k = 6 Then ' YES
+                        If k = MsgBoxResult.Yes Then ' YES
                             Dim sSave1 As New SaveFileDialog
                             ' CDbl throws when Combo1.Text is not numeric. Str puts a leading
                             ' space before non-negative numbers, so 12 becomes " 12", and Trim

@@ -79,7 +79,7 @@ Partial Class MainForm9
                 Dim cellText As String = CStr(GetResultsGrid().Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
                 _labels(8) = cellText
                 Dim answerCode As Short = CShort(MsgBox(DataTools.Messages(499) & StringTable.GetText(-1927912022) & UCase(cellText) & StringTable.GetText(-1927912003) & DataTools.Messages(1582), MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
-                If answerCode = 6 Then
+                If answerCode = MsgBoxResult.Yes Then
                     FormatResultGrid(_labels(8))
                     Exit Sub
                 End If
