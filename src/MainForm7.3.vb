@@ -60,13 +60,13 @@ Partial Friend NotInheritable Class MainForm7
                     ' not be longer than Ta10RM, because Right raises ArgumentException on a
                     ' negative length. If fewer than 18 characters remain, Left returns all of
                     ' them.
-                    Case 1 : MsgBox(StringTable.bst(-1928202517) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928202517) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928202571) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928202571) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928202632) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928202632) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928202301) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928202301) & Microsoft.VisualBasic.Left(UCase(Microsoft.VisualBasic.Right(DataTools.Ta10RM, Len(DataTools.Ta10RM) - Len(DataTools.Nt1))), 18) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
                 End Select
 
@@ -75,13 +75,13 @@ Partial Friend NotInheritable Class MainForm7
 
                     ' The user's text from NewCodeTextBox is uppercased in this message only. Code 6
                     ' shows the same box as typed.
-                    Case 1 : MsgBox(StringTable.bst(-1928202350) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928202350) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928202412) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928202412) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928202480) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928202480) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928203048) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928203048) & UCase(NewCodeTextBox.Text) & StringTable.bst(-1927838482), MsgBoxStyle.OkOnly)
 
                 End Select
 
@@ -90,13 +90,13 @@ Partial Friend NotInheritable Class MainForm7
 
                     ' Style 0 shows only an OK button. The return value is discarded, so
                     ' _dialogResult keeps its earlier value.
-                    Case 1 : MsgBox(StringTable.bst(-1928203100), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928203100), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928203197), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928203197), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928203145), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928203145), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928203228), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928203228), MsgBoxStyle.OkOnly)
 
                 End Select
 
@@ -118,26 +118,26 @@ Partial Friend NotInheritable Class MainForm7
             Case 7
                 Select Case DataTools.LanguageIndex
 
-                    Case 1 : MsgBox(StringTable.bst(-1928202906), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928202906), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928202982), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928202982), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928201512), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928201512), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928201575), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928201575), MsgBoxStyle.OkOnly)
 
                 End Select
 
             Case 8
                 Select Case DataTools.LanguageIndex
 
-                    Case 1 : MsgBox(StringTable.bst(-1928201641) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928201641) & RuleTextBox.Text & StringTable.bst(-1927825932), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928201709) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928201709) & RuleTextBox.Text & StringTable.bst(-1927825932), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928201250) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928201250) & RuleTextBox.Text & StringTable.bst(-1927825932), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928201312) & RuleTextBox.Text & StringTable.bst(-1927825932), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928201312) & RuleTextBox.Text & StringTable.bst(-1927825932), MsgBoxStyle.OkOnly)
 
                 End Select
 
@@ -198,13 +198,13 @@ Partial Friend NotInheritable Class MainForm7
             Case 13
                 Select Case DataTools.LanguageIndex
 
-                    Case 1 : MsgBox(StringTable.bst(-1928200205), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928200205), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928200293), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928200293), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928200381), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928200381), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928200342), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928200342), MsgBoxStyle.OkOnly)
 
                 End Select
 
@@ -213,39 +213,39 @@ Partial Friend NotInheritable Class MainForm7
 
                     ' Codes 14 and 16 both end with Messages(686) and differ only in the leading
                     ' text.
-                    Case 1 : MsgBox(StringTable.bst(-1928200424) & DataTools.Messages(686), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928200424) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928200998) & DataTools.Messages(686), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928200998) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928201057) & DataTools.Messages(686), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928201057) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928201115) & DataTools.Messages(686), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928201115) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
                 End Select
 
             Case 15
                 Select Case DataTools.LanguageIndex
 
-                    Case 1 : MsgBox(StringTable.bst(-1928201177), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928201177), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928200750), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928200750), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928200821), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928200821), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928200896), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928200896), MsgBoxStyle.OkOnly)
 
                 End Select
 
             Case 16
                 Select Case DataTools.LanguageIndex
 
-                    Case 1 : MsgBox(StringTable.bst(-1928200834) & DataTools.Messages(686), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928200834) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928207680) & DataTools.Messages(686), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928207680) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928207736) & DataTools.Messages(686), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928207736) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928207778) & DataTools.Messages(686), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928207778) & DataTools.Messages(686), MsgBoxStyle.OkOnly)
 
                 End Select
 
@@ -355,13 +355,13 @@ Partial Friend NotInheritable Class MainForm7
 
                     ' The uppercased Messages(714) is placed between a language prefix and a
                     ' suffix shared by all languages.
-                    Case 1 : MsgBox(StringTable.bst(-1928206620) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), 0)
+                    Case 1 : MsgBox(StringTable.bst(-1928206620) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), MsgBoxStyle.OkOnly)
 
-                    Case 2 : MsgBox(StringTable.bst(-1928206784) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), 0)
+                    Case 2 : MsgBox(StringTable.bst(-1928206784) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), MsgBoxStyle.OkOnly)
 
-                    Case 3 : MsgBox(StringTable.bst(-1928206796) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), 0)
+                    Case 3 : MsgBox(StringTable.bst(-1928206796) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), MsgBoxStyle.OkOnly)
 
-                    Case 4 : MsgBox(StringTable.bst(-1928206429) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), 0)
+                    Case 4 : MsgBox(StringTable.bst(-1928206429) + UCase(DataTools.Messages(714)) + StringTable.bst(-1927850533), MsgBoxStyle.OkOnly)
 
                 End Select
 

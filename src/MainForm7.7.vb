@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class MainForm7
 
         ' The category named in LanguageCodes(9) cannot be deleted; the match ignores case.
         If UCase(LanguageCodes(9)) = UCase(WordComboBox.Text) Then
-            MsgBox(Messages(810) & UCase(LanguageCodes(9)) & Messages(811) & Messages(360), 64, _dfm(31))
+            MsgBox(Messages(810) & UCase(LanguageCodes(9)) & Messages(811) & Messages(360), MsgBoxStyle.Information, _dfm(31))
             Exit Sub
         End If
 
@@ -94,7 +94,7 @@ Partial Friend NotInheritable Class MainForm7
     Private Sub OnAnalyzeClick(sender As Object, e As EventArgs) Handles PrintButton.Click
         ' Texts longer than 5000 characters are refused before any work starts.
         If Len(ResultTextBox.Text) > 5000 Then
-            MsgBox(Messages(1526) & " " & Str(Len(ResultTextBox.Text)) & Messages(1153), 0, Nothing)
+            MsgBox(Messages(1526) & " " & Str(Len(ResultTextBox.Text)) & Messages(1153), MsgBoxStyle.OkOnly, Nothing)
             Exit Sub
         End If
 
@@ -131,13 +131,13 @@ Partial Friend NotInheritable Class MainForm7
         ' N_Col keeps its default 0 when the field is missing, so both cases show the same
         ' message.
         If N_Col < 1 Or _CH2 = 0 Then
-            MsgBox(Messages(622) & _dfp(212) & Messages(684), 0, Nothing)
+            MsgBox(Messages(622) & _dfp(212) & Messages(684), MsgBoxStyle.OkOnly, Nothing)
             DeleteButton.Enabled = False
             Exit Sub
         End If
         ' At least two words are needed for a report.
         If N_Col < 2 Then
-            MsgBox(Messages(812) & _dfp(212) & Messages(353), 0, Nothing)
+            MsgBox(Messages(812) & _dfp(212) & Messages(353), MsgBoxStyle.OkOnly, Nothing)
             DeleteButton.Enabled = False
             Exit Sub
         End If
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class MainForm7
         Else
             ToolsPanel.Visible = True
             Cursor.Current = Cursors.Default
-            MsgBox(Messages(730), 0, Nothing)
+            MsgBox(Messages(730), MsgBoxStyle.OkOnly, Nothing)
         End If
         ToolsPanel.Visible = True
         Cursor.Current = Cursors.Default

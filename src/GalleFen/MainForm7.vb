@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class MainForm7
 
             '' ----------------
 
-            If (Not (_dialogResult = 6)) Then Exit Sub
+            If (Not (_dialogResult = MsgBoxResult.Yes)) Then Exit Sub
 
             _dialogResult = CodeComboBox.Items.Count - 1
 
