@@ -763,16 +763,16 @@ Partial Friend NotInheritable Class ChartForm
 
                     '1)  verifica del Document Title
                     '
-                    Dim vbta, vbtb As String
+                    Dim tableName, columnName As String
                     ' d becomes 1 when the pair checked by fax is found. g stays 1 unless the user
                     ' declines the prompt, and g = 0 skips the whole insertion.
                     Dim d As Short = 0
                     Dim g As Short = 1
                     '
-                    vbta = StringTable.bst(-1927930228)
-                    vbtb = StringTable.bst(-1927843272)
+                    tableName = StringTable.bst(-1927930228)
+                    columnName = StringTable.bst(-1927843272)
                     '
-                    If DataTools.fax(vbta, vbtb) Then d = 1
+                    If DataTools.fax(tableName, columnName) Then d = 1
                     '
                     If d = 1 Then
                         ' verifica del nome capitolo
@@ -928,14 +928,14 @@ Partial Friend NotInheritable Class ChartForm
                     '
                     ' *********************************************************
                     Dim g As Integer = 1
-                    Dim vbta, vbtb As String
+                    Dim tableName, columnName As String
 
-                    vbta = StringTable.bst(-1927930228)
-                    vbtb = StringTable.bst(-1927843272)
-                    Dim vbtbr As Integer = 0
-                    If DataTools.fax(vbta, vbtb) Then vbtbr = 1
+                    tableName = StringTable.bst(-1927930228)
+                    columnName = StringTable.bst(-1927843272)
+                    Dim columnFound As Integer = 0
+                    If DataTools.fax(tableName, columnName) Then columnFound = 1
 
-                    If vbtbr = 1 Then
+                    If columnFound = 1 Then
                         '
                         Dim answ As Short = MsgBox(DataTools.Messages(1133) & StringTable.bst(-1927841309) & DataTools.Messages(1209),
                                                    MsgBoxStyle.YesNo Or MsgBoxStyle.Question)

@@ -82,11 +82,11 @@ Namespace GalleFen
                             ' label, and no file is written.
                             If filestosave.ShowDialog <> DialogResult.OK Or filestosave.FileName = String.Empty Then GoTo uscita
                             Try
-                                Dim tlfh As String = filestosave.FileName
+                                Dim fileName As String = filestosave.FileName
                                 ' The file is deleted first because the writer below opens it with
                                 ' append set to True; without the delete, saving again to the same
                                 ' name would add a second report after the first.
-                                DataTools.DeleteIfExists(tlfh)
+                                DataTools.DeleteIfExists(fileName)
                                 Using Sr As New StreamWriter(filestosave.FileName, True)
                                     Sr.WriteLine(StringTable.GetString(-1927913312))
                                     Sr.WriteLine(StringTable.GetString(-1928252763))
@@ -224,8 +224,8 @@ Namespace GalleFen
                             }
                             If filestosave.ShowDialog <> DialogResult.OK Or filestosave.FileName = String.Empty Then GoTo uscita
                             Try
-                                Dim tlfh As String = filestosave.FileName
-                                DataTools.DeleteIfExists(tlfh)
+                                Dim fileName As String = filestosave.FileName
+                                DataTools.DeleteIfExists(fileName)
                                 Using Sr As New System.IO.StreamWriter(filestosave.FileName, True)
                                     Sr.WriteLine(StringTable.GetString(-1927913312))
                                     ' This writes the suggested name, which differs from the saved
@@ -393,8 +393,8 @@ Namespace GalleFen
                     }
                     If filestosave.ShowDialog <> DialogResult.OK Or filestosave.FileName = String.Empty Then GoTo uscita
                     Try
-                        Dim tlfh As String = filestosave.FileName
-                        DataTools.DeleteIfExists(tlfh)
+                        Dim fileName As String = filestosave.FileName
+                        DataTools.DeleteIfExists(fileName)
                         Using Sr As New StreamWriter(filestosave.FileName, True)
                             Sr.WriteLine(StringTable.GetString(-1927913312))
                             Sr.WriteLine(StringTable.GetString(-1928246583) & _defaultFileName & StringTable.GetString(-1927912372))
