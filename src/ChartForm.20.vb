@@ -315,7 +315,6 @@ Partial Friend NotInheritable Class ChartForm
         If TableExists(Paths(1)) = True Then kf = 1
         If kf = 1 Then
             Scelta = MsgBox(Messages(823) & StringTable.GetString(-1927843940) & Messages(1176) & StringTable.GetString(-1927843940) & Messages(1190), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
-            ' 7 is the No result of MsgBox.
             If Scelta = MsgBoxResult.No Then Exit Sub
             DropTable(Paths(1))
         End If

@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.YesNo + _
                                    MsgBoxStyle.Question + _
                                    MsgBoxStyle.DefaultButton2)
-                        ' 7 is No. The workspace is left as it was and the form stays open.
+                        ' On No the workspace is left as it was and the form stays open.
                         If a = MsgBoxResult.No Then Exit Sub   ' voleva solo vedere se era aperto un database
                         '
                         '  Cancella contenuti di tutte le precedenti elaborazioni
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.AbortRetryIgnore + _
                                    MsgBoxStyle.Question, _
                                    Nothing)
-                        ' 2 is Cancel. Nothing has been cleared yet when this exits.
+                        ' Nothing has been cleared yet when this exits.
                         If a = MsgBoxResult.Cancel Then Exit Sub
                         ' e=6 :  si', ' e=7 :   no, cancel  fine
                     End If
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.duu(xu)       '  Clear del Workspace Previous Data
                     '
                     If a = MsgBoxResult.Yes Then
-                        ' 6 is Yes. Any other result falls through to 3.
+                        ' Any other result than Yes falls through to 3.
                         DataTools.ImportCode = 1  '  dovevi solo aggiungere
 
                     Else
@@ -729,14 +729,13 @@ Partial Friend NotInheritable Class ChartForm
                                    MsgBoxStyle.AbortRetryIgnore + _
                                    MsgBoxStyle.Question, _
                                    Nothing)
-                        ' 2 is Cancel.
                         If a = MsgBoxResult.Cancel Then Exit Sub
                         ' e=6 :  si', ' e=7 :   no, cancel  fine
                     End If
                     'NB:  dqk=.F.
 
                     If a = MsgBoxResult.Yes Then
-                        ' 6 is Yes. Any other result gives 3.
+                        ' Any other result than Yes gives 3.
                         DataTools.ImportCode = 1  '  dovevi solo aggiungere
 
                     Else
@@ -778,7 +777,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' verifica del nome capitolo
                         j = MsgBox(DataTools.Messages(1133) & StringTable.bst(-1927841309) & DataTools.Messages(1209), _
                                    MsgBoxStyle.YesNo + MsgBoxStyle.Question)
-                        ' 6 is Yes. The three commands below run before the insertion.
+                        ' On Yes the three commands below run before the insertion.
                         If j = MsgBoxResult.Yes Then ' si, sono sicuro :
 
                             DataTools.CurrentCommand = StringTable.bst(-1928117013)

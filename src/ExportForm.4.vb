@@ -55,8 +55,8 @@ Partial Friend Class ExportForm
             Dim prompt() As String = {DataTools.Messages(1612), StringTable.GetString(-1927841309), DataTools.Messages(1613), StringTable.GetString(-1927841309), DataTools.Messages(1614), StringTable.GetString(-1927843940), DataTools.Messages(1615)}
             Dim answer As Short
             answer = MsgBox(String.Concat(prompt), MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
-            ' 7 is the No result. DefaultButton2 makes No the default, so pressing Enter cancels
-            ' without drawing anything.
+            ' DefaultButton2 makes No the default, so pressing Enter cancels without drawing
+            ' anything.
             If answer = MsgBoxResult.No Then Exit Sub
             Dim itemNames() As String
             Dim xValues() As Single

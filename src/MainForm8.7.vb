@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class MainForm8
                 Dim OX As Integer
 
                 OX = MsgBox(S70, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, StringTable.GetString(-1927846943))
-                ' 7 is the No result. DefaultButton2 makes No the default choice.
+                ' DefaultButton2 makes No the default choice.
                 If OX = MsgBoxResult.No Then Exit Sub
 
                 Cursor.Current = System.Windows.Forms.Cursors.WaitCursor

@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class MainForm9
                 End If
                 DataTools.Somme(1) = ReportExporter.GetBinScore(I)
             End If
-            ' 7 is MsgBoxResult.No. Any other answer starts the analysis.
+            ' Any other answer than No starts the analysis.
             If R <> MsgBoxResult.No Then
                 DataTools.NumLoop = 7
                 DataTools.Writing = 4

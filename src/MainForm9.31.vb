@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class MainForm9
                 j = MsgBox(DataTools.Messages(297) & Chr(10) & DataTools.Messages(1410) & Chr(13), MsgBoxStyle.YesNo, DataTools.Messages(446))
             End If
 
-            ' 7 is the MsgBox result for No. The jump skips all rebuilding.
+            ' The jump on No skips all rebuilding.
             If j = MsgBoxResult.No Then 'No
                 GoTo fineShowClick
             End If

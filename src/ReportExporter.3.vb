@@ -128,7 +128,7 @@ Partial Module ReportExporter
                             respuesta = MsgBox(DataTools.Messages(297) + StringTable.GetString(-1927926464) + DataTools.Messages(1410) + StringTable.GetString(-1927847559), MsgBoxStyle.YesNo, DataTools.Messages(446))
                         End If
 
-                        ' 7 is the No answer of a Yes/No box. Leaving here happens before the
+                        ' Leaving here on No happens before the
                         ' progress form, wait cursor or any drop, so nothing has changed yet.
                         If respuesta = MsgBoxResult.No Then
                             DataTools.ProcessStatus = 99
