@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class AnalysisForm
             Return ExitButton
         End Get
     End Property
-    ' The index selector under the name ReportBuilder reaches it by (FormHost.MainForm.OptionsForm
+    ' The index selector under the name ReportBuilder reaches it by (My.Forms.AnalysisForm
     ' .RadioButton1): its text picks 3.84 or 1.96 as here.
     Friend ReadOnly Property RadioButton1 As System.Windows.Forms.ComboBox
         Get
@@ -214,9 +214,9 @@ Partial Friend NotInheritable Class AnalysisForm
         Me.Dispose()
         ' The main window is shown and maximized again for every dqf value except 5.
         If DataTools.dqf <> 5 Then
-            FormHost.fbc.fdg.Visible = True
-            FormHost.fbc.fdg.ShowInTaskbar = True
-            FormHost.fbc.fdg.WindowState = FormWindowState.Maximized
+            My.Forms.MainForm8.Visible = True
+            My.Forms.MainForm8.ShowInTaskbar = True
+            My.Forms.MainForm8.WindowState = FormWindowState.Maximized
         End If
     End Sub
     '''''''''''''''''''''''''''''

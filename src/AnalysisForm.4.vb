@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class AnalysisForm
         LeftPanel.Top = GetToolStrip1.Height + 10
         BottomPanel.Top = GetToolStrip1.Height + 10
 
-        If FormHost.Forms.DetailForm.Visible Then Exit Sub
+        If My.Forms.FormTabTables.Visible Then Exit Sub
 
         If Width > 350 Then
             LeftPanel.Width = Me.Width - 293
@@ -76,18 +76,18 @@ Partial Friend NotInheritable Class AnalysisForm
         ItemsListView.Enabled = True
 
         DataTools.ImportCode = 0
-        FormHost.Forms.ProgressForm.Text = DataTools.Messages(1029)
-        FormHost.Forms.ProgressForm.ProgressBar.Visible = False
-        FormHost.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(424)
-        FormHost.Forms.ProgressForm.MessageLabel.Visible = True
-        FormHost.Forms.ProgressForm.OkButton.Visible = False
-        FormHost.Forms.ProgressForm.AbortButton.Visible = False
-        FormHost.Forms.ProgressForm.DetailsButton.Visible = False
-        FormHost.Forms.ProgressForm.InfoLabel.Visible = False
-        FormHost.Forms.ProgressForm.HelpButton.Visible = False
-        FormHost.Forms.ProgressForm.WaitAnimation.Visible = True
-        FormHost.Forms.ProgressForm.Show()
-        FormHost.Forms.ProgressForm.Refresh()
+        My.Forms.ProgressForm.Text = DataTools.Messages(1029)
+        My.Forms.ProgressForm.ProgressBar.Visible = False
+        My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(424)
+        My.Forms.ProgressForm.MessageLabel.Visible = True
+        My.Forms.ProgressForm.OkButton.Visible = False
+        My.Forms.ProgressForm.AbortButton.Visible = False
+        My.Forms.ProgressForm.DetailsButton.Visible = False
+        My.Forms.ProgressForm.InfoLabel.Visible = False
+        My.Forms.ProgressForm.HelpButton.Visible = False
+        My.Forms.ProgressForm.WaitAnimation.Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
         Cursor.Current = Cursors.WaitCursor
 
         NotesTextBox.Visible = False
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
         DataTools.RunState = 0
 
-        FormHost.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Close()
         Cursor.Current = Cursors.Default
 
         DataTools.Progress = 3

@@ -25,26 +25,26 @@ Partial Friend NotInheritable Class AnalysisForm
         Else
             ' Cleared so that only the choice made in this dialog is read afterwards.
             DataTools.ErrorCode = 0
-            FormHost.Dialogs.ProgressForm.Text = DataTools.Messages(1049)
+            My.Forms.ProgressForm.Text = DataTools.Messages(1049)
             ' The last two characters of message 980 are cut off, so that message must be at least
             ' two characters long.
-            FormHost.Dialogs.ProgressForm.HeaderLabel.Text = StringTable.GetString(-1927906585) & ThemeComboBox.Text & StringTable.GetString(-1927850533) & UCase(DataTools.Messages(1559)) & StringTable.GetString(-1927906585) & Str(itemCount) & StringTable.GetString(-1928002156) & Strings.Left(DataTools.Messages(980), Len(DataTools.Messages(980)) - 2)
-            FormHost.Dialogs.ProgressForm.FirstOption.Text = UCase(DataTools.Messages(1565))
-            FormHost.Dialogs.ProgressForm.SecondOption.Text = UCase(DataTools.Messages(1566))
-            FormHost.Dialogs.ProgressForm.ThirdOption.Text = UCase(DataTools.Messages(1567))
-            FormHost.Dialogs.ProgressForm.FourthOption.Text = UCase(DataTools.Messages(1568))
-            FormHost.Dialogs.ProgressForm.HeaderLabel.Visible = True
-            FormHost.Dialogs.ProgressForm.FirstOption.Visible = True
-            FormHost.Dialogs.ProgressForm.SecondOption.Visible = True
-            FormHost.Dialogs.ProgressForm.CancelOption.Text = DataTools.Messages(1255) ' cancel
-            FormHost.Dialogs.ProgressForm.ThirdOption.Visible = True
-            FormHost.Dialogs.ProgressForm.FourthOption.Visible = True
-            FormHost.Dialogs.ProgressForm.CancelOption.Visible = True
-            FormHost.Dialogs.ProgressForm.ConfirmOption.Visible = True
-            FormHost.Dialogs.ProgressForm.ExtraOption.Visible = False
-            FormHost.Dialogs.ProgressForm.ShowDialog()
+            My.Forms.ProgressForm.HeaderLabel.Text = StringTable.GetString(-1927906585) & ThemeComboBox.Text & StringTable.GetString(-1927850533) & UCase(DataTools.Messages(1559)) & StringTable.GetString(-1927906585) & Str(itemCount) & StringTable.GetString(-1928002156) & Strings.Left(DataTools.Messages(980), Len(DataTools.Messages(980)) - 2)
+            My.Forms.ProgressForm.FirstOption.Text = UCase(DataTools.Messages(1565))
+            My.Forms.ProgressForm.SecondOption.Text = UCase(DataTools.Messages(1566))
+            My.Forms.ProgressForm.ThirdOption.Text = UCase(DataTools.Messages(1567))
+            My.Forms.ProgressForm.FourthOption.Text = UCase(DataTools.Messages(1568))
+            My.Forms.ProgressForm.HeaderLabel.Visible = True
+            My.Forms.ProgressForm.FirstOption.Visible = True
+            My.Forms.ProgressForm.SecondOption.Visible = True
+            My.Forms.ProgressForm.CancelOption.Text = DataTools.Messages(1255) ' cancel
+            My.Forms.ProgressForm.ThirdOption.Visible = True
+            My.Forms.ProgressForm.FourthOption.Visible = True
+            My.Forms.ProgressForm.CancelOption.Visible = True
+            My.Forms.ProgressForm.ConfirmOption.Visible = True
+            My.Forms.ProgressForm.ExtraOption.Visible = False
+            My.Forms.ProgressForm.ShowDialog()
             DataTools.Progress = 3
-            FormHost.Dialogs.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
 
             ' Code 3 cancels. Code 1 keeps every item; any other code drops the unchecked ones.
             If DataTools.ErrorCode = 3 Then Exit Sub

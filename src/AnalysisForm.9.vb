@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class AnalysisForm
             ' LanguageCodes(12) holds this value only while the modal dialog is open.
             LanguageCodes(12) = GetString(-1927992223)
             SelectedOptions(1) = StatusLabel.Text
-            FormHost.Forms.DialogAutoSample.ShowDialog()
+            My.Forms.FormTabTables.ShowDialog()
             LanguageCodes(12) = String.Empty
         End If
 

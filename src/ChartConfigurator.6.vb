@@ -400,7 +400,7 @@ Partial Module ChartConfigurator
             End Using
 
             ' The progress form is closed only when the report branch ran.
-            FormHost.GetMainForm().GetProgressForm().Close()
+            My.Forms.ProgressForm.Close()
         End If
         DataTools.CurrentCommand = StringTable.GetString(-1927430021)
         textTable = DataTools.GetDataTable(DataTools.CurrentCommand)

@@ -242,7 +242,7 @@ Partial Module ChartConfigurator
 
       ' The file is opened only after Using has closed the writer, so all output is flushed first.
       Process.Start(reportPath)
-      FormHost.fbc().fdb().Close()
+      My.Forms.ProgressForm.Close()
 
    End Function
 

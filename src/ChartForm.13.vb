@@ -68,20 +68,20 @@ Partial Friend NotInheritable Class ChartForm
         ' the file first.
         If Not DataTools.UseLegacyConfig Then
             Cursor.Current = Cursors.WaitCursor
-            FormHost.fbc().fdb.Text = DataTools.Messages(1055)
-            FormHost.fbc().fdb.FTPB_OK.Text = DataTools.Messages(422)
-            FormHost.fbc().fdb.FTPB_NO.Text = UCase(DataTools.Messages(219))
-            FormHost.fbc().fdb.FTPB_OK.Visible = True
-            FormHost.fbc().fdb.FTPB_NO.Visible = True
-            FormHost.fbc().fdb.FTPB_f1.Visible = False
-            FormHost.fbc().fdb.FTPB_f2.Visible = False
-            FormHost.fbc().fdb.FTPB_f3.Visible = False
-            FormHost.fbc().fdb.FTPB_f4.Visible = False
-            FormHost.fbc().fdb.FTPB_f5.Visible = False
-            FormHost.fbc().fdb.FTPB_f6.Visible = False
-            FormHost.fbc().fdb.horizontal_frequency.Visible = True
-            FormHost.fbc().fdb.Show()
-            FormHost.fbc().fdb.Refresh()
+            My.Forms.ProgressForm.Text = DataTools.Messages(1055)
+            My.Forms.ProgressForm.FTPB_OK.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.FTPB_NO.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.FTPB_OK.Visible = True
+            My.Forms.ProgressForm.FTPB_NO.Visible = True
+            My.Forms.ProgressForm.FTPB_f1.Visible = False
+            My.Forms.ProgressForm.FTPB_f2.Visible = False
+            My.Forms.ProgressForm.FTPB_f3.Visible = False
+            My.Forms.ProgressForm.FTPB_f4.Visible = False
+            My.Forms.ProgressForm.FTPB_f5.Visible = False
+            My.Forms.ProgressForm.FTPB_f6.Visible = False
+            My.Forms.ProgressForm.horizontal_frequency.Visible = True
+            My.Forms.ProgressForm.Show()
+            My.Forms.ProgressForm.Refresh()
 
             ' licenseCopy feeds the default file name and licenseText the report body. Both hold
             ' the same key.
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class ChartForm
             ' Cancelling, or leaving the file name empty, closes the progress form and writes
             ' nothing. The tables built above remain.
             If saveDialog.ShowDialog() <> DialogResult.OK Or saveDialog.FileName = "" Then
-                FormHost.fbc().fdb.Close()
+                My.Forms.ProgressForm.Close()
             Else
                 fileNameCopy = saveDialog.FileName
                 DataTools.duq(fileNameCopy)
@@ -583,7 +583,7 @@ Partial Friend NotInheritable Class ChartForm
                     writer.WriteLine(StringTable.bst(-1927920770))
                     writer.Close()
                     FileClose(3)
-                    FormHost.fbc().fdb.Close()
+                    My.Forms.ProgressForm.Close()
                     Process.Start(saveDialog.FileName)
                 End Using
             End If
@@ -591,18 +591,18 @@ Partial Friend NotInheritable Class ChartForm
             ' This branch asks for the file before any table is built, so a cancelled dialog
             ' leaves the tables untouched.
             Cursor.Current = Cursors.WaitCursor
-            FormHost.fbc().fdb.Text = DataTools.Messages(1059)
-            FormHost.fbc().fdb.FTPB_OK.Text = DataTools.Messages(422)
-            FormHost.fbc().fdb.FTPB_NO.Text = UCase(DataTools.Messages(219))
-            FormHost.fbc().fdb.FTPB_OK.Visible = True
-            FormHost.fbc().fdb.FTPB_NO.Visible = True
-            FormHost.fbc().fdb.FTPB_f1.Visible = False
-            FormHost.fbc().fdb.FTPB_f2.Visible = False
-            FormHost.fbc().fdb.FTPB_f3.Visible = False
-            FormHost.fbc().fdb.FTPB_f4.Visible = False
-            FormHost.fbc().fdb.FTPB_f6.Visible = False
-            FormHost.fbc().fdb.horizontal_frequency.Visible = True
-            FormHost.fbc().fdb.Show()
+            My.Forms.ProgressForm.Text = DataTools.Messages(1059)
+            My.Forms.ProgressForm.FTPB_OK.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.FTPB_NO.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.FTPB_OK.Visible = True
+            My.Forms.ProgressForm.FTPB_NO.Visible = True
+            My.Forms.ProgressForm.FTPB_f1.Visible = False
+            My.Forms.ProgressForm.FTPB_f2.Visible = False
+            My.Forms.ProgressForm.FTPB_f3.Visible = False
+            My.Forms.ProgressForm.FTPB_f4.Visible = False
+            My.Forms.ProgressForm.FTPB_f6.Visible = False
+            My.Forms.ProgressForm.horizontal_frequency.Visible = True
+            My.Forms.ProgressForm.Show()
 
             licenseText = DataTools.LicenseKey
             licenseCopy = DataTools.LicenseKey
@@ -616,7 +616,7 @@ Partial Friend NotInheritable Class ChartForm
             legacyDialog.InitialDirectory = DataTools.InitialDirectory
 
             If legacyDialog.ShowDialog() <> DialogResult.OK Or legacyDialog.FileName = "" Then
-                FormHost.fbc().fdb.Close()
+                My.Forms.ProgressForm.Close()
             Else
                 legacyFileNameCopy = legacyDialog.FileName
                 DataTools.duq(legacyFileNameCopy)
@@ -903,7 +903,7 @@ Partial Friend NotInheritable Class ChartForm
                 End Using
 
                 ' Runs after End Using, so the report is flushed and closed before it is opened.
-                FormHost.fbc().fdb.Close()
+                My.Forms.ProgressForm.Close()
                 Process.Start(legacyDialog.FileName)
             End If
         End If

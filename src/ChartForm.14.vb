@@ -28,19 +28,19 @@ Partial Friend NotInheritable Class ChartForm
             Dim RIGA_DOC As Long, COL_DOC As Long
 
             Cursor.Current = Cursors.WaitCursor
-            FormHost.Instance.WaitForm.Text = DataTools.Messages(1053)
-            FormHost.Instance.WaitForm.MessageLabel.Text = DataTools.Messages(422)
-            FormHost.Instance.WaitForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-            FormHost.Instance.WaitForm.MessageLabel.Visible = True
-            FormHost.Instance.WaitForm.TitleLabel.Visible = True
-            FormHost.Instance.WaitForm.ProgressBar1.Visible = False
-            FormHost.Instance.WaitForm.ProgressBar2.Visible = False
-            FormHost.Instance.WaitForm.CounterLabel.Visible = False
-            FormHost.Instance.WaitForm.StepLabel.Visible = False
-            FormHost.Instance.WaitForm.StopButton.Visible = False
-            FormHost.Instance.WaitForm.WaitPicture.Visible = True
-            FormHost.Instance.WaitForm.Show()
-            FormHost.Instance.WaitForm.Refresh()
+            My.Forms.ProgressForm.Text = DataTools.Messages(1053)
+            My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.MessageLabel.Visible = True
+            My.Forms.ProgressForm.TitleLabel.Visible = True
+            My.Forms.ProgressForm.ProgressBar1.Visible = False
+            My.Forms.ProgressForm.ProgressBar2.Visible = False
+            My.Forms.ProgressForm.CounterLabel.Visible = False
+            My.Forms.ProgressForm.StepLabel.Visible = False
+            My.Forms.ProgressForm.StopButton.Visible = False
+            My.Forms.ProgressForm.WaitPicture.Visible = True
+            My.Forms.ProgressForm.Show()
+            My.Forms.ProgressForm.Refresh()
 
             '-------------------------------------------------------------------------------
             'legge la tabella delle parole e il numero delle RIGHE
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class ChartForm
             Dim PARY As Object = DTX.Rows(0).Item(1)
 
             'NASCONDE LO SPLASH
-            FormHost.Instance.WaitForm.Close() : RestoreLayout()
+            My.Forms.ProgressForm.Close() : RestoreLayout()
             Cursor.Current = Cursors.Default
 
             'VERIFICA SE C'è DIFFERENZA FRA LE PAROLE SELEZIONATE E QUELLE VISUALIZZATE
@@ -307,19 +307,19 @@ Partial Friend NotInheritable Class ChartForm
             Dim SOMMA() As Double, CLUSTER_PAROLA() As Integer
 
             Cursor.Current = Cursors.WaitCursor
-            FormHost.Instance.WaitForm.Text = DataTools.Messages(1059)
-            FormHost.Instance.WaitForm.MessageLabel.Text = DataTools.Messages(422)
-            FormHost.Instance.WaitForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-            FormHost.Instance.WaitForm.MessageLabel.Visible = True
-            FormHost.Instance.WaitForm.TitleLabel.Visible = True
-            FormHost.Instance.WaitForm.ProgressBar1.Visible = False
-            FormHost.Instance.WaitForm.ProgressBar2.Visible = False
-            FormHost.Instance.WaitForm.CounterLabel.Visible = False
-            FormHost.Instance.WaitForm.StepLabel.Visible = False
-            FormHost.Instance.WaitForm.StopButton.Visible = False
-            FormHost.Instance.WaitForm.WaitPicture.Visible = True
-            FormHost.Instance.WaitForm.Show()
-            FormHost.Instance.WaitForm.Refresh()
+            My.Forms.ProgressForm.Text = DataTools.Messages(1059)
+            My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.MessageLabel.Visible = True
+            My.Forms.ProgressForm.TitleLabel.Visible = True
+            My.Forms.ProgressForm.ProgressBar1.Visible = False
+            My.Forms.ProgressForm.ProgressBar2.Visible = False
+            My.Forms.ProgressForm.CounterLabel.Visible = False
+            My.Forms.ProgressForm.StepLabel.Visible = False
+            My.Forms.ProgressForm.StopButton.Visible = False
+            My.Forms.ProgressForm.WaitPicture.Visible = True
+            My.Forms.ProgressForm.Show()
+            My.Forms.ProgressForm.Refresh()
 
             CIT = StringTable.Lookup(-1927850723)
 

@@ -13,41 +13,41 @@ Partial Friend NotInheritable Class ChartForm
             Exit Sub
         End If
 
-        FormHost.Forms.ProgressForm.Text = UCase(DataTools.Messages(1368)) & StringTable.GetString(-1928055025) &
+        My.Forms.ProgressForm.Text = UCase(DataTools.Messages(1368)) & StringTable.GetString(-1928055025) &
             Str(DataTools.pnExecutionsCorpus) & StringTable.GetString(-1927846139) & DataTools.Messages(266) &
             StringTable.GetString(-1927847559)
 
         ' LABELS 
-        FormHost.Forms.ProgressForm.TitleLabel.Visible = True
-        FormHost.Forms.ProgressForm.TitleLabel.Text = DataTools.Messages(1588)
-        FormHost.Forms.ProgressForm.SubtitleLabel.Text = DataTools.Messages(1589) & StringTable.GetString(-1927846139) & DataTools.Messages(800)
+        My.Forms.ProgressForm.TitleLabel.Visible = True
+        My.Forms.ProgressForm.TitleLabel.Text = DataTools.Messages(1588)
+        My.Forms.ProgressForm.SubtitleLabel.Text = DataTools.Messages(1589) & StringTable.GetString(-1927846139) & DataTools.Messages(800)
 
-        FormHost.Forms.ProgressForm.StatusLabel.Visible = True
-        FormHost.Forms.ProgressForm.SubtitleLabel.Visible = True
+        My.Forms.ProgressForm.StatusLabel.Visible = True
+        My.Forms.ProgressForm.SubtitleLabel.Visible = True
 
-        FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable.GetString(-1928055021)
-        FormHost.Forms.ProgressForm.OptionButton1.Text = StringTable.GetString(-1927955145)
+        My.Forms.ProgressForm.StatusLabel.Text = StringTable.GetString(-1928055021)
+        My.Forms.ProgressForm.OptionButton1.Text = StringTable.GetString(-1927955145)
 
-        FormHost.Forms.ProgressForm.OptionButton2.Text = DataTools.Messages(1590)
-        FormHost.Forms.ProgressForm.OptionButton3.Text = DataTools.Messages(1255)
+        My.Forms.ProgressForm.OptionButton2.Text = DataTools.Messages(1590)
+        My.Forms.ProgressForm.OptionButton3.Text = DataTools.Messages(1255)
 
-        FormHost.Forms.ProgressForm.OptionButton1.Visible = True
-        FormHost.Forms.ProgressForm.OptionButton2.Visible = True
-        FormHost.Forms.ProgressForm.OptionButton3.Visible = True
-        FormHost.Forms.ProgressForm.OptionsPanel.Visible = True
+        My.Forms.ProgressForm.OptionButton1.Visible = True
+        My.Forms.ProgressForm.OptionButton2.Visible = True
+        My.Forms.ProgressForm.OptionButton3.Visible = True
+        My.Forms.ProgressForm.OptionsPanel.Visible = True
 
-        FormHost.Forms.ProgressForm.ExtraPanel.Visible = False
+        My.Forms.ProgressForm.ExtraPanel.Visible = False
 
         DataTools.pnActiveCriterion = StringTable.GetString(-1928054980)
 
-        FormHost.Forms.ProgressForm.ShowDialog()
+        My.Forms.ProgressForm.ShowDialog()
         ' ImportCode is read after the modal dialog returns. 3 stops everything. 2 takes the count
         ' check. Any other value runs the analysis.
         If DataTools.ImportCode = 3 Then
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
             Exit Sub
         Else
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
         End If
         ' Reached only when the dialog did not return 3, so the timer keeps running after that
         ' exit.
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class ChartForm
             ' upward.
             If DataTools.CountResult < 50 Then
 
-                FormHost.Forms.ProgressForm.Close()
+                My.Forms.ProgressForm.Close()
                 MsgBox(DataTools.Messages(1591) & StringTable.GetString(-1927846139) & Str(DataTools.CountResult) &
                        StringTable.GetString(-1927843332) & DataTools.Messages(1592) & StringTable.GetString(-1928055567) &
                        DataTools.Messages(1593) & StringTable.GetString(-1927843405),
@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class ChartForm
             RunAnalysis2()
         Else
             RunAnalysis()
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
         End If
         Cursor.Current = Cursors.Default
 
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.ReadCount(DataTools.CurrentCommand, DataTools.ProbeSize)
         LastID = CInt(DataTools.ProbeSize)
 
-        FormHost.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Close()
 
         RestoreLayout()
 

@@ -62,32 +62,32 @@ Partial Friend NotInheritable Class ChartForm
                 If c = 0 Then
 
                     Dim name As String = UCase(DataTools.Messages(1625))
-                    FormHost.fbc.fdb.Close()
-                    FormHost.fbc.fdb.Text = DataTools.Messages(1053)
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Text = DataTools.Messages(119) & StringTable.bst(-1927855088) & name & StringTable.bst(-1927847559)
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(117)
-                    FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Text = DataTools.Messages(112)
-                    FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Text = DataTools.Messages(907)
-                    FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Text = DataTools.Messages(878)
+                    My.Forms.ProgressForm.Close()
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1053)
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(119) & StringTable.bst(-1927855088) & name & StringTable.bst(-1927847559)
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(117)
+                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Text = DataTools.Messages(112)
+                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Text = DataTools.Messages(907)
+                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Text = DataTools.Messages(878)
 
-                    FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Text = UCase(DataTools.Messages(439))
+                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Text = UCase(DataTools.Messages(439))
                     ' Choice layout: these six controls are shown and the last two are hidden. The
                     ' progress layout further down swaps them.
-                    FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Visible = True
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Visible = True
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Visible = True
-                    FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Visible = True
-                    FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Visible = True
-                    FormHost.fbc.fdb.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    FormHost.fbc.fdb.__n7aac4b7e974babe4201a4fca.Visible = False
+                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = True
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
+                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = True
+                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = True
+                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = True
+                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
+                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = False
 
                     ' Modal. ImportCode is read straight after the dialog closes, so the dialog's
                     ' choice is expected to come back in it.
-                    FormHost.fbc.fdb.ShowDialog()
+                    My.Forms.ProgressForm.ShowDialog()
 
 
-                    FormHost.fbc.fdb.Close()
+                    My.Forms.ProgressForm.Close()
                     '
                     If DataTools.ImportCode = 3 And DataTools.Progress = 1414 Then 'gallefen-plus
                         '
@@ -125,22 +125,22 @@ Partial Friend NotInheritable Class ChartForm
                     Cursor.Current = Cursors.WaitCursor
                     ' Any dialog result other than 3 reaches this point. The same dialog is reused
                     ' as a progress notice.
-                    FormHost.fbc.fdb.Text = DataTools.Messages(1053)
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Text = DataTools.Messages(422)
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Text = UCase(DataTools.Messages(219))
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Visible = True
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Visible = False
-                    FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-                    FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Visible = False
-                    FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Visible = False
-                    FormHost.fbc.fdb.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    FormHost.fbc.fdb.__n7aac4b7e974babe4201a4fca.Visible = True
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1053)
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(422)
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = UCase(DataTools.Messages(219))
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
+                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
+                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
+                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
+                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
+                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
+                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
                     ' Show is modeless, so loading carries on. Refresh paints the notice before
                     ' the long commands start. It is closed again in Case 1 and before the
                     ' work-table clear.
-                    FormHost.fbc.fdb.Show()
-                    FormHost.fbc.fdb.Refresh()
+                    My.Forms.ProgressForm.Show()
+                    My.Forms.ProgressForm.Refresh()
                     '
 
                 Else  '    c=1 :   c'è già un documento caricato nel WORKSPACE
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 Case 1
                     '
-                    FormHost.fbc.fdb.Close()
+                    My.Forms.ProgressForm.Close()
                     '
                     If DataTools.dsv = True Then
                         Dim msg As String = DataTools.Messages(415) & StringTable.bst(-1928117324) & _
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.ImportCode = 27
                     DataTools.dpo = 1  ' caricato il secondo
                     '
-                    FormHost.fbc.fdb.Close()
+                    My.Forms.ProgressForm.Close()
                     DataTools.LanguageCodes(9) = StringTable.bst(-1928116590)
                     Call GenerateReport()  ' Workspace 2  per il caricamento tabella LEMMATIZZATA
                     '
@@ -454,7 +454,7 @@ Partial Friend NotInheritable Class ChartForm
             '  cancella le tabelle di lavoro
             '   ATT., al momento non cancello le tabelle 'add' , sp100, sp101, sp102
             '   servono per un eventuale aggiunta di documenti al primo documento caricato
-            FormHost.fbc.fdb.Close()
+            My.Forms.ProgressForm.Close()
 
             ' This clear runs after every case. The catalogue, chapter and word tables are kept so
             ' that more documents can be added later.
@@ -584,28 +584,28 @@ Partial Friend NotInheritable Class ChartForm
                 '   chiudo e richiamo , ripulendo le tabelle
                 If c = 0 Then
 
-                    FormHost.fbc.fdb.Text = DataTools.Messages(1059)
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Text = DataTools.Messages(119)
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(117)
-                    FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Text = DataTools.Messages(112)
-                    FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Text = DataTools.Messages(907)
-                    FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Text = DataTools.Messages(878)
-                    FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Text = UCase(DataTools.Messages(439))
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1059)
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(119)
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(117)
+                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Text = DataTools.Messages(112)
+                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Text = DataTools.Messages(907)
+                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Text = DataTools.Messages(878)
+                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Text = UCase(DataTools.Messages(439))
 
-                    FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Visible = True
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Visible = True
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Visible = True
-                    FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Visible = True
-                    FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Visible = True
+                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = True
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
+                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = True
+                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = True
+                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = True
 
-                    FormHost.fbc.fdb.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    FormHost.fbc.fdb.__n7aac4b7e974babe4201a4fca.Visible = False
+                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
+                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = False
 
-                    FormHost.fbc.fdb.ShowDialog()
+                    My.Forms.ProgressForm.ShowDialog()
 
 
-                    FormHost.fbc.fdb.Close()
+                    My.Forms.ProgressForm.Close()
                     '
 
                     If DataTools.ImportCode = 3 And DataTools.Progress = 1444 Then ' gallefen-w2v
@@ -696,19 +696,19 @@ Partial Friend NotInheritable Class ChartForm
                     '
                     '   conferma
                     Cursor.Current = Cursors.WaitCursor
-                    FormHost.fbc.fdb.Text = DataTools.Messages(1059)
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Text = DataTools.Messages(422)
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Text = UCase(DataTools.Messages(219))
-                    FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Visible = True
-                    FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Visible = False
-                    FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-                    FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Visible = False
-                    FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Visible = False
-                    FormHost.fbc.fdb.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    FormHost.fbc.fdb.__n7aac4b7e974babe4201a4fca.Visible = True
-                    FormHost.fbc.fdb.Show()
-                    FormHost.fbc.fdb.Refresh()
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1059)
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(422)
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = UCase(DataTools.Messages(219))
+                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
+                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
+                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
+                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
+                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
+                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
+                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
+                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
+                    My.Forms.ProgressForm.Show()
+                    My.Forms.ProgressForm.Refresh()
                     '
                 Else  '  c=1 :   cè già un documento caricato nel WORKSPACE
 
@@ -914,7 +914,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.ImportCode = 25
                     DataTools.dpo = 1  ' caricato il secondo
                     '
-                    FormHost.fbc.fdb.Close()
+                    My.Forms.ProgressForm.Close()
                     DataTools.LanguageCodes(9) = StringTable.bst(-1928116590)
                     Call GenerateReport()  ' Workspace 2
                     '
@@ -1061,7 +1061,7 @@ Partial Friend NotInheritable Class ChartForm
             '  cancella le tabelle di lavoro
             '  ATT., al momento non cancello le tabelle 'add' , sp200, sp201, sp202
             '  servono per un eventuale aggiunta di documenti al primo documento caricato
-            FormHost.fbc.fdb.Close()
+            My.Forms.ProgressForm.Close()
 
             ' This clear runs after every case of the double-input path.
             xu = StringTable.bst(-1927850051)

@@ -66,20 +66,20 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.ProbeSize = 0
         DataTools.RunScalarCommand(DataTools.CurrentCommand, DataTools.ProbeSize)
         itemTotal = DataTools.ProbeSize
-        FormHost.Forms.ProgressForm.Text = DataTools.Messages(1055)
-        FormHost.Forms.ProgressForm.Label1.Text = DataTools.Messages(422)
-        FormHost.Forms.ProgressForm.Label2.Text = StringTable.GetString(-1927984994) & Str(itemTotal) & UCase(StringTable.GetString(-1928115831))
-        FormHost.Forms.ProgressForm.Label3.Text = UCase(DataTools.Messages(219))
-        FormHost.Forms.ProgressForm.Label1.Visible = True
-        FormHost.Forms.ProgressForm.Label2.Visible = True
-        FormHost.Forms.ProgressForm.Label3.Visible = True
-        FormHost.Forms.ProgressForm.Label4.Visible = False
-        FormHost.Forms.ProgressForm.Label5.Visible = False
-        FormHost.Forms.ProgressForm.Label6.Visible = False
-        FormHost.Forms.ProgressForm.Label7.Visible = False
-        FormHost.Forms.ProgressForm.Label8.Visible = True
-        FormHost.Forms.ProgressForm.Show()
-        FormHost.Forms.ProgressForm.Refresh()
+        My.Forms.ProgressForm.Text = DataTools.Messages(1055)
+        My.Forms.ProgressForm.Label1.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.Label2.Text = StringTable.GetString(-1927984994) & Str(itemTotal) & UCase(StringTable.GetString(-1928115831))
+        My.Forms.ProgressForm.Label3.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.Label1.Visible = True
+        My.Forms.ProgressForm.Label2.Visible = True
+        My.Forms.ProgressForm.Label3.Visible = True
+        My.Forms.ProgressForm.Label4.Visible = False
+        My.Forms.ProgressForm.Label5.Visible = False
+        My.Forms.ProgressForm.Label6.Visible = False
+        My.Forms.ProgressForm.Label7.Visible = False
+        My.Forms.ProgressForm.Label8.Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
         'chiudere le charts !
         Me.PepsoViewer.Visible = False
         Me.PesgoViewer.Visible = False
@@ -147,7 +147,7 @@ Partial Friend NotInheritable Class ChartForm
         Me.Pe3doViewer.PeUserInterface.Menu.ShowTableAnnotations = MenuControl.Show
         ' The progress form is only shown after the three input checks pass, so the early exits
         ' never leave it open.
-        FormHost.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Close()
 
     End Sub
 

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class ChartForm
         ' This closes the periods form in both legacy and current configurations, not only when
         ' the buttons above are disabled.
         If DataTools.OptionValues(13) = 3 Then
-            FormHost.Instance.PeriodsForm.Close()
+            My.Forms.ProgressForm.Close()
         End If
 
         If UseLegacyConfig = False Then
@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class ChartForm
         ' cleared once it closes.
         LanguageCodes(12) = GetString(-1927850072)
 
-        FormHost.Instance.MultiFilterForm.ShowDialog()
+        My.Forms.FormTabTables.ShowDialog()
         Progress = 3
         LanguageCodes(12) = String.Empty
         MultiFilterActive = False

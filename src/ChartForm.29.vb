@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.VariableCount = 1
         End If
         If DataTools.ProgressVisible Then
-            FormHost.Instance().ProgressForm().Close()
+            My.Forms.ProgressForm.Close()
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Else
             ClassificationComboBox.Text = DataTools.Messages(266)

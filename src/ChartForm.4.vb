@@ -14,21 +14,21 @@ Partial Class ChartForm
         ' Cleared before the dialog so a choice from an earlier run is not reused.
         DataTools.dot = 0
         xy()
-        FormHost.fbc.fdd.disz.Visible = True
+        My.Forms.FormatDialog.disz.Visible = True
 
-        FormHost.fbc.fdd.qp1.Text = DataTools.dom(1255)  '<--"Calculating number of words in the corpus..."
-        FormHost.fbc.fdd.qp1.Visible = True
-        FormHost.fbc.fdd.nc().Text = UCase(DataTools.dom(443))  '"PLEASE, WAIT!"
-        FormHost.fbc.fdd.nc().Visible = True
-        FormHost.fbc.fdd.ShowDialog()
+        My.Forms.FormatDialog.qp1.Text = DataTools.dom(1255)  '<--"Calculating number of words in the corpus..."
+        My.Forms.FormatDialog.qp1.Visible = True
+        My.Forms.FormatDialog.nc().Text = UCase(DataTools.dom(443))  '"PLEASE, WAIT!"
+        My.Forms.FormatDialog.nc().Visible = True
+        My.Forms.FormatDialog.ShowDialog()
 
         ' With ImportCode 3 nothing is exported and the button is re-enabled.
         If DataTools.ImportCode = 3 Then
-            FormHost.fbc.fdd.Close()
+            My.Forms.FormatDialog.Close()
             Button20.Enabled = True
             Exit Sub
         Else
-            FormHost.fbc.fdd.Close()
+            My.Forms.FormatDialog.Close()
 
         End If
 

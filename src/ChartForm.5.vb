@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         Else
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
             If batchMode Then
                 DataTools.CurrentCommand = StringTable.Lookup(-1928062918) & tableName & StringTable.Lookup(-1928062561) & tableName & StringTable.Lookup(-1928061205)
             Else
@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.DropTable(StringTable.Lookup(-1928061477))
         DataTools.DropTable(StringTable.Lookup(-1928061452))
         DataTools.DropTable(StringTable.Lookup(-1928061447))
-        FormHost.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Close()
 
         ' This scratch table is dropped before each build and again once its rows are read into
         ' memory. Each step therefore reads only the rows its own command wrote.
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class ChartForm
         If checkCount < 1 Then
             MsgBox(DataTools.Messages(759) & StringTable.Lookup(-1927921989) & DataTools.Messages(1113), MsgBoxStyle.Exclamation, StringTable.Lookup(-1927846943))
             System.Windows.Forms.Cursor.Current = Cursors.Default
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
             DataTools.Progress = 69 : Me.Close() : Exit Sub
         End If
 
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class ChartForm
             MsgBox(DataTools.Messages(759) & StringTable.Lookup(-1927921989) & DataTools.Messages(1113), MsgBoxStyle.Exclamation, StringTable.Lookup(-1927846943))
             If batchMode Then
                 System.Windows.Forms.Cursor.Current = Cursors.Default
-                FormHost.Forms.ProgressForm.Close()
+                My.Forms.ProgressForm.Close()
             End If
             DataTools.Progress = 69 : Me.Close() : Exit Sub
         End If
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
         If batchMode Then
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         Else
             MessageLabel.Text = DataTools.Messages(266)
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class ChartForm
 
             End If
 
-            FormHost.Forms.ProgressForm.Text = DataTools.Messages(1053)
+            My.Forms.ProgressForm.Text = DataTools.Messages(1053)
 
         Else
             If batchMode = False Then
@@ -419,21 +419,21 @@ Partial Friend NotInheritable Class ChartForm
 
             End If
             ReportExporter.RefreshReport()
-            FormHost.Forms.ProgressForm.Text = DataTools.Messages(1059)
+            My.Forms.ProgressForm.Text = DataTools.Messages(1059)
         End If
 
-        FormHost.Forms.ProgressForm.SummaryLabel.Text = DataTools.Messages(422)
-        FormHost.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-        FormHost.Forms.ProgressForm.SummaryLabel.Visible = True
-        FormHost.Forms.ProgressForm.TitleLabel.Visible = True
-        FormHost.Forms.ProgressForm.OptionPanel1.Visible = False
-        FormHost.Forms.ProgressForm.OptionPanel2.Visible = False
-        FormHost.Forms.ProgressForm.OptionPanel3.Visible = False
-        FormHost.Forms.ProgressForm.OptionPanel4.Visible = False
-        FormHost.Forms.ProgressForm.OptionPanel5.Visible = False
-        FormHost.Forms.ProgressForm.ResultPanel.Visible = True
+        My.Forms.ProgressForm.SummaryLabel.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.SummaryLabel.Visible = True
+        My.Forms.ProgressForm.TitleLabel.Visible = True
+        My.Forms.ProgressForm.OptionPanel1.Visible = False
+        My.Forms.ProgressForm.OptionPanel2.Visible = False
+        My.Forms.ProgressForm.OptionPanel3.Visible = False
+        My.Forms.ProgressForm.OptionPanel4.Visible = False
+        My.Forms.ProgressForm.OptionPanel5.Visible = False
+        My.Forms.ProgressForm.ResultPanel.Visible = True
 
-        FormHost.Forms.ProgressForm.Show() : FormHost.Forms.ProgressForm.Refresh()
+        My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh()
 
 
         classTotal = DataTools.ClassCount
@@ -599,14 +599,14 @@ Partial Friend NotInheritable Class ChartForm
             etaName = StringTable.Lookup(-1928010830)
             DataTools.WriteTable(objDT20, etaName)
 
-            If batchMode Then FormHost.Forms.ProgressForm.Close()
+            If batchMode Then My.Forms.ProgressForm.Close()
             Me.Refresh()
         Else
             ' The archive path hands over to RunAnalysis2 instead of building the per-class
             ' maximum table.
             RunAnalysis2()
             Me.Refresh()
-            If batchMode Then FormHost.Forms.ProgressForm.Close()
+            If batchMode Then My.Forms.ProgressForm.Close()
         End If
 
         ' The upper bound is read once at the start, so removing item 0 Count times empties the

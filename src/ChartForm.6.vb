@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class ChartForm
                 MsgBox(DataTools.Messages(541) & StringTable.GetString(-1927871041) & Str(DataTools.ScalarResult) & _
                        StringTable.GetString(-1927921989) & DataTools.Messages(750), _
                        MsgBoxStyle.Exclamation, StringTable.GetString(-1927846943))
-                FormHost.Forms.WaitForm.Close()
+                My.Forms.ProgressForm.Close()
                 Cursor.Current = Cursors.Default
                 DataTools.Progress = 69
                 DataTools.EventsEnabled = True
@@ -246,7 +246,7 @@ Partial Friend NotInheritable Class ChartForm
         ModalFlagForm.Visible = True
         ' The wait form is closed and the default cursor restored only after every control is
         ' visible.
-        FormHost.Forms.WaitForm.Close()
+        My.Forms.ProgressForm.Close()
         Cursor.Current = Cursors.Default
         WaitLabel.Visible = False
         Button10.Visible = True

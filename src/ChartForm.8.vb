@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class ChartForm
                 Button10.Enabled = False
             End If
 
-            If DataTools.OptionValues(13) = 3 Then FormHost.Forms.ResultForm.Close()
+            If DataTools.OptionValues(13) = 3 Then My.Forms.ProgressForm.Close()
 
             Button20.Enabled = False
 

@@ -64,7 +64,7 @@ Partial Friend NotInheritable Class ChartForm2
             ' This code is set only while the modal multi-filter window is open. ShowDialog blocks
             ' until that window closes, and the code is cleared again right after.
             DataTools.LanguageCodes(12) = StringTable.GetString(-1927850072)
-            FormHost.Instance.MultiFilterForm.ShowDialog()
+            My.Forms.FormTabTables.ShowDialog()
             DataTools.Progress = 3
             DataTools.LanguageCodes(12) = String.Empty
         End If
@@ -105,9 +105,9 @@ Partial Friend NotInheritable Class ChartForm2
     ''' </summary>
     Private Sub OnFormClosedRestore(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.Dispose()
-        FormHost.Forms.MainWindow.Visible = True
-        FormHost.Forms.MainWindow.ShowInTaskbar = True
-        FormHost.Forms.MainWindow.WindowState = FormWindowState.Maximized
+        My.Forms.MainForm8.Visible = True
+        My.Forms.MainForm8.ShowInTaskbar = True
+        My.Forms.MainForm8.WindowState = FormWindowState.Maximized
         DataTools.blnPreProcessingExit = True
     End Sub
 
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class ChartForm2
 
         DataTools.blnFormattazioneFinale = DataTools.blnFormattazioneFinale
 
-        Me.Icon = FormHost.Forms.MainWindow.Icon
+        Me.Icon = My.Forms.MainForm8.Icon
 
         DataTools.blnFormattazionePronta = True
         If DataTools.blnFormattazioneFinale = True Then
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class ChartForm2
             Me.SeriesCombo.Text = StringTable.GetString(-1927850566)
         End If
 
-        FormHost.Forms.MapForm.Close()
+        My.Forms.ChartForm2.Close()
         Me.StatusLabel.Visible = False
 
         DataTools.Progress = 1
@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class ChartForm2
         DataTools.blnPreProcessingExit = True
         ' The main window stays minimized while this view is open; it is restored when this form
         ' closes.
-        FormHost.Forms.MainWindow.WindowState = FormWindowState.Minimized
+        My.Forms.MainForm8.WindowState = FormWindowState.Minimized
 
         Me.Visible = True
         Me.WindowState = FormWindowState.Maximized
@@ -357,9 +357,9 @@ Partial Friend NotInheritable Class ChartForm2
 
         If DataTools.blnAssociazioneDocumento = False Then
             If DataTools.blnFormattazioneFinale = True Then
-                FormHost.Forms.MapForm.BackColor = ColorTranslator.FromOle(15130800)
-                FormHost.Forms.MapForm.MainPanel.BackColor = ColorTranslator.FromOle(15130800)
-                FormHost.Forms.MapForm.ToolbarPanel.BackColor = ColorTranslator.FromOle(15130800)
+                My.Forms.ChartForm2.BackColor = ColorTranslator.FromOle(15130800)
+                My.Forms.ChartForm2.MainPanel.BackColor = ColorTranslator.FromOle(15130800)
+                My.Forms.ChartForm2.ToolbarPanel.BackColor = ColorTranslator.FromOle(15130800)
                 DataTools.LanguageCodes(7) = StringTable.GetString(-1927844009)
                 RefreshDisplayState(Me, New EventArgs)
                 Me.StatusLabel.Text = DataTools.Messages(1440)
@@ -373,9 +373,9 @@ Partial Friend NotInheritable Class ChartForm2
                 Me.LegendCombo.Items.Add(DataTools.Messages(667))
                 Me.LegendCombo.Text = DataTools.Messages(1149)
 
-                FormHost.Forms.MapForm.BackColor = ColorTranslator.FromOle(13434879)
-                FormHost.Forms.MapForm.MainPanel.BackColor = ColorTranslator.FromOle(13434879)
-                FormHost.Forms.MapForm.ToolbarPanel.BackColor = ColorTranslator.FromOle(13434879)
+                My.Forms.ChartForm2.BackColor = ColorTranslator.FromOle(13434879)
+                My.Forms.ChartForm2.MainPanel.BackColor = ColorTranslator.FromOle(13434879)
+                My.Forms.ChartForm2.ToolbarPanel.BackColor = ColorTranslator.FromOle(13434879)
 
                 Me.StatusLabel.Text = DataTools.Messages(1440)
                 Me.StatusLabel.Visible = True
@@ -407,9 +407,9 @@ Partial Friend NotInheritable Class ChartForm2
             Me.ClearButton.Visible = True
             Me.RemoveButton.Visible = True
 
-            FormHost.Forms.MapForm.BackColor = ColorTranslator.FromOle(15130800)
-            FormHost.Forms.MapForm.MainPanel.BackColor = ColorTranslator.FromOle(15130800)
-            FormHost.Forms.MapForm.ToolbarPanel.BackColor = ColorTranslator.FromOle(15130800)
+            My.Forms.ChartForm2.BackColor = ColorTranslator.FromOle(15130800)
+            My.Forms.ChartForm2.MainPanel.BackColor = ColorTranslator.FromOle(15130800)
+            My.Forms.ChartForm2.ToolbarPanel.BackColor = ColorTranslator.FromOle(15130800)
 
             DataTools.LanguageCodes(7) = StringTable.GetString(-1927844009)
             Me.LegendCombo.Items.Clear()
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class ChartForm2
     Private Sub OnFormClosingReset(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         DataTools.blnMappaAttiva = False
         DataTools.Progress = 0
-        FormHost.Forms.MapForm.BottomPanel.Visible = False
+        My.Forms.ChartForm2.BottomPanel.Visible = False
 
         Dim buttonName As String = StringTable.GetString(-1927850686)
         DataTools.ResetWorksheet(buttonName)

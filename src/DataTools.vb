@@ -482,16 +482,16 @@ Partial Module DataTools
     Public Sub CheckRegistrationValue()
 
         Dim stime As String
-        stime = CStr(FormHost.eav.Registry.GetValue(StringTable.bst(-1927896812), StringTable.bst(-1927963303), Nothing))
+        stime = CStr(My.Computer.Registry.GetValue(StringTable.bst(-1927896812), StringTable.bst(-1927963303), Nothing))
 
         ' A missing registry value reads as Nothing, which Val turns into 0, so it takes the
         ' first-run path.
         If Val(stime) < 1 Then
             'The application has not yet been executed in this machine
-            FormHost.fbc().fdg().Hide()
+            My.Forms.MainForm8.Hide()
             Dim fti As New LanguageForm3()
             fti.ShowDialog()
-            FormHost.fbc().fdg().Hide()
+            My.Forms.MainForm8.Hide()
 
 
             ' End stops the process at once when no language was chosen in the dialog.
@@ -500,7 +500,7 @@ Partial Module DataTools
             Else
                 ' Str puts a leading space before a positive number, for example Str(2) gives "
                 ' 2". Val ignores that space when the value is read back.
-                FormHost.eav.Registry.SetValue(StringTable.bst(-1927896812), StringTable.bst(-1927963303), Str(LanguageIndex), Microsoft.Win32.RegistryValueKind.String)
+                My.Computer.Registry.SetValue(StringTable.bst(-1927896812), StringTable.bst(-1927963303), Str(LanguageIndex), Microsoft.Win32.RegistryValueKind.String)
             End If
         Else
             LanguageIndex = CShort(Val(stime))
@@ -513,7 +513,7 @@ Partial Module DataTools
 
         Dim roiv As String
 
-        roiv = CStr(FormHost.eav.Registry.GetValue(StringTable.bst(-1927896812), StringTable.bst(-1928052064), Nothing))
+        roiv = CStr(My.Computer.Registry.GetValue(StringTable.bst(-1927896812), StringTable.bst(-1928052064), Nothing))
 
         ' Only an exact match turns demo mode on. A missing value compares equal to String.Empty,
         ' so it falls into the False branch.

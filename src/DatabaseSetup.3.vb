@@ -981,13 +981,13 @@ Partial Module DatabaseSetup
         ' carried into this count.
         DataTools.ProbeSize = 0
         DataTools.ReadCount(xst, DataTools.ProbeSize)
-        FormHost.MainForm().ProgressForm().TokensLabel().Text = Str(DataTools.ProbeSize)
-        FormHost.MainForm().ProgressForm().TokensLabel().Refresh()
+        My.Forms.ProgressForm.TokensLabel().Text = Str(DataTools.ProbeSize)
+        My.Forms.ProgressForm.TokensLabel().Refresh()
         xst = StringTable.GetString(-1927355435)
         DataTools.ProbeSize = 0
         DataTools.ReadCount(xst, DataTools.ProbeSize)
-        FormHost.MainForm().ProgressForm().FormsLabel().Text = Str(DataTools.ProbeSize)
-        FormHost.MainForm().ProgressForm().FormsLabel().Refresh()
+        My.Forms.ProgressForm.FormsLabel().Text = Str(DataTools.ProbeSize)
+        My.Forms.ProgressForm.FormsLabel().Refresh()
 
         ' The same statement is sent twice: once through ExecuteSql and once more through
         ' ReadScalar, which fills ProbeSize.
@@ -1039,8 +1039,8 @@ Partial Module DatabaseSetup
         xst = StringTable.GetString(-1927354841)
         DataTools.ProbeSize = 0
         DataTools.ReadTotal(xst, DataTools.ProbeSize)
-        FormHost.MainForm().ProgressForm().TotalLabel().Text = Str(DataTools.ProbeSize)
-        FormHost.MainForm().ProgressForm().TotalLabel().Refresh()
+        My.Forms.ProgressForm.TotalLabel().Text = Str(DataTools.ProbeSize)
+        My.Forms.ProgressForm.TotalLabel().Refresh()
 
         xst = StringTable.GetString(-1927354376)
         ' SqlDataAdapter.Fill opens and closes its own connection from the connection string. No
@@ -1105,8 +1105,8 @@ Partial Module DatabaseSetup
 
         ' Str puts a leading space before non-negative numbers, so the label shows " 6", not "6".
         ' The same applies to the counts shown at 906, 911 and 960.
-        FormHost.MainForm().ProgressForm().ThresholdLabel().Text = Str(DataTools.MinFrequency)
-        FormHost.MainForm().ProgressForm().ThresholdLabel().Refresh()
+        My.Forms.ProgressForm.ThresholdLabel().Text = Str(DataTools.MinFrequency)
+        My.Forms.ProgressForm.ThresholdLabel().Refresh()
 
         xst = StringTable.GetString(-1927354526)
         DataTools.ExecuteSql(xst)

@@ -4,19 +4,19 @@ Partial Module DatabaseSetup
 
         Cursor.Current = Cursors.WaitCursor
 
-        FormHost.Forms.Form1.Text = DataTools.Messages(1074)
-        FormHost.Forms.Form1.Analysis_Item.Text = DataTools.Messages(422)
-        FormHost.Forms.Form1.Category.Text = UCase(DataTools.Messages(219))
-        FormHost.Forms.Form1.Analysis_Item.Visible = True
-        FormHost.Forms.Form1.Category.Visible = True
-        FormHost.Forms.Form1.Analysis_SubItem.Visible = False
-        FormHost.Forms.Form1.Categories_01.Visible = False
-        FormHost.Forms.Form1.Categories_Year.Visible = False
-        FormHost.Forms.Form1.Categories_Ling.Visible = False
-        FormHost.Forms.Form1.Categories_Context.Visible = False
-        FormHost.Forms.Form1.Categories_Choose.Visible = True
-        FormHost.Forms.Form1.Show()
-        FormHost.Forms.Form1.Refresh()
+        My.Forms.ProgressForm.Text = DataTools.Messages(1074)
+        My.Forms.ProgressForm.Analysis_Item.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.Category.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.Analysis_Item.Visible = True
+        My.Forms.ProgressForm.Category.Visible = True
+        My.Forms.ProgressForm.Analysis_SubItem.Visible = False
+        My.Forms.ProgressForm.Categories_01.Visible = False
+        My.Forms.ProgressForm.Categories_Year.Visible = False
+        My.Forms.ProgressForm.Categories_Ling.Visible = False
+        My.Forms.ProgressForm.Categories_Context.Visible = False
+        My.Forms.ProgressForm.Categories_Choose.Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
 
         Dim Tx1 As String = DataTools.TempFolder + StringTable.GetString(-1928178042)
 
@@ -292,7 +292,7 @@ Partial Module DatabaseSetup
 
         End If
 
-        FormHost.Forms.Form1.Close()
+        My.Forms.ProgressForm.Close()
 
         DataTools.AdvanceProgressBar()
 

@@ -154,7 +154,7 @@ Partial Module DatabaseSetup
         '''''''''''''''''''
         Dim content As String = Nothing
         Dim partCount As Short
-        FormHost.fbc.fdg.MISWEnableMenuToolStripMenuItem.Enabled = True
+        My.Forms.MainForm8.MISWEnableMenuToolStripMenuItem.Enabled = True
         DataTools.AdvanceProgressBar()
         '
         Dim sizeClass As String

@@ -3,7 +3,7 @@ Partial Friend Class LanguageForm3
 
     Private Sub ChooseLanguage_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         ' The icon and title set here replace the ones set in the designer.
-        Me.Icon = FormHost.Astuce.MeForm.Icon
+        Me.Icon = My.Forms.MainForm8.Icon
         Me.Text = "GALLEFEN Plus  2019"
     End Sub
 

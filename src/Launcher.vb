@@ -11,7 +11,7 @@ Friend NotInheritable Class Launcher
     Private Shared Sub Run(ByVal args As String())
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
-        Application.Run(FormHost.fbc.fdg)
+        Application.Run(My.Forms.MainForm8)
     End Sub
 
 End Class

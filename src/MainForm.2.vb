@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class MainForm
                 ' network dialog is open and restored after it closes. ShowAll is 1 for the same
                 ' span.
                 TopMost = False
-                FormHost.Forms.NetworkForm.ShowDialog()
+                My.Forms.ExportForm.ShowDialog()
                 DataTools.ShowAll = 0
                 TopMost = True
                 ' The unit and variable selections are reset so the next run starts without one.
@@ -88,9 +88,9 @@ Partial Friend NotInheritable Class MainForm
             DataTools.CommandFlags(_rowIndex) = 0
         Next
         Me.Dispose()
-        If Not FormHost.Forms.EditorForm.Visible Or FormHost.Forms.ChartsForm.Visible Then
-            FormHost.Forms.MainWindow.Visible = True
-            FormHost.Forms.MainWindow.ShowInTaskbar = True
+        If Not My.Forms.MainForm8.Visible Or My.Forms.ChartForm2.Visible Then
+            My.Forms.MainForm8.Visible = True
+            My.Forms.MainForm8.ShowInTaskbar = True
         End If
     End Sub
 
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class MainForm
         ToolStripSearchBox.TextBox.Select(0, 0)
         ToolStripSearchBox.TextBox.ScrollToCaret()
 
-        Me.Icon = FormHost.Forms.MainWindow.Icon
+        Me.Icon = My.Forms.MainForm8.Icon
         ' LayoutOnResize checks FormReady, so resize events raised during load skip the toolstrip
         ' reset until FormReady is set to True.
         DataTools.FormReady = False
@@ -363,14 +363,14 @@ Partial Friend NotInheritable Class MainForm
         End If
         ' This applies only while the charts form is visible: the main window is minimized and
         ' removed from the taskbar, and RestoreWindowsOnClose puts it back.
-        If FormHost.Forms.ChartsForm.Visible Then
+        If My.Forms.ChartForm2.Visible Then
             DataTools.FormReady = True
-            FormHost.Forms.MainWindow.WindowState = FormWindowState.Minimized
+            My.Forms.MainForm8.WindowState = FormWindowState.Minimized
             WindowState = FormWindowState.Maximized
-            FormHost.Forms.MainWindow.ShowInTaskbar = False
+            My.Forms.MainForm8.ShowInTaskbar = False
             Me.Visible = True
             DataTools.FormReady = True
-            FormHost.Forms.ChartsForm.TopMost = False
+            My.Forms.ChartForm2.TopMost = False
             TopMost = True
         End If
 

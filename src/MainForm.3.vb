@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class MainForm
 
         ' DialogOpen is True only while the modal import dialog is shown.
         DataTools.DialogOpen = True
-        FormHost.GetForms().ImportForm().ShowDialog()
+        My.Forms.MainForm4.ShowDialog()
         DataTools.Progress = 3
         found = 0
         DataTools.DialogOpen = False
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class MainForm
 
         ' On this response the wait form and this form close and no report is written.
         If Rsp = StringTable.GetString(-1927975471) Then
-            FormHost.GetForms().WaitForm().Close()
+            My.Forms.ProgressForm.Close()
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Me.Close()
         Else

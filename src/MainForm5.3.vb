@@ -378,44 +378,44 @@ Partial Friend NotInheritable Class MainForm5
 
         ' The choice dialog is shared through FormHost, so every caption and every visibility it
         ' needs is set again here.
-        FormHost.Instance().GetChoiceDialog().Text = DataTools.Messages(1072) ' remove variables
+        My.Forms.ProgressForm.Text = DataTools.Messages(1072) ' remove variables
 
-        FormHost.Instance().GetChoiceDialog().GetFirstLabel().Text = StringTable.GetString(-1927906585) & DataTools.Messages(882) & StringTable.GetString(-1927850533)
-        FormHost.Instance().GetChoiceDialog().GetSecondLabel().Text = StringTable.GetString(-1927906585) & DataTools.Messages(1714) & StringTable.GetString(-1927850533)
-        FormHost.Instance().GetChoiceDialog().GetFirstLabel().Visible = True
-        FormHost.Instance().GetChoiceDialog().GetSecondLabel().Visible = True
-        FormHost.Instance().GetChoiceDialog().GetThirdLabel().Visible = False
+        My.Forms.ProgressForm.GetFirstLabel().Text = StringTable.GetString(-1927906585) & DataTools.Messages(882) & StringTable.GetString(-1927850533)
+        My.Forms.ProgressForm.GetSecondLabel().Text = StringTable.GetString(-1927906585) & DataTools.Messages(1714) & StringTable.GetString(-1927850533)
+        My.Forms.ProgressForm.GetFirstLabel().Visible = True
+        My.Forms.ProgressForm.GetSecondLabel().Visible = True
+        My.Forms.ProgressForm.GetThirdLabel().Visible = False
 
-        FormHost.Instance().GetChoiceDialog().GetFirstButton().Text = DataTools.Messages(882)
-        FormHost.Instance().GetChoiceDialog().GetSecondButton().Text = DataTools.Messages(1714)
+        My.Forms.ProgressForm.GetFirstButton().Text = DataTools.Messages(882)
+        My.Forms.ProgressForm.GetSecondButton().Text = DataTools.Messages(1714)
 
-        FormHost.Instance().GetChoiceDialog().GetThirdButton().Text = DataTools.Messages(1255)
+        My.Forms.ProgressForm.GetThirdButton().Text = DataTools.Messages(1255)
 
-        FormHost.Instance().GetChoiceDialog().GetFirstButton().Visible = True
-        FormHost.Instance().GetChoiceDialog().GetSecondButton().Visible = True
-        FormHost.Instance().GetChoiceDialog().GetThirdButton().Visible = True
+        My.Forms.ProgressForm.GetFirstButton().Visible = True
+        My.Forms.ProgressForm.GetSecondButton().Visible = True
+        My.Forms.ProgressForm.GetThirdButton().Visible = True
 
-        FormHost.Instance().GetChoiceDialog().GetFourthButton().Visible = False
-        FormHost.Instance().GetChoiceDialog().GetFifthButton().Visible = False
+        My.Forms.ProgressForm.GetFourthButton().Visible = False
+        My.Forms.ProgressForm.GetFifthButton().Visible = False
 
-        FormHost.Instance().GetChoiceDialog().ShowDialog()
-        FormHost.Instance().GetChoiceDialog().Refresh()
+        My.Forms.ProgressForm.ShowDialog()
+        My.Forms.ProgressForm.Refresh()
 
         ' The choice dialog reports its answer through DataTools.ErrorCode: 3 leaves everything as
         ' it is, 2 drops only the selected variable's table and its combo entry, and any other
         ' value goes on to the full removal below.
         If DataTools.ErrorCode = 3 Then
-            FormHost.Instance().GetChoiceDialog().Close()
+            My.Forms.ProgressForm.Close()
             Exit Sub
         ElseIf DataTools.ErrorCode = 2 Then
-            FormHost.Instance().GetChoiceDialog().Close()
+            My.Forms.ProgressForm.Close()
             ' The table is dropped before the item is removed, because removing the selected item
             ' can clear the combo text that names the table.
             DataTools.DropTable(GetVariablesCombo().Text)
             GetVariablesCombo().Items.Remove(GetVariablesCombo().Text)
             Exit Sub
         End If
-        FormHost.Instance().GetChoiceDialog().Close()
+        My.Forms.ProgressForm.Close()
 
         Dim ans As Short = MsgBox(DataTools.Messages(546) & StringTable.GetString(-1927841309) & DataTools.Messages(173) & StringTable.GetString(-1927841309) & DataTools.Messages(920), MsgBoxStyle.YesNo, StringTable.GetString(-1927846943))
         If ans = MsgBoxResult.No Then Exit Sub

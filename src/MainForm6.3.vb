@@ -176,7 +176,7 @@ salta:
 #Region "Form - closing"
     Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Dispose()
-        FormHost.GetForms().GetMainForm().Visible = True
+        My.Forms.MainForm8.Visible = True
     End Sub
 
 #End Region
@@ -194,7 +194,7 @@ salta:
         Dim settingValue As String = String.Empty
         DataTools.ReadSetting(settingKey, settingValue, DataTools.CurrentProject)
         Me.searchTextBox.TextBox.Text = UCase(settingValue) : DataTools.IsFormReady = False
-        Me.Icon = FormHost.GetForms().GetMainForm().Icon : DataTools.IsFormOpen = True : Me.Opacity = 0.0# : DataTools.RunStartupChecks()
+        Me.Icon = My.Forms.MainForm8.Icon : DataTools.IsFormOpen = True : Me.Opacity = 0.0# : DataTools.RunStartupChecks()
         With Me.ContextMenuStrip2
             .Items(0).Text = DataTools.Messages(1743) : .Items(1).Text = StringTable.GetString(-1927998578) & DataTools.Messages(744) & StringTable.GetString(-1927847559)
             .Items(2).Text = DataTools.Messages(1735) : .Items(3).Text = DataTools.Messages(1734) : .Items(4).Text = DataTools.Messages(1713)
@@ -345,8 +345,8 @@ salta:
             Me.DiagramButton.Enabled = True
             Me.analysisButton.Enabled = True
         End If
-        FormHost.GetForms().GetWaitForm().Close() : DataTools.IsFormReady = True
-        FormHost.GetForms().GetMainForm().WindowState = FormWindowState.Minimized
+        My.Forms.ProgressForm.Close() : DataTools.IsFormReady = True
+        My.Forms.MainForm8.WindowState = FormWindowState.Minimized
         Me.Visible = True : Me.Opacity = 100.0# : OnFormResize(Me, New EventArgs)
         Me.WindowState = FormWindowState.Maximized
     End Sub

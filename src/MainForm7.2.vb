@@ -22,7 +22,7 @@ DataTools.ApplyTheme(Me, DataTools.ThemeBackColor, DataTools.ThemeForeColor)
       StringTable.bst(-1928262323), fileText, DataTools.DefaultFolder)
       Me.EditorBox.TextBox.Text = UCase(fileText)
 
-      Me.Icon = FormHost.Instance.MainWindow.Icon
+      Me.Icon = My.Forms.MainForm8.Icon
       ' IsReady stays False until every control and file is set up at the end of the load.
       DataTools.IsReady = False
       DataTools.RunStartupChecks()
@@ -258,8 +258,8 @@ DataTools.ApplyTheme(Me, DataTools.ThemeBackColor, DataTools.ThemeForeColor)
       HelpToolTip.SetToolTip(CancelButton, DataTools.Messages(185))
       ' The main window is minimized and removed from the taskbar so this form stands alone.
       ' Nothing here restores it.
-      FormHost.Instance.MainWindow.WindowState = FormWindowState.Minimized
-      FormHost.Instance.MainWindow.ShowInTaskbar = False
+      My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+      My.Forms.MainForm8.ShowInTaskbar = False
       DataTools.IsReady = True
       Visible = True
       Me.WindowState = FormWindowState.Maximized

@@ -231,9 +231,9 @@ Partial Friend NotInheritable Class MainForm7
         DataTools.FormsLocked = False ' riabilita parzialmemte Form e parte grafica
 
         ' The tools window is minimized and this form is shown again and relaid out.
-        If FormHost.MainWindow.ToolsWindow.Visible = True Then
-            FormHost.MainWindow.ToolsWindow.WindowState = System.Windows.Forms.FormWindowState.Minimized
-            FormHost.MainWindow.ToolsWindow.ShowInTaskbar = False
+        If My.Forms.MainForm8.Visible = True Then
+            My.Forms.MainForm8.WindowState = System.Windows.Forms.FormWindowState.Minimized
+            My.Forms.MainForm8.ShowInTaskbar = False
             Me.Visible = True
             LayoutControls(Me, New System.EventArgs)
         End If

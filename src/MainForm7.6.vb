@@ -122,22 +122,22 @@ Partial Friend NotInheritable Class MainForm7
                 Else
                     ' The wait form stays open during the export and the first table commands, and
                     ' closes before the report question.
-                    FormHost.Forms.WaitForm.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                    FormHost.Forms.WaitForm.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                    FormHost.Forms.WaitForm.TitleLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                    FormHost.Forms.WaitForm.Text = Trim(UCase(DataTools.Messages(1528)))
-                    FormHost.Forms.WaitForm.MessageLabel.Text = DataTools.Messages(407)
-                    FormHost.Forms.WaitForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                    FormHost.Forms.WaitForm.MessageLabel.Visible = True
-                    FormHost.Forms.WaitForm.TitleLabel.Visible = True
-                    FormHost.Forms.WaitForm.HelpPanel.Visible = False
-                    FormHost.Forms.WaitForm.HelpLabel.Visible = False
-                    FormHost.Forms.WaitForm.HelpLink.Visible = False
-                    FormHost.Forms.WaitForm.HelpCheck.Visible = False
-                    FormHost.Forms.WaitForm.CloseButton.Visible = False
-                    FormHost.Forms.WaitForm.WaitPicture.Visible = True
-                    FormHost.Forms.WaitForm.Show()
-                    FormHost.Forms.WaitForm.Refresh()
+                    My.Forms.ProgressForm.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                    My.Forms.ProgressForm.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                    My.Forms.ProgressForm.TitleLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                    My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
+                    My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(407)
+                    My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+                    My.Forms.ProgressForm.MessageLabel.Visible = True
+                    My.Forms.ProgressForm.TitleLabel.Visible = True
+                    My.Forms.ProgressForm.HelpPanel.Visible = False
+                    My.Forms.ProgressForm.HelpLabel.Visible = False
+                    My.Forms.ProgressForm.HelpLink.Visible = False
+                    My.Forms.ProgressForm.HelpCheck.Visible = False
+                    My.Forms.ProgressForm.CloseButton.Visible = False
+                    My.Forms.ProgressForm.WaitPicture.Visible = True
+                    My.Forms.ProgressForm.Show()
+                    My.Forms.ProgressForm.Refresh()
                     If _modeCode = 3 Then
                         DataTools.FormatCode = 75
                     End If
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class MainForm7
                             DataTools.CurrentCommand = StringTable.GetString(-1928014799)
                         End If
                         Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                        FormHost.Forms.WaitForm.Close()
+                        My.Forms.ProgressForm.Close()
                         ' Yes writes the detailed report for type 1 and the summary report
                         ' otherwise. No writes neither, and the rest of the run continues either
                         ' way.
@@ -238,23 +238,23 @@ Partial Friend NotInheritable Class MainForm7
                         Else
                             LanguageComboBox.Enabled = False
                         End If
-                        FormHost.Forms.WaitForm.Close()
+                        My.Forms.ProgressForm.Close()
                         ' This table is dropped before the wait form is shown again and the
                         ' rebuild commands run.
                         Call DataTools.DropTable(StringTable.GetString(-1927809549))
-                        FormHost.Forms.WaitForm.Text = Trim(UCase(DataTools.Messages(1528)))
-                        FormHost.Forms.WaitForm.MessageLabel.Text = DataTools.Messages(407)
-                        FormHost.Forms.WaitForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                        FormHost.Forms.WaitForm.MessageLabel.Visible = True
-                        FormHost.Forms.WaitForm.TitleLabel.Visible = True
-                        FormHost.Forms.WaitForm.HelpPanel.Visible = False
-                        FormHost.Forms.WaitForm.HelpLabel.Visible = False
-                        FormHost.Forms.WaitForm.HelpLink.Visible = False
-                        FormHost.Forms.WaitForm.HelpCheck.Visible = False
-                        FormHost.Forms.WaitForm.CloseButton.Visible = False
-                        FormHost.Forms.WaitForm.WaitPicture.Visible = True
-                        FormHost.Forms.WaitForm.Show()
-                        FormHost.Forms.WaitForm.Refresh()
+                        My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
+                        My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(407)
+                        My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+                        My.Forms.ProgressForm.MessageLabel.Visible = True
+                        My.Forms.ProgressForm.TitleLabel.Visible = True
+                        My.Forms.ProgressForm.HelpPanel.Visible = False
+                        My.Forms.ProgressForm.HelpLabel.Visible = False
+                        My.Forms.ProgressForm.HelpLink.Visible = False
+                        My.Forms.ProgressForm.HelpCheck.Visible = False
+                        My.Forms.ProgressForm.CloseButton.Visible = False
+                        My.Forms.ProgressForm.WaitPicture.Visible = True
+                        My.Forms.ProgressForm.Show()
+                        My.Forms.ProgressForm.Refresh()
                         If DataTools.AnalysisType = 1 Then
                             ' These two tables are dropped both before and after the five
                             ' commands. The commands start without them, and neither remains once
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class MainForm7
                             DataTools.CurrentCommand = StringTable.GetString(-1928209931)
                             Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
-                        FormHost.Forms.WaitForm.Close()
+                        My.Forms.ProgressForm.Close()
                         ' This table is dropped just before the command that follows, which
                         ' depends on the analysis type.
                         Call DataTools.DropTable(StringTable.GetString(-1927809707))

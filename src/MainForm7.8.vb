@@ -113,32 +113,32 @@ Partial Friend NotInheritable Class MainForm7
             ' rows, over 25 rows of text). Otherwise ErrorCode 1 forces the CorpusSource 1 path.
             If xNColumns > 20 And xNRows < 400 And Len_Text > 25 Then
 
-                FormHost.Forms.FindingsByVariablesForm.Text = DataTools.Messages(1062)
-                FormHost.Forms.FindingsByVariablesForm.Label_Important_Answer.Visible = False
-                FormHost.Forms.FindingsByVariablesForm.Label_Important_Spec.Text = DataTools.Messages(841)
-                FormHost.Forms.FindingsByVariablesForm.Label_Important_Spec.Visible = True
-                FormHost.Forms.FindingsByVariablesForm.textAnswerCloseAll.Visible = False
+                My.Forms.ProgressForm.Text = DataTools.Messages(1062)
+                My.Forms.ProgressForm.Label_Important_Answer.Visible = False
+                My.Forms.ProgressForm.Label_Important_Spec.Text = DataTools.Messages(841)
+                My.Forms.ProgressForm.Label_Important_Spec.Visible = True
+                My.Forms.ProgressForm.textAnswerCloseAll.Visible = False
 
-                FormHost.Forms.FindingsByVariablesForm.textAnswerClose.Text = DataTools.Messages(308)
-                FormHost.Forms.FindingsByVariablesForm.TextAnswerEdit.Text = DataTools.Messages(1360)
-                FormHost.Forms.FindingsByVariablesForm.textAnswerDelete.Text = DataTools.Messages(1255)
+                My.Forms.ProgressForm.textAnswerClose.Text = DataTools.Messages(308)
+                My.Forms.ProgressForm.TextAnswerEdit.Text = DataTools.Messages(1360)
+                My.Forms.ProgressForm.textAnswerDelete.Text = DataTools.Messages(1255)
 
-                FormHost.Forms.FindingsByVariablesForm.textAnswerClose.Visible = True
-                FormHost.Forms.FindingsByVariablesForm.TextAnswerEdit.Visible = True
-                FormHost.Forms.FindingsByVariablesForm.textAnswerDelete.Visible = True
+                My.Forms.ProgressForm.textAnswerClose.Visible = True
+                My.Forms.ProgressForm.TextAnswerEdit.Visible = True
+                My.Forms.ProgressForm.textAnswerDelete.Visible = True
 
-                FormHost.Forms.FindingsByVariablesForm.textChi.Visible = True
+                My.Forms.ProgressForm.textChi.Visible = True
 
-                FormHost.Forms.FindingsByVariablesForm.textAnswerAdd.Visible = False
+                My.Forms.ProgressForm.textAnswerAdd.Visible = False
 
-                FormHost.Forms.FindingsByVariablesForm.ShowDialog()
+                My.Forms.ProgressForm.ShowDialog()
 
                 ' ErrorCode 3 left by the dialog ends the export before anything is written.
                 If DataTools.ErrorCode = 3 Then
-                    FormHost.Forms.FindingsByVariablesForm.Close()
+                    My.Forms.ProgressForm.Close()
                     Exit Sub
                 End If
-                FormHost.Forms.FindingsByVariablesForm.Close()
+                My.Forms.ProgressForm.Close()
             Else
                 DataTools.ErrorCode = 1
             End If

@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class MainForm8
                     DataTools.CommandType = 1
                 Else '' modalità esperta
                     Dim dsa As AssetForm = New AssetForm()
-                    FormHost.Instance().ModeDialog().ShowDialog(Me)
+                    My.Forms.AssetForm.ShowDialog(Me)
                 End If
 
                 DataTools.DialogOpen = False
@@ -225,13 +225,13 @@ Partial Friend NotInheritable Class MainForm8
                             DataTools.CurrentCommand = StringTable.GetString(-1928042975) : DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
                             DataTools.RunScriptCommand(StringTable.GetString(-1927809831))
                             DataTools.RunScriptCommand(StringTable.GetString(-1927810684))
-                            FormHost.Instance().ProgressForm().Close()
+                            My.Forms.ProgressForm.Close()
                             Cursor.Current = Cursors.Default : Exit Sub
                         End If
                     Case 4
                         '_______________________ analisi di rete
                         DataTools.StatusCode = 0 : DataTools.LanguageCodes(1) = StringTable.GetString(-1927868844)
-                        FormHost.Instance().NetworkDialog().ShowDialog(Me)
+                        My.Forms.AnalysisForm.ShowDialog(Me)
                         TitleLabel.Visible = True : TitleLabel.Refresh()
 
                         ' StatusCode 3 from the network dialog ends the action with its state
@@ -288,19 +288,19 @@ Partial Friend NotInheritable Class MainForm8
 
                 TitleLabel.Visible = True : TitleLabel.Refresh()
                 Cursor.Current = Cursors.WaitCursor
-                FormHost.Instance().ProgressForm().Text = DataTools.Messages(1030)
-                FormHost.Instance().ProgressForm().HeaderItem().Visible = False
+                My.Forms.ProgressForm.Text = DataTools.Messages(1030)
+                My.Forms.ProgressForm.HeaderItem().Visible = False
 
-                FormHost.Instance().ProgressForm().StatusLabel().Text = VB.UCase(DataTools.Messages(219))
-                FormHost.Instance().ProgressForm().StatusLabel().Visible = True
+                My.Forms.ProgressForm.StatusLabel().Text = VB.UCase(DataTools.Messages(219))
+                My.Forms.ProgressForm.StatusLabel().Visible = True
 
-                FormHost.Instance().ProgressForm().Section1().Visible = False
-                FormHost.Instance().ProgressForm().Section2().Visible = False
-                FormHost.Instance().ProgressForm().Section3().Visible = False
-                FormHost.Instance().ProgressForm().Section4().Visible = False
-                FormHost.Instance().ProgressForm().ActionItem().Visible = False : FormHost.Instance().ProgressForm().BusyIndicator().Visible = True
+                My.Forms.ProgressForm.Section1().Visible = False
+                My.Forms.ProgressForm.Section2().Visible = False
+                My.Forms.ProgressForm.Section3().Visible = False
+                My.Forms.ProgressForm.Section4().Visible = False
+                My.Forms.ProgressForm.ActionItem().Visible = False : My.Forms.ProgressForm.BusyIndicator().Visible = True
                 ' AnalysisStage must be 3 before ProcessAndExport runs.
-                FormHost.Instance().ProgressForm().Show() : FormHost.Instance().ProgressForm().Refresh() : DataTools.AnalysisStage = 3 : ReportBuilder.ProcessAndExport()
+                My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh() : DataTools.AnalysisStage = 3 : ReportBuilder.ProcessAndExport()
 
                 ' ErrorCode 881 ends the action without updating the menu state and clears the
                 ' code.
@@ -383,18 +383,18 @@ Partial Friend NotInheritable Class MainForm8
                 If DataTools.AnalysisResult <> 0 Then '' se esegui l'analisi
 
                     DataTools.DataValid = False '' dati invariati
-                    FormHost.Instance().ProgressForm().Text = DataTools.Messages(1082)
-                    FormHost.Instance().ProgressForm().HeaderItem().Visible = False
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1082)
+                    My.Forms.ProgressForm.HeaderItem().Visible = False
 
-                    FormHost.Instance().ProgressForm().StatusLabel().Text = DataTools.Messages(424)
-                    FormHost.Instance().ProgressForm().StatusLabel().Visible = True
+                    My.Forms.ProgressForm.StatusLabel().Text = DataTools.Messages(424)
+                    My.Forms.ProgressForm.StatusLabel().Visible = True
 
-                    FormHost.Instance().ProgressForm().Section1().Visible = False
-                    FormHost.Instance().ProgressForm().Section2().Visible = False
-                    FormHost.Instance().ProgressForm().Section3().Visible = False
-                    FormHost.Instance().ProgressForm().Section4().Visible = False
-                    FormHost.Instance().ProgressForm().ActionItem().Visible = False : FormHost.Instance().ProgressForm().BusyIndicator().Visible = True
-                    FormHost.Instance().ProgressForm().Show() : FormHost.Instance().ProgressForm().Refresh() : Cursor.Current = Cursors.WaitCursor
+                    My.Forms.ProgressForm.Section1().Visible = False
+                    My.Forms.ProgressForm.Section2().Visible = False
+                    My.Forms.ProgressForm.Section3().Visible = False
+                    My.Forms.ProgressForm.Section4().Visible = False
+                    My.Forms.ProgressForm.ActionItem().Visible = False : My.Forms.ProgressForm.BusyIndicator().Visible = True
+                    My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh() : Cursor.Current = Cursors.WaitCursor
 
                     DataTools.RunScriptCommand(StringTable.GetString(-1927856573))
 
@@ -417,9 +417,9 @@ Partial Friend NotInheritable Class MainForm8
                     DataTools.IsBusy = True
                     ReportBuilder.Export()
 
-                    If DataTools.IsBusy = False Then FormHost.Instance().ProgressForm().Close() : Exit Select
+                    If DataTools.IsBusy = False Then My.Forms.ProgressForm.Close() : Exit Select
 
-                    FormHost.Instance().ProgressForm().Close() : DataTools.DialogOpen = False
+                    My.Forms.ProgressForm.Close() : DataTools.DialogOpen = False
                     Dim dah As MainForm = New MainForm() : dah.ShowDialog(Me) : dah.Dispose()
 
                     Me.Show() : Me.WindowState = FormWindowState.Maximized : DataTools.DialogOpen = False

@@ -153,26 +153,26 @@ Partial Friend NotInheritable Class MainForm8
                     DataTools.Progress = 0
                     TitleLabel.Visible = True
                     TitleLabel.Refresh()
-                    FormHost.Instance.ProgressWindow.Text = DataTools.Messages(1064)
-                    FormHost.Instance.ProgressWindow.MessageLabel.Text = DataTools.Messages(407)
-                    FormHost.Instance.ProgressWindow.StatusLabel.Text = DataTools.Messages(819)
-                    FormHost.Instance.ProgressWindow.MessageLabel.Visible = True
-                    FormHost.Instance.ProgressWindow.StatusLabel.Visible = True
-                    FormHost.Instance.ProgressWindow.OptionButton1.Visible = False
-                    FormHost.Instance.ProgressWindow.OptionButton2.Visible = False
-                    FormHost.Instance.ProgressWindow.OptionButton3.Visible = False
-                    FormHost.Instance.ProgressWindow.OptionButton4.Visible = False
-                    FormHost.Instance.ProgressWindow.OkButton.Visible = False
-                    FormHost.Instance.ProgressWindow.ProgressIndicator.Visible = True
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1064)
+                    My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(407)
+                    My.Forms.ProgressForm.StatusLabel.Text = DataTools.Messages(819)
+                    My.Forms.ProgressForm.MessageLabel.Visible = True
+                    My.Forms.ProgressForm.StatusLabel.Visible = True
+                    My.Forms.ProgressForm.OptionButton1.Visible = False
+                    My.Forms.ProgressForm.OptionButton2.Visible = False
+                    My.Forms.ProgressForm.OptionButton3.Visible = False
+                    My.Forms.ProgressForm.OptionButton4.Visible = False
+                    My.Forms.ProgressForm.OkButton.Visible = False
+                    My.Forms.ProgressForm.ProgressIndicator.Visible = True
                     ' Show is used instead of ShowDialog so BuildReport can run on this thread
                     ' while the window stays up. The Refresh calls force a repaint, because no
                     ' messages are pumped until BuildReport returns.
-                    FormHost.Instance.ProgressWindow.Show()
-                    FormHost.Instance.ProgressWindow.Refresh()
+                    My.Forms.ProgressForm.Show()
+                    My.Forms.ProgressForm.Refresh()
                     ReportBuilder.BuildReport()
                     ' The progress window is closed before the error codes are checked, so every
                     ' exit path below leaves it hidden.
-                    FormHost.Instance.ProgressWindow.Close()
+                    My.Forms.ProgressForm.Close()
                     If DataTools.ErrorCode = 134 Then
                         DataTools.ErrorCode = 0
                         Exit Sub
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class MainForm8
             DataTools.CurrentFileName = StringTable.GetString(-1928041682)
             ' Code 3 closes the shared progress window and returns, leaving TitleLabel as it was.
             If DataTools.ErrorCode = 3 Then
-                FormHost.Instance.ProgressWindow.Close()
+                My.Forms.ProgressForm.Close()
                 Exit Sub
             End If
             ' Code 2 sets the value that makes the caller load records from the database.
@@ -607,7 +607,7 @@ Partial Friend NotInheritable Class MainForm8
                         DataTools.ErrorCode = 2
                     Else
                         assetWindow = New AssetForm()
-                        FormHost.Instance.AssetWindow.ShowDialog(Me)
+                        My.Forms.AssetForm.ShowDialog(Me)
                     End If
                     DataTools.CanInteract = False
                     ' A Progress value of 15 from the asset step means stop, and AnalysisState is
@@ -622,7 +622,7 @@ Partial Friend NotInheritable Class MainForm8
                     If DataTools.LanguageCodes(1) <> String.Empty Then
                         DataTools.DialogResultCode = 0
                         DataTools.LanguageCodes(1) = StringTable.GetString(-1927997814)
-                        FormHost.Instance.SelectionWindow.ShowDialog(Me)
+                        My.Forms.AnalysisForm.ShowDialog(Me)
                         TitleLabel.Visible = True
                         TitleLabel.Refresh()
                         If DataTools.DialogResultCode = 3 Then

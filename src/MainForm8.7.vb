@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class MainForm8
 
                         If DataTools.UsePreprocessing Then
                             Dim SPx As New AssetForm
-                            FormHost.Forms.PreprocessingForm.ShowDialog(Me)
+                            My.Forms.AssetForm.ShowDialog(Me)
                             DataTools.IsIdle = False
 
                             ' Progress 15 after preprocessing ends the run: the segment state is
@@ -244,19 +244,19 @@ Partial Friend NotInheritable Class MainForm8
 
                             Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-                            FormHost.Forms.ProgressForm.Text = StringTable.GetString(-1927850160)
-                            FormHost.Forms.ProgressForm.StatusLabel.Text = DataTools.Messages(407)
-                            FormHost.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                            FormHost.Forms.ProgressForm.StatusLabel.Visible = True
-                            FormHost.Forms.ProgressForm.TitleLabel.Visible = True
-                            FormHost.Forms.ProgressForm.DetailLabel1.Visible = False
-                            FormHost.Forms.ProgressForm.DetailLabel2.Visible = False
-                            FormHost.Forms.ProgressForm.DetailLabel3.Visible = False
-                            FormHost.Forms.ProgressForm.DetailLabel4.Visible = False
-                            FormHost.Forms.ProgressForm.DetailLabel5.Visible = False
-                            FormHost.Forms.ProgressForm.ProgressPicture.Visible = True
-                            FormHost.Forms.ProgressForm.Show()
-                            FormHost.Forms.ProgressForm.Refresh()
+                            My.Forms.ProgressForm.Text = StringTable.GetString(-1927850160)
+                            My.Forms.ProgressForm.StatusLabel.Text = DataTools.Messages(407)
+                            My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+                            My.Forms.ProgressForm.StatusLabel.Visible = True
+                            My.Forms.ProgressForm.TitleLabel.Visible = True
+                            My.Forms.ProgressForm.DetailLabel1.Visible = False
+                            My.Forms.ProgressForm.DetailLabel2.Visible = False
+                            My.Forms.ProgressForm.DetailLabel3.Visible = False
+                            My.Forms.ProgressForm.DetailLabel4.Visible = False
+                            My.Forms.ProgressForm.DetailLabel5.Visible = False
+                            My.Forms.ProgressForm.ProgressPicture.Visible = True
+                            My.Forms.ProgressForm.Show()
+                            My.Forms.ProgressForm.Refresh()
 
                             If DataTools.LanguageCodes(11) = StringTable.GetString(-1928041230) Then
                                 DataTools.UseLegacyConfig = False
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class MainForm8
                         ReportExporter.RunSimilarityAnalysis()
                         ' The progress form is closed before the 991 check, so it closes on both
                         ' success and abort.
-                        FormHost.Forms.ProgressForm.Close()
+                        My.Forms.ProgressForm.Close()
 
                         If DataTools.ErrorCode = 991 Then
                             DataTools.ErrorCode = 0

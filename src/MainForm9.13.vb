@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class MainForm9
         If GetChart().Visible = True And Not DataTools.SkipDialog Then
             DataTools.LanguageCodes(8) = StringTable.GetString(-1927821383)
             DataTools.LanguageCodes(5) = GetFirstWordBox().Text : DataTools.LanguageCodes(6) = GetSecondWordBox().Text
-            FormHost.Forms().NotesForm().Height = 250 : FormHost.Forms().NotesForm().GetNotesBox().Height = 200
+            My.Forms.AnnotationDetailsDialog.Height = 250 : My.Forms.AnnotationDetailsDialog.GetNotesBox().Height = 200
             Dim notesDialog As New AnnotationDetailsDialog : notesDialog.ShowDialog() : notesDialog.Close() : notesDialog.Dispose()
             If DataTools.LanguageCodes(8) = StringTable.GetString(-1927821490) Then ShowAnnotatedResults() : DataTools.LanguageCodes(8) = StringTable.GetString(-1927821475)
             DataTools.LanguageCodes(10) = String.Empty : DataTools.LanguageCodes(8) = String.Empty
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.StateFlags(38) = 38
                 ReportExporter.RunClustering(distanceScale, coordinates, DataTools.DistanceMatrix, workMatrix, DataTools.ClusterMethod)
                 DataTools.StateFlags(38) = 0
-                FormHost.Forms().ProgressForm().Close()
+                My.Forms.ProgressForm.Close()
                 MsgBox(DataTools.Messages(1551) & StringTable.GetString(-1927871041) & UCase(DataTools.LanguageCodes(4)), MsgBoxStyle.Information, StringTable.GetString(-1927846943))
             End If
         Else

@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.DialogMode = 22
         ' DialogMode tells the shared settings dialog what to show. It is reset to 0 afterwards so
         ' later openings do not inherit it.
-        FormHost.GetForms().GetSettingsDialog().ShowDialog()
+        My.Forms.MainForm4.ShowDialog()
         DataTools.Progress = 3
         DataTools.DialogMode = 0
         InitializeGraph()
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class MainForm9
         ' DialogFlag is cleared before the filter dialog opens.
         DataTools.DialogMode = 51
         DataTools.DialogFlag = False
-        FormHost.GetForms().GetSettingsDialog().ShowDialog()
+        My.Forms.MainForm4.ShowDialog()
         DataTools.DialogMode = 0
         ReloadFiltered()
     End Sub

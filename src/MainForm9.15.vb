@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class MainForm9
     Private Sub ConfirmDeleteRecord()
         Dim Reply As Integer
         If DataTools.LanguageCodes(8) = String.Empty Then Exit Sub
-        FormHost.GetMainForm().GetInfoPanel().Hide()
+        My.Forms.ProgressForm.Hide()
         Reply = MsgBox(DataTools.Messages(1356) + StringTable.GetString(-1927850543) + UCase(DataTools.LanguageCodes(8)) +
                        StringTable.GetString(-1927825932) + DataTools.Messages(1357),
                        MsgBoxStyle.YesNo, StringTable.GetString(-1927846943))
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class MainForm9
     Private Sub ConfirmDeleteRecordLocalized()
         Dim Reply As Integer
         If DataTools.LanguageCodes(8) = String.Empty Then Exit Sub
-        FormHost.GetMainForm().GetInfoPanel().Hide()
+        My.Forms.ProgressForm.Hide()
         Reply = MsgBox(DataTools.Messages(1456) + StringTable.GetString(-1927850543) + UCase(DataTools.LanguageCodes(8)) +
                        StringTable.GetString(-1927825932),
                        MsgBoxStyle.YesNo, StringTable.GetString(-1927846943))

@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class MainForm9
 
             End If
 
-            FormHost.GetForms().GetGraphDialog().ShowDialog()
+            My.Forms.ExportForm.ShowDialog()
 
             DataTools.CurrentStep = 3
             DataTools.Values(20) = String.Empty
@@ -311,11 +311,11 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.Values(11) = DataTools.Values(8)
                 DataTools.Values(8) = StringTable.GetText(-1927832476)
 
-                FormHost.GetForms().GetConcordanceDialog().Height = 250
-                FormHost.GetForms().GetConcordanceDialog().GetContentPanel().Height = 200
+                My.Forms.AnnotationDetailsDialog.Height = 250
+                My.Forms.AnnotationDetailsDialog.GetContentPanel().Height = 200
 
-                FormHost.GetForms().GetConcordanceDialog().ShowDialog()
-                FormHost.GetForms().GetConcordanceDialog().Close()
+                My.Forms.AnnotationDetailsDialog.ShowDialog()
+                My.Forms.AnnotationDetailsDialog.Close()
 
                 DataTools.Values(8) = DataTools.Values(11)
                 DataTools.Values(11) = String.Empty

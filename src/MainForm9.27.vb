@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.HeaderPrinting(StringTable.GetString(-1927913741))
             ' The cancel path resets the header and closes the progress form itself, because the
             ' steps after this point never run.
-            FormHost.GetForms().GetProgressForm().Close()
+            My.Forms.ProgressForm.Close()
             Exit Sub
         End If
 

@@ -361,7 +361,7 @@ Friend NotInheritable Partial Class MainForm9
         FileClose(2)
 
         'chiude tutte le reti
-        FormHost.GetMainForm().GetNetworkViewer().Close()
+        My.Forms.ProgressForm.Close()
         ' The cursor is reset only after the report is written and opened.
         System.Windows.Forms.Cursor.Current = Cursors.Default
 

@@ -72,21 +72,21 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
         ' progress window
-        FormHost.GetForms().GetProgressForm().Close()
-        FormHost.GetForms().GetProgressForm().Text = DataTools.Messages(1410)
-        FormHost.GetForms().GetProgressForm().GetTitleLabel().Visible = False
-        FormHost.GetForms().GetProgressForm().GetMessageLabel().Text = DataTools.Messages(422)
-        FormHost.GetForms().GetProgressForm().GetMessageLabel().Visible = True
+        My.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Text = DataTools.Messages(1410)
+        My.Forms.ProgressForm.GetTitleLabel().Visible = False
+        My.Forms.ProgressForm.GetMessageLabel().Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.GetMessageLabel().Visible = True
         ' The progress window shows only a message and the wait image, with no bar or counts,
         ' since no progress is reported during the run.
-        FormHost.GetForms().GetProgressForm().GetProgressBar().Visible = False
-        FormHost.GetForms().GetProgressForm().GetCancelButton().Visible = False
-        FormHost.GetForms().GetProgressForm().GetDetailLabel().Visible = False
-        FormHost.GetForms().GetProgressForm().GetCountLabel().Visible = False
-        FormHost.GetForms().GetProgressForm().GetPercentLabel().Visible = False
-        FormHost.GetForms().GetProgressForm().GetWaitImage().Visible = True
-        FormHost.GetForms().GetProgressForm().Show()
-        FormHost.GetForms().GetProgressForm().Refresh()
+        My.Forms.ProgressForm.GetProgressBar().Visible = False
+        My.Forms.ProgressForm.GetCancelButton().Visible = False
+        My.Forms.ProgressForm.GetDetailLabel().Visible = False
+        My.Forms.ProgressForm.GetCountLabel().Visible = False
+        My.Forms.ProgressForm.GetPercentLabel().Visible = False
+        My.Forms.ProgressForm.GetWaitImage().Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
 
         Cursor.Current = Cursors.WaitCursor
 
@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class MainForm9
         ' dropped below whatever the user answers. Nothing is exported, and the Reset and Search
         ' buttons are left as they were.
         If CDbl(countText) >= 1 Then
-            FormHost.GetForms().GetProgressForm().Close()
+            My.Forms.ProgressForm.Close()
 
             message = DataTools.Messages(1427) & StringTable.GetString(-1927846139) & DataTools.Messages(276) & StringTable.GetString(-1927921995) & LCase(DataTools.Messages(313)) & StringTable.GetString(-1927921989)
             For _rowIndex = 1 To CInt(countText)
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class MainForm9
                 tableFlag = 1
             End If
 
-            FormHost.GetForms().GetProgressForm().Close()
+            My.Forms.ProgressForm.Close()
 
             ' Dominant categories are computed only when that table exists and the language code
             ' differs from the value tested earlier in the run.

@@ -433,23 +433,23 @@ Partial Friend NotInheritable Class MainForm9
                 End If
                 '
                 If tableFound = 1 And recordCount >= 50 And hasMarker = 0 Then
-                    FormHost.Current.StartupDialog.Text = DataTools.Messages(1410)
-                    FormHost.Current.StartupDialog.GetOptionOneButton.Text = DataTools.Messages(1422)
-                    FormHost.Current.StartupDialog.GetOptionTwoButton.Text = DataTools.Messages(1414)
-                    FormHost.Current.StartupDialog.GetOptionThreeButton.Text = DataTools.Messages(1423)
-                    FormHost.Current.StartupDialog.GetDetailsButton.Text = DataTools.Messages(907)
-                    FormHost.Current.StartupDialog.GetCloseButton.Text = DataTools.Messages(878)
-                    FormHost.Current.StartupDialog.GetHeaderLabel.Text = UCase(DataTools.Messages(439))
-                    FormHost.Current.StartupDialog.GetOptionThreeButton.Visible = True
-                    FormHost.Current.StartupDialog.GetOptionOneButton.Visible = True
-                    FormHost.Current.StartupDialog.GetOptionTwoButton.Visible = True
-                    FormHost.Current.StartupDialog.GetDetailsButton.Visible = True
-                    FormHost.Current.StartupDialog.GetCloseButton.Visible = True
-                    FormHost.Current.StartupDialog.GetHeaderLabel.Visible = True
-                    FormHost.Current.StartupDialog.GetExtraControlOne.Visible = False
-                    FormHost.Current.StartupDialog.GetExtraControlTwo.Visible = False
-                    FormHost.Current.StartupDialog.ShowDialog()
-                    FormHost.Current.StartupDialog.Close()
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1410)
+                    My.Forms.ProgressForm.GetOptionOneButton.Text = DataTools.Messages(1422)
+                    My.Forms.ProgressForm.GetOptionTwoButton.Text = DataTools.Messages(1414)
+                    My.Forms.ProgressForm.GetOptionThreeButton.Text = DataTools.Messages(1423)
+                    My.Forms.ProgressForm.GetDetailsButton.Text = DataTools.Messages(907)
+                    My.Forms.ProgressForm.GetCloseButton.Text = DataTools.Messages(878)
+                    My.Forms.ProgressForm.GetHeaderLabel.Text = UCase(DataTools.Messages(439))
+                    My.Forms.ProgressForm.GetOptionThreeButton.Visible = True
+                    My.Forms.ProgressForm.GetOptionOneButton.Visible = True
+                    My.Forms.ProgressForm.GetOptionTwoButton.Visible = True
+                    My.Forms.ProgressForm.GetDetailsButton.Visible = True
+                    My.Forms.ProgressForm.GetCloseButton.Visible = True
+                    My.Forms.ProgressForm.GetHeaderLabel.Visible = True
+                    My.Forms.ProgressForm.GetExtraControlOne.Visible = False
+                    My.Forms.ProgressForm.GetExtraControlTwo.Visible = False
+                    My.Forms.ProgressForm.ShowDialog()
+                    My.Forms.ProgressForm.Close()
                     '
                     If DataTools.ErrorCode = 1 Then
                         tableFound = 0

@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class MainForm9
                         If DataTools.ErrorCode = 3 Then
 
                             DataTools.ErrorCode = 0
-                            FormHost.Instance().ActiveChild().Close()
+                            My.Forms.SelectionDialog.Close()
 
                         Else
 

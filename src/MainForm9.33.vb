@@ -484,20 +484,20 @@ Partial Friend NotInheritable Class MainForm9
 
             Cursor.Current = Cursors.WaitCursor
 
-            FormHost.Forms.ProgressForm.Text = DataTools.Messages(1068)
-            FormHost.Forms.ProgressForm.HeaderImage.Visible = False
-            FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(DataTools.Messages(219))
-            FormHost.Forms.ProgressForm.MessageLabel.Visible = True
-            FormHost.Forms.ProgressForm.DetailLabel.Visible = False
-            FormHost.Forms.ProgressForm.OkButton.Visible = False
-            FormHost.Forms.ProgressForm.StopButton.Visible = False
-            FormHost.Forms.ProgressForm.OptionsPanel.Visible = False
-            FormHost.Forms.ProgressForm.ChartPanel.Visible = False
-            FormHost.Forms.ProgressForm.WaitIndicator.Visible = True
+            My.Forms.ProgressForm.Text = DataTools.Messages(1068)
+            My.Forms.ProgressForm.HeaderImage.Visible = False
+            My.Forms.ProgressForm.MessageLabel.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.MessageLabel.Visible = True
+            My.Forms.ProgressForm.DetailLabel.Visible = False
+            My.Forms.ProgressForm.OkButton.Visible = False
+            My.Forms.ProgressForm.StopButton.Visible = False
+            My.Forms.ProgressForm.OptionsPanel.Visible = False
+            My.Forms.ProgressForm.ChartPanel.Visible = False
+            My.Forms.ProgressForm.WaitIndicator.Visible = True
             ' Refresh paints the progress form now, because the work below runs on the UI thread
             ' and blocks painting until it ends.
-            FormHost.Forms.ProgressForm.Show()
-            FormHost.Forms.ProgressForm.Refresh()
+            My.Forms.ProgressForm.Show()
+            My.Forms.ProgressForm.Refresh()
 
             str6 = StringTable.GetString(-1927850051)
             DataTools.DropTable(str6)
@@ -623,13 +623,13 @@ Partial Friend NotInheritable Class MainForm9
             End If
 
             ' The progress form is closed before the modal graph dialog opens.
-            FormHost.Forms.ProgressForm.Close()
+            My.Forms.ProgressForm.Close()
 
             ' These flags hold 12 only while the dialog is open. ShowDialog blocks until the
             ' dialog closes, and the flags are reset below.
             DataTools.MenuFlags(17) = 12
             DataTools.MenuFlags(19) = 12
-            FormHost.Forms.GraphForm.ShowDialog()
+            My.Forms.ExportForm.ShowDialog()
 
             DataTools.Progress = 3
 

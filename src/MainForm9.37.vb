@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
         DialogMode = 77
         DialogAccepted = False
-        FormHost.GetInstance().GetOptionsForm().ShowDialog()
+        My.Forms.MainForm4.ShowDialog()
         DialogMode = 0
         RenderChart()
     End Sub
@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class MainForm9
         DialogAccepted = False
         LanguageCodes(5) = UCase(GetFirstSearchBox().Text)
         LanguageCodes(6) = UCase(GetSecondSearchBox().Text)
-        FormHost.GetInstance().GetOptionsForm().ShowDialog()
+        My.Forms.MainForm4.ShowDialog()
         DialogMode = 0
         LoadAnalysis()
     End Sub

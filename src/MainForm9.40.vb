@@ -132,7 +132,7 @@ Partial Friend Class MainForm9
             ' ChartMode 8 holds only while the chart is open. It and the other chart settings go
             ' back to 0 afterwards.
             DataTools.ChartMode = 8
-            FormHost.GetForms().GetComparisonChart().ShowDialog()
+            My.Forms.FormTabCharts.ShowDialog()
             DataTools.ChartMode = 0
             '
             DataTools.ChartSubMode = 0

@@ -53,7 +53,7 @@ Partial Friend Class MainForm9
         ' Selects the first of the two page entries.
         GetPageBox().Text = UCase(DataTools.Messages(499))
         DataTools.IsProcessing = False
-        Me.Icon = FormHost.Default().GetStartForm().Icon
+        Me.Icon = My.Forms.MainForm8.Icon
         DataTools.ActiveScreen = 3
         _isLoaded = True
         DataTools.RunStartupChecks()
@@ -283,9 +283,9 @@ Partial Friend Class MainForm9
         GetPrintButton().Enabled = True
         ' The start form is hidden once this window is set up. ResetPanels has already minimized
         ' it for TaskType 5.
-        FormHost.Default().GetStartForm().Visible = False
+        My.Forms.MainForm8.Visible = False
         If DataTools.TaskType = 3 Then
-            FormHost.Default().GetStartForm().Hide()
+            My.Forms.MainForm8.Hide()
         End If
         ShowInTaskbar = True
         WindowState = FormWindowState.Maximized
@@ -408,7 +408,7 @@ Partial Friend Class MainForm9
         UpdateTitle()
         DataTools.IsReady = False
         RefreshView()
-        FormHost.Default().GetStartForm().WindowState = FormWindowState.Minimized
+        My.Forms.MainForm8.WindowState = FormWindowState.Minimized
         WindowState = FormWindowState.Maximized
         Me.Visible = True
         DataTools.IsReady = True

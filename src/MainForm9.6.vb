@@ -258,7 +258,7 @@ Partial Class MainForm9
         End If
         DataGridView_DATABASE.Cursor = Cursors.Hand
 
-        FormHost.fbc.fdb.Dispose()
+        My.Forms.ProgressForm.Dispose()
 
         dor = True
 

@@ -21,8 +21,8 @@ Partial Friend NotInheritable Class MainForm9
         ' touch this form's controls.
         Me.Dispose()
 
-        FormHost.Forms.MainWindow.Visible = True
-        FormHost.Forms.MainWindow.ShowInTaskbar = True
+        My.Forms.MainForm8.Visible = True
+        My.Forms.MainForm8.ShowInTaskbar = True
     End Sub
 
 #End Region

@@ -1055,7 +1055,7 @@ Partial Friend NotInheritable Class MainForm9
     ' The shared wait window, shown as a progress display while BuildReportData runs.
     Private ReadOnly Property TextsList As ProgressForm
         Get
-            Return FormHost.Forms.ProgressForm
+            Return My.Forms.ProgressForm
         End Get
     End Property
 
@@ -1075,7 +1075,7 @@ Partial Friend NotInheritable Class MainForm9
 
     Private ReadOnly Property fn_s1 As Form
         Get
-            Return FormHost.Default().GetStartForm()
+            Return My.Forms.MainForm8
         End Get
     End Property
 

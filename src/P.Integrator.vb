@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class MainForm5
         ' settingValue starts empty, and whatever ReadSetting leaves in it is shown upper-cased.
         DataTools.ReadSetting(settingName, settingValue, DataTools.SettingsFile)
         toolStripSearchBox.TextBox.Text = UCase(settingValue)
-        Icon = FormHost.GetForms().GetMainForm().Icon
+        Icon = My.Forms.MainForm8.Icon
         ' yesRadio can be chosen only when this table already exists.
         If Not DataTools.TableExists(StringTable.GetString(-1927872107)) Then
             yesRadio.Enabled = False
@@ -322,8 +322,8 @@ Partial Friend NotInheritable Class MainForm5
         End If
         ' The main form is minimized and removed from the taskbar, so this window is the only
         ' visible one from here on.
-        FormHost.GetForms().GetMainForm().WindowState = FormWindowState.Minimized
-        FormHost.GetForms().GetMainForm().ShowInTaskbar = False
+        My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+        My.Forms.MainForm8.ShowInTaskbar = False
         Me.Visible = True
         ' The mapping is crossed: StartMode 1 selects item 2 and StartMode 2 selects item 1. Any
         ' other value leaves the combo unchanged. modeCombo needs at least three items.

@@ -155,7 +155,7 @@ Partial Module ReportBuilder
         ' runs.
         If DataTools.ScalarResult > 150000 Then
 
-            FormHost.fbc().fdb().Close()
+            My.Forms.ProgressForm.Close()
 
             MsgBox(StringTable.bst(-1927473318) & Str(DataTools.ScalarResult) & StringTable.bst(-1927473284))
             DataTools.duu(StringTable.bst(-1927843725))

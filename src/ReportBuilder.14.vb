@@ -102,20 +102,20 @@ Partial Module ReportBuilder
                 DataTools.TopicCount = 10
                 DataTools.ErrorCode = 1
             Else
-                FormHost.Forms.SettingsForm.ShowDialog()
-                FormHost.Forms.SettingsForm.Close()
+                My.Forms.TopicPickerForm.ShowDialog()
+                My.Forms.TopicPickerForm.Close()
             End If
 
             ' ErrorCode 3 or a cleared IsBusy ends the run here, with the working table dropped.
             If DataTools.ErrorCode = 3 Or Not DataTools.IsBusy Then
-                FormHost.Forms.ProgressForm.Close()
+                My.Forms.ProgressForm.Close()
                 DataTools.DropTable(StringTable.GetString(-1927869278))
                 DataTools.IsBusy = False
             ElseIf DataTools.ErrorCode = 122 Then
                 DataTools.DropTable(StringTable.GetString(-1927869278))
                 DataTools.IsBusy = True
             Else
-                FormHost.Forms.ProgressForm.Close()
+                My.Forms.ProgressForm.Close()
                 ' ErrorCode 2 opens the corpus form with LanguageCodes(1) set to the marker, and a
                 ' DialogChoice of 3 there leaves at once. Every other path clears
                 ' LanguageCodes(1), and the checks below use that marker to pick the second corpus
@@ -123,7 +123,7 @@ Partial Module ReportBuilder
                 If DataTools.ErrorCode = 2 Then
                     DataTools.DialogChoice = 0
                     DataTools.LanguageCodes(1) = StringTable.GetString(-1927872092)
-                    FormHost.Forms.CorpusForm.ShowDialog()
+                    My.Forms.MainForm9.ShowDialog()
                     If DataTools.DialogChoice = 3 Then
                         DataTools.IsBusy = False
                         Exit Sub
@@ -226,19 +226,19 @@ Partial Module ReportBuilder
                         topicCount = DataTools.TopicCount
                         DataTools.TopicCount = 0
                         Cursor.Current = Cursors.WaitCursor
-                        FormHost.Forms.ProgressForm.Text = DataTools.Messages(1437)
-                        FormHost.Forms.ProgressForm.HeaderLabel.Text = DataTools.Messages(404)
-                        FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(DataTools.Messages(219))
-                        FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
-                        FormHost.Forms.ProgressForm.MessageLabel.Visible = True
-                        FormHost.Forms.ProgressForm.StatusLabel.Visible = False
-                        FormHost.Forms.ProgressForm.DetailLabel.Visible = False
-                        FormHost.Forms.ProgressForm.CounterLabel.Visible = False
-                        FormHost.Forms.ProgressForm.PercentLabel.Visible = False
-                        FormHost.Forms.ProgressForm.ProgressIndicator.Visible = False
-                        FormHost.Forms.ProgressForm.AnimationBox.Visible = True
-                        FormHost.Forms.ProgressForm.Show()
-                        FormHost.Forms.ProgressForm.Refresh()
+                        My.Forms.ProgressForm.Text = DataTools.Messages(1437)
+                        My.Forms.ProgressForm.HeaderLabel.Text = DataTools.Messages(404)
+                        My.Forms.ProgressForm.MessageLabel.Text = UCase(DataTools.Messages(219))
+                        My.Forms.ProgressForm.HeaderLabel.Visible = True
+                        My.Forms.ProgressForm.MessageLabel.Visible = True
+                        My.Forms.ProgressForm.StatusLabel.Visible = False
+                        My.Forms.ProgressForm.DetailLabel.Visible = False
+                        My.Forms.ProgressForm.CounterLabel.Visible = False
+                        My.Forms.ProgressForm.PercentLabel.Visible = False
+                        My.Forms.ProgressForm.ProgressIndicator.Visible = False
+                        My.Forms.ProgressForm.AnimationBox.Visible = True
+                        My.Forms.ProgressForm.Show()
+                        My.Forms.ProgressForm.Refresh()
                         DataTools.DropTable(StringTable.GetString(-1927849265))
 
                         selectionLevel = 0
@@ -319,25 +319,25 @@ Partial Module ReportBuilder
                         Next
                         termOffsets(termCount + 1) = entryIndex + 1
 
-                        FormHost.Forms.ProgressForm.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        FormHost.Forms.ProgressForm.HeaderLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        FormHost.Forms.ProgressForm.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        FormHost.Forms.ProgressForm.StatusLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        FormHost.Forms.ProgressForm.AnimationBox.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        FormHost.Forms.ProgressForm.Text = DataTools.Messages(1437)
-                        FormHost.Forms.ProgressForm.HeaderLabel.Text = DataTools.Messages(407)
-                        FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable.GetString(-1927421812) & Str(tokenTotal) & StringTable.GetString(-1927850533)
-                        FormHost.Forms.ProgressForm.StatusLabel.Text = UCase(DataTools.Messages(219))
-                        FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
-                        FormHost.Forms.ProgressForm.MessageLabel.Visible = True
-                        FormHost.Forms.ProgressForm.StatusLabel.Visible = True
-                        FormHost.Forms.ProgressForm.DetailLabel.Visible = False
-                        FormHost.Forms.ProgressForm.CounterLabel.Visible = False
-                        FormHost.Forms.ProgressForm.PercentLabel.Visible = False
-                        FormHost.Forms.ProgressForm.ProgressIndicator.Visible = False
-                        FormHost.Forms.ProgressForm.AnimationBox.Visible = True
-                        FormHost.Forms.ProgressForm.Show()
-                        FormHost.Forms.ProgressForm.Refresh()
+                        My.Forms.ProgressForm.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.HeaderLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.StatusLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.AnimationBox.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.Text = DataTools.Messages(1437)
+                        My.Forms.ProgressForm.HeaderLabel.Text = DataTools.Messages(407)
+                        My.Forms.ProgressForm.MessageLabel.Text = StringTable.GetString(-1927421812) & Str(tokenTotal) & StringTable.GetString(-1927850533)
+                        My.Forms.ProgressForm.StatusLabel.Text = UCase(DataTools.Messages(219))
+                        My.Forms.ProgressForm.HeaderLabel.Visible = True
+                        My.Forms.ProgressForm.MessageLabel.Visible = True
+                        My.Forms.ProgressForm.StatusLabel.Visible = True
+                        My.Forms.ProgressForm.DetailLabel.Visible = False
+                        My.Forms.ProgressForm.CounterLabel.Visible = False
+                        My.Forms.ProgressForm.PercentLabel.Visible = False
+                        My.Forms.ProgressForm.ProgressIndicator.Visible = False
+                        My.Forms.ProgressForm.AnimationBox.Visible = True
+                        My.Forms.ProgressForm.Show()
+                        My.Forms.ProgressForm.Refresh()
 
                         itemCount = termCount
                         docCount = documentCount
@@ -398,8 +398,8 @@ Partial Module ReportBuilder
                         ' A ParamDocuments value of 9999 opens the parameters dialog, seeded with
                         ' the computed defaults. Any other value runs with the defaults.
                         If DataTools.ParamDocuments = 9999 Then
-                            FormHost.Forms.ProgressForm.Hide()
-                            FormHost.Forms.ProgressForm.Refresh()
+                            My.Forms.ProgressForm.Hide()
+                            My.Forms.ProgressForm.Refresh()
                             DataTools.ParamDocuments = modelDocCount
                             DataTools.ParamWords = modelTermCount
                             DataTools.ParamTokens = itemCount
@@ -409,8 +409,8 @@ Partial Module ReportBuilder
                             DataTools.ParamIterations = CShort(iterations)
                             DataTools.ParamTopicsChosen = topicCount
                             DataTools.ErrorCode = 0
-                            FormHost.Forms.ParametersForm.ShowDialog()
-                            FormHost.Forms.ParametersForm.Close()
+                            My.Forms.SettingsDialog2.ShowDialog()
+                            My.Forms.SettingsDialog2.Close()
                             ' ErrorCode 3 from the dialog asks whether to stop. No is the default
                             ' button, and any answer but Yes goes on with the dialog's values.
                             If DataTools.ErrorCode = 3 Then
@@ -427,7 +427,7 @@ Partial Module ReportBuilder
                                 End Select
                                 answer = CShort(MsgBox(confirmMessage, MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2))
                                 If answer = MsgBoxResult.Yes Then
-                                    FormHost.Forms.ProgressForm.Close()
+                                    My.Forms.ProgressForm.Close()
                                     Cursor.Current = Cursors.Default
                                     DataTools.ErrorCode = 0
                                     DataTools.DropTable(StringTable.GetString(-1927421466))
@@ -435,7 +435,7 @@ Partial Module ReportBuilder
                                     DataTools.DropTable(StringTable.GetString(-1927849265))
                                     DataTools.DropTable(StringTable.GetString(-1927869278))
                                     DataTools.IsBusy = False
-                                    FormHost.Forms.ProgressForm.Close()
+                                    My.Forms.ProgressForm.Close()
                                     Cursor.Current = Cursors.Default
                                     Exit Sub
                                 End If
@@ -448,8 +448,8 @@ Partial Module ReportBuilder
                             ' count arrays are sized after this point, so that sizing must stay
                             ' below this block.
                             topicCount = DataTools.ParamTopicsChosen
-                            FormHost.Forms.ProgressForm.Show()
-                            FormHost.Forms.ProgressForm.Refresh()
+                            My.Forms.ProgressForm.Show()
+                            My.Forms.ProgressForm.Refresh()
                         End If
 
                         ' Expands each entry into one token per occurrence, so term 7 in document
@@ -666,7 +666,7 @@ Partial Module ReportBuilder
                                 If resultCount >= 1 Then
                                     answer = CShort(MsgBox(StringTable.GetString(-1927906585) & Str(resultCount) & StringTable.GetString(-1928048988) & Str(topicCount) & StringTable.GetString(-1927825932) & DataTools.Messages(1427) & StringTable.GetString(-1927843940) & DataTools.Messages(276) & DataTools.Messages(1429) & StringTable.GetString(-1927420137) & LCase(DataTools.Messages(800)) & StringTable.GetString(-1927843940) & DataTools.Messages(1190), MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
                                     If answer <> MsgBoxResult.Yes Then
-                                        FormHost.Forms.ProgressForm.Close()
+                                        My.Forms.ProgressForm.Close()
                                         Cursor.Current = Cursors.Default
                                         DataTools.DropTable(StringTable.GetString(-1927421466))
                                         DataTools.DropTable(StringTable.GetString(-1927868974))
@@ -885,7 +885,7 @@ Partial Module ReportBuilder
                         DataTools.CurrentCommand = StringTable.GetString(-1927425066)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.DropTable(StringTable.GetString(-1927418329))
-                        FormHost.Forms.ProgressForm.Close()
+                        My.Forms.ProgressForm.Close()
                         Cursor.Current = Cursors.Default
                     End If
                 End If

@@ -238,22 +238,22 @@ Partial Module ReportBuilder
         Dim recordCount As Integer
         Dim s As String = UCase(DataTools.Messages(1552))
         Dim t As String = DataTools.Messages(1553) & StringTable.GetString(-1927971759)
-        FormHost.Forms.ProgressForm.Text = DataTools.Messages(1068)
+        My.Forms.ProgressForm.Text = DataTools.Messages(1068)
 
-        FormHost.Forms.ProgressForm.TextBox1.Text = s
-        FormHost.Forms.ProgressForm.TextBox1.Visible = True
-        FormHost.Forms.ProgressForm.TextBox2.Text = t & Str(DataTools.Parameters(48)) & StringTable.GetString(-1928037586) & UCase(DataTools.Messages(219))
-        FormHost.Forms.ProgressForm.TextBox2.Visible = True
-        FormHost.Forms.ProgressForm.Button1.Visible = False
-        FormHost.Forms.ProgressForm.Button2.Visible = False
-        FormHost.Forms.ProgressForm.RadioButton1.Visible = False
-        FormHost.Forms.ProgressForm.RadioButton2.Visible = False
-        FormHost.Forms.ProgressForm.Label6.Visible = False
-        FormHost.Forms.ProgressForm.RichTextBox1.Visible = True
+        My.Forms.ProgressForm.TextBox1.Text = s
+        My.Forms.ProgressForm.TextBox1.Visible = True
+        My.Forms.ProgressForm.TextBox2.Text = t & Str(DataTools.Parameters(48)) & StringTable.GetString(-1928037586) & UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextBox2.Visible = True
+        My.Forms.ProgressForm.Button1.Visible = False
+        My.Forms.ProgressForm.Button2.Visible = False
+        My.Forms.ProgressForm.RadioButton1.Visible = False
+        My.Forms.ProgressForm.RadioButton2.Visible = False
+        My.Forms.ProgressForm.Label6.Visible = False
+        My.Forms.ProgressForm.RichTextBox1.Visible = True
         ' Refresh paints the window at once, because the work below runs on the same thread before
         ' any further message processing.
-        FormHost.Forms.ProgressForm.Show()
-        FormHost.Forms.ProgressForm.Refresh()
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
 
         DataTools.RunStartupChecks()
         Dim sql As String = StringTable.GetString(-1927810988)
@@ -270,7 +270,7 @@ Partial Module ReportBuilder
         DataTools.SimilarityMode = 1
 
         ' The form is shared through FormHost and is only hidden here, not closed.
-        FormHost.Forms.ProgressForm.Hide()
+        My.Forms.ProgressForm.Hide()
 
         DataTools.CurrentCommand = StringTable.GetString(-1927866208)
         DataTools.CountResult = 0

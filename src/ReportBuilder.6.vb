@@ -450,7 +450,7 @@ Module ReportBuilder
         DataTools.duu(StringTable.bst(-1927342948))
         DataTools.CurrentCommand = StringTable.bst(-1927342932)
         DataTools.dut(DataTools.CurrentCommand)
-        FormHost.fbc.fdb.Close()
+        My.Forms.ProgressForm.Close()
 
         Flag = 0
         DataTools.CurrentCommand = StringTable.bst(-1927866208)

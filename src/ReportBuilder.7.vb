@@ -321,7 +321,7 @@ Partial Module ReportBuilder
             ' provvedo a settare le liste pareto
         Else
 
-            FormHost.Forms().ParetoIndexes().ShowDialog()
+            My.Forms.AssetForm.ShowDialog()
             ' ripristino situazione
             If Progress = 15 Then
                 Progress = 0 : Options(49) = 0 : Exit Sub
@@ -369,7 +369,7 @@ Partial Module ReportBuilder
         LanguageCodes(9) = LanguageCodes(2)
         LanguageCodes(10) = LanguageCodes(3)
 
-        DialogResultCode = 0 : FormHost.Forms().ThresholdSelection().ShowDialog()
+        DialogResultCode = 0 : My.Forms.SelectionDialog.ShowDialog()
 
         ' Condizione 1 (Esce se usr scelte delle parole annulla)
         If LanguageCodes(19) = StringTable.GetText(-1927844008) Then

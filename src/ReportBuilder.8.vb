@@ -466,7 +466,7 @@ Partial Module ReportBuilder
                     ' LanguageCodes(3).
                     If DataTools.ErrorCode = 2 Then
                         DataTools.LanguageCodes(1) = StringTable.GetString(-1928049069)
-                        FormHost.GetForms().ColumnSelector().ShowDialog()
+                        My.Forms.ChartForm.ShowDialog()
 
                         If DataTools.LanguageCodes(1) = String.Empty Then GoTo f2
                         If DataTools.LanguageCodes(1) = StringTable.GetString(-1928049069) And DataTools.LanguageCodes(3) = String.Empty Then GoTo f2
@@ -632,7 +632,7 @@ Partial Module ReportBuilder
 
                 DataTools.ExportStatus = 1
                 ' The wait form is closed before the export progress form opens.
-                FormHost.GetForms().WaitForm().Close()
+                My.Forms.ProgressForm.Close()
                 objForm = New ProgressForm
                 objForm.BackColor = ColorTranslator.FromOle(12648447)
                 objForm.Panel1.BackColor = ColorTranslator.FromOle(12648447)
@@ -754,7 +754,7 @@ Partial Module ReportBuilder
                 ' ErrorCode 3.
                 If N2 < 50 Or N2 > 300000 Then
                     MsgBox(DataTools.Messages(541) & StringTable.GetString(-1928042869) & Str(N2) & StringTable.GetString(-1928060033) & DataTools.Messages(750), MsgBoxStyle.Exclamation, StringTable.GetString(-1927846943))
-                    FormHost.GetForms().WaitForm().Close()
+                    My.Forms.ProgressForm.Close()
                     DataTools.ErrorCode = 3
                     GoTo f2
                 End If
@@ -778,7 +778,7 @@ Partial Module ReportBuilder
                 ' the value returned for the grouped data.
                 If N2 < 50 Or N2 > 300000 Then
                     MsgBox(DataTools.Messages(541) & StringTable.GetString(-1928042869) & Str(N2) & StringTable.GetString(-1928060033) & DataTools.Messages(750), MsgBoxStyle.Exclamation, StringTable.GetString(-1927846943))
-                    FormHost.GetForms().WaitForm().Close()
+                    My.Forms.ProgressForm.Close()
                     DataTools.ErrorCode = 3
                     GoTo f2
                 End If

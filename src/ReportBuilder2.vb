@@ -166,7 +166,7 @@ Partial Module ReportBuilder
                 ' Cancelling or leaving the name empty closes the progress form and clears IsBusy
                 ' before returning, since nothing has been written yet.
                 If dlgSave.ShowDialog() <> DialogResult.OK Or dlgSave.FileName = String.Empty Then
-                    FormHost.GetMainForm().GetProgressForm().Close()
+                    My.Forms.ProgressForm.Close()
                     Cursor.Current = Cursors.Default
                     DataTools.IsBusy = False
                     Exit Sub
@@ -245,7 +245,7 @@ Partial Module ReportBuilder
                     htmlWriter.WriteLine(StringTable.GetString(-1927916378))
                     htmlWriter.Close()
                     FileClose(3)
-                    FormHost.GetMainForm().GetProgressForm().Close()
+                    My.Forms.ProgressForm.Close()
                     MsgBox(DataTools.Messages(1709), MsgBoxStyle.OkOnly)
                     ' Opens the saved map with the program associated with its file type.
                     Process.Start(dlgSave.FileName)
@@ -372,7 +372,7 @@ Partial Module ReportBuilder
         End If
 
         If sOutputName = StringTable.GetString(-1927975471) Then
-            FormHost.GetMainForm().GetProgressForm().Close()
+            My.Forms.ProgressForm.Close()
             Cursor.Current = Cursors.Default
             DataTools.IsBusy = False
         Else

@@ -140,7 +140,7 @@ Partial Module ReportExporter
             ' matrix is built.
             If docCount < 50 Or docCount > 300000L Then
                 Cursor.Current = Cursors.Default
-                FormHost.Instance().WaitForm().Close()
+                My.Forms.ProgressForm.Close()
                 MsgBox(DataTools.Messages(541) & StringTable.GetString(-1927850543) & Str(docCount) & StringTable.GetString(-1928060033) & DataTools.Messages(750), MsgBoxStyle.Exclamation, StringTable.GetString(-1927846943))
                 DataTools.ErrorCode = 69
                 Exit Sub
@@ -249,7 +249,7 @@ Partial Module ReportExporter
 
             ' The legacy bounds are 100 to 300000, checked on the count from the query above.
             If DataTools.ScalarResult < 100L Or DataTools.ScalarResult > 300000L Then
-                FormHost.Instance().WaitForm().Close()
+                My.Forms.ProgressForm.Close()
                 MsgBox(DataTools.Messages(1387) & StringTable.GetString(-1927850543) & Str(DataTools.ScalarResult) & StringTable.GetString(-1927304028) & Str(300000L) & StringTable.GetString(-1928058787) & DataTools.Messages(750), MsgBoxStyle.Exclamation, StringTable.GetString(-1927846943))
                 DataTools.ErrorCode = 69
                 Exit Sub

@@ -138,19 +138,19 @@ Partial Module ReportExporter
 
                     ' The progress form is closed and its labels are reset before Show, so only
                     ' the progress text stays visible while the commands run.
-                    FormHost.Forms.frmm001.Close()
-                    FormHost.Forms.frmm001.Text = DataTools.Messages(1410)
-                    FormHost.Forms.frmm001.Label8.Visible = False
-                    FormHost.Forms.frmm001.Label9.Text = DataTools.Messages(422)
-                    FormHost.Forms.frmm001.Label9.Visible = True
-                    FormHost.Forms.frmm001.Label10.Visible = False
-                    FormHost.Forms.frmm001.Label5.Visible = False
-                    FormHost.Forms.frmm001.Label14.Visible = False
-                    FormHost.Forms.frmm001.Label2.Visible = False
-                    FormHost.Forms.frmm001.Label7.Visible = False
-                    FormHost.Forms.frmm001.Label6.Visible = True
-                    FormHost.Forms.frmm001.Show()
-                    FormHost.Forms.frmm001.Refresh()
+                    My.Forms.ProgressForm.Close()
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1410)
+                    My.Forms.ProgressForm.Label8.Visible = False
+                    My.Forms.ProgressForm.Label9.Text = DataTools.Messages(422)
+                    My.Forms.ProgressForm.Label9.Visible = True
+                    My.Forms.ProgressForm.Label10.Visible = False
+                    My.Forms.ProgressForm.Label5.Visible = False
+                    My.Forms.ProgressForm.Label14.Visible = False
+                    My.Forms.ProgressForm.Label2.Visible = False
+                    My.Forms.ProgressForm.Label7.Visible = False
+                    My.Forms.ProgressForm.Label6.Visible = True
+                    My.Forms.ProgressForm.Show()
+                    My.Forms.ProgressForm.Refresh()
                     Cursor.Current = Cursors.WaitCursor
 
                     ' All working tables are dropped before the rebuild, so every create that
@@ -366,7 +366,7 @@ Partial Module ReportExporter
 
                     End If
 
-                    FormHost.Forms.frmm001.Close()
+                    My.Forms.ProgressForm.Close()
 
                     ' For a LanguageIndex outside 1 to 4, nombre_fichero is never assigned. The
                     ' report in mode 2 then ends with nothing after the last separator.
@@ -438,7 +438,7 @@ Partial Module ReportExporter
 
                     If op_calculo_frecuencias_VC = 1 Then
 
-                        FormHost.Forms.frmm001.Close()
+                        My.Forms.ProgressForm.Close()
 
                         respuesta_derecatear = MsgBox(DataTools.Messages(1133) + StringTable.GetString(-1927841309) + DataTools.Messages(1209), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
 
@@ -530,7 +530,7 @@ Partial Module ReportExporter
             End If
 
             ' The progress form is closed whether or not the calculation ran.
-            FormHost.Forms.frmm001.Close()
+            My.Forms.ProgressForm.Close()
 
             ' Both conditions are needed. A declined prompt or an out-of-range count leaves
             ' tasa_de_repeticion at 0, so no message appears.

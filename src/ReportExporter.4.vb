@@ -140,7 +140,7 @@ Partial Friend Module ReportExporter
             ' table is dropped only in the Else branch, so any earlier results table stays in
             ' place. A LanguageIndex outside 1 to 4 shows no message.
             If docCount < 50 Then
-                FormHost.GetMainForm().GetConnection().Close()
+                My.Forms.ProgressForm.Close()
                 Select Case DataTools.LanguageIndex
                     Case 1
                         MsgBox(StringTable.GetString(-1927346636) & Str(docCount) & StringTable.GetString(-1927346632), MsgBoxStyle.Critical)
@@ -331,7 +331,7 @@ Partial Friend Module ReportExporter
             docCount = CInt(DataTools.ScalarResult)
 
             If docCount < 50 Then
-                FormHost.GetMainForm().GetConnection().Close()
+                My.Forms.ProgressForm.Close()
                 Select Case DataTools.LanguageIndex
                     Case 1
                         MsgBox(StringTable.GetString(-1927346636) & Str(docCount) & StringTable.GetString(-1927289444), MsgBoxStyle.Critical)

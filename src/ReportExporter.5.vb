@@ -15,27 +15,27 @@ Partial Module ReportExporter
     ''' </summary>
     Public Sub ExportSimilarityReport(ByRef e As String)
 
-        FormHost.fbc().fdb().Close()
+        My.Forms.ProgressForm.Close()
 
-        FormHost.fbc().fdb().Text = "Association Thesaurus"
-        FormHost.fbc().fdb().__n3460381288481f0f2547ef62().Visible = True
-        FormHost.fbc().fdb().__n3460381288481f0f2547ef62().Text = "Distances Matrix"
+        My.Forms.ProgressForm.Text = "Association Thesaurus"
+        My.Forms.ProgressForm.__n3460381288481f0f2547ef62().Visible = True
+        My.Forms.ProgressForm.__n3460381288481f0f2547ef62().Text = "Distances Matrix"
 
-        FormHost.fbc().fdb().__nbfafd27ec32a37302b1e2dcf().Text = "Results: HOT SPOTS"
-        FormHost.fbc().fdb().__nbfafd27ec32a37302b1e2dcf().Visible = True
-        FormHost.fbc().fdb().__n88a190baade84158f5bb7a24().Visible = False
+        My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf().Text = "Results: HOT SPOTS"
+        My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf().Visible = True
+        My.Forms.ProgressForm.__n88a190baade84158f5bb7a24().Visible = False
 
-        FormHost.fbc().fdb().__n8326a6ceeffc85e2d7b6f7e6().Visible = False
-        FormHost.fbc().fdb().__n93c88d58cec9d47970653e26().Visible = False
-        FormHost.fbc().fdb().__na4e45df58b9d64c28a024b9e().Visible = False
-        FormHost.fbc().fdb().__n42ac7075c6e5d52b99d27a83().Visible = False
-        FormHost.fbc().fdb().__n7aac4b7e974babe4201a4fca().Visible = True
-        FormHost.fbc().fdb().Show()
+        My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6().Visible = False
+        My.Forms.ProgressForm.__n93c88d58cec9d47970653e26().Visible = False
+        My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e().Visible = False
+        My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83().Visible = False
+        My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca().Visible = True
+        My.Forms.ProgressForm.Show()
 
 
         ' Forces an immediate repaint before the long synchronous work below, which keeps the UI
         ' thread busy.
-        FormHost.fbc().fdb().Refresh()
+        My.Forms.ProgressForm.Refresh()
 
         Dim found As Int16
         Dim rowCount As Int32
@@ -199,7 +199,7 @@ Partial Module ReportExporter
                 MsgBox(StringTable.bst(-1927287459))
                 DataTools.duu(StringTable.bst(-1927869289))
                 DataTools.duu(StringTable.bst(-1927342948))
-                FormHost.fbc().fdb().Close()
+                My.Forms.ProgressForm.Close()
                 Exit Sub
             End If
 
@@ -288,7 +288,7 @@ Partial Module ReportExporter
                 ' report.
                 Case Else
                     MsgBox(StringTable.bst(-1927840791))
-                    FormHost.fbc().fdb().Close()
+                    My.Forms.ProgressForm.Close()
                     Exit Sub
             End Select
 
@@ -394,7 +394,7 @@ Partial Module ReportExporter
         sfd.Filter = StringTable.bst(-1927912291)
         sfd.Title = StringTable.bst(-1927912268)
         sfd.InitialDirectory = DataTools.InitialDirectory
-        FormHost.fbc().fdb().Close()
+        My.Forms.ProgressForm.Close()
 
         ' Cancelling leaves the associations already saved but writes and opens nothing.
         If sfd.ShowDialog() <> DialogResult.OK Or sfd.FileName = "" Then
@@ -674,7 +674,7 @@ Partial Module ReportExporter
 
                 sw.WriteLine(StringTable.bst(-1927920770))
                 FileClose(3)
-                FormHost.fbc().fdb().Close()
+                My.Forms.ProgressForm.Close()
             End Using
             ' Runs after the Using block has closed the file, so every line is on disk when the
             ' shell opens it with the program associated with its extension.

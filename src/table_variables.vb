@@ -26,8 +26,8 @@ Partial Friend NotInheritable Class ChartForm2
         DataTools.SelectedCount = 0
         DataTools.ErrorCode = 0
 
-        FormHost.Forms.SettingsDialog.ShowDialog()
-        FormHost.Forms.SettingsDialog.Close()
+        My.Forms.SettingsDialog.ShowDialog()
+        My.Forms.SettingsDialog.Close()
 
         ' An ErrorCode of 3 left by the modal settings dialog ends the run before any script runs.
         If DataTools.ErrorCode = 3 Then Exit Sub
@@ -49,18 +49,18 @@ Partial Friend NotInheritable Class ChartForm2
         DataTools.MatrixRows = selectedCount
         DataTools.IsScaled = False
 
-        FormHost.Forms.ProgressForm.Text = DataTools.Messages(1082)
-        FormHost.Forms.ProgressForm.progress_window_1.Visible = False
-        FormHost.Forms.ProgressForm.progress_window_N.Text = DataTools.Messages(424)
-        FormHost.Forms.ProgressForm.progress_window_N.Visible = True
-        FormHost.Forms.ProgressForm.perc_switch.Visible = False
-        FormHost.Forms.ProgressForm.percent_progress.Visible = False
-        FormHost.Forms.ProgressForm.work_progress.Visible = False
-        FormHost.Forms.ProgressForm.working_message.Visible = False
-        FormHost.Forms.ProgressForm.WM_area.Visible = False
-        FormHost.Forms.ProgressForm.abort_button.Visible = True
-        FormHost.Forms.ProgressForm.Show()
-        FormHost.Forms.ProgressForm.Refresh()
+        My.Forms.ProgressForm.Text = DataTools.Messages(1082)
+        My.Forms.ProgressForm.progress_window_1.Visible = False
+        My.Forms.ProgressForm.progress_window_N.Text = DataTools.Messages(424)
+        My.Forms.ProgressForm.progress_window_N.Visible = True
+        My.Forms.ProgressForm.perc_switch.Visible = False
+        My.Forms.ProgressForm.percent_progress.Visible = False
+        My.Forms.ProgressForm.work_progress.Visible = False
+        My.Forms.ProgressForm.working_message.Visible = False
+        My.Forms.ProgressForm.WM_area.Visible = False
+        My.Forms.ProgressForm.abort_button.Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class ChartForm2
 
         If DataTools.IsBusy = False Then Exit Sub
 
-        FormHost.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Close()
 
         DataTools.IsInteractive = False
         DataTools.ShowResults = True

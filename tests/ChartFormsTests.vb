@@ -169,9 +169,9 @@ Public Class ChartFormsTests
                        Assert.Equal("SqlException", stopped.InnerException.GetType().Name)
                        Assert.Empty(f.ItemsListView.Items)
                        Assert.False(f.DrawButton.Enabled)
-                       Assert.Equal(DataTools.Messages(1029), FormHost.Forms.ProgressForm.Text)
+                       Assert.Equal(DataTools.Messages(1029), My.Forms.ProgressForm.Text)
                    Finally
-                       FormHost.Forms.ProgressForm.Close()
+                       My.Forms.ProgressForm.Close()
                        f.Dispose()
                    End Try
                End Sub)

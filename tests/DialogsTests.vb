@@ -19,18 +19,18 @@ Public Class DialogsTests
         Ui.Run(Sub()
                    DataTools.ErrorCode = 0
                    DataTools.ImportCode = 0
-                   FormHost.Dialogs.ProgressForm.Text = DataTools.Messages(1049)
-                   FormHost.Dialogs.ProgressForm.ThirdOption.Text = UCase(DataTools.Messages(1567))
-                   FormHost.Dialogs.ProgressForm.FourthOption.Text = UCase(DataTools.Messages(1568))
-                   FormHost.Dialogs.ProgressForm.CancelOption.Text = DataTools.Messages(1255)
-                   FormHost.Dialogs.ProgressForm.ThirdOption.Visible = True
-                   FormHost.Dialogs.ProgressForm.FourthOption.Visible = True
-                   FormHost.Dialogs.ProgressForm.CancelOption.Visible = True
-                   FormHost.Dialogs.ProgressForm.ConfirmOption.Visible = True
-                   FormHost.Dialogs.ProgressForm.ExtraOption.Visible = False
-                   Dim seen = Ui.CloseDialogs(Sub() FormHost.Dialogs.ProgressForm.ShowDialog(),
+                   My.Forms.ProgressForm.Text = DataTools.Messages(1049)
+                   My.Forms.ProgressForm.ThirdOption.Text = UCase(DataTools.Messages(1567))
+                   My.Forms.ProgressForm.FourthOption.Text = UCase(DataTools.Messages(1568))
+                   My.Forms.ProgressForm.CancelOption.Text = DataTools.Messages(1255)
+                   My.Forms.ProgressForm.ThirdOption.Visible = True
+                   My.Forms.ProgressForm.FourthOption.Visible = True
+                   My.Forms.ProgressForm.CancelOption.Visible = True
+                   My.Forms.ProgressForm.ConfirmOption.Visible = True
+                   My.Forms.ProgressForm.ExtraOption.Visible = False
+                   Dim seen = Ui.CloseDialogs(Sub() My.Forms.ProgressForm.ShowDialog(),
                                               Sub(f) DirectCast(f, ProgressForm).FourthOption.PerformClick())
-                   FormHost.Dialogs.ProgressForm.Close()
+                   My.Forms.ProgressForm.Close()
                    Assert.Equal({"ProgressForm: M1049"}, seen)
                    Assert.Equal(2, DataTools.ErrorCode)
                    Assert.Equal(2S, DataTools.ImportCode)
@@ -94,17 +94,17 @@ Public Class DialogsTests
         Ui.FreshDatabase()
         Ui.Run(Sub()
                    DataTools.ErrorCode = 0
-                   FormHost.Instance.WaitForm.Text = DataTools.Messages(1053)
-                   FormHost.Instance.WaitForm.MessageLabel.Text = DataTools.Messages(422)
-                   FormHost.Instance.WaitForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                   FormHost.Instance.WaitForm.MessageLabel.Visible = True
-                   FormHost.Instance.WaitForm.TitleLabel.Visible = True
-                   FormHost.Instance.WaitForm.WaitPicture.Visible = True
-                   FormHost.Instance.WaitForm.Show()
-                   FormHost.Instance.WaitForm.Refresh()
-                   FormHost.MainForm().ProgressForm().TokensLabel().Text = Str(1234)
-                   FormHost.MainForm().ProgressForm().TokensLabel().Refresh()
-                   Dim w As ProgressForm = FormHost.Instance.WaitForm
+                   My.Forms.ProgressForm.Text = DataTools.Messages(1053)
+                   My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(422)
+                   My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
+                   My.Forms.ProgressForm.MessageLabel.Visible = True
+                   My.Forms.ProgressForm.TitleLabel.Visible = True
+                   My.Forms.ProgressForm.WaitPicture.Visible = True
+                   My.Forms.ProgressForm.Show()
+                   My.Forms.ProgressForm.Refresh()
+                   My.Forms.ProgressForm.TokensLabel().Text = Str(1234)
+                   My.Forms.ProgressForm.TokensLabel().Refresh()
+                   Dim w As ProgressForm = My.Forms.ProgressForm
                    Assert.True(w.Visible)
                    Assert.True(w.TextLine1.Visible AndAlso w.TextLine1.Text = "M422")
                    Assert.True(w.TextLine2.Visible AndAlso w.TextLine2.Text = "M219")
@@ -124,7 +124,7 @@ Public Class DialogsTests
     Public Sub NextCallerOfTheSharedWindowCountsOnlyItsOwnOptions()
         Ui.FreshDatabase()
         Ui.Run(Sub()
-                   Dim w As ProgressForm = FormHost.Forms.ProgressForm
+                   Dim w As ProgressForm = My.Forms.ProgressForm
                    w.Choice1.Visible = True
                    w.Choice2.Visible = True
                    Ui.CloseDialogs(Sub() w.ShowDialog(), Sub(f) DirectCast(f, ProgressForm).Choice1.PerformClick())
@@ -137,19 +137,19 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' ChartForm.4's format choice (FormHost.fbc.fdd): the format clicked comes back in
+    ' ChartForm.4's format choice (My.Forms.FormatDialog): the format clicked comes back in
     ' DataTools.dot with the choice code 1.
     <Fact>
     Public Sub FormatDialogPassesTheChosenFormat()
         Ui.FreshDatabase()
         Ui.Run(Sub()
                    DataTools.dot = 0
-                   FormHost.fbc.fdd.disz.Visible = True
-                   FormHost.fbc.fdd.qp1.Text = DataTools.dom(1255)
-                   FormHost.fbc.fdd.qp1.Visible = True
-                   FormHost.fbc.fdd.nc().Visible = True
-                   Ui.CloseDialogs(Sub() FormHost.fbc.fdd.ShowDialog(), Sub(f) DirectCast(f, FormatDialog).FormatButton3.PerformClick())
-                   FormHost.fbc.fdd.Close()
+                   My.Forms.FormatDialog.disz.Visible = True
+                   My.Forms.FormatDialog.qp1.Text = DataTools.dom(1255)
+                   My.Forms.FormatDialog.qp1.Visible = True
+                   My.Forms.FormatDialog.nc().Visible = True
+                   Ui.CloseDialogs(Sub() My.Forms.FormatDialog.ShowDialog(), Sub(f) DirectCast(f, FormatDialog).FormatButton3.PerformClick())
+                   My.Forms.FormatDialog.Close()
                    Assert.Equal(3, DataTools.dot)
                    Assert.Equal(1S, DataTools.ImportCode)
                End Sub)
@@ -162,11 +162,11 @@ Public Class DialogsTests
         Ui.FreshDatabase()
         Ui.Run(Sub()
                    DataTools.dot = 0
-                   FormHost.fbc.fdd.disz.Visible = True
-                   FormHost.fbc.fdd.qp1.Text = DataTools.dom(1255)
-                   FormHost.fbc.fdd.qp1.Visible = True
-                   Ui.CloseDialogs(Sub() FormHost.fbc.fdd.ShowDialog(), Sub(f) Raise(DirectCast(f, FormatDialog).CaptionLabel, "OnClick", EventArgs.Empty))
-                   FormHost.fbc.fdd.Close()
+                   My.Forms.FormatDialog.disz.Visible = True
+                   My.Forms.FormatDialog.qp1.Text = DataTools.dom(1255)
+                   My.Forms.FormatDialog.qp1.Visible = True
+                   Ui.CloseDialogs(Sub() My.Forms.FormatDialog.ShowDialog(), Sub(f) Raise(DirectCast(f, FormatDialog).CaptionLabel, "OnClick", EventArgs.Empty))
+                   My.Forms.FormatDialog.Close()
                    Assert.Equal(3S, DataTools.ImportCode)
                    Assert.Equal(0, DataTools.dot)
                End Sub)
@@ -191,7 +191,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' MainForm8.6 opens the asset dialog as FormHost.Instance.AssetWindow; the mode, full mode and
+    ' MainForm8.6 opens the asset dialog as My.Forms.AssetForm; the mode, full mode and
     ' subset chosen reach the variables it reads after, with ErrorCode 2. It opens on the last mode.
     <Fact>
     Public Sub AssetFormSettingsReachTheCaller()
@@ -199,7 +199,7 @@ Public Class DialogsTests
                    DataTools.CommandType = 1
                    DataTools.UseFullMode = False
                    DataTools.Progress = 0
-                   Ui.CloseDialogs(Sub() FormHost.Instance.AssetWindow.ShowDialog(),
+                   Ui.CloseDialogs(Sub() My.Forms.AssetForm.ShowDialog(),
                                    Sub(f)
                                        Dim a = DirectCast(f, AssetForm)
                                        a.ModeRadio3.Checked = True
@@ -214,7 +214,7 @@ Public Class DialogsTests
                    Assert.Equal(2, DataTools.ErrorCode)
                    Assert.Equal(0, DataTools.Progress)
                    Dim reopened As Boolean = False
-                   Ui.CloseDialogs(Sub() FormHost.Instance.AssetWindow.ShowDialog(), Sub(f) reopened = DirectCast(f, AssetForm).ModeRadio3.Checked)
+                   Ui.CloseDialogs(Sub() My.Forms.AssetForm.ShowDialog(), Sub(f) reopened = DirectCast(f, AssetForm).ModeRadio3.Checked)
                    Assert.True(reopened)
                End Sub)
     End Sub
@@ -225,7 +225,7 @@ Public Class DialogsTests
         Ui.Run(Sub()
                    DataTools.CommandType = 2
                    DataTools.Progress = 0
-                   Ui.CloseDialogs(Sub() FormHost.Instance.AssetWindow.ShowDialog(),
+                   Ui.CloseDialogs(Sub() My.Forms.AssetForm.ShowDialog(),
                                    Sub(f)
                                        DirectCast(f, AssetForm).ModeRadio4.Checked = True
                                        DirectCast(f, AssetForm).AbortButton.PerformClick()
@@ -316,7 +316,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' SettingsDialog (table_variables, as FormHost.Forms.SettingsDialog): the count is bounded by
+    ' SettingsDialog (table_variables, as My.Forms.SettingsDialog): the count is bounded by
     ' MatrixRows and comes back in SelectedCount.
     <Fact>
     Public Sub SettingsDialogCountReachesTheCaller()
@@ -324,14 +324,14 @@ Public Class DialogsTests
                    DataTools.MatrixRows = 5
                    DataTools.SelectedCount = 99
                    Dim shown As Decimal
-                   Ui.CloseDialogs(Sub() FormHost.Forms.SettingsDialog.ShowDialog(),
+                   Ui.CloseDialogs(Sub() My.Forms.SettingsDialog.ShowDialog(),
                                    Sub(f)
                                        Dim d = DirectCast(f, SettingsDialog)
                                        shown = d.CountBox.Value
                                        d.CountBox.Value = 4
                                        d.OkButton.PerformClick()
                                    End Sub)
-                   FormHost.Forms.SettingsDialog.Close()
+                   My.Forms.SettingsDialog.Close()
                    Assert.Equal(5D, shown)
                    Assert.Equal(4, DataTools.SelectedCount)
                    Assert.Equal(0, DataTools.ErrorCode)

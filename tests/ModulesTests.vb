@@ -47,7 +47,7 @@ Public Class ModulesTests
         DataTools.dpm = 0
         Dim menu As ToolStripMenuItem = Nothing
         Ui.Run(Sub()
-                   menu = FormHost.fbc.fdg.MISWEnableMenuToolStripMenuItem
+                   menu = My.Forms.MainForm8.MISWEnableMenuToolStripMenuItem
                    menu.Enabled = False
                End Sub)
 

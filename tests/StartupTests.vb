@@ -75,11 +75,11 @@ Public Class StartupTests
     Public Sub MainWindowIsOneInstanceAndItsSectionButtonsShowTheirOptions()
         ResetState()
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    Assert.Same(main, My.Forms.MainForm8)
-                   Assert.Same(main, FormHost.Forms.MainWindow)
-                   Assert.Same(main, FormHost.GetForms().GetMainForm())
-                   Assert.Same(main, FormHost.Default().GetStartForm())
+                   Assert.Same(main, My.Forms.MainForm8)
+                   Assert.Same(main, My.Forms.MainForm8)
+                   Assert.Same(main, My.Forms.MainForm8)
 
                    ' With no project open, sections 2 to 4 disable their options and say why (one
                    ' message each); 1 and 5 keep the first option; 6 needs a project for its first.
@@ -103,7 +103,7 @@ Public Class StartupTests
         ResetState()
         DataTools.ResultPath = Path.Combine(Path.GetTempPath(), "project.mdb")
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    Dim seen As List(Of String) = Ui.CloseDialogs(Sub() Click(main.LabMenu2))
                    Assert.Empty(seen)
                    Assert.Equal(2, DataTools.SectionIndex)
@@ -118,7 +118,7 @@ Public Class StartupTests
         ResetState()
         DataTools.SectionIndex = 2
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    For Each item As Label In {main.mnuItem1, main.mnuItem2, main.mnuItem3}
                        Dim seen As List(Of String) = Ui.CloseDialogs(Sub() Click(item))
                        Assert.Single(seen)
@@ -132,7 +132,7 @@ Public Class StartupTests
         ResetState()
         DataTools.ConfigLoaded = True
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    For Each b As Button In {main.labMenu1, main.LabMenu2, main.LabMenu3, main.LabMenu4, main.labMenu5, main.labMenu6}
                        Dim seen As List(Of String) = Ui.CloseDialogs(Sub() Click(b))
                        Assert.Single(seen)
@@ -145,7 +145,7 @@ Public Class StartupTests
     Public Sub ClosingAsksAndOnlyYesLetsTheWindowClose()
         ResetState()
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    Dim closing As MethodInfo = GetType(Form).GetMethod("OnFormClosing", BindingFlags.NonPublic Or BindingFlags.Instance)
                    Dim no As New FormClosingEventArgs(CloseReason.UserClosing, False)
                    Dim seen As List(Of String) = Ui.CloseDialogs(Sub() closing.Invoke(main, New Object() {no}), Answer("No"))
@@ -161,14 +161,14 @@ Public Class StartupTests
     Public Sub ClosedMainWindowIsMadeAnewForEveryName()
         ResetState()
         Ui.Run(Sub()
-                   Dim old As MainForm8 = FormHost.fbc.fdg
+                   Dim old As MainForm8 = My.Forms.MainForm8
                    Dim closed As MethodInfo = GetType(Form).GetMethod("OnFormClosed", BindingFlags.NonPublic Or BindingFlags.Instance)
                    closed.Invoke(old, New Object() {New FormClosedEventArgs(CloseReason.UserClosing)})
                    Assert.True(old.IsDisposed)
-                   Dim made As MainForm8 = FormHost.fbc.fdg
+                   Dim made As MainForm8 = My.Forms.MainForm8
                    Assert.NotSame(old, made)
                    Assert.False(made.IsDisposed)
-                   Assert.Same(made, FormHost.Instance.MainWindow)
+                   Assert.Same(made, My.Forms.MainForm8)
                End Sub)
     End Sub
 
@@ -176,7 +176,7 @@ Public Class StartupTests
     Public Sub AboutLinkOpensAboutDialog()
         ResetState()
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    Dim seen As List(Of String) = Ui.CloseDialogs(Sub() Click(main.LinkLabel))
                    Assert.Single(seen)
                    Assert.StartsWith("AboutDialog:", seen(0))
@@ -247,7 +247,7 @@ Public Class StartupTests
     Public Sub InterfaceLanguageComboActsOnlyOnceTheWindowIsReady()
         ResetState()
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    ' Filled as the start fills it, while UiReady is still False.
                    main.myInterface.Items.Clear()
                    For Each id As Integer In {-1927968395, -1927968389, -1927968503, -1927968488}
@@ -271,7 +271,7 @@ Public Class StartupTests
     Public Sub WheelOverTheInterfaceLanguageComboIsSwallowed()
         ResetState()
         Ui.Run(Sub()
-                   Dim main As MainForm8 = FormHost.fbc.fdg
+                   Dim main As MainForm8 = My.Forms.MainForm8
                    Dim wheel As MethodInfo = GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance)
                    Dim handled As New HandledMouseEventArgs(MouseButtons.None, 0, 1, 1, -120)
                    wheel.Invoke(main.myInterface, New Object() {handled})

@@ -79,7 +79,7 @@ Partial Public Class FormBuilder
         ' WindowState values are FormWindowState members: 2 is Maximized and 1 is Minimized. This
         ' runs even when a caption above failed.
         WindowState = 2 ' MAX
-        FormHost.GetInstance().GetMainForm().WindowState = 1 ' MIN
+        My.Forms.MainForm8.WindowState = 1 ' MIN
         ' Maximized again after the host is minimized, so this form ends maximized even if
         ' minimizing the host changed its state.
         WindowState = 2 ' MAX

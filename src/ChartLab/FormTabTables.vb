@@ -42,19 +42,19 @@ Partial Public Class FormTabTables
         If DataTools.UseLegacyConfig = False Then
 
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            FormHost.fbc.fdb.[Text] = DataTools.Messages(1055)
+            My.Forms.ProgressForm.[Text] = DataTools.Messages(1055)
 
-            FormHost.fbc.fdb.__n3460381288481f0f2547ef62.[Text] = DataTools.Messages(422)
-            FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.[Text] = UCase(DataTools.Messages(219))
-            FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Visible = True
-            FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Visible = True
-            FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Visible = False
-            FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-            FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Visible = False
-            FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Visible = False
-            FormHost.fbc.fdb.__n42ac7075c6e5d52b99d27a83.Visible = False
-            FormHost.fbc.fdb.__n7aac4b7e974babe4201a4fca.Visible = True
-            FormHost.fbc.fdb.Show() : FormHost.fbc.fdb.Refresh()
+            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.[Text] = DataTools.Messages(422)
+            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.[Text] = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
+            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
+            My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
+            My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
+            My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
+            My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
+            My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
+            My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
+            My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh()
 
 
             keyName = DataTools.LicenseKey : baseName = DataTools.LicenseKey : fileStem = keyName & StringTable.bst(-1928026503) & Trim(Str(selectedDoc)) & StringTable.bst(-1927914352) : defaultName = fileStem : defaultName = fileStem & StringTable.bst(-1927913316)
@@ -62,7 +62,7 @@ Partial Public Class FormTabTables
             su.FileName = defaultName : su.Filter = StringTable.bst(-1927912291) : su.Title = StringTable.bst(-1927912268) : su.InitialDirectory = DataTools.InitialDirectory
             ' Cancelling, or leaving the name empty, closes the progress form and leaves before
             ' any file is opened.
-            If su.ShowDialog <> Windows.Forms.DialogResult.OK Or su.FileName = String.Empty Then FormHost.fbc.fdb.Close() : Exit Sub
+            If su.ShowDialog <> Windows.Forms.DialogResult.OK Or su.FileName = String.Empty Then My.Forms.ProgressForm.Close() : Exit Sub
 
             chosenFile = su.FileName : DataTools.duq(chosenFile)
 
@@ -457,7 +457,7 @@ Partial Public Class FormTabTables
                 ' closed when the Using block ends.
                 FileClose(3)
 
-                FormHost.fbc.fdb.Close()
+                My.Forms.ProgressForm.Close()
 
                 System.Diagnostics.Process.Start(su.FileName)
 
@@ -469,23 +469,23 @@ Partial Public Class FormTabTables
         Else
 
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            FormHost.fbc.fdb.[Text] = DataTools.Messages(1059)
+            My.Forms.ProgressForm.[Text] = DataTools.Messages(1059)
 
-            FormHost.fbc.fdb.__n3460381288481f0f2547ef62.[Text] = DataTools.Messages(422)
-            FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.[Text] = UCase(DataTools.Messages(219))
-            FormHost.fbc.fdb.__n3460381288481f0f2547ef62.Visible = True
-            FormHost.fbc.fdb.__nbfafd27ec32a37302b1e2dcf.Visible = True
-            FormHost.fbc.fdb.__n88a190baade84158f5bb7a24.Visible = False
-            FormHost.fbc.fdb.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-            FormHost.fbc.fdb.__n93c88d58cec9d47970653e26.Visible = False
-            FormHost.fbc.fdb.__na4e45df58b9d64c28a024b9e.Visible = False
-            FormHost.fbc.fdb.__n42ac7075c6e5d52b99d27a83.Visible = False
-            FormHost.fbc.fdb.__n7aac4b7e974babe4201a4fca.Visible = True
+            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.[Text] = DataTools.Messages(422)
+            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.[Text] = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
+            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
+            My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
+            My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
+            My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
+            My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
+            My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
+            My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
             ' The default file name here uses dpb, not the selected document.
-            FormHost.fbc.fdb.Show() : baseName = DataTools.LicenseKey : keyName = DataTools.LicenseKey : fileStem = keyName & StringTable.bst(-1928258952) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1927914352) : defaultName = fileStem & StringTable.bst(-1927913316)
+            My.Forms.ProgressForm.Show() : baseName = DataTools.LicenseKey : keyName = DataTools.LicenseKey : fileStem = keyName & StringTable.bst(-1928258952) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1927914352) : defaultName = fileStem & StringTable.bst(-1927913316)
             Dim su As New System.Windows.Forms.SaveFileDialog()
             su.FileName = defaultName : su.Filter = StringTable.bst(-1927912291) : su.Title = StringTable.bst(-1927912268) : su.InitialDirectory = DataTools.InitialDirectory
-            If su.ShowDialog <> Windows.Forms.DialogResult.OK Or su.FileName = String.Empty Then FormHost.fbc.fdb.Close() : Exit Sub
+            If su.ShowDialog <> Windows.Forms.DialogResult.OK Or su.FileName = String.Empty Then My.Forms.ProgressForm.Close() : Exit Sub
 
             chosenFile = su.FileName : DataTools.duq(chosenFile)
 
@@ -709,7 +709,7 @@ Partial Public Class FormTabTables
 
             ' The file opens only after End Using has closed writer, so all written text is
             ' flushed first.
-            FormHost.fbc.fdb.Close()
+            My.Forms.ProgressForm.Close()
             System.Diagnostics.Process.Start(su.FileName)
 
         End If

@@ -168,7 +168,7 @@ Partial Public Class FormTabCharts
         Dim c As Integer
         Dim n As Integer
 
-        If FormHost.GetInstance().GetLastRowConfirmed().Visible = False Then
+        If My.Forms.FormTabTables.Visible = False Then
 
             If DataTools.Options(5) = "words" Then
                 DataTools.CurrentCommand = "SELECT count(*) FROM _selected_words"

@@ -28,7 +28,7 @@ Partial Public Class FormTabCharts
             Me.GetAggregaButton().Enabled = False
         End If
 
-        Me.Icon = FormHost.GetForms().GetMainForm().Icon
+        Me.Icon = My.Forms.MainForm8.Icon
 
         ' This analysis has no histogram or pie view, so those buttons and the short help are
         ' hidden.
@@ -342,8 +342,8 @@ Partial Public Class FormTabCharts
         ' Largh takes the screen height and Altez the screen width, so the form gets 47% of the
         ' screen width and 59% of its height. On a 1920x1080 screen that is Int(902.4) = 902 wide
         ' and Int(637.2) = 637 high.
-        Largh = FormHost.GetComputer().Screen.Bounds.Height
-        Altez = FormHost.GetComputer().Screen.Bounds.Width
+        Largh = My.Computer.Screen.Bounds.Height
+        Altez = My.Computer.Screen.Bounds.Width
 
         ' The size is applied only while the flag is set and then cleared, so later user resizes
         ' are not overridden.

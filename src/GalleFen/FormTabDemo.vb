@@ -755,7 +755,7 @@ Public Class FormTabDemo
 
         lblInvalid.Visible = False
 
-        Me.Icon = FormHost.GetInstance().GetMainForm().Icon
+        Me.Icon = My.Forms.MainForm8.Icon
 
     End Sub
 

@@ -11,7 +11,7 @@ Namespace GalleFen
             ' Starts the tab control right under the first tool strip so the strip does not cover
             ' the tabs.
             GetTabControl1().Top = GetToolStrip1().Height
-            Icon = FormHost.GetForms().GetMainForm().Icon
+            Icon = My.Forms.MainForm8.Icon
             ' RGB packs red into the low byte, which is the order ColorTranslator.FromOle reads,
             ' so the three channels stay as written.
             Me.BackColor = ColorTranslator.FromOle(RGB(236, 233, 216))

@@ -101,20 +101,20 @@ Partial Friend NotInheritable Class MainForm7
 
         Cursor.Current = Cursors.WaitCursor
 
-        FormHost.Forms().ProgressForm().Text = Trim(UCase(DataTools.Messages(1528)))
+        My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
 
-        FormHost.Forms().ProgressForm().TextBox1.Text = DataTools.Messages(404)
-        FormHost.Forms().ProgressForm().Label1.Text = UCase(DataTools.Messages(219))
-        FormHost.Forms().ProgressForm().TextBox1.Visible = True
-        FormHost.Forms().ProgressForm().Label1.Visible = True
-        FormHost.Forms().ProgressForm().Control1.Visible = False
-        FormHost.Forms().ProgressForm().Control2.Visible = False
-        FormHost.Forms().ProgressForm().Control3.Visible = False
-        FormHost.Forms().ProgressForm().Control4.Visible = False
-        FormHost.Forms().ProgressForm().Control5.Visible = False
-        FormHost.Forms().ProgressForm().Control6.Visible = True
-        FormHost.Forms().ProgressForm().Show()
-        FormHost.Forms().ProgressForm().Refresh()
+        My.Forms.ProgressForm.TextBox1.Text = DataTools.Messages(404)
+        My.Forms.ProgressForm.Label1.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextBox1.Visible = True
+        My.Forms.ProgressForm.Label1.Visible = True
+        My.Forms.ProgressForm.Control1.Visible = False
+        My.Forms.ProgressForm.Control2.Visible = False
+        My.Forms.ProgressForm.Control3.Visible = False
+        My.Forms.ProgressForm.Control4.Visible = False
+        My.Forms.ProgressForm.Control5.Visible = False
+        My.Forms.ProgressForm.Control6.Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
 
         Dim reportName As String
 
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class MainForm7
         '< -----  CHECK PATH ----- >
 
         If saveDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Or saveDialog.FileName = String.Empty Then
-            FormHost.Forms().ProgressForm().Close()
+            My.Forms.ProgressForm.Close()
             Cursor.Current = Cursors.Default
             GoTo goto1
         End If
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class MainForm7
         Process.Start(saveDialog.FileName)
 
 
-        FormHost.Forms().ProgressForm().Close()
+        My.Forms.ProgressForm.Close()
 
         Cursor.Current = Cursors.Default
 

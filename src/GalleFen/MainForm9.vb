@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class MainForm9
             ' ImportCode is read after the modal dialog closes, so it reflects what the dialog
             ' set.
             If DataTools.ImportCode = 3 Then
-                FormHost.fbc.fdb.Close()
+                My.Forms.ProgressForm.Close()
 
                 'show work.tables
             ElseIf DataTools.ImportCode = 1 Then
