@@ -1,5 +1,5 @@
-' The details dialog of a word or an annotation, also reached as FormHost NotesForm and
-' GetConcordanceDialog. The caller puts the request in LanguageCodes(8) (Values(8)) and the item
+' The details dialog of a word or an annotation, also reached as My.Forms.AnnotationDetailsDialog.
+' The caller puts the request in LanguageCodes(8) (Values(8)) and the item
 ' in LanguageCodes(10) (Values(10)). The box shows the item; OK answers the request:
 ' - the notes request of the chart (MainForm9.13) is answered by the marker that makes the caller
 '   show the annotated results;

@@ -1,5 +1,5 @@
-' The mode dialog reached as New AssetForm and as FormHost ModeDialog, AssetWindow and
-' PreprocessingForm. It chooses the kind of analysis (DataTools.CommandType 1 text miner,
+' The mode dialog reached as New AssetForm and as My.Forms.AssetForm.
+' It chooses the kind of analysis (DataTools.CommandType 1 text miner,
 ' 2 text classifier, 3 profiling, 4 network analysis), full mode (DataTools.UseFullMode) and an
 ' optional subset (DataTools.LanguageCodes(1), empty for none). Cancel leaves DataTools.Progress at
 ' 15, which every caller reads as "stop".

@@ -474,8 +474,8 @@ Partial Class ChartForm
                             ClassificationComboBox.Text = DataTools.Messages(266)
                             ComboBox05_SelectedIndexChanged(ComboBox05, New System.EventArgs)
                             DataTools.IsReady = False
-                            My.Forms.StartForm.WindowState = FormWindowState.Minimized
-                            My.Forms.StartForm.ShowInTaskbar = False
+                            My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+                            My.Forms.MainForm8.ShowInTaskbar = False
                             WindowState = FormWindowState.Maximized
                             ShowInTaskbar = True
                             Me.Visible = True
@@ -1086,8 +1086,8 @@ Partial Class ChartForm
                 ' IsReady stays False while the start form is minimised and this window is
                 ' maximised and shown. It becomes True only after that.
                 DataTools.IsReady = False
-                My.Forms.StartForm.WindowState = FormWindowState.Minimized
-                My.Forms.StartForm.ShowInTaskbar = False
+                My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+                My.Forms.MainForm8.ShowInTaskbar = False
                 WindowState = FormWindowState.Maximized
                 ShowInTaskbar = True
                 Me.Visible = True

@@ -7,7 +7,7 @@ Friend NotInheritable Class Launcher
         Run(args)
     End Sub
 
-    ' Runs the main window first, as the same instance that FormHost hands out.
+    ' Runs the main window first, as the same instance that My.Forms hands out.
     Private Shared Sub Run(ByVal args As String())
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)

@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class MainForm5
 
         If GetVariablesCombo().Text = String.Empty Then Exit Sub
 
-        ' The choice dialog is shared through FormHost, so every caption and every visibility it
+        ' The choice dialog is shared through My.Forms, so every caption and every visibility it
         ' needs is set again here.
         My.Forms.ProgressForm.Text = DataTools.Messages(1072) ' remove variables
 

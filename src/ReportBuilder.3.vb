@@ -269,7 +269,7 @@ Partial Module ReportBuilder
         ' Resets the mode, so the next run takes the first builder unless the mode is set again.
         DataTools.SimilarityMode = 1
 
-        ' The form is shared through FormHost and is only hidden here, not closed.
+        ' The form is shared through My.Forms and is only hidden here, not closed.
         My.Forms.ProgressForm.Hide()
 
         DataTools.CurrentCommand = StringTable.GetString(-1927866208)

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
 
-' The shared wait/choice window (ProgressForm), the format dialog fdd and the other dialogs, each
+' The shared wait/choice window (ProgressForm), the FormatDialog and the other dialogs, each
 ' opened the way its callers open it and answered by a click while it is shown.
 Public Class DialogsTests
     Inherits UiTest

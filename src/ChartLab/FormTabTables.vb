@@ -6,7 +6,7 @@ Partial Public Class FormTabTables
 
     ''' <summary>
     ''' Writes the report for the document chosen in Combo1 into a file the user picks, then opens
-    ''' that file with its associated program. The progress form fdb stays shown until the export
+    ''' that file with its associated program. The shared ProgressForm stays shown until the export
     ''' ends.
     ''' </summary>
     Private Sub ExportTables(sender As Object, e As EventArgs) Handles CmdHtml.Click
