@@ -64,23 +64,23 @@ Partial Friend NotInheritable Class ChartForm
                     Dim name As String = UCase(DataTools.Messages(1625))
                     My.Forms.ProgressForm.Close()
                     My.Forms.ProgressForm.Text = DataTools.Messages(1053)
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(119) & StringTable.bst(-1927855088) & name & StringTable.bst(-1927847559)
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(117)
-                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Text = DataTools.Messages(112)
-                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Text = DataTools.Messages(907)
-                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Text = DataTools.Messages(878)
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(119) & StringTable.bst(-1927855088) & name & StringTable.bst(-1927847559)
+                    My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(117)
+                    My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(112)
+                    My.Forms.ProgressForm.Choice1.Text = DataTools.Messages(907)
+                    My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(878)
 
-                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Text = UCase(DataTools.Messages(439))
+                    My.Forms.ProgressForm.Choice3.Text = UCase(DataTools.Messages(439))
                     ' Choice layout: these six controls are shown and the last two are hidden. The
                     ' progress layout further down swaps them.
-                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = True
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = True
-                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = True
-                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = True
-                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = False
+                    My.Forms.ProgressForm.TextLine3.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine2.Visible = True
+                    My.Forms.ProgressForm.Choice1.Visible = True
+                    My.Forms.ProgressForm.Choice2.Visible = True
+                    My.Forms.ProgressForm.Choice3.Visible = True
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = False
 
                     ' Modal. ImportCode is read straight after the dialog closes, so the dialog's
                     ' choice is expected to come back in it.
@@ -126,16 +126,16 @@ Partial Friend NotInheritable Class ChartForm
                     ' Any dialog result other than 3 reaches this point. The same dialog is reused
                     ' as a progress notice.
                     My.Forms.ProgressForm.Text = DataTools.Messages(1053)
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(422)
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = UCase(DataTools.Messages(219))
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
-                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
-                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
-                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+                    My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine2.Visible = True
+                    My.Forms.ProgressForm.TextLine3.Visible = False
+                    My.Forms.ProgressForm.Choice1.Visible = False
+                    My.Forms.ProgressForm.Choice2.Visible = False
+                    My.Forms.ProgressForm.Choice3.Visible = False
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = True
                     ' Show is modeless, so loading carries on. Refresh paints the notice before
                     ' the long commands start. It is closed again in Case 1 and before the
                     ' work-table clear.
@@ -585,22 +585,22 @@ Partial Friend NotInheritable Class ChartForm
                 If c = 0 Then
 
                     My.Forms.ProgressForm.Text = DataTools.Messages(1059)
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(119)
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(117)
-                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Text = DataTools.Messages(112)
-                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Text = DataTools.Messages(907)
-                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Text = DataTools.Messages(878)
-                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Text = UCase(DataTools.Messages(439))
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(119)
+                    My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(117)
+                    My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(112)
+                    My.Forms.ProgressForm.Choice1.Text = DataTools.Messages(907)
+                    My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(878)
+                    My.Forms.ProgressForm.Choice3.Text = UCase(DataTools.Messages(439))
 
-                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = True
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = True
-                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = True
-                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = True
+                    My.Forms.ProgressForm.TextLine3.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine2.Visible = True
+                    My.Forms.ProgressForm.Choice1.Visible = True
+                    My.Forms.ProgressForm.Choice2.Visible = True
+                    My.Forms.ProgressForm.Choice3.Visible = True
 
-                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = False
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = False
 
                     My.Forms.ProgressForm.ShowDialog()
 
@@ -697,16 +697,16 @@ Partial Friend NotInheritable Class ChartForm
                     '   conferma
                     Cursor.Current = Cursors.WaitCursor
                     My.Forms.ProgressForm.Text = DataTools.Messages(1059)
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Text = DataTools.Messages(422)
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Text = UCase(DataTools.Messages(219))
-                    My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
-                    My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
-                    My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
-                    My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-                    My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
-                    My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
-                    My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
-                    My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+                    My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine2.Visible = True
+                    My.Forms.ProgressForm.TextLine3.Visible = False
+                    My.Forms.ProgressForm.Choice1.Visible = False
+                    My.Forms.ProgressForm.Choice2.Visible = False
+                    My.Forms.ProgressForm.Choice3.Visible = False
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show()
                     My.Forms.ProgressForm.Refresh()
                     '

@@ -529,8 +529,8 @@ Partial Module DatabaseSetup
         DataTools.CurrentCommand = DataTools.Messages(2109)
         Call DataTools.dut(DataTools.CurrentCommand)
 
-        My.Forms.MainForm8.__nbdf04c2385ebe78401ce7875().Text = Str(doc)
-        My.Forms.MainForm8.__nbdf04c2385ebe78401ce7875().Refresh()
+        My.Forms.MainForm8.riepUnita.Text = Str(doc)
+        My.Forms.MainForm8.riepUnita.Refresh()
 
         'LIMITO I THREAD
         Select Case doc

@@ -265,11 +265,6 @@ Partial Friend NotInheritable Class MainForm8
             Return riepBase
         End Get
     End Property
-    Friend ReadOnly Property __nbdf04c2385ebe78401ce7875 As System.Windows.Forms.TextBox
-        Get
-            Return riepUnita
-        End Get
-    End Property
     ' The wait text of the import view, which DatabaseSetup rewrites at each import step.
     Friend ReadOnly Property Label1 As System.Windows.Forms.Label
         Get

@@ -62,11 +62,6 @@ Partial Friend Class ProgressForm
     ' site's block and the message ids the site sets there.
 
     ' First text line.
-    Public ReadOnly Property __n3460381288481f0f2547ef62 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
     Public ReadOnly Property Analysis_Item As System.Windows.Forms.Label
         Get
             Return TextLine1
@@ -169,11 +164,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Second text line.
-    Public ReadOnly Property __nbfafd27ec32a37302b1e2dcf As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
     Public ReadOnly Property Caption2 As System.Windows.Forms.Label
         Get
             Return TextLine2
@@ -261,11 +251,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Third text line.
-    Public ReadOnly Property __n88a190baade84158f5bb7a24 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
     Public ReadOnly Property Analysis_SubItem As System.Windows.Forms.Label
         Get
             Return TextLine3
@@ -373,11 +358,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' First option.
-    Public ReadOnly Property __n8326a6ceeffc85e2d7b6f7e6 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
     Public ReadOnly Property AbortButton As System.Windows.Forms.Button
         Get
             Return Choice1
@@ -500,11 +480,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Second option.
-    Public ReadOnly Property __n93c88d58cec9d47970653e26 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property Caption5 As System.Windows.Forms.Button
         Get
             Return Choice2
@@ -622,11 +597,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Third option.
-    Public ReadOnly Property __na4e45df58b9d64c28a024b9e As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
     Public ReadOnly Property CancelOption As System.Windows.Forms.Button
         Get
             Return Choice3
@@ -776,11 +746,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' OK control.
-    Public ReadOnly Property __n42ac7075c6e5d52b99d27a83 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property ActionItem As System.Windows.Forms.Button
         Get
             Return OkChoice
@@ -888,11 +853,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Busy indicator.
-    Public ReadOnly Property __n7aac4b7e974babe4201a4fca As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property abort_button As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar

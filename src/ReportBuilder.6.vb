@@ -175,15 +175,15 @@ Module ReportBuilder
         Dim HasColumn As Short
         Dim Progress As New ProgressForm
         Progress.Text = DataTools.Messages(1051)
-        Progress.__n3460381288481f0f2547ef62.Visible = False
-        Progress.__nbfafd27ec32a37302b1e2dcf.Text = DataTools.Messages(424)
-        Progress.__nbfafd27ec32a37302b1e2dcf.Visible = True
-        Progress.__n88a190baade84158f5bb7a24.Visible = False
-        Progress.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-        Progress.__n93c88d58cec9d47970653e26.Visible = False
-        Progress.__na4e45df58b9d64c28a024b9e.Visible = False
-        Progress.__n42ac7075c6e5d52b99d27a83.Visible = False
-        Progress.__n7aac4b7e974babe4201a4fca.Visible = True
+        Progress.TextLine1.Visible = False
+        Progress.TextLine2.Text = DataTools.Messages(424)
+        Progress.TextLine2.Visible = True
+        Progress.TextLine3.Visible = False
+        Progress.Choice1.Visible = False
+        Progress.Choice2.Visible = False
+        Progress.Choice3.Visible = False
+        Progress.OkChoice.Visible = False
+        Progress.BusyBar.Visible = True
         ' Show, not ShowDialog, lets the work below run while the form is open. Refresh paints it
         ' before the long steps keep the UI thread busy.
         Progress.Show()

@@ -18,18 +18,18 @@ Partial Module ReportExporter
         My.Forms.ProgressForm.Close()
 
         My.Forms.ProgressForm.Text = "Association Thesaurus"
-        My.Forms.ProgressForm.__n3460381288481f0f2547ef62().Visible = True
-        My.Forms.ProgressForm.__n3460381288481f0f2547ef62().Text = "Distances Matrix"
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.TextLine1.Text = "Distances Matrix"
 
-        My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf().Text = "Results: HOT SPOTS"
-        My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf().Visible = True
-        My.Forms.ProgressForm.__n88a190baade84158f5bb7a24().Visible = False
+        My.Forms.ProgressForm.TextLine2.Text = "Results: HOT SPOTS"
+        My.Forms.ProgressForm.TextLine2.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = False
 
-        My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6().Visible = False
-        My.Forms.ProgressForm.__n93c88d58cec9d47970653e26().Visible = False
-        My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e().Visible = False
-        My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83().Visible = False
-        My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca().Visible = True
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
 
 

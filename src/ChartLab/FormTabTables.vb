@@ -44,16 +44,16 @@ Partial Public Class FormTabTables
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             My.Forms.ProgressForm.[Text] = DataTools.Messages(1055)
 
-            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.[Text] = DataTools.Messages(422)
-            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.[Text] = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
-            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
-            My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
-            My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-            My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
-            My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
-            My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
-            My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
+            My.Forms.ProgressForm.TextLine1.[Text] = DataTools.Messages(422)
+            My.Forms.ProgressForm.TextLine2.[Text] = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
+            My.Forms.ProgressForm.TextLine3.Visible = False
+            My.Forms.ProgressForm.Choice1.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
+            My.Forms.ProgressForm.Choice3.Visible = False
+            My.Forms.ProgressForm.OkChoice.Visible = False
+            My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh()
 
 
@@ -471,16 +471,16 @@ Partial Public Class FormTabTables
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             My.Forms.ProgressForm.[Text] = DataTools.Messages(1059)
 
-            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.[Text] = DataTools.Messages(422)
-            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.[Text] = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.__n3460381288481f0f2547ef62.Visible = True
-            My.Forms.ProgressForm.__nbfafd27ec32a37302b1e2dcf.Visible = True
-            My.Forms.ProgressForm.__n88a190baade84158f5bb7a24.Visible = False
-            My.Forms.ProgressForm.__n8326a6ceeffc85e2d7b6f7e6.Visible = False
-            My.Forms.ProgressForm.__n93c88d58cec9d47970653e26.Visible = False
-            My.Forms.ProgressForm.__na4e45df58b9d64c28a024b9e.Visible = False
-            My.Forms.ProgressForm.__n42ac7075c6e5d52b99d27a83.Visible = False
-            My.Forms.ProgressForm.__n7aac4b7e974babe4201a4fca.Visible = True
+            My.Forms.ProgressForm.TextLine1.[Text] = DataTools.Messages(422)
+            My.Forms.ProgressForm.TextLine2.[Text] = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
+            My.Forms.ProgressForm.TextLine3.Visible = False
+            My.Forms.ProgressForm.Choice1.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
+            My.Forms.ProgressForm.Choice3.Visible = False
+            My.Forms.ProgressForm.OkChoice.Visible = False
+            My.Forms.ProgressForm.BusyBar.Visible = True
             ' The default file name here uses dpb, not the selected document.
             My.Forms.ProgressForm.Show() : baseName = DataTools.LicenseKey : keyName = DataTools.LicenseKey : fileStem = keyName & StringTable.bst(-1928258952) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1927914352) : defaultName = fileStem & StringTable.bst(-1927913316)
             Dim su As New System.Windows.Forms.SaveFileDialog()
