@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
         DataTools.ImportCode = 0
         My.Forms.ProgressForm.Text = DataTools.Messages(1029)
-        My.Forms.ProgressForm.ProgressBar.Visible = False
+        My.Forms.ProgressForm.TextLine2.Visible = False
         My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(424)
         My.Forms.ProgressForm.MessageLabel.Visible = True
         My.Forms.ProgressForm.OkButton.Visible = False

@@ -33,12 +33,12 @@ Partial Friend NotInheritable Class ChartForm
             My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
             My.Forms.ProgressForm.MessageLabel.Visible = True
             My.Forms.ProgressForm.TitleLabel.Visible = True
-            My.Forms.ProgressForm.ProgressBar1.Visible = False
-            My.Forms.ProgressForm.ProgressBar2.Visible = False
-            My.Forms.ProgressForm.CounterLabel.Visible = False
-            My.Forms.ProgressForm.StepLabel.Visible = False
+            My.Forms.ProgressForm.TextLine3.Visible = False
+            My.Forms.ProgressForm.Choice1.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
+            My.Forms.ProgressForm.Choice3.Visible = False
             My.Forms.ProgressForm.StopButton.Visible = False
-            My.Forms.ProgressForm.WaitPicture.Visible = True
+            My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show()
             My.Forms.ProgressForm.Refresh()
 
@@ -312,12 +312,12 @@ Partial Friend NotInheritable Class ChartForm
             My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
             My.Forms.ProgressForm.MessageLabel.Visible = True
             My.Forms.ProgressForm.TitleLabel.Visible = True
-            My.Forms.ProgressForm.ProgressBar1.Visible = False
-            My.Forms.ProgressForm.ProgressBar2.Visible = False
-            My.Forms.ProgressForm.CounterLabel.Visible = False
-            My.Forms.ProgressForm.StepLabel.Visible = False
+            My.Forms.ProgressForm.TextLine3.Visible = False
+            My.Forms.ProgressForm.Choice1.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
+            My.Forms.ProgressForm.Choice3.Visible = False
             My.Forms.ProgressForm.StopButton.Visible = False
-            My.Forms.ProgressForm.WaitPicture.Visible = True
+            My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show()
             My.Forms.ProgressForm.Refresh()
 

@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class ChartForm
         My.Forms.ProgressForm.OptionButton3.Visible = True
         My.Forms.ProgressForm.OptionsPanel.Visible = True
 
-        My.Forms.ProgressForm.ExtraPanel.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = False
 
         DataTools.pnActiveCriterion = StringTable.GetString(-1928054980)
 

@@ -426,12 +426,12 @@ Partial Friend NotInheritable Class ChartForm
         My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
         My.Forms.ProgressForm.SummaryLabel.Visible = True
         My.Forms.ProgressForm.TitleLabel.Visible = True
-        My.Forms.ProgressForm.OptionPanel1.Visible = False
-        My.Forms.ProgressForm.OptionPanel2.Visible = False
-        My.Forms.ProgressForm.OptionPanel3.Visible = False
-        My.Forms.ProgressForm.OptionPanel4.Visible = False
-        My.Forms.ProgressForm.OptionPanel5.Visible = False
-        My.Forms.ProgressForm.ResultPanel.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = True
 
         My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh()
 

@@ -130,12 +130,12 @@ Partial Friend NotInheritable Class MainForm7
                     My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
                     My.Forms.ProgressForm.MessageLabel.Visible = True
                     My.Forms.ProgressForm.TitleLabel.Visible = True
-                    My.Forms.ProgressForm.HelpPanel.Visible = False
+                    My.Forms.ProgressForm.TextLine3.Visible = False
                     My.Forms.ProgressForm.HelpLabel.Visible = False
-                    My.Forms.ProgressForm.HelpLink.Visible = False
-                    My.Forms.ProgressForm.HelpCheck.Visible = False
+                    My.Forms.ProgressForm.Choice2.Visible = False
+                    My.Forms.ProgressForm.Choice3.Visible = False
                     My.Forms.ProgressForm.CloseButton.Visible = False
-                    My.Forms.ProgressForm.WaitPicture.Visible = True
+                    My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show()
                     My.Forms.ProgressForm.Refresh()
                     If _modeCode = 3 Then
@@ -247,12 +247,12 @@ Partial Friend NotInheritable Class MainForm7
                         My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
                         My.Forms.ProgressForm.MessageLabel.Visible = True
                         My.Forms.ProgressForm.TitleLabel.Visible = True
-                        My.Forms.ProgressForm.HelpPanel.Visible = False
+                        My.Forms.ProgressForm.TextLine3.Visible = False
                         My.Forms.ProgressForm.HelpLabel.Visible = False
-                        My.Forms.ProgressForm.HelpLink.Visible = False
-                        My.Forms.ProgressForm.HelpCheck.Visible = False
+                        My.Forms.ProgressForm.Choice2.Visible = False
+                        My.Forms.ProgressForm.Choice3.Visible = False
                         My.Forms.ProgressForm.CloseButton.Visible = False
-                        My.Forms.ProgressForm.WaitPicture.Visible = True
+                        My.Forms.ProgressForm.BusyBar.Visible = True
                         My.Forms.ProgressForm.Show()
                         My.Forms.ProgressForm.Refresh()
                         If DataTools.AnalysisType = 1 Then

@@ -250,11 +250,11 @@ Partial Friend NotInheritable Class MainForm8
                             My.Forms.ProgressForm.StatusLabel.Visible = True
                             My.Forms.ProgressForm.TitleLabel.Visible = True
                             My.Forms.ProgressForm.DetailLabel1.Visible = False
-                            My.Forms.ProgressForm.DetailLabel2.Visible = False
-                            My.Forms.ProgressForm.DetailLabel3.Visible = False
-                            My.Forms.ProgressForm.DetailLabel4.Visible = False
-                            My.Forms.ProgressForm.DetailLabel5.Visible = False
-                            My.Forms.ProgressForm.ProgressPicture.Visible = True
+                            My.Forms.ProgressForm.Choice1.Visible = False
+                            My.Forms.ProgressForm.Choice2.Visible = False
+                            My.Forms.ProgressForm.Choice3.Visible = False
+                            My.Forms.ProgressForm.OkChoice.Visible = False
+                            My.Forms.ProgressForm.BusyBar.Visible = True
                             My.Forms.ProgressForm.Show()
                             My.Forms.ProgressForm.Refresh()
 

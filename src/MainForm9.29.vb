@@ -79,12 +79,12 @@ Partial Friend NotInheritable Class MainForm9
         My.Forms.ProgressForm.GetMessageLabel().Visible = True
         ' The progress window shows only a message and the wait image, with no bar or counts,
         ' since no progress is reported during the run.
-        My.Forms.ProgressForm.GetProgressBar().Visible = False
+        My.Forms.ProgressForm.TextLine3.Visible = False
         My.Forms.ProgressForm.GetCancelButton().Visible = False
-        My.Forms.ProgressForm.GetDetailLabel().Visible = False
-        My.Forms.ProgressForm.GetCountLabel().Visible = False
-        My.Forms.ProgressForm.GetPercentLabel().Visible = False
-        My.Forms.ProgressForm.GetWaitImage().Visible = True
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()
 

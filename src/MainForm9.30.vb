@@ -434,18 +434,18 @@ Partial Friend NotInheritable Class MainForm9
                 '
                 If tableFound = 1 And recordCount >= 50 And hasMarker = 0 Then
                     My.Forms.ProgressForm.Text = DataTools.Messages(1410)
-                    My.Forms.ProgressForm.GetOptionOneButton.Text = DataTools.Messages(1422)
-                    My.Forms.ProgressForm.GetOptionTwoButton.Text = DataTools.Messages(1414)
-                    My.Forms.ProgressForm.GetOptionThreeButton.Text = DataTools.Messages(1423)
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(1422)
+                    My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(1414)
+                    My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(1423)
                     My.Forms.ProgressForm.GetDetailsButton.Text = DataTools.Messages(907)
                     My.Forms.ProgressForm.GetCloseButton.Text = DataTools.Messages(878)
-                    My.Forms.ProgressForm.GetHeaderLabel.Text = UCase(DataTools.Messages(439))
-                    My.Forms.ProgressForm.GetOptionThreeButton.Visible = True
-                    My.Forms.ProgressForm.GetOptionOneButton.Visible = True
-                    My.Forms.ProgressForm.GetOptionTwoButton.Visible = True
+                    My.Forms.ProgressForm.Choice3.Text = UCase(DataTools.Messages(439))
+                    My.Forms.ProgressForm.TextLine3.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine2.Visible = True
                     My.Forms.ProgressForm.GetDetailsButton.Visible = True
                     My.Forms.ProgressForm.GetCloseButton.Visible = True
-                    My.Forms.ProgressForm.GetHeaderLabel.Visible = True
+                    My.Forms.ProgressForm.Choice3.Visible = True
                     My.Forms.ProgressForm.GetExtraControlOne.Visible = False
                     My.Forms.ProgressForm.GetExtraControlTwo.Visible = False
                     My.Forms.ProgressForm.ShowDialog()

@@ -77,11 +77,6 @@ Partial Friend Class ProgressForm
             Return TextLine1
         End Get
     End Property
-    Public ReadOnly Property cbxQueryVarA As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
     Public ReadOnly Property DetailLabel1 As System.Windows.Forms.Label
         Get
             Return TextLine1
@@ -103,11 +98,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property GetMessageLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property GetOptionOneButton As System.Windows.Forms.Label
         Get
             Return TextLine1
         End Get
@@ -179,17 +169,7 @@ Partial Friend Class ProgressForm
             Return TextLine2
         End Get
     End Property
-    Public ReadOnly Property GetOptionTwoButton As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
     Public ReadOnly Property GetSecondLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property HeaderImage As System.Windows.Forms.Label
         Get
             Return TextLine2
         End Get
@@ -229,11 +209,6 @@ Partial Friend Class ProgressForm
             Return TextLine2
         End Get
     End Property
-    Public ReadOnly Property ProgressBar As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
     Public ReadOnly Property Section1 As System.Windows.Forms.Label
         Get
             Return TextLine2
@@ -261,11 +236,6 @@ Partial Friend Class ProgressForm
             Return TextLine3
         End Get
     End Property
-    Public ReadOnly Property cbxQueryVarB As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
     Public ReadOnly Property Control1 As System.Windows.Forms.Label
         Get
             Return TextLine3
@@ -276,27 +246,12 @@ Partial Friend Class ProgressForm
             Return TextLine3
         End Get
     End Property
-    Public ReadOnly Property GetOptionThreeButton As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property GetProgressBar As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
     Public ReadOnly Property GetThirdLabel As System.Windows.Forms.Label
         Get
             Return TextLine3
         End Get
     End Property
     Public Shadows ReadOnly Property HelpButton As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property HelpPanel As System.Windows.Forms.Label
         Get
             Return TextLine3
         End Get
@@ -316,22 +271,7 @@ Partial Friend Class ProgressForm
             Return TextLine3
         End Get
     End Property
-    Public ReadOnly Property OptionPanel1 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
     Public ReadOnly Property perc_switch As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property PictureBox1 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property ProgressBar1 As System.Windows.Forms.Label
         Get
             Return TextLine3
         End Get
@@ -347,11 +287,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property textAnswerCloseAll As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property TextBox2 As System.Windows.Forms.Label
         Get
             Return TextLine3
         End Get
@@ -389,11 +324,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property DetailLabel As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property DetailLabel2 As System.Windows.Forms.Button
         Get
             Return Choice1
         End Get
@@ -438,27 +368,7 @@ Partial Friend Class ProgressForm
             Return Choice1
         End Get
     End Property
-    Public ReadOnly Property OptionPanel2 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property Panel13 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property pcbQueryVarB As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
     Public ReadOnly Property percent_progress As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property ProgressBar2 As System.Windows.Forms.Button
         Get
             Return Choice1
         End Get
@@ -469,11 +379,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property textAnswerClose As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property ThirdOption As System.Windows.Forms.Button
         Get
             Return Choice1
         End Get
@@ -490,11 +395,6 @@ Partial Friend Class ProgressForm
             Return Choice2
         End Get
     End Property
-    Public ReadOnly Property cbxTemporalFilter As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property CL_VARIABLE As System.Windows.Forms.Button
         Get
             Return Choice2
@@ -505,22 +405,7 @@ Partial Friend Class ProgressForm
             Return Choice2
         End Get
     End Property
-    Public ReadOnly Property CounterLabel As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property DetailLabel3 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property DetailsButton As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property FourthOption As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
@@ -530,17 +415,7 @@ Partial Friend Class ProgressForm
             Return Choice2
         End Get
     End Property
-    Public ReadOnly Property GetDetailLabel As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property GetSecondButton As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property HelpLink As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
@@ -556,16 +431,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property OptionButton2 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property OptionPanel3 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property Panel12 As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
@@ -612,16 +477,6 @@ Partial Friend Class ProgressForm
             Return Choice3
         End Get
     End Property
-    Public ReadOnly Property cbxClass As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property ChartPanel As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
     Public ReadOnly Property CL_COLUMN As System.Windows.Forms.Button
         Get
             Return Choice3
@@ -632,32 +487,12 @@ Partial Friend Class ProgressForm
             Return Choice3
         End Get
     End Property
-    Public ReadOnly Property DetailLabel4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
     Public ReadOnly Property FTPB_f4 As System.Windows.Forms.Button
         Get
             Return Choice3
         End Get
     End Property
-    Public ReadOnly Property GetCountLabel As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property GetHeaderLabel As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
     Public ReadOnly Property GetThirdButton As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property HelpCheck As System.Windows.Forms.Button
         Get
             Return Choice3
         End Get
@@ -682,32 +517,12 @@ Partial Friend Class ProgressForm
             Return Choice3
         End Get
     End Property
-    Public ReadOnly Property OptionPanel4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property Panel11 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property PercentLabel As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
     Public ReadOnly Property RadioButton2 As System.Windows.Forms.Button
         Get
             Return Choice3
         End Get
     End Property
     Public ReadOnly Property Section4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property StepLabel As System.Windows.Forms.Button
         Get
             Return Choice3
         End Get
@@ -776,11 +591,6 @@ Partial Friend Class ProgressForm
             Return OkChoice
         End Get
     End Property
-    Public ReadOnly Property DetailLabel5 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property FTPB_f6 As System.Windows.Forms.Button
         Get
             Return OkChoice
@@ -792,11 +602,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property GetFifthButton As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property GetPercentLabel As System.Windows.Forms.Button
         Get
             Return OkChoice
         End Get
@@ -821,11 +626,6 @@ Partial Friend Class ProgressForm
             Return OkChoice
         End Get
     End Property
-    Public ReadOnly Property OptionPanel5 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property OptionsPanel As System.Windows.Forms.Button
         Get
             Return OkChoice
@@ -841,11 +641,6 @@ Partial Friend Class ProgressForm
             Return OkChoice
         End Get
     End Property
-    Public ReadOnly Property udnCoordinates As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property WM_area As System.Windows.Forms.Button
         Get
             Return OkChoice
@@ -853,11 +648,6 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Busy indicator.
-    Public ReadOnly Property abort_button As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property AnimationBox As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
@@ -883,22 +673,7 @@ Partial Friend Class ProgressForm
             Return BusyBar
         End Get
     End Property
-    Public ReadOnly Property ExtraOption As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property ExtraPanel As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property GetExtraControlTwo As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property GetWaitImage As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
         End Get
@@ -933,27 +708,7 @@ Partial Friend Class ProgressForm
             Return BusyBar
         End Get
     End Property
-    Public ReadOnly Property ProgressPicture As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property ResultPanel As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property RichTextBox1 As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property textAnswerAdd As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property udnContextMin As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
         End Get
@@ -964,11 +719,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property WaitIndicator As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property WaitPicture As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
         End Get

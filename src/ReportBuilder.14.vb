@@ -233,8 +233,8 @@ Partial Module ReportBuilder
                         My.Forms.ProgressForm.MessageLabel.Visible = True
                         My.Forms.ProgressForm.StatusLabel.Visible = False
                         My.Forms.ProgressForm.DetailLabel.Visible = False
-                        My.Forms.ProgressForm.CounterLabel.Visible = False
-                        My.Forms.ProgressForm.PercentLabel.Visible = False
+                        My.Forms.ProgressForm.Choice2.Visible = False
+                        My.Forms.ProgressForm.Choice3.Visible = False
                         My.Forms.ProgressForm.ProgressIndicator.Visible = False
                         My.Forms.ProgressForm.AnimationBox.Visible = True
                         My.Forms.ProgressForm.Show()
@@ -332,8 +332,8 @@ Partial Module ReportBuilder
                         My.Forms.ProgressForm.MessageLabel.Visible = True
                         My.Forms.ProgressForm.StatusLabel.Visible = True
                         My.Forms.ProgressForm.DetailLabel.Visible = False
-                        My.Forms.ProgressForm.CounterLabel.Visible = False
-                        My.Forms.ProgressForm.PercentLabel.Visible = False
+                        My.Forms.ProgressForm.Choice2.Visible = False
+                        My.Forms.ProgressForm.Choice3.Visible = False
                         My.Forms.ProgressForm.ProgressIndicator.Visible = False
                         My.Forms.ProgressForm.AnimationBox.Visible = True
                         My.Forms.ProgressForm.Show()

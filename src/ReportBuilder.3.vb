@@ -242,14 +242,14 @@ Partial Module ReportBuilder
 
         My.Forms.ProgressForm.TextBox1.Text = s
         My.Forms.ProgressForm.TextBox1.Visible = True
-        My.Forms.ProgressForm.TextBox2.Text = t & Str(DataTools.Parameters(48)) & StringTable.GetString(-1928037586) & UCase(DataTools.Messages(219))
-        My.Forms.ProgressForm.TextBox2.Visible = True
+        My.Forms.ProgressForm.TextLine3.Text = t & Str(DataTools.Parameters(48)) & StringTable.GetString(-1928037586) & UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextLine3.Visible = True
         My.Forms.ProgressForm.Button1.Visible = False
         My.Forms.ProgressForm.Button2.Visible = False
         My.Forms.ProgressForm.RadioButton1.Visible = False
         My.Forms.ProgressForm.RadioButton2.Visible = False
         My.Forms.ProgressForm.Label6.Visible = False
-        My.Forms.ProgressForm.RichTextBox1.Visible = True
+        My.Forms.ProgressForm.BusyBar.Visible = True
         ' Refresh paints the window at once, because the work below runs on the same thread before
         ' any further message processing.
         My.Forms.ProgressForm.Show()
@@ -306,14 +306,14 @@ Partial Module ReportBuilder
         Dim progress As New ProgressForm()
         progress.Text = DataTools.Messages(1065)
         progress.TextBox1.Visible = False
-        progress.TextBox2.Text = DataTools.Messages(424)
-        progress.TextBox2.Visible = True
+        progress.TextLine3.Text = DataTools.Messages(424)
+        progress.TextLine3.Visible = True
         progress.Button1.Visible = False
         progress.Button2.Visible = False
         progress.RadioButton1.Visible = False
         progress.RadioButton2.Visible = False
         progress.Label6.Visible = False
-        progress.RichTextBox1.Visible = True
+        progress.BusyBar.Visible = True
         progress.Show()
         progress.Refresh()
 

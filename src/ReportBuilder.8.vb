@@ -140,10 +140,10 @@ Partial Module ReportBuilder
                     objForm3.Panel2.Text = UCase(DataTools.Messages(219))
                     objForm3.Panel1.Visible = True
                     objForm3.Panel2.Visible = True
-                    objForm3.PictureBox1.Visible = False
-                    objForm3.Panel13.Visible = False
-                    objForm3.Panel12.Visible = False
-                    objForm3.Panel11.Visible = False
+                    objForm3.TextLine3.Visible = False
+                    objForm3.Choice1.Visible = False
+                    objForm3.Choice2.Visible = False
+                    objForm3.Choice3.Visible = False
                     objForm3.PictureBox2.Visible = False
                     objForm3.Button15.Visible = True
                     ' Show is modeless and Refresh forces a repaint, so the form is drawn before
@@ -344,14 +344,14 @@ Partial Module ReportBuilder
 
                 objForm3.Panel1.Visible = True
                 objForm3.Panel2.Visible = True
-                objForm3.PictureBox1.Visible = True
+                objForm3.TextLine3.Visible = True
                 ' W0 decides which set of messages the dialog shows. A match also replaces the
                 ' first panel with a text that includes the count N1.
                 If W0 <> StringTable.GetString(-1927912075) Then
                     objForm3.Panel1.Text = DataTools.Messages(446)
                     objForm3.Panel2.Text = DataTools.Messages(118)
-                    objForm3.PictureBox1.Text = DataTools.Messages(115)
-                    objForm3.Panel13.Text = DataTools.Messages(879)
+                    objForm3.TextLine3.Text = DataTools.Messages(115)
+                    objForm3.Choice1.Text = DataTools.Messages(879)
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1927931219)
                     DataTools.ScalarResult = 0
@@ -360,19 +360,19 @@ Partial Module ReportBuilder
                     ' Left(..., Len - 1) drops the last character of message 1415. If that message
                     ' were empty, Left would get -1 and throw ArgumentException.
                     objForm3.Panel2.Text = StringTable.GetString(-1927906585) & DataTools.Messages(184) & StringTable.GetString(-1927942742) & UCase(DataTools.Messages(1522)) & StringTable.GetString(-1927846139) & DataTools.Messages(1523) & StringTable.GetString(-1927846139) & UCase(DataTools.Messages(276)) & StringTable.GetString(-1927909407) & Str(N1) & Left(DataTools.Messages(1415), Len(DataTools.Messages(1415)) - 1)
-                    objForm3.PictureBox1.Text = DataTools.Messages(115)
-                    objForm3.Panel13.Text = DataTools.Messages(184)
+                    objForm3.TextLine3.Text = DataTools.Messages(115)
+                    objForm3.Choice1.Text = DataTools.Messages(184)
                     objForm3.Panel1.Visible = False
                     objForm3.Panel2.Visible = True
-                    objForm3.PictureBox1.Visible = True
+                    objForm3.TextLine3.Visible = True
                 End If
 
-                objForm3.Panel12.Text = DataTools.Messages(776)
-                objForm3.Panel11.Text = DataTools.Messages(1255)
+                objForm3.Choice2.Text = DataTools.Messages(776)
+                objForm3.Choice3.Text = DataTools.Messages(1255)
 
-                objForm3.Panel13.Visible = True
-                objForm3.Panel12.Visible = True
-                objForm3.Panel11.Visible = True
+                objForm3.Choice1.Visible = True
+                objForm3.Choice2.Visible = True
+                objForm3.Choice3.Visible = True
                 objForm3.PictureBox2.Visible = True
                 objForm3.Button15.Visible = False
 
@@ -442,13 +442,13 @@ Partial Module ReportBuilder
                     objForm4.Panel1.Visible = False
                     objForm4.Panel2.Text = DataTools.Messages(841)
                     objForm4.Panel2.Visible = True
-                    objForm4.PictureBox1.Visible = False
-                    objForm4.Panel13.Text = StringTable.GetString(-1927844832)
-                    objForm4.Panel12.Text = DataTools.Messages(982)
-                    objForm4.Panel11.Text = DataTools.Messages(1255)
-                    objForm4.Panel13.Visible = True
-                    objForm4.Panel12.Visible = True
-                    objForm4.Panel11.Visible = True
+                    objForm4.TextLine3.Visible = False
+                    objForm4.Choice1.Text = StringTable.GetString(-1927844832)
+                    objForm4.Choice2.Text = DataTools.Messages(982)
+                    objForm4.Choice3.Text = DataTools.Messages(1255)
+                    objForm4.Choice1.Visible = True
+                    objForm4.Choice2.Visible = True
+                    objForm4.Choice3.Visible = True
                     objForm4.PictureBox2.Visible = True
                     objForm4.Button15.Visible = False
                     DataTools.DialogMode = StringTable.GetString(-1928041682)
@@ -643,10 +643,10 @@ Partial Module ReportBuilder
                 objForm.Panel2.Text = UCase(DataTools.Messages(219))
                 objForm.Panel1.Visible = True
                 objForm.Panel2.Visible = True
-                objForm.PictureBox1.Visible = False
-                objForm.Panel13.Visible = False
-                objForm.Panel12.Visible = False
-                objForm.Panel11.Visible = False
+                objForm.TextLine3.Visible = False
+                objForm.Choice1.Visible = False
+                objForm.Choice2.Visible = False
+                objForm.Choice3.Visible = False
                 objForm.PictureBox2.Visible = False
                 objForm.Button15.Visible = True
                 ' The form is shown modelessly and repainted before the export for the same

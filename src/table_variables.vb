@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class ChartForm2
         My.Forms.ProgressForm.work_progress.Visible = False
         My.Forms.ProgressForm.working_message.Visible = False
         My.Forms.ProgressForm.WM_area.Visible = False
-        My.Forms.ProgressForm.abort_button.Visible = True
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()
 

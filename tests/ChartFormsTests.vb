@@ -108,7 +108,7 @@ Public Class ChartFormsTests
                        DataTools.ExcludedCount = 0
                        Dim stopped As Exception = Nothing
                        Dim seen = Ui.CloseDialogs(Sub() stopped = Record.Exception(Sub() f.ResetButton.PerformClick()),
-                                                  Sub(d) If TypeOf d Is ProgressForm Then DirectCast(d, ProgressForm).FourthOption.PerformClick())
+                                                  Sub(d) If TypeOf d Is ProgressForm Then DirectCast(d, ProgressForm).Choice2.PerformClick())
 
                        Assert.Equal({"ProgressForm: " & DataTools.Messages(1049)}, seen)
                        Assert.Equal(2, DataTools.ErrorCode)

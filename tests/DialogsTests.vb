@@ -20,16 +20,16 @@ Public Class DialogsTests
                    DataTools.ErrorCode = 0
                    DataTools.ImportCode = 0
                    My.Forms.ProgressForm.Text = DataTools.Messages(1049)
-                   My.Forms.ProgressForm.ThirdOption.Text = UCase(DataTools.Messages(1567))
-                   My.Forms.ProgressForm.FourthOption.Text = UCase(DataTools.Messages(1568))
+                   My.Forms.ProgressForm.Choice1.Text = UCase(DataTools.Messages(1567))
+                   My.Forms.ProgressForm.Choice2.Text = UCase(DataTools.Messages(1568))
                    My.Forms.ProgressForm.CancelOption.Text = DataTools.Messages(1255)
-                   My.Forms.ProgressForm.ThirdOption.Visible = True
-                   My.Forms.ProgressForm.FourthOption.Visible = True
+                   My.Forms.ProgressForm.Choice1.Visible = True
+                   My.Forms.ProgressForm.Choice2.Visible = True
                    My.Forms.ProgressForm.CancelOption.Visible = True
                    My.Forms.ProgressForm.ConfirmOption.Visible = True
-                   My.Forms.ProgressForm.ExtraOption.Visible = False
+                   My.Forms.ProgressForm.BusyBar.Visible = False
                    Dim seen = Ui.CloseDialogs(Sub() My.Forms.ProgressForm.ShowDialog(),
-                                              Sub(f) DirectCast(f, ProgressForm).FourthOption.PerformClick())
+                                              Sub(f) DirectCast(f, ProgressForm).Choice2.PerformClick())
                    My.Forms.ProgressForm.Close()
                    Assert.Equal({"ProgressForm: M1049"}, seen)
                    Assert.Equal(2, DataTools.ErrorCode)
@@ -99,7 +99,7 @@ Public Class DialogsTests
                    My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
                    My.Forms.ProgressForm.MessageLabel.Visible = True
                    My.Forms.ProgressForm.TitleLabel.Visible = True
-                   My.Forms.ProgressForm.WaitPicture.Visible = True
+                   My.Forms.ProgressForm.BusyBar.Visible = True
                    My.Forms.ProgressForm.Show()
                    My.Forms.ProgressForm.Refresh()
                    My.Forms.ProgressForm.TokensLabel().Text = Str(1234)

@@ -31,23 +31,23 @@ Partial Friend NotInheritable Class MainForm9
             Dim frm As New ProgressForm
 
             frm.Text = DataTools.Messages(1056)
-            frm.cbxQueryVarA.Text = DataTools.Messages(1010) & StringTable.bst(-1927824864)
-            frm.cbxQueryVarA.Visible = True
+            frm.TextLine1.Text = DataTools.Messages(1010) & StringTable.bst(-1927824864)
+            frm.TextLine1.Visible = True
             frm.lblQueryVar.Text = StringTable.bst(-1927824856) & UCase(DataTools.Messages(499)) & StringTable.bst(-1927850543) & DataTools.LanguageCodes(4) & StringTable.bst(-1927821506) & UCase(DataTools.Messages(1013))
             frm.lblQueryVar.Visible = True
 
-            frm.cbxQueryVarB.Text = StringTable.bst(-1927824856) & DataTools.Messages(1489) & StringTable.bst(-1927824847) & UCase(DataTools.Messages(322))
-            frm.cbxQueryVarB.Visible = True
+            frm.TextLine3.Text = StringTable.bst(-1927824856) & DataTools.Messages(1489) & StringTable.bst(-1927824847) & UCase(DataTools.Messages(322))
+            frm.TextLine3.Visible = True
             ' Left keeps at most 15 characters; shorter text passes unchanged.
-            frm.pcbQueryVarB.Text = Microsoft.VisualBasic.Left(DataTools.LanguageCodes(4), 15)
-            frm.cbxTemporalFilter.Text = DataTools.Messages(1489)
-            frm.cbxClass.Text = DataTools.Messages(1255)
+            frm.Choice1.Text = Microsoft.VisualBasic.Left(DataTools.LanguageCodes(4), 15)
+            frm.Choice2.Text = DataTools.Messages(1489)
+            frm.Choice3.Text = DataTools.Messages(1255)
 
-            frm.pcbQueryVarB.Visible = True
-            frm.cbxTemporalFilter.Visible = True
-            frm.cbxClass.Visible = True
-            frm.udnCoordinates.Visible = False
-            frm.udnContextMin.Visible = False
+            frm.Choice1.Visible = True
+            frm.Choice2.Visible = True
+            frm.Choice3.Visible = True
+            frm.OkChoice.Visible = False
+            frm.BusyBar.Visible = False
             frm.ShowDialog(Me)
             frm.Dispose()
 
