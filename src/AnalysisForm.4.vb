@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class AnalysisForm
         My.Forms.ProgressForm.OkButton.Visible = False
         My.Forms.ProgressForm.AbortButton.Visible = False
         My.Forms.ProgressForm.DetailsButton.Visible = False
-        My.Forms.ProgressForm.InfoLabel.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
         My.Forms.ProgressForm.HelpButton.Visible = False
         My.Forms.ProgressForm.WaitAnimation.Visible = True
         My.Forms.ProgressForm.Show()

@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class ChartForm
         My.Forms.ProgressForm.OptionButton1.Visible = True
         My.Forms.ProgressForm.OptionButton2.Visible = True
         My.Forms.ProgressForm.OptionButton3.Visible = True
-        My.Forms.ProgressForm.OptionsPanel.Visible = True
+        My.Forms.ProgressForm.OkChoice.Visible = True
 
         My.Forms.ProgressForm.BusyBar.Visible = False
 

@@ -73,11 +73,11 @@ Partial Friend NotInheritable Class ChartForm
         My.Forms.ProgressForm.Label1.Visible = True
         My.Forms.ProgressForm.Label2.Visible = True
         My.Forms.ProgressForm.Label3.Visible = True
-        My.Forms.ProgressForm.Label4.Visible = False
-        My.Forms.ProgressForm.Label5.Visible = False
-        My.Forms.ProgressForm.Label6.Visible = False
-        My.Forms.ProgressForm.Label7.Visible = False
-        My.Forms.ProgressForm.Label8.Visible = True
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()
         'chiudere le charts !

@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class MainForm7
                     My.Forms.ProgressForm.MessageLabel.Visible = True
                     My.Forms.ProgressForm.TitleLabel.Visible = True
                     My.Forms.ProgressForm.TextLine3.Visible = False
-                    My.Forms.ProgressForm.HelpLabel.Visible = False
+                    My.Forms.ProgressForm.Choice1.Visible = False
                     My.Forms.ProgressForm.Choice2.Visible = False
                     My.Forms.ProgressForm.Choice3.Visible = False
                     My.Forms.ProgressForm.CloseButton.Visible = False
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class MainForm7
                         My.Forms.ProgressForm.MessageLabel.Visible = True
                         My.Forms.ProgressForm.TitleLabel.Visible = True
                         My.Forms.ProgressForm.TextLine3.Visible = False
-                        My.Forms.ProgressForm.HelpLabel.Visible = False
+                        My.Forms.ProgressForm.Choice1.Visible = False
                         My.Forms.ProgressForm.Choice2.Visible = False
                         My.Forms.ProgressForm.Choice3.Visible = False
                         My.Forms.ProgressForm.CloseButton.Visible = False

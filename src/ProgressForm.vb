@@ -67,22 +67,12 @@ Partial Friend Class ProgressForm
             Return TextLine1
         End Get
     End Property
-    Public ReadOnly Property Button1 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
     Public ReadOnly Property Caption1 As System.Windows.Forms.Label
         Get
             Return TextLine1
         End Get
     End Property
     Public ReadOnly Property DetailLabel1 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property FirstOption As System.Windows.Forms.Label
         Get
             Return TextLine1
         End Get
@@ -128,11 +118,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property MloadAssList As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property Panel1 As System.Windows.Forms.Label
         Get
             Return TextLine1
         End Get
@@ -199,22 +184,12 @@ Partial Friend Class ProgressForm
             Return TextLine2
         End Get
     End Property
-    Public ReadOnly Property Panel2 As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
     Public ReadOnly Property progress_window_N As System.Windows.Forms.Label
         Get
             Return TextLine2
         End Get
     End Property
     Public ReadOnly Property Section1 As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property TextBox1 As System.Windows.Forms.Label
         Get
             Return TextLine2
         End Get
@@ -276,11 +251,6 @@ Partial Friend Class ProgressForm
             Return TextLine3
         End Get
     End Property
-    Public ReadOnly Property SecondOption As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
     Public ReadOnly Property StatusLabel As System.Windows.Forms.Label
         Get
             Return TextLine3
@@ -323,11 +293,6 @@ Partial Friend Class ProgressForm
             Return Choice1
         End Get
     End Property
-    Public ReadOnly Property DetailLabel As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
     Public ReadOnly Property FTPB_f2 As System.Windows.Forms.Button
         Get
             Return Choice1
@@ -344,16 +309,6 @@ Partial Friend Class ProgressForm
         End Get
     End Property
     Public ReadOnly Property GetFirstButton As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property HelpLabel As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property Label5 As System.Windows.Forms.Button
         Get
             Return Choice1
         End Get
@@ -420,22 +375,12 @@ Partial Friend Class ProgressForm
             Return Choice2
         End Get
     End Property
-    Public ReadOnly Property Label14 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property MloadUserDictionary As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
     End Property
     Public ReadOnly Property OptionButton2 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property RadioButton1 As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
@@ -497,27 +442,12 @@ Partial Friend Class ProgressForm
             Return Choice3
         End Get
     End Property
-    Public ReadOnly Property InfoLabel As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property Label4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
     Public ReadOnly Property MloadIgnoreList As System.Windows.Forms.Button
         Get
             Return Choice3
         End Get
     End Property
     Public ReadOnly Property OptionButton3 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property RadioButton2 As System.Windows.Forms.Button
         Get
             Return Choice3
         End Get
@@ -606,32 +536,12 @@ Partial Friend Class ProgressForm
             Return OkChoice
         End Get
     End Property
-    Public ReadOnly Property GroupBox1 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property Label7 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property MloadVocabulary As System.Windows.Forms.Button
         Get
             Return OkChoice
         End Get
     End Property
     Public ReadOnly Property OkButton As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property OptionsPanel As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property PictureBox2 As System.Windows.Forms.Button
         Get
             Return OkChoice
         End Get
@@ -658,11 +568,6 @@ Partial Friend Class ProgressForm
             Return BusyBar
         End Get
     End Property
-    Public ReadOnly Property Button15 As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property Categories_Choose As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
@@ -678,22 +583,7 @@ Partial Friend Class ProgressForm
             Return BusyBar
         End Get
     End Property
-    Public ReadOnly Property GroupBox2 As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property horizontal_frequency As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property Label6 As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property Label8 As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
         End Get

@@ -232,7 +232,7 @@ Partial Module ReportBuilder
                         My.Forms.ProgressForm.HeaderLabel.Visible = True
                         My.Forms.ProgressForm.MessageLabel.Visible = True
                         My.Forms.ProgressForm.StatusLabel.Visible = False
-                        My.Forms.ProgressForm.DetailLabel.Visible = False
+                        My.Forms.ProgressForm.Choice1.Visible = False
                         My.Forms.ProgressForm.Choice2.Visible = False
                         My.Forms.ProgressForm.Choice3.Visible = False
                         My.Forms.ProgressForm.ProgressIndicator.Visible = False
@@ -331,7 +331,7 @@ Partial Module ReportBuilder
                         My.Forms.ProgressForm.HeaderLabel.Visible = True
                         My.Forms.ProgressForm.MessageLabel.Visible = True
                         My.Forms.ProgressForm.StatusLabel.Visible = True
-                        My.Forms.ProgressForm.DetailLabel.Visible = False
+                        My.Forms.ProgressForm.Choice1.Visible = False
                         My.Forms.ProgressForm.Choice2.Visible = False
                         My.Forms.ProgressForm.Choice3.Visible = False
                         My.Forms.ProgressForm.ProgressIndicator.Visible = False

@@ -240,15 +240,15 @@ Partial Module ReportBuilder
         Dim t As String = DataTools.Messages(1553) & StringTable.GetString(-1927971759)
         My.Forms.ProgressForm.Text = DataTools.Messages(1068)
 
-        My.Forms.ProgressForm.TextBox1.Text = s
-        My.Forms.ProgressForm.TextBox1.Visible = True
+        My.Forms.ProgressForm.TextLine2.Text = s
+        My.Forms.ProgressForm.TextLine2.Visible = True
         My.Forms.ProgressForm.TextLine3.Text = t & Str(DataTools.Parameters(48)) & StringTable.GetString(-1928037586) & UCase(DataTools.Messages(219))
         My.Forms.ProgressForm.TextLine3.Visible = True
-        My.Forms.ProgressForm.Button1.Visible = False
+        My.Forms.ProgressForm.TextLine1.Visible = False
         My.Forms.ProgressForm.Button2.Visible = False
-        My.Forms.ProgressForm.RadioButton1.Visible = False
-        My.Forms.ProgressForm.RadioButton2.Visible = False
-        My.Forms.ProgressForm.Label6.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = False
         My.Forms.ProgressForm.BusyBar.Visible = True
         ' Refresh paints the window at once, because the work below runs on the same thread before
         ' any further message processing.
@@ -305,14 +305,14 @@ Partial Module ReportBuilder
         Dim status As String
         Dim progress As New ProgressForm()
         progress.Text = DataTools.Messages(1065)
-        progress.TextBox1.Visible = False
+        progress.TextLine2.Visible = False
         progress.TextLine3.Text = DataTools.Messages(424)
         progress.TextLine3.Visible = True
-        progress.Button1.Visible = False
+        progress.TextLine1.Visible = False
         progress.Button2.Visible = False
-        progress.RadioButton1.Visible = False
-        progress.RadioButton2.Visible = False
-        progress.Label6.Visible = False
+        progress.Choice2.Visible = False
+        progress.Choice3.Visible = False
+        progress.BusyBar.Visible = False
         progress.BusyBar.Visible = True
         progress.Show()
         progress.Refresh()

@@ -133,19 +133,19 @@ Partial Module ReportBuilder
                     ' the branch that drops every working table and resets the status to 0.
                     DataTools.ExportStatus = 2
                     objForm3.BackColor = ColorTranslator.FromOle(12648447)
-                    objForm3.Panel1.BackColor = ColorTranslator.FromOle(12648447)
-                    objForm3.Panel2.BackColor = ColorTranslator.FromOle(12648447)
+                    objForm3.TextLine1.BackColor = ColorTranslator.FromOle(12648447)
+                    objForm3.TextLine2.BackColor = ColorTranslator.FromOle(12648447)
                     objForm3.Text = DataTools.Messages(1410)
-                    objForm3.Panel1.Text = DataTools.Messages(407)
-                    objForm3.Panel2.Text = UCase(DataTools.Messages(219))
-                    objForm3.Panel1.Visible = True
-                    objForm3.Panel2.Visible = True
+                    objForm3.TextLine1.Text = DataTools.Messages(407)
+                    objForm3.TextLine2.Text = UCase(DataTools.Messages(219))
+                    objForm3.TextLine1.Visible = True
+                    objForm3.TextLine2.Visible = True
                     objForm3.TextLine3.Visible = False
                     objForm3.Choice1.Visible = False
                     objForm3.Choice2.Visible = False
                     objForm3.Choice3.Visible = False
-                    objForm3.PictureBox2.Visible = False
-                    objForm3.Button15.Visible = True
+                    objForm3.OkChoice.Visible = False
+                    objForm3.BusyBar.Visible = True
                     ' Show is modeless and Refresh forces a repaint, so the form is drawn before
                     ' the blocking export call runs on the same thread.
                     objForm3.Show()
@@ -342,14 +342,14 @@ Partial Module ReportBuilder
                 W0 = C5
                 objForm3.Text = DataTools.Messages(1053)
 
-                objForm3.Panel1.Visible = True
-                objForm3.Panel2.Visible = True
+                objForm3.TextLine1.Visible = True
+                objForm3.TextLine2.Visible = True
                 objForm3.TextLine3.Visible = True
                 ' W0 decides which set of messages the dialog shows. A match also replaces the
                 ' first panel with a text that includes the count N1.
                 If W0 <> StringTable.GetString(-1927912075) Then
-                    objForm3.Panel1.Text = DataTools.Messages(446)
-                    objForm3.Panel2.Text = DataTools.Messages(118)
+                    objForm3.TextLine1.Text = DataTools.Messages(446)
+                    objForm3.TextLine2.Text = DataTools.Messages(118)
                     objForm3.TextLine3.Text = DataTools.Messages(115)
                     objForm3.Choice1.Text = DataTools.Messages(879)
                 Else
@@ -359,11 +359,11 @@ Partial Module ReportBuilder
                     N1 = DataTools.ScalarResult
                     ' Left(..., Len - 1) drops the last character of message 1415. If that message
                     ' were empty, Left would get -1 and throw ArgumentException.
-                    objForm3.Panel2.Text = StringTable.GetString(-1927906585) & DataTools.Messages(184) & StringTable.GetString(-1927942742) & UCase(DataTools.Messages(1522)) & StringTable.GetString(-1927846139) & DataTools.Messages(1523) & StringTable.GetString(-1927846139) & UCase(DataTools.Messages(276)) & StringTable.GetString(-1927909407) & Str(N1) & Left(DataTools.Messages(1415), Len(DataTools.Messages(1415)) - 1)
+                    objForm3.TextLine2.Text = StringTable.GetString(-1927906585) & DataTools.Messages(184) & StringTable.GetString(-1927942742) & UCase(DataTools.Messages(1522)) & StringTable.GetString(-1927846139) & DataTools.Messages(1523) & StringTable.GetString(-1927846139) & UCase(DataTools.Messages(276)) & StringTable.GetString(-1927909407) & Str(N1) & Left(DataTools.Messages(1415), Len(DataTools.Messages(1415)) - 1)
                     objForm3.TextLine3.Text = DataTools.Messages(115)
                     objForm3.Choice1.Text = DataTools.Messages(184)
-                    objForm3.Panel1.Visible = False
-                    objForm3.Panel2.Visible = True
+                    objForm3.TextLine1.Visible = False
+                    objForm3.TextLine2.Visible = True
                     objForm3.TextLine3.Visible = True
                 End If
 
@@ -373,8 +373,8 @@ Partial Module ReportBuilder
                 objForm3.Choice1.Visible = True
                 objForm3.Choice2.Visible = True
                 objForm3.Choice3.Visible = True
-                objForm3.PictureBox2.Visible = True
-                objForm3.Button15.Visible = False
+                objForm3.OkChoice.Visible = True
+                objForm3.BusyBar.Visible = False
 
                 DataTools.DialogMode = StringTable.GetString(-1928054980)
                 objForm3.ShowDialog()
@@ -439,9 +439,9 @@ Partial Module ReportBuilder
                 If f = 1 And g1 > 1 And fa <> 1 Then
                     objForm4 = New ProgressForm
                     objForm4.Text = DataTools.Messages(1053)
-                    objForm4.Panel1.Visible = False
-                    objForm4.Panel2.Text = DataTools.Messages(841)
-                    objForm4.Panel2.Visible = True
+                    objForm4.TextLine1.Visible = False
+                    objForm4.TextLine2.Text = DataTools.Messages(841)
+                    objForm4.TextLine2.Visible = True
                     objForm4.TextLine3.Visible = False
                     objForm4.Choice1.Text = StringTable.GetString(-1927844832)
                     objForm4.Choice2.Text = DataTools.Messages(982)
@@ -449,8 +449,8 @@ Partial Module ReportBuilder
                     objForm4.Choice1.Visible = True
                     objForm4.Choice2.Visible = True
                     objForm4.Choice3.Visible = True
-                    objForm4.PictureBox2.Visible = True
-                    objForm4.Button15.Visible = False
+                    objForm4.OkChoice.Visible = True
+                    objForm4.BusyBar.Visible = False
                     DataTools.DialogMode = StringTable.GetString(-1928041682)
                     objForm4.ShowDialog()
                     If DataTools.ErrorCode = 3 Then
@@ -635,20 +635,20 @@ Partial Module ReportBuilder
                 My.Forms.ProgressForm.Close()
                 objForm = New ProgressForm
                 objForm.BackColor = ColorTranslator.FromOle(12648447)
-                objForm.Panel1.BackColor = ColorTranslator.FromOle(12648447)
-                objForm.Panel2.BackColor = ColorTranslator.FromOle(12648447)
+                objForm.TextLine1.BackColor = ColorTranslator.FromOle(12648447)
+                objForm.TextLine2.BackColor = ColorTranslator.FromOle(12648447)
 
                 objForm.Text = DataTools.Messages(1410)
-                objForm.Panel1.Text = DataTools.Messages(407)
-                objForm.Panel2.Text = UCase(DataTools.Messages(219))
-                objForm.Panel1.Visible = True
-                objForm.Panel2.Visible = True
+                objForm.TextLine1.Text = DataTools.Messages(407)
+                objForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                objForm.TextLine1.Visible = True
+                objForm.TextLine2.Visible = True
                 objForm.TextLine3.Visible = False
                 objForm.Choice1.Visible = False
                 objForm.Choice2.Visible = False
                 objForm.Choice3.Visible = False
-                objForm.PictureBox2.Visible = False
-                objForm.Button15.Visible = True
+                objForm.OkChoice.Visible = False
+                objForm.BusyBar.Visible = True
                 ' The form is shown modelessly and repainted before the export for the same
                 ' reason. Closing the wait form first keeps only one progress window open.
                 objForm.Show()

@@ -140,15 +140,15 @@ Partial Module ReportExporter
                     ' the progress text stays visible while the commands run.
                     My.Forms.ProgressForm.Close()
                     My.Forms.ProgressForm.Text = DataTools.Messages(1410)
-                    My.Forms.ProgressForm.Label8.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = False
                     My.Forms.ProgressForm.Label9.Text = DataTools.Messages(422)
                     My.Forms.ProgressForm.Label9.Visible = True
                     My.Forms.ProgressForm.Label10.Visible = False
-                    My.Forms.ProgressForm.Label5.Visible = False
-                    My.Forms.ProgressForm.Label14.Visible = False
+                    My.Forms.ProgressForm.Choice1.Visible = False
+                    My.Forms.ProgressForm.Choice2.Visible = False
                     My.Forms.ProgressForm.Label2.Visible = False
-                    My.Forms.ProgressForm.Label7.Visible = False
-                    My.Forms.ProgressForm.Label6.Visible = True
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show()
                     My.Forms.ProgressForm.Refresh()
                     Cursor.Current = Cursors.WaitCursor

@@ -331,7 +331,7 @@ Namespace GalleFen
                 AA.Label2.Text = StringTable.GetString(-1928253429) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF2 & StringTable.GetString(-1927825932)
                 AA.Label3.Text = StringTable.GetString(-1928253402) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF1 & StringTable.GetString(-1928253390) & nTAF2 & StringTable.GetString(-1927821506)
                 AA.CL_RESPONSES.Text = StringTable.GetString(-1928252990) : AA.CL_VARIABLE.Text = StringTable.GetString(-1928252976) : AA.CL_COLUMN.Text = StringTable.GetString(-1928252954)
-                AA.Label3.Visible = True : AA.Label1.Visible = True : AA.Label2.Visible = True : AA.CL_RESPONSES.Visible = True : AA.CL_VARIABLE.Visible = True : AA.CL_COLUMN.Visible = True : AA.GroupBox1.Visible = False : AA.GroupBox2.Visible = False : AA.DigitHigh.Visible = True : AA.ShowDialog() : AA.Close() : AA.Dispose()
+                AA.Label3.Visible = True : AA.Label1.Visible = True : AA.Label2.Visible = True : AA.CL_RESPONSES.Visible = True : AA.CL_VARIABLE.Visible = True : AA.CL_COLUMN.Visible = True : AA.OkChoice.Visible = False : AA.BusyBar.Visible = False : AA.DigitHigh.Visible = True : AA.ShowDialog() : AA.Close() : AA.Dispose()
                 ' In a single-line If every statement after Then is conditional: code 4 is cleared
                 ' and the method leaves without exporting.
                 If DataTools.ErrorCode = 4 Then DataTools.ErrorCode = 0 : GoTo z5074

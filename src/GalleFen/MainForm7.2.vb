@@ -103,9 +103,9 @@ Partial Friend NotInheritable Class MainForm7
 
         My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
 
-        My.Forms.ProgressForm.TextBox1.Text = DataTools.Messages(404)
+        My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(404)
         My.Forms.ProgressForm.Label1.Text = UCase(DataTools.Messages(219))
-        My.Forms.ProgressForm.TextBox1.Visible = True
+        My.Forms.ProgressForm.TextLine2.Visible = True
         My.Forms.ProgressForm.Label1.Visible = True
         My.Forms.ProgressForm.Control1.Visible = False
         My.Forms.ProgressForm.Control2.Visible = False
