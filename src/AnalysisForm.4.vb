@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class AnalysisForm
         My.Forms.ProgressForm.AbortButton.Visible = False
         My.Forms.ProgressForm.DetailsButton.Visible = False
         My.Forms.ProgressForm.Choice3.Visible = False
-        My.Forms.ProgressForm.HelpButton.Visible = False
+        My.Forms.ProgressForm.TextLine3.Visible = False
         My.Forms.ProgressForm.WaitAnimation.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()

@@ -69,17 +69,17 @@ Partial Friend NotInheritable Class ChartForm
         If Not DataTools.UseLegacyConfig Then
             Cursor.Current = Cursors.WaitCursor
             My.Forms.ProgressForm.Text = DataTools.Messages(1055)
-            My.Forms.ProgressForm.FTPB_OK.Text = DataTools.Messages(422)
-            My.Forms.ProgressForm.FTPB_NO.Text = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.FTPB_OK.Visible = True
-            My.Forms.ProgressForm.FTPB_NO.Visible = True
-            My.Forms.ProgressForm.FTPB_f1.Visible = False
-            My.Forms.ProgressForm.FTPB_f2.Visible = False
-            My.Forms.ProgressForm.FTPB_f3.Visible = False
-            My.Forms.ProgressForm.FTPB_f4.Visible = False
-            My.Forms.ProgressForm.FTPB_f5.Visible = False
-            My.Forms.ProgressForm.FTPB_f6.Visible = False
-            My.Forms.ProgressForm.horizontal_frequency.Visible = True
+            My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
+            My.Forms.ProgressForm.TextLine3.Visible = False
+            My.Forms.ProgressForm.Choice1.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
+            My.Forms.ProgressForm.Choice3.Visible = False
+            My.Forms.ProgressForm.Choice4.Visible = False
+            My.Forms.ProgressForm.OkChoice.Visible = False
+            My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show()
             My.Forms.ProgressForm.Refresh()
 
@@ -592,16 +592,16 @@ Partial Friend NotInheritable Class ChartForm
             ' leaves the tables untouched.
             Cursor.Current = Cursors.WaitCursor
             My.Forms.ProgressForm.Text = DataTools.Messages(1059)
-            My.Forms.ProgressForm.FTPB_OK.Text = DataTools.Messages(422)
-            My.Forms.ProgressForm.FTPB_NO.Text = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.FTPB_OK.Visible = True
-            My.Forms.ProgressForm.FTPB_NO.Visible = True
-            My.Forms.ProgressForm.FTPB_f1.Visible = False
-            My.Forms.ProgressForm.FTPB_f2.Visible = False
-            My.Forms.ProgressForm.FTPB_f3.Visible = False
-            My.Forms.ProgressForm.FTPB_f4.Visible = False
-            My.Forms.ProgressForm.FTPB_f6.Visible = False
-            My.Forms.ProgressForm.horizontal_frequency.Visible = True
+            My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
+            My.Forms.ProgressForm.TextLine3.Visible = False
+            My.Forms.ProgressForm.Choice1.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
+            My.Forms.ProgressForm.Choice3.Visible = False
+            My.Forms.ProgressForm.OkChoice.Visible = False
+            My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show()
 
             licenseText = DataTools.LicenseKey

@@ -26,14 +26,14 @@ Partial Friend NotInheritable Class ChartForm
         My.Forms.ProgressForm.SubtitleLabel.Visible = True
 
         My.Forms.ProgressForm.StatusLabel.Text = StringTable.GetString(-1928055021)
-        My.Forms.ProgressForm.OptionButton1.Text = StringTable.GetString(-1927955145)
+        My.Forms.ProgressForm.Choice1.Text = StringTable.GetString(-1927955145)
 
-        My.Forms.ProgressForm.OptionButton2.Text = DataTools.Messages(1590)
-        My.Forms.ProgressForm.OptionButton3.Text = DataTools.Messages(1255)
+        My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(1590)
+        My.Forms.ProgressForm.Choice3.Text = DataTools.Messages(1255)
 
-        My.Forms.ProgressForm.OptionButton1.Visible = True
-        My.Forms.ProgressForm.OptionButton2.Visible = True
-        My.Forms.ProgressForm.OptionButton3.Visible = True
+        My.Forms.ProgressForm.Choice1.Visible = True
+        My.Forms.ProgressForm.Choice2.Visible = True
+        My.Forms.ProgressForm.Choice3.Visible = True
         My.Forms.ProgressForm.OkChoice.Visible = True
 
         My.Forms.ProgressForm.BusyBar.Visible = False

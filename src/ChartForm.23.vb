@@ -67,12 +67,12 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.RunScalarCommand(DataTools.CurrentCommand, DataTools.ProbeSize)
         itemTotal = DataTools.ProbeSize
         My.Forms.ProgressForm.Text = DataTools.Messages(1055)
-        My.Forms.ProgressForm.Label1.Text = DataTools.Messages(422)
-        My.Forms.ProgressForm.Label2.Text = StringTable.GetString(-1927984994) & Str(itemTotal) & UCase(StringTable.GetString(-1928115831))
-        My.Forms.ProgressForm.Label3.Text = UCase(DataTools.Messages(219))
-        My.Forms.ProgressForm.Label1.Visible = True
-        My.Forms.ProgressForm.Label2.Visible = True
-        My.Forms.ProgressForm.Label3.Visible = True
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.TextLine2.Text = StringTable.GetString(-1927984994) & Str(itemTotal) & UCase(StringTable.GetString(-1928115831))
+        My.Forms.ProgressForm.TextLine3.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.TextLine2.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = True
         My.Forms.ProgressForm.Choice3.Visible = False
         My.Forms.ProgressForm.Choice1.Visible = False
         My.Forms.ProgressForm.BusyBar.Visible = False

@@ -310,18 +310,18 @@ Partial Class ChartForm
                 End If
 
                 If DataTools.UseLegacyConfig = False Then
-                    My.Forms.ProgressForm.Text = DataTools.Messages(1053) : My.Forms.ProgressForm.Caption1.Text = DataTools.Messages(404) : My.Forms.ProgressForm.Caption2.Text = DataTools.Messages(314)
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1053) : My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(404) : My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(314)
                 Else
-                    My.Forms.ProgressForm.Text = DataTools.Messages(1059) : My.Forms.ProgressForm.Caption1.Text = DataTools.Messages(404) : My.Forms.ProgressForm.Caption2.Text = DataTools.Messages(375)
+                    My.Forms.ProgressForm.Text = DataTools.Messages(1059) : My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(404) : My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(375)
                 End If
 
-                My.Forms.ProgressForm.Caption1.Visible = True
-                My.Forms.ProgressForm.Caption2.Visible = True
-                My.Forms.ProgressForm.Caption3.Visible = False
-                My.Forms.ProgressForm.Caption4.Visible = False
-                My.Forms.ProgressForm.Caption5.Visible = False
-                My.Forms.ProgressForm.Caption6.Visible = False
-                My.Forms.ProgressForm.Caption7.Visible = False
+                My.Forms.ProgressForm.TextLine1.Visible = True
+                My.Forms.ProgressForm.TextLine2.Visible = True
+                My.Forms.ProgressForm.TextLine3.Visible = False
+                My.Forms.ProgressForm.Choice1.Visible = False
+                My.Forms.ProgressForm.Choice2.Visible = False
+                My.Forms.ProgressForm.Choice3.Visible = False
+                My.Forms.ProgressForm.OkChoice.Visible = False
                 My.Forms.ProgressForm.ProgressIndicator.Visible = True
                 My.Forms.ProgressForm.Show()
                 My.Forms.ProgressForm.Refresh()

@@ -5,16 +5,16 @@ Partial Module DatabaseSetup
         Cursor.Current = Cursors.WaitCursor
 
         My.Forms.ProgressForm.Text = DataTools.Messages(1074)
-        My.Forms.ProgressForm.Analysis_Item.Text = DataTools.Messages(422)
-        My.Forms.ProgressForm.Category.Text = UCase(DataTools.Messages(219))
-        My.Forms.ProgressForm.Analysis_Item.Visible = True
-        My.Forms.ProgressForm.Category.Visible = True
-        My.Forms.ProgressForm.Analysis_SubItem.Visible = False
-        My.Forms.ProgressForm.Categories_01.Visible = False
-        My.Forms.ProgressForm.Categories_Year.Visible = False
-        My.Forms.ProgressForm.Categories_Ling.Visible = False
-        My.Forms.ProgressForm.Categories_Context.Visible = False
-        My.Forms.ProgressForm.Categories_Choose.Visible = True
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.TextLine2.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()
 

@@ -311,21 +311,21 @@ Partial Friend NotInheritable Class ChartForm
 
                 If Not DataTools.UseLegacyConfig Then
                     ProgressForm.Text = DataTools.Messages(1053)
-                    ProgressForm.MloadAssList.Text = DataTools.Messages(404)
-                    ProgressForm.MloadThesaurus.Text = DataTools.Messages(314)
+                    ProgressForm.TextLine1.Text = DataTools.Messages(404)
+                    ProgressForm.TextLine2.Text = DataTools.Messages(314)
                 Else
                     ProgressForm.Text = DataTools.Messages(1059)
-                    ProgressForm.MloadAssList.Text = DataTools.Messages(404)
-                    ProgressForm.MloadThesaurus.Text = DataTools.Messages(375)
+                    ProgressForm.TextLine1.Text = DataTools.Messages(404)
+                    ProgressForm.TextLine2.Text = DataTools.Messages(375)
                 End If
-                ProgressForm.MloadAssList.Visible = True
-                ProgressForm.MloadThesaurus.Visible = True
-                ProgressForm.MloadKeyword.Visible = False
-                ProgressForm.MloadStopList.Visible = False
-                ProgressForm.MloadUserDictionary.Visible = False
-                ProgressForm.MloadIgnoreList.Visible = False
-                ProgressForm.MloadVocabulary.Visible = False
-                ProgressForm.MbarCode.Visible = True
+                ProgressForm.TextLine1.Visible = True
+                ProgressForm.TextLine2.Visible = True
+                ProgressForm.TextLine3.Visible = False
+                ProgressForm.Choice1.Visible = False
+                ProgressForm.Choice2.Visible = False
+                ProgressForm.Choice3.Visible = False
+                ProgressForm.OkChoice.Visible = False
+                ProgressForm.BusyBar.Visible = True
                 ProgressForm.Show()
                 ProgressForm.Refresh()
 

@@ -380,23 +380,23 @@ Partial Friend NotInheritable Class MainForm5
         ' needs is set again here.
         My.Forms.ProgressForm.Text = DataTools.Messages(1072) ' remove variables
 
-        My.Forms.ProgressForm.GetFirstLabel().Text = StringTable.GetString(-1927906585) & DataTools.Messages(882) & StringTable.GetString(-1927850533)
-        My.Forms.ProgressForm.GetSecondLabel().Text = StringTable.GetString(-1927906585) & DataTools.Messages(1714) & StringTable.GetString(-1927850533)
-        My.Forms.ProgressForm.GetFirstLabel().Visible = True
-        My.Forms.ProgressForm.GetSecondLabel().Visible = True
-        My.Forms.ProgressForm.GetThirdLabel().Visible = False
+        My.Forms.ProgressForm.TextLine1.Text = StringTable.GetString(-1927906585) & DataTools.Messages(882) & StringTable.GetString(-1927850533)
+        My.Forms.ProgressForm.TextLine2.Text = StringTable.GetString(-1927906585) & DataTools.Messages(1714) & StringTable.GetString(-1927850533)
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.TextLine2.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = False
 
-        My.Forms.ProgressForm.GetFirstButton().Text = DataTools.Messages(882)
-        My.Forms.ProgressForm.GetSecondButton().Text = DataTools.Messages(1714)
+        My.Forms.ProgressForm.Choice1.Text = DataTools.Messages(882)
+        My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(1714)
 
-        My.Forms.ProgressForm.GetThirdButton().Text = DataTools.Messages(1255)
+        My.Forms.ProgressForm.Choice3.Text = DataTools.Messages(1255)
 
-        My.Forms.ProgressForm.GetFirstButton().Visible = True
-        My.Forms.ProgressForm.GetSecondButton().Visible = True
-        My.Forms.ProgressForm.GetThirdButton().Visible = True
+        My.Forms.ProgressForm.Choice1.Visible = True
+        My.Forms.ProgressForm.Choice2.Visible = True
+        My.Forms.ProgressForm.Choice3.Visible = True
 
-        My.Forms.ProgressForm.GetFourthButton().Visible = False
-        My.Forms.ProgressForm.GetFifthButton().Visible = False
+        My.Forms.ProgressForm.Choice4.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
 
         My.Forms.ProgressForm.ShowDialog()
         My.Forms.ProgressForm.Refresh()

@@ -114,22 +114,22 @@ Partial Friend NotInheritable Class MainForm7
             If xNColumns > 20 And xNRows < 400 And Len_Text > 25 Then
 
                 My.Forms.ProgressForm.Text = DataTools.Messages(1062)
-                My.Forms.ProgressForm.Label_Important_Answer.Visible = False
-                My.Forms.ProgressForm.Label_Important_Spec.Text = DataTools.Messages(841)
-                My.Forms.ProgressForm.Label_Important_Spec.Visible = True
-                My.Forms.ProgressForm.textAnswerCloseAll.Visible = False
+                My.Forms.ProgressForm.TextLine1.Visible = False
+                My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(841)
+                My.Forms.ProgressForm.TextLine2.Visible = True
+                My.Forms.ProgressForm.TextLine3.Visible = False
 
-                My.Forms.ProgressForm.textAnswerClose.Text = DataTools.Messages(308)
-                My.Forms.ProgressForm.TextAnswerEdit.Text = DataTools.Messages(1360)
-                My.Forms.ProgressForm.textAnswerDelete.Text = DataTools.Messages(1255)
+                My.Forms.ProgressForm.Choice1.Text = DataTools.Messages(308)
+                My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(1360)
+                My.Forms.ProgressForm.Choice3.Text = DataTools.Messages(1255)
 
-                My.Forms.ProgressForm.textAnswerClose.Visible = True
-                My.Forms.ProgressForm.TextAnswerEdit.Visible = True
-                My.Forms.ProgressForm.textAnswerDelete.Visible = True
+                My.Forms.ProgressForm.Choice1.Visible = True
+                My.Forms.ProgressForm.Choice2.Visible = True
+                My.Forms.ProgressForm.Choice3.Visible = True
 
-                My.Forms.ProgressForm.textChi.Visible = True
+                My.Forms.ProgressForm.OkChoice.Visible = True
 
-                My.Forms.ProgressForm.textAnswerAdd.Visible = False
+                My.Forms.ProgressForm.BusyBar.Visible = False
 
                 My.Forms.ProgressForm.ShowDialog()
 

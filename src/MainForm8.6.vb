@@ -158,10 +158,10 @@ Partial Friend NotInheritable Class MainForm8
                     My.Forms.ProgressForm.StatusLabel.Text = DataTools.Messages(819)
                     My.Forms.ProgressForm.MessageLabel.Visible = True
                     My.Forms.ProgressForm.StatusLabel.Visible = True
-                    My.Forms.ProgressForm.OptionButton1.Visible = False
-                    My.Forms.ProgressForm.OptionButton2.Visible = False
-                    My.Forms.ProgressForm.OptionButton3.Visible = False
-                    My.Forms.ProgressForm.OptionButton4.Visible = False
+                    My.Forms.ProgressForm.Choice1.Visible = False
+                    My.Forms.ProgressForm.Choice2.Visible = False
+                    My.Forms.ProgressForm.Choice3.Visible = False
+                    My.Forms.ProgressForm.Choice4.Visible = False
                     My.Forms.ProgressForm.OkButton.Visible = False
                     My.Forms.ProgressForm.ProgressIndicator.Visible = True
                     ' Show is used instead of ShowDialog so BuildReport can run on this thread
@@ -240,13 +240,13 @@ Partial Friend NotInheritable Class MainForm8
             promptForm.MessageLabel.Visible = False
             promptForm.StatusLabel.Text = DataTools.Messages(841)
             promptForm.StatusLabel.Visible = True
-            promptForm.OptionButton1.Visible = False
-            promptForm.OptionButton2.Text = StringTable.GetString(-1927844832)
-            promptForm.OptionButton3.Text = DataTools.Messages(982)
-            promptForm.OptionButton4.Text = DataTools.Messages(1255)
-            promptForm.OptionButton2.Visible = True
-            promptForm.OptionButton3.Visible = True
-            promptForm.OptionButton4.Visible = True
+            promptForm.Choice1.Visible = False
+            promptForm.Choice2.Text = StringTable.GetString(-1927844832)
+            promptForm.Choice3.Text = DataTools.Messages(982)
+            promptForm.Choice4.Text = DataTools.Messages(1255)
+            promptForm.Choice2.Visible = True
+            promptForm.Choice3.Visible = True
+            promptForm.Choice4.Visible = True
             promptForm.OkButton.Visible = True
             promptForm.ProgressIndicator.Visible = False
             promptForm.ShowDialog(Me)

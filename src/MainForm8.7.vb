@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class MainForm8
                             My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
                             My.Forms.ProgressForm.StatusLabel.Visible = True
                             My.Forms.ProgressForm.TitleLabel.Visible = True
-                            My.Forms.ProgressForm.DetailLabel1.Visible = False
+                            My.Forms.ProgressForm.TextLine1.Visible = False
                             My.Forms.ProgressForm.Choice1.Visible = False
                             My.Forms.ProgressForm.Choice2.Visible = False
                             My.Forms.ProgressForm.Choice3.Visible = False

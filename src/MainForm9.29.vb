@@ -74,13 +74,13 @@ Partial Friend NotInheritable Class MainForm9
         ' progress window
         My.Forms.ProgressForm.Close()
         My.Forms.ProgressForm.Text = DataTools.Messages(1410)
-        My.Forms.ProgressForm.GetTitleLabel().Visible = False
-        My.Forms.ProgressForm.GetMessageLabel().Text = DataTools.Messages(422)
-        My.Forms.ProgressForm.GetMessageLabel().Visible = True
+        My.Forms.ProgressForm.TextLine2.Visible = False
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.TextLine1.Visible = True
         ' The progress window shows only a message and the wait image, with no bar or counts,
         ' since no progress is reported during the run.
         My.Forms.ProgressForm.TextLine3.Visible = False
-        My.Forms.ProgressForm.GetCancelButton().Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
         My.Forms.ProgressForm.Choice2.Visible = False
         My.Forms.ProgressForm.Choice3.Visible = False
         My.Forms.ProgressForm.OkChoice.Visible = False

@@ -437,17 +437,17 @@ Partial Friend NotInheritable Class MainForm9
                     My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(1422)
                     My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(1414)
                     My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(1423)
-                    My.Forms.ProgressForm.GetDetailsButton.Text = DataTools.Messages(907)
-                    My.Forms.ProgressForm.GetCloseButton.Text = DataTools.Messages(878)
+                    My.Forms.ProgressForm.Choice1.Text = DataTools.Messages(907)
+                    My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(878)
                     My.Forms.ProgressForm.Choice3.Text = UCase(DataTools.Messages(439))
                     My.Forms.ProgressForm.TextLine3.Visible = True
                     My.Forms.ProgressForm.TextLine1.Visible = True
                     My.Forms.ProgressForm.TextLine2.Visible = True
-                    My.Forms.ProgressForm.GetDetailsButton.Visible = True
-                    My.Forms.ProgressForm.GetCloseButton.Visible = True
+                    My.Forms.ProgressForm.Choice1.Visible = True
+                    My.Forms.ProgressForm.Choice2.Visible = True
                     My.Forms.ProgressForm.Choice3.Visible = True
-                    My.Forms.ProgressForm.GetExtraControlOne.Visible = False
-                    My.Forms.ProgressForm.GetExtraControlTwo.Visible = False
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = False
                     My.Forms.ProgressForm.ShowDialog()
                     My.Forms.ProgressForm.Close()
                     '

@@ -440,17 +440,17 @@ Partial Friend NotInheritable Class MainForm9
         ' display with only the label and progress bar visible.
         TextsList.Close()
         TextsList.Text = DataTools.Messages(1410)
-        TextsList.TestoTextsList.Visible = False
-        TextsList.Label1.Text = DataTools.Messages(422)
-        TextsList.Label1.Visible = True
+        TextsList.TextLine2.Visible = False
+        TextsList.TextLine1.Text = DataTools.Messages(422)
+        TextsList.TextLine1.Visible = True
 
-        TextsList.lNp1.Visible = False
-        TextsList.lNp2.Visible = False
-        TextsList.lNp3.Visible = False
-        TextsList.lNp4.Visible = False
-        TextsList.lNp5.Visible = False
+        TextsList.Choice1.Visible = False
+        TextsList.Choice2.Visible = False
+        TextsList.Choice3.Visible = False
+        TextsList.Choice4.Visible = False
+        TextsList.OkChoice.Visible = False
 
-        TextsList.PB1.Visible = True
+        TextsList.BusyBar.Visible = True
         TextsList.Show()
         TextsList.Refresh()
 

@@ -62,67 +62,7 @@ Partial Friend Class ProgressForm
     ' site's block and the message ids the site sets there.
 
     ' First text line.
-    Public ReadOnly Property Analysis_Item As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property Caption1 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property DetailLabel1 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_OK As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property GetFirstLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property GetMessageLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property HeaderItem As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property Label1 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property Label9 As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property Label_Important_Answer As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
     Public ReadOnly Property MessageLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property MloadAssList As System.Windows.Forms.Label
-        Get
-            Return TextLine1
-        End Get
-    End Property
-    Public ReadOnly Property progress_window_1 As System.Windows.Forms.Label
         Get
             Return TextLine1
         End Get
@@ -139,57 +79,7 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Second text line.
-    Public ReadOnly Property Caption2 As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property Category As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_NO As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property GetSecondLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
     Public ReadOnly Property HeaderLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property Label2 As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property Label_Important_Spec As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property lblQueryVar As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property MloadThesaurus As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property progress_window_N As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property Section1 As System.Windows.Forms.Label
         Get
             Return TextLine2
         End Get
@@ -201,62 +91,7 @@ Partial Friend Class ProgressForm
     End Property
 
     ' Third text line.
-    Public ReadOnly Property Analysis_SubItem As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property Caption3 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property Control1 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_f1 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property GetThirdLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public Shadows ReadOnly Property HelpButton As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property Label10 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property Label3 As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property MloadKeyword As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property perc_switch As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
     Public ReadOnly Property StatusLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine3
-        End Get
-    End Property
-    Public ReadOnly Property textAnswerCloseAll As System.Windows.Forms.Label
         Get
             Return TextLine3
         End Get
@@ -268,139 +103,14 @@ Partial Friend Class ProgressForm
             Return Choice1
         End Get
     End Property
-    Public ReadOnly Property Button2 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property Caption4 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property Categories_01 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property CL_RESPONSES As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property Control2 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_f2 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property GetCancelButton As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property GetDetailsButton As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property GetFirstButton As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property MloadStopList As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property OptionButton1 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property percent_progress As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property Section2 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property textAnswerClose As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
 
     ' Second option.
-    Public ReadOnly Property Caption5 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property Categories_Year As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property CL_VARIABLE As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property Control3 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property DetailsButton As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
     End Property
-    Public ReadOnly Property FTPB_f3 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property GetSecondButton As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property MloadUserDictionary As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property OptionButton2 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property Section3 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
     Public ReadOnly Property StopButton As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property TextAnswerEdit As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property work_progress As System.Windows.Forms.Button
         Get
             Return Choice2
         End Get
@@ -412,100 +122,8 @@ Partial Friend Class ProgressForm
             Return Choice3
         End Get
     End Property
-    Public ReadOnly Property Caption6 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property Categories_Ling As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property CL_COLUMN As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property Control4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_f4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property GetThirdButton As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property MloadIgnoreList As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property OptionButton3 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property Section4 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property textAnswerDelete As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property working_message As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-
-    ' Fourth option.
-    Public ReadOnly Property DigitHigh As System.Windows.Forms.Button
-        Get
-            Return Choice4
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_f5 As System.Windows.Forms.Button
-        Get
-            Return Choice4
-        End Get
-    End Property
-    Public ReadOnly Property GetFourthButton As System.Windows.Forms.Button
-        Get
-            Return Choice4
-        End Get
-    End Property
-    Public ReadOnly Property OptionButton4 As System.Windows.Forms.Button
-        Get
-            Return Choice4
-        End Get
-    End Property
 
     ' OK control.
-    Public ReadOnly Property ActionItem As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property Caption7 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property Categories_Context As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property CloseButton As System.Windows.Forms.Button
         Get
             Return OkChoice
@@ -516,42 +134,7 @@ Partial Friend Class ProgressForm
             Return OkChoice
         End Get
     End Property
-    Public ReadOnly Property Control5 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property FTPB_f6 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property GetExtraControlOne As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property GetFifthButton As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property MloadVocabulary As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
     Public ReadOnly Property OkButton As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property textChi As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property WM_area As System.Windows.Forms.Button
         Get
             Return OkChoice
         End Get
@@ -568,37 +151,7 @@ Partial Friend Class ProgressForm
             Return BusyBar
         End Get
     End Property
-    Public ReadOnly Property Categories_Choose As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property Control6 As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property GetExtraControlTwo As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property horizontal_frequency As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property MbarCode As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
     Public ReadOnly Property ProgressIndicator As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-    Public ReadOnly Property textAnswerAdd As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
         End Get
@@ -611,53 +164,6 @@ Partial Friend Class ProgressForm
     Public ReadOnly Property WaitIndicator As System.Windows.Forms.ProgressBar
         Get
             Return BusyBar
-        End Get
-    End Property
-
-    Public ReadOnly Property TestoTextsList As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property lNp1 As System.Windows.Forms.Button
-        Get
-            Return Choice1
-        End Get
-    End Property
-    Public ReadOnly Property lNp2 As System.Windows.Forms.Button
-        Get
-            Return Choice2
-        End Get
-    End Property
-    Public ReadOnly Property lNp3 As System.Windows.Forms.Button
-        Get
-            Return Choice3
-        End Get
-    End Property
-    Public ReadOnly Property lNp4 As System.Windows.Forms.Button
-        Get
-            Return Choice4
-        End Get
-    End Property
-    Public ReadOnly Property lNp5 As System.Windows.Forms.Button
-        Get
-            Return OkChoice
-        End Get
-    End Property
-    Public ReadOnly Property PB1 As System.Windows.Forms.ProgressBar
-        Get
-            Return BusyBar
-        End Get
-    End Property
-
-    Public ReadOnly Property GetTitleLabel As System.Windows.Forms.Label
-        Get
-            Return TextLine2
-        End Get
-    End Property
-    Public ReadOnly Property GetCloseButton As System.Windows.Forms.Button
-        Get
-            Return Choice2
         End Get
     End Property
 

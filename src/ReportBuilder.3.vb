@@ -245,7 +245,7 @@ Partial Module ReportBuilder
         My.Forms.ProgressForm.TextLine3.Text = t & Str(DataTools.Parameters(48)) & StringTable.GetString(-1928037586) & UCase(DataTools.Messages(219))
         My.Forms.ProgressForm.TextLine3.Visible = True
         My.Forms.ProgressForm.TextLine1.Visible = False
-        My.Forms.ProgressForm.Button2.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
         My.Forms.ProgressForm.Choice2.Visible = False
         My.Forms.ProgressForm.Choice3.Visible = False
         My.Forms.ProgressForm.BusyBar.Visible = False
@@ -309,7 +309,7 @@ Partial Module ReportBuilder
         progress.TextLine3.Text = DataTools.Messages(424)
         progress.TextLine3.Visible = True
         progress.TextLine1.Visible = False
-        progress.Button2.Visible = False
+        progress.Choice1.Visible = False
         progress.Choice2.Visible = False
         progress.Choice3.Visible = False
         progress.BusyBar.Visible = False

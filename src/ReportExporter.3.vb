@@ -141,12 +141,12 @@ Partial Module ReportExporter
                     My.Forms.ProgressForm.Close()
                     My.Forms.ProgressForm.Text = DataTools.Messages(1410)
                     My.Forms.ProgressForm.BusyBar.Visible = False
-                    My.Forms.ProgressForm.Label9.Text = DataTools.Messages(422)
-                    My.Forms.ProgressForm.Label9.Visible = True
-                    My.Forms.ProgressForm.Label10.Visible = False
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine3.Visible = False
                     My.Forms.ProgressForm.Choice1.Visible = False
                     My.Forms.ProgressForm.Choice2.Visible = False
-                    My.Forms.ProgressForm.Label2.Visible = False
+                    My.Forms.ProgressForm.TextLine2.Visible = False
                     My.Forms.ProgressForm.OkChoice.Visible = False
                     My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show()

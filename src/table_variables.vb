@@ -50,14 +50,14 @@ Partial Friend NotInheritable Class ChartForm2
         DataTools.IsScaled = False
 
         My.Forms.ProgressForm.Text = DataTools.Messages(1082)
-        My.Forms.ProgressForm.progress_window_1.Visible = False
-        My.Forms.ProgressForm.progress_window_N.Text = DataTools.Messages(424)
-        My.Forms.ProgressForm.progress_window_N.Visible = True
-        My.Forms.ProgressForm.perc_switch.Visible = False
-        My.Forms.ProgressForm.percent_progress.Visible = False
-        My.Forms.ProgressForm.work_progress.Visible = False
-        My.Forms.ProgressForm.working_message.Visible = False
-        My.Forms.ProgressForm.WM_area.Visible = False
+        My.Forms.ProgressForm.TextLine1.Visible = False
+        My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(424)
+        My.Forms.ProgressForm.TextLine2.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
         My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()

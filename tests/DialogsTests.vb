@@ -71,17 +71,17 @@ Public Class DialogsTests
                                  Dim promptForm As New ProgressForm()
                                  promptForm.MessageLabel.Visible = False
                                  promptForm.StatusLabel.Text = DataTools.Messages(841)
-                                 promptForm.OptionButton1.Visible = False
-                                 promptForm.OptionButton4.Text = DataTools.Messages(1255)
-                                 promptForm.OptionButton2.Visible = True
-                                 promptForm.OptionButton3.Visible = True
-                                 promptForm.OptionButton4.Visible = True
+                                 promptForm.Choice1.Visible = False
+                                 promptForm.Choice4.Text = DataTools.Messages(1255)
+                                 promptForm.Choice2.Visible = True
+                                 promptForm.Choice3.Visible = True
+                                 promptForm.Choice4.Visible = True
                                  promptForm.OkButton.Visible = True
                                  Ui.CloseDialogs(Sub() promptForm.ShowDialog(), Sub(f) click(DirectCast(f, ProgressForm)))
                                  Return DataTools.ErrorCode
                              End Function
-                   Assert.Equal(3, ask(Sub(f) f.OptionButton4.PerformClick()))
-                   Assert.Equal(2, ask(Sub(f) f.OptionButton3.PerformClick()))
+                   Assert.Equal(3, ask(Sub(f) f.Choice4.PerformClick()))
+                   Assert.Equal(2, ask(Sub(f) f.Choice3.PerformClick()))
                    Assert.Equal(3, ask(Sub(f) Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))))
                    Assert.Equal(1, ask(Sub(f) f.OkButton.PerformClick()))
                End Sub)
@@ -128,9 +128,9 @@ Public Class DialogsTests
                    w.Choice1.Visible = True
                    w.Choice2.Visible = True
                    Ui.CloseDialogs(Sub() w.ShowDialog(), Sub(f) DirectCast(f, ProgressForm).Choice1.PerformClick())
-                   w.OptionButton2.Visible = True
-                   w.OptionButton3.Visible = True
-                   w.OptionButton4.Visible = True
+                   w.Choice2.Visible = True
+                   w.Choice3.Visible = True
+                   w.Choice4.Visible = True
                    Ui.CloseDialogs(Sub() w.ShowDialog(), Sub(f) DirectCast(f, ProgressForm).Choice4.PerformClick())
                    w.Close()
                    Assert.Equal(3, DataTools.ErrorCode)

@@ -503,7 +503,7 @@ Public Class MainFormsTests
                        Dim seen = Ui.CloseDialogs(Sub() f.FindInTxt_btn.PerformClick(),
                                                   Sub(d)
                                                       Dim choice As ProgressForm = TryCast(d, ProgressForm)
-                                                      If choice IsNot Nothing Then choice.GetSecondButton.PerformClick()
+                                                      If choice IsNot Nothing Then choice.Choice2.PerformClick()
                                                   End Sub)
                        Assert.Equal(1, seen.Count)
                        Assert.Equal(2, CInt(DataTools.ErrorCode))

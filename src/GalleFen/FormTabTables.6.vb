@@ -327,11 +327,11 @@ Namespace GalleFen
                 ' open.
                 Dim AA As New ProgressForm
                 AA.Text = UCase(DataTools.Messages(1412)) & StringTable.GetString(-1927846139) & DataTools.Messages(795) & StringTable.GetString(-1927850543) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1927838482)
-                AA.Label1.Text = StringTable.GetString(-1928253335) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF1 & StringTable.GetString(-1927825932)
-                AA.Label2.Text = StringTable.GetString(-1928253429) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF2 & StringTable.GetString(-1927825932)
-                AA.Label3.Text = StringTable.GetString(-1928253402) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF1 & StringTable.GetString(-1928253390) & nTAF2 & StringTable.GetString(-1927821506)
-                AA.CL_RESPONSES.Text = StringTable.GetString(-1928252990) : AA.CL_VARIABLE.Text = StringTable.GetString(-1928252976) : AA.CL_COLUMN.Text = StringTable.GetString(-1928252954)
-                AA.Label3.Visible = True : AA.Label1.Visible = True : AA.Label2.Visible = True : AA.CL_RESPONSES.Visible = True : AA.CL_VARIABLE.Visible = True : AA.CL_COLUMN.Visible = True : AA.OkChoice.Visible = False : AA.BusyBar.Visible = False : AA.DigitHigh.Visible = True : AA.ShowDialog() : AA.Close() : AA.Dispose()
+                AA.TextLine1.Text = StringTable.GetString(-1928253335) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF1 & StringTable.GetString(-1927825932)
+                AA.TextLine2.Text = StringTable.GetString(-1928253429) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF2 & StringTable.GetString(-1927825932)
+                AA.TextLine3.Text = StringTable.GetString(-1928253402) & UCase(DataTools.LanguageCodes(4)) & StringTable.GetString(-1928253436) & nTAF1 & StringTable.GetString(-1928253390) & nTAF2 & StringTable.GetString(-1927821506)
+                AA.Choice1.Text = StringTable.GetString(-1928252990) : AA.Choice2.Text = StringTable.GetString(-1928252976) : AA.Choice3.Text = StringTable.GetString(-1928252954)
+                AA.TextLine3.Visible = True : AA.TextLine1.Visible = True : AA.TextLine2.Visible = True : AA.Choice1.Visible = True : AA.Choice2.Visible = True : AA.Choice3.Visible = True : AA.OkChoice.Visible = False : AA.BusyBar.Visible = False : AA.Choice4.Visible = True : AA.ShowDialog() : AA.Close() : AA.Dispose()
                 ' In a single-line If every statement after Then is conditional: code 4 is cleared
                 ' and the method leaves without exporting.
                 If DataTools.ErrorCode = 4 Then DataTools.ErrorCode = 0 : GoTo z5074

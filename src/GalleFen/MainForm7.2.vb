@@ -104,15 +104,15 @@ Partial Friend NotInheritable Class MainForm7
         My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
 
         My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(404)
-        My.Forms.ProgressForm.Label1.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextLine1.Text = UCase(DataTools.Messages(219))
         My.Forms.ProgressForm.TextLine2.Visible = True
-        My.Forms.ProgressForm.Label1.Visible = True
-        My.Forms.ProgressForm.Control1.Visible = False
-        My.Forms.ProgressForm.Control2.Visible = False
-        My.Forms.ProgressForm.Control3.Visible = False
-        My.Forms.ProgressForm.Control4.Visible = False
-        My.Forms.ProgressForm.Control5.Visible = False
-        My.Forms.ProgressForm.Control6.Visible = True
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()
 

@@ -33,8 +33,8 @@ Partial Friend NotInheritable Class MainForm9
             frm.Text = DataTools.Messages(1056)
             frm.TextLine1.Text = DataTools.Messages(1010) & StringTable.bst(-1927824864)
             frm.TextLine1.Visible = True
-            frm.lblQueryVar.Text = StringTable.bst(-1927824856) & UCase(DataTools.Messages(499)) & StringTable.bst(-1927850543) & DataTools.LanguageCodes(4) & StringTable.bst(-1927821506) & UCase(DataTools.Messages(1013))
-            frm.lblQueryVar.Visible = True
+            frm.TextLine2.Text = StringTable.bst(-1927824856) & UCase(DataTools.Messages(499)) & StringTable.bst(-1927850543) & DataTools.LanguageCodes(4) & StringTable.bst(-1927821506) & UCase(DataTools.Messages(1013))
+            frm.TextLine2.Visible = True
 
             frm.TextLine3.Text = StringTable.bst(-1927824856) & DataTools.Messages(1489) & StringTable.bst(-1927824847) & UCase(DataTools.Messages(322))
             frm.TextLine3.Visible = True
