@@ -78,14 +78,14 @@ Partial Friend NotInheritable Class AnalysisForm
         DataTools.ImportCode = 0
         My.Forms.ProgressForm.Text = DataTools.Messages(1029)
         My.Forms.ProgressForm.TextLine2.Visible = False
-        My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(424)
-        My.Forms.ProgressForm.MessageLabel.Visible = True
-        My.Forms.ProgressForm.OkButton.Visible = False
-        My.Forms.ProgressForm.AbortButton.Visible = False
-        My.Forms.ProgressForm.DetailsButton.Visible = False
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(424)
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.OkChoice.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
         My.Forms.ProgressForm.Choice3.Visible = False
         My.Forms.ProgressForm.TextLine3.Visible = False
-        My.Forms.ProgressForm.WaitAnimation.Visible = True
+        My.Forms.ProgressForm.BusyBar.Visible = True
         My.Forms.ProgressForm.Show()
         My.Forms.ProgressForm.Refresh()
         Cursor.Current = Cursors.WaitCursor

@@ -28,19 +28,19 @@ Partial Friend NotInheritable Class AnalysisForm
             My.Forms.ProgressForm.Text = DataTools.Messages(1049)
             ' The last two characters of message 980 are cut off, so that message must be at least
             ' two characters long.
-            My.Forms.ProgressForm.HeaderLabel.Text = StringTable.GetString(-1927906585) & ThemeComboBox.Text & StringTable.GetString(-1927850533) & UCase(DataTools.Messages(1559)) & StringTable.GetString(-1927906585) & Str(itemCount) & StringTable.GetString(-1928002156) & Strings.Left(DataTools.Messages(980), Len(DataTools.Messages(980)) - 2)
+            My.Forms.ProgressForm.TextLine2.Text = StringTable.GetString(-1927906585) & ThemeComboBox.Text & StringTable.GetString(-1927850533) & UCase(DataTools.Messages(1559)) & StringTable.GetString(-1927906585) & Str(itemCount) & StringTable.GetString(-1928002156) & Strings.Left(DataTools.Messages(980), Len(DataTools.Messages(980)) - 2)
             My.Forms.ProgressForm.TextLine1.Text = UCase(DataTools.Messages(1565))
             My.Forms.ProgressForm.TextLine3.Text = UCase(DataTools.Messages(1566))
             My.Forms.ProgressForm.Choice1.Text = UCase(DataTools.Messages(1567))
             My.Forms.ProgressForm.Choice2.Text = UCase(DataTools.Messages(1568))
-            My.Forms.ProgressForm.HeaderLabel.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
             My.Forms.ProgressForm.TextLine1.Visible = True
             My.Forms.ProgressForm.TextLine3.Visible = True
-            My.Forms.ProgressForm.CancelOption.Text = DataTools.Messages(1255) ' cancel
+            My.Forms.ProgressForm.Choice3.Text = DataTools.Messages(1255) ' cancel
             My.Forms.ProgressForm.Choice1.Visible = True
             My.Forms.ProgressForm.Choice2.Visible = True
-            My.Forms.ProgressForm.CancelOption.Visible = True
-            My.Forms.ProgressForm.ConfirmOption.Visible = True
+            My.Forms.ProgressForm.Choice3.Visible = True
+            My.Forms.ProgressForm.OkChoice.Visible = True
             My.Forms.ProgressForm.BusyBar.Visible = False
             My.Forms.ProgressForm.ShowDialog()
             DataTools.Progress = 3

@@ -29,15 +29,15 @@ Partial Friend NotInheritable Class ChartForm
 
             Cursor.Current = Cursors.WaitCursor
             My.Forms.ProgressForm.Text = DataTools.Messages(1053)
-            My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(422)
-            My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.MessageLabel.Visible = True
-            My.Forms.ProgressForm.TitleLabel.Visible = True
+            My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
             My.Forms.ProgressForm.TextLine3.Visible = False
             My.Forms.ProgressForm.Choice1.Visible = False
             My.Forms.ProgressForm.Choice2.Visible = False
             My.Forms.ProgressForm.Choice3.Visible = False
-            My.Forms.ProgressForm.StopButton.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
             My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show()
             My.Forms.ProgressForm.Refresh()
@@ -308,15 +308,15 @@ Partial Friend NotInheritable Class ChartForm
 
             Cursor.Current = Cursors.WaitCursor
             My.Forms.ProgressForm.Text = DataTools.Messages(1059)
-            My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(422)
-            My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.MessageLabel.Visible = True
-            My.Forms.ProgressForm.TitleLabel.Visible = True
+            My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+            My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
+            My.Forms.ProgressForm.TextLine2.Visible = True
             My.Forms.ProgressForm.TextLine3.Visible = False
             My.Forms.ProgressForm.Choice1.Visible = False
             My.Forms.ProgressForm.Choice2.Visible = False
             My.Forms.ProgressForm.Choice3.Visible = False
-            My.Forms.ProgressForm.StopButton.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
             My.Forms.ProgressForm.BusyBar.Visible = True
             My.Forms.ProgressForm.Show()
             My.Forms.ProgressForm.Refresh()

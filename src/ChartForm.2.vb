@@ -18,14 +18,14 @@ Partial Friend NotInheritable Class ChartForm
             StringTable.GetString(-1927847559)
 
         ' LABELS 
-        My.Forms.ProgressForm.TitleLabel.Visible = True
-        My.Forms.ProgressForm.TitleLabel.Text = DataTools.Messages(1588)
-        My.Forms.ProgressForm.SubtitleLabel.Text = DataTools.Messages(1589) & StringTable.GetString(-1927846139) & DataTools.Messages(800)
+        My.Forms.ProgressForm.TextLine2.Visible = True
+        My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(1588)
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(1589) & StringTable.GetString(-1927846139) & DataTools.Messages(800)
 
-        My.Forms.ProgressForm.StatusLabel.Visible = True
-        My.Forms.ProgressForm.SubtitleLabel.Visible = True
+        My.Forms.ProgressForm.TextLine3.Visible = True
+        My.Forms.ProgressForm.TextLine1.Visible = True
 
-        My.Forms.ProgressForm.StatusLabel.Text = StringTable.GetString(-1928055021)
+        My.Forms.ProgressForm.TextLine3.Text = StringTable.GetString(-1928055021)
         My.Forms.ProgressForm.Choice1.Text = StringTable.GetString(-1927955145)
 
         My.Forms.ProgressForm.Choice2.Text = DataTools.Messages(1590)

@@ -322,7 +322,7 @@ Partial Class ChartForm
                 My.Forms.ProgressForm.Choice2.Visible = False
                 My.Forms.ProgressForm.Choice3.Visible = False
                 My.Forms.ProgressForm.OkChoice.Visible = False
-                My.Forms.ProgressForm.ProgressIndicator.Visible = True
+                My.Forms.ProgressForm.BusyBar.Visible = True
                 My.Forms.ProgressForm.Show()
                 My.Forms.ProgressForm.Refresh()
 

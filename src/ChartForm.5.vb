@@ -422,10 +422,10 @@ Partial Friend NotInheritable Class ChartForm
             My.Forms.ProgressForm.Text = DataTools.Messages(1059)
         End If
 
-        My.Forms.ProgressForm.SummaryLabel.Text = DataTools.Messages(422)
-        My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-        My.Forms.ProgressForm.SummaryLabel.Visible = True
-        My.Forms.ProgressForm.TitleLabel.Visible = True
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+        My.Forms.ProgressForm.TextLine1.Visible = True
+        My.Forms.ProgressForm.TextLine2.Visible = True
         My.Forms.ProgressForm.TextLine3.Visible = False
         My.Forms.ProgressForm.Choice1.Visible = False
         My.Forms.ProgressForm.Choice2.Visible = False

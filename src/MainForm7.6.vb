@@ -123,18 +123,18 @@ Partial Friend NotInheritable Class MainForm7
                     ' The wait form stays open during the export and the first table commands, and
                     ' closes before the report question.
                     My.Forms.ProgressForm.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                    My.Forms.ProgressForm.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                    My.Forms.ProgressForm.TitleLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                    My.Forms.ProgressForm.TextLine1.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                    My.Forms.ProgressForm.TextLine2.BackColor = ColorTranslator.FromOle(&HC0FFFF)
                     My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
-                    My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(407)
-                    My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                    My.Forms.ProgressForm.MessageLabel.Visible = True
-                    My.Forms.ProgressForm.TitleLabel.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(407)
+                    My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine2.Visible = True
                     My.Forms.ProgressForm.TextLine3.Visible = False
                     My.Forms.ProgressForm.Choice1.Visible = False
                     My.Forms.ProgressForm.Choice2.Visible = False
                     My.Forms.ProgressForm.Choice3.Visible = False
-                    My.Forms.ProgressForm.CloseButton.Visible = False
+                    My.Forms.ProgressForm.OkChoice.Visible = False
                     My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show()
                     My.Forms.ProgressForm.Refresh()
@@ -243,15 +243,15 @@ Partial Friend NotInheritable Class MainForm7
                         ' rebuild commands run.
                         Call DataTools.DropTable(StringTable.GetString(-1927809549))
                         My.Forms.ProgressForm.Text = Trim(UCase(DataTools.Messages(1528)))
-                        My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(407)
-                        My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                        My.Forms.ProgressForm.MessageLabel.Visible = True
-                        My.Forms.ProgressForm.TitleLabel.Visible = True
+                        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(407)
+                        My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                        My.Forms.ProgressForm.TextLine1.Visible = True
+                        My.Forms.ProgressForm.TextLine2.Visible = True
                         My.Forms.ProgressForm.TextLine3.Visible = False
                         My.Forms.ProgressForm.Choice1.Visible = False
                         My.Forms.ProgressForm.Choice2.Visible = False
                         My.Forms.ProgressForm.Choice3.Visible = False
-                        My.Forms.ProgressForm.CloseButton.Visible = False
+                        My.Forms.ProgressForm.OkChoice.Visible = False
                         My.Forms.ProgressForm.BusyBar.Visible = True
                         My.Forms.ProgressForm.Show()
                         My.Forms.ProgressForm.Refresh()

@@ -291,14 +291,14 @@ Partial Friend NotInheritable Class MainForm8
                 My.Forms.ProgressForm.Text = DataTools.Messages(1030)
                 My.Forms.ProgressForm.TextLine1.Visible = False
 
-                My.Forms.ProgressForm.StatusLabel().Text = VB.UCase(DataTools.Messages(219))
-                My.Forms.ProgressForm.StatusLabel().Visible = True
+                My.Forms.ProgressForm.TextLine3.Text = VB.UCase(DataTools.Messages(219))
+                My.Forms.ProgressForm.TextLine3.Visible = True
 
                 My.Forms.ProgressForm.TextLine2.Visible = False
                 My.Forms.ProgressForm.Choice1.Visible = False
                 My.Forms.ProgressForm.Choice2.Visible = False
                 My.Forms.ProgressForm.Choice3.Visible = False
-                My.Forms.ProgressForm.OkChoice.Visible = False : My.Forms.ProgressForm.BusyIndicator().Visible = True
+                My.Forms.ProgressForm.OkChoice.Visible = False : My.Forms.ProgressForm.BusyBar.Visible = True
                 ' AnalysisStage must be 3 before ProcessAndExport runs.
                 My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh() : DataTools.AnalysisStage = 3 : ReportBuilder.ProcessAndExport()
 
@@ -386,14 +386,14 @@ Partial Friend NotInheritable Class MainForm8
                     My.Forms.ProgressForm.Text = DataTools.Messages(1082)
                     My.Forms.ProgressForm.TextLine1.Visible = False
 
-                    My.Forms.ProgressForm.StatusLabel().Text = DataTools.Messages(424)
-                    My.Forms.ProgressForm.StatusLabel().Visible = True
+                    My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(424)
+                    My.Forms.ProgressForm.TextLine3.Visible = True
 
                     My.Forms.ProgressForm.TextLine2.Visible = False
                     My.Forms.ProgressForm.Choice1.Visible = False
                     My.Forms.ProgressForm.Choice2.Visible = False
                     My.Forms.ProgressForm.Choice3.Visible = False
-                    My.Forms.ProgressForm.OkChoice.Visible = False : My.Forms.ProgressForm.BusyIndicator().Visible = True
+                    My.Forms.ProgressForm.OkChoice.Visible = False : My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh() : Cursor.Current = Cursors.WaitCursor
 
                     DataTools.RunScriptCommand(StringTable.GetString(-1927856573))

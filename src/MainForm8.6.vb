@@ -154,16 +154,16 @@ Partial Friend NotInheritable Class MainForm8
                     TitleLabel.Visible = True
                     TitleLabel.Refresh()
                     My.Forms.ProgressForm.Text = DataTools.Messages(1064)
-                    My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(407)
-                    My.Forms.ProgressForm.StatusLabel.Text = DataTools.Messages(819)
-                    My.Forms.ProgressForm.MessageLabel.Visible = True
-                    My.Forms.ProgressForm.StatusLabel.Visible = True
+                    My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(407)
+                    My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(819)
+                    My.Forms.ProgressForm.TextLine1.Visible = True
+                    My.Forms.ProgressForm.TextLine3.Visible = True
                     My.Forms.ProgressForm.Choice1.Visible = False
                     My.Forms.ProgressForm.Choice2.Visible = False
                     My.Forms.ProgressForm.Choice3.Visible = False
                     My.Forms.ProgressForm.Choice4.Visible = False
-                    My.Forms.ProgressForm.OkButton.Visible = False
-                    My.Forms.ProgressForm.ProgressIndicator.Visible = True
+                    My.Forms.ProgressForm.OkChoice.Visible = False
+                    My.Forms.ProgressForm.BusyBar.Visible = True
                     ' Show is used instead of ShowDialog so BuildReport can run on this thread
                     ' while the window stays up. The Refresh calls force a repaint, because no
                     ' messages are pumped until BuildReport returns.
@@ -237,9 +237,9 @@ Partial Friend NotInheritable Class MainForm8
         ElseIf DataTools.StatusLevel > 0 Then
             promptForm = New ProgressForm()
             promptForm.Text = title
-            promptForm.MessageLabel.Visible = False
-            promptForm.StatusLabel.Text = DataTools.Messages(841)
-            promptForm.StatusLabel.Visible = True
+            promptForm.TextLine1.Visible = False
+            promptForm.TextLine3.Text = DataTools.Messages(841)
+            promptForm.TextLine3.Visible = True
             promptForm.Choice1.Visible = False
             promptForm.Choice2.Text = StringTable.GetString(-1927844832)
             promptForm.Choice3.Text = DataTools.Messages(982)
@@ -247,8 +247,8 @@ Partial Friend NotInheritable Class MainForm8
             promptForm.Choice2.Visible = True
             promptForm.Choice3.Visible = True
             promptForm.Choice4.Visible = True
-            promptForm.OkButton.Visible = True
-            promptForm.ProgressIndicator.Visible = False
+            promptForm.OkChoice.Visible = True
+            promptForm.BusyBar.Visible = False
             promptForm.ShowDialog(Me)
             ' CurrentFileName is overwritten whatever option was chosen.
             DataTools.CurrentFileName = StringTable.GetString(-1928041682)

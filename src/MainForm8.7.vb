@@ -245,10 +245,10 @@ Partial Friend NotInheritable Class MainForm8
                             Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
                             My.Forms.ProgressForm.Text = StringTable.GetString(-1927850160)
-                            My.Forms.ProgressForm.StatusLabel.Text = DataTools.Messages(407)
-                            My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                            My.Forms.ProgressForm.StatusLabel.Visible = True
-                            My.Forms.ProgressForm.TitleLabel.Visible = True
+                            My.Forms.ProgressForm.TextLine3.Text = DataTools.Messages(407)
+                            My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                            My.Forms.ProgressForm.TextLine3.Visible = True
+                            My.Forms.ProgressForm.TextLine2.Visible = True
                             My.Forms.ProgressForm.TextLine1.Visible = False
                             My.Forms.ProgressForm.Choice1.Visible = False
                             My.Forms.ProgressForm.Choice2.Visible = False

@@ -486,14 +486,14 @@ Partial Friend NotInheritable Class MainForm9
 
             My.Forms.ProgressForm.Text = DataTools.Messages(1068)
             My.Forms.ProgressForm.TextLine2.Visible = False
-            My.Forms.ProgressForm.MessageLabel.Text = UCase(DataTools.Messages(219))
-            My.Forms.ProgressForm.MessageLabel.Visible = True
+            My.Forms.ProgressForm.TextLine1.Text = UCase(DataTools.Messages(219))
+            My.Forms.ProgressForm.TextLine1.Visible = True
             My.Forms.ProgressForm.Choice1.Visible = False
-            My.Forms.ProgressForm.OkButton.Visible = False
-            My.Forms.ProgressForm.StopButton.Visible = False
+            My.Forms.ProgressForm.OkChoice.Visible = False
+            My.Forms.ProgressForm.Choice2.Visible = False
             My.Forms.ProgressForm.OkChoice.Visible = False
             My.Forms.ProgressForm.Choice3.Visible = False
-            My.Forms.ProgressForm.WaitIndicator.Visible = True
+            My.Forms.ProgressForm.BusyBar.Visible = True
             ' Refresh paints the progress form now, because the work below runs on the UI thread
             ' and blocks painting until it ends.
             My.Forms.ProgressForm.Show()

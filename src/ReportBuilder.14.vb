@@ -227,16 +227,16 @@ Partial Module ReportBuilder
                         DataTools.TopicCount = 0
                         Cursor.Current = Cursors.WaitCursor
                         My.Forms.ProgressForm.Text = DataTools.Messages(1437)
-                        My.Forms.ProgressForm.HeaderLabel.Text = DataTools.Messages(404)
-                        My.Forms.ProgressForm.MessageLabel.Text = UCase(DataTools.Messages(219))
-                        My.Forms.ProgressForm.HeaderLabel.Visible = True
-                        My.Forms.ProgressForm.MessageLabel.Visible = True
-                        My.Forms.ProgressForm.StatusLabel.Visible = False
+                        My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(404)
+                        My.Forms.ProgressForm.TextLine1.Text = UCase(DataTools.Messages(219))
+                        My.Forms.ProgressForm.TextLine2.Visible = True
+                        My.Forms.ProgressForm.TextLine1.Visible = True
+                        My.Forms.ProgressForm.TextLine3.Visible = False
                         My.Forms.ProgressForm.Choice1.Visible = False
                         My.Forms.ProgressForm.Choice2.Visible = False
                         My.Forms.ProgressForm.Choice3.Visible = False
-                        My.Forms.ProgressForm.ProgressIndicator.Visible = False
-                        My.Forms.ProgressForm.AnimationBox.Visible = True
+                        My.Forms.ProgressForm.BusyBar.Visible = False
+                        My.Forms.ProgressForm.BusyBar.Visible = True
                         My.Forms.ProgressForm.Show()
                         My.Forms.ProgressForm.Refresh()
                         DataTools.DropTable(StringTable.GetString(-1927849265))
@@ -320,22 +320,22 @@ Partial Module ReportBuilder
                         termOffsets(termCount + 1) = entryIndex + 1
 
                         My.Forms.ProgressForm.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        My.Forms.ProgressForm.HeaderLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        My.Forms.ProgressForm.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        My.Forms.ProgressForm.StatusLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-                        My.Forms.ProgressForm.AnimationBox.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.TextLine2.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.TextLine1.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.TextLine3.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+                        My.Forms.ProgressForm.BusyBar.BackColor = ColorTranslator.FromOle(&HC0FFFF)
                         My.Forms.ProgressForm.Text = DataTools.Messages(1437)
-                        My.Forms.ProgressForm.HeaderLabel.Text = DataTools.Messages(407)
-                        My.Forms.ProgressForm.MessageLabel.Text = StringTable.GetString(-1927421812) & Str(tokenTotal) & StringTable.GetString(-1927850533)
-                        My.Forms.ProgressForm.StatusLabel.Text = UCase(DataTools.Messages(219))
-                        My.Forms.ProgressForm.HeaderLabel.Visible = True
-                        My.Forms.ProgressForm.MessageLabel.Visible = True
-                        My.Forms.ProgressForm.StatusLabel.Visible = True
+                        My.Forms.ProgressForm.TextLine2.Text = DataTools.Messages(407)
+                        My.Forms.ProgressForm.TextLine1.Text = StringTable.GetString(-1927421812) & Str(tokenTotal) & StringTable.GetString(-1927850533)
+                        My.Forms.ProgressForm.TextLine3.Text = UCase(DataTools.Messages(219))
+                        My.Forms.ProgressForm.TextLine2.Visible = True
+                        My.Forms.ProgressForm.TextLine1.Visible = True
+                        My.Forms.ProgressForm.TextLine3.Visible = True
                         My.Forms.ProgressForm.Choice1.Visible = False
                         My.Forms.ProgressForm.Choice2.Visible = False
                         My.Forms.ProgressForm.Choice3.Visible = False
-                        My.Forms.ProgressForm.ProgressIndicator.Visible = False
-                        My.Forms.ProgressForm.AnimationBox.Visible = True
+                        My.Forms.ProgressForm.BusyBar.Visible = False
+                        My.Forms.ProgressForm.BusyBar.Visible = True
                         My.Forms.ProgressForm.Show()
                         My.Forms.ProgressForm.Refresh()
 

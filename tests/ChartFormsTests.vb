@@ -143,7 +143,7 @@ Public Class ChartFormsTests
 
                        ListItems(f, 3)
                        seen = Ui.CloseDialogs(Sub() f.ResetButton.PerformClick(),
-                                              Sub(d) If TypeOf d Is ProgressForm Then DirectCast(d, ProgressForm).CancelOption.PerformClick())
+                                              Sub(d) If TypeOf d Is ProgressForm Then DirectCast(d, ProgressForm).Choice3.PerformClick())
                        Assert.Single(seen)
                        Assert.Equal(3, DataTools.ErrorCode)
                        Assert.Equal(0, DataTools.ExcludedCount)

@@ -22,11 +22,11 @@ Public Class DialogsTests
                    My.Forms.ProgressForm.Text = DataTools.Messages(1049)
                    My.Forms.ProgressForm.Choice1.Text = UCase(DataTools.Messages(1567))
                    My.Forms.ProgressForm.Choice2.Text = UCase(DataTools.Messages(1568))
-                   My.Forms.ProgressForm.CancelOption.Text = DataTools.Messages(1255)
+                   My.Forms.ProgressForm.Choice3.Text = DataTools.Messages(1255)
                    My.Forms.ProgressForm.Choice1.Visible = True
                    My.Forms.ProgressForm.Choice2.Visible = True
-                   My.Forms.ProgressForm.CancelOption.Visible = True
-                   My.Forms.ProgressForm.ConfirmOption.Visible = True
+                   My.Forms.ProgressForm.Choice3.Visible = True
+                   My.Forms.ProgressForm.OkChoice.Visible = True
                    My.Forms.ProgressForm.BusyBar.Visible = False
                    Dim seen = Ui.CloseDialogs(Sub() My.Forms.ProgressForm.ShowDialog(),
                                               Sub(f) DirectCast(f, ProgressForm).Choice2.PerformClick())
@@ -51,7 +51,7 @@ Public Class DialogsTests
                        analysis.ItemsListView.Items.Add(name).Checked = (name <> "d")
                    Next
                    analysis.GetChiButton.Enabled = False
-                   Dim seen = Ui.CloseDialogs(Sub() analysis.ResetButton.PerformClick(), Sub(f) DirectCast(f, ProgressForm).CancelOption.PerformClick())
+                   Dim seen = Ui.CloseDialogs(Sub() analysis.ResetButton.PerformClick(), Sub(f) DirectCast(f, ProgressForm).Choice3.PerformClick())
                    Assert.Equal({"ProgressForm: M1049"}, seen)
                    Assert.Equal(3, DataTools.ErrorCode)
                    Assert.False(analysis.GetChiButton.Enabled)
@@ -69,21 +69,21 @@ Public Class DialogsTests
                    Dim ask = Function(click As Action(Of ProgressForm)) As Integer
                                  DataTools.ErrorCode = 0
                                  Dim promptForm As New ProgressForm()
-                                 promptForm.MessageLabel.Visible = False
-                                 promptForm.StatusLabel.Text = DataTools.Messages(841)
+                                 promptForm.TextLine1.Visible = False
+                                 promptForm.TextLine3.Text = DataTools.Messages(841)
                                  promptForm.Choice1.Visible = False
                                  promptForm.Choice4.Text = DataTools.Messages(1255)
                                  promptForm.Choice2.Visible = True
                                  promptForm.Choice3.Visible = True
                                  promptForm.Choice4.Visible = True
-                                 promptForm.OkButton.Visible = True
+                                 promptForm.OkChoice.Visible = True
                                  Ui.CloseDialogs(Sub() promptForm.ShowDialog(), Sub(f) click(DirectCast(f, ProgressForm)))
                                  Return DataTools.ErrorCode
                              End Function
                    Assert.Equal(3, ask(Sub(f) f.Choice4.PerformClick()))
                    Assert.Equal(2, ask(Sub(f) f.Choice3.PerformClick()))
                    Assert.Equal(3, ask(Sub(f) Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))))
-                   Assert.Equal(1, ask(Sub(f) f.OkButton.PerformClick()))
+                   Assert.Equal(1, ask(Sub(f) f.OkChoice.PerformClick()))
                End Sub)
     End Sub
 
@@ -95,10 +95,10 @@ Public Class DialogsTests
         Ui.Run(Sub()
                    DataTools.ErrorCode = 0
                    My.Forms.ProgressForm.Text = DataTools.Messages(1053)
-                   My.Forms.ProgressForm.MessageLabel.Text = DataTools.Messages(422)
-                   My.Forms.ProgressForm.TitleLabel.Text = UCase(DataTools.Messages(219))
-                   My.Forms.ProgressForm.MessageLabel.Visible = True
-                   My.Forms.ProgressForm.TitleLabel.Visible = True
+                   My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+                   My.Forms.ProgressForm.TextLine2.Text = UCase(DataTools.Messages(219))
+                   My.Forms.ProgressForm.TextLine1.Visible = True
+                   My.Forms.ProgressForm.TextLine2.Visible = True
                    My.Forms.ProgressForm.BusyBar.Visible = True
                    My.Forms.ProgressForm.Show()
                    My.Forms.ProgressForm.Refresh()
