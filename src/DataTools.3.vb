@@ -117,12 +117,12 @@ Partial Module DataTools
     Public Sub AdvanceProgressBar()
         ' Steps 10, 20 … 100 and then wraps to 10. This assumes Maximum is at least 100 and Value
         ' stays a multiple of 10; a Value of 95 would step past 100.
-        If My.Forms.MainForm8.WaitProgressBar.Value < 100 Then
-            My.Forms.MainForm8.WaitProgressBar.Value += 10
+        If My.Forms.MainForm8.ProgressGauge.Value < 100 Then
+            My.Forms.MainForm8.ProgressGauge.Value += 10
         Else
-            My.Forms.MainForm8.WaitProgressBar.Value = 10
+            My.Forms.MainForm8.ProgressGauge.Value = 10
         End If
-        My.Forms.MainForm8.WaitProgressBar.Refresh()
+        My.Forms.MainForm8.ProgressGauge.Refresh()
     End Sub
     Public Sub RescaleZeroBased(ByRef count As Integer, ByRef upperBound As Double, ByRef lowerBound As Double, ByRef values() As Double)
 

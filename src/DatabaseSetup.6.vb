@@ -15,7 +15,7 @@ Partial Module DatabaseSetup
         ' the first match wins.
         If DataTools.LanguageCodes(20) = StringTable.bst(-1928090135) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim M As New MyArabic.ArabicStemmer
             For i As Long = 0 To e
@@ -33,7 +33,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090114) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim Stemmer As New AffixStripper
             ' This parameterless call runs once before the loop, ahead of the three-argument
@@ -65,7 +65,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090228) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             ' The stemmer is built at LOW, but the MED level set next is what applies to every
             ' word in the loop.
@@ -102,7 +102,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090297) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             ' A new stemmer and a one-element array are made for each word. The two-argument
             ' StemWords is a different overload, not this method.
@@ -123,7 +123,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090293) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -139,7 +139,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090280) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -155,7 +155,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090260) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -171,7 +171,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090254) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim gr As New GreekStemmer
             For i As Long = 0 To e
@@ -184,7 +184,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090357) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim Stemmer As New LexicalStemmer
             ' This one-time parameterless call comes before the three-argument calls inside the
@@ -209,7 +209,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090337) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -225,7 +225,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928090321) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim s1 As String
 
@@ -242,7 +242,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928097054) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim ns As New SegmentStemmer()
             Dim s1 As String = String.Empty
@@ -261,7 +261,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928097040) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -277,7 +277,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928097132) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             Dim sp As New TokenStemmer()
             Dim s1 As String = String.Empty
@@ -339,7 +339,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928097163) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -361,7 +361,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928097269) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
             ' ekc runs once before any ekb call in this branch.
             RootExtractor.ekc()
             Dim s1 As String
@@ -387,7 +387,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1927968395) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
                     Dim es As New EnglishStemmer
@@ -402,7 +402,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1927968488) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -418,7 +418,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1927968503) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -434,7 +434,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1927968389) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -450,7 +450,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928042411) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
 
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
@@ -466,7 +466,7 @@ Partial Module DatabaseSetup
 
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928042395) Then
 
-            My.Forms.MainForm8.Label1.Text = StringTable.bst(-1927366514)
+            My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
                     Dim es As New GermanStemmer

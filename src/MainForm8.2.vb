@@ -125,13 +125,13 @@ Partial Friend NotInheritable Class MainForm8
                 RadioOption1.Text = StringTable.GetText(-1927964435)
                 HelpTips.SetToolTip(RadioOption2, StringTable.GetText(-1927963392))
                 HelpTips.SetToolTip(RadioOption1, StringTable.GetText(-1927970089))
-                HelpTips.SetToolTip(GetMenuButton2, StringTable.GetText(-1927970132))
-                HelpTips.SetToolTip(GetMenuButton3, StringTable.GetText(-1927970284))
-                HelpTips.SetToolTip(GetMenuButton4, StringTable.GetText(-1927969841))
+                HelpTips.SetToolTip(LabMenu2, StringTable.GetText(-1927970132))
+                HelpTips.SetToolTip(LabMenu3, StringTable.GetText(-1927970284))
+                HelpTips.SetToolTip(LabMenu4, StringTable.GetText(-1927969841))
                 TitleText = StringTable.GetText(-1927969911)
                 ActiveLabel = StringTable.GetText(-1927969894)
                 InactiveLabel = StringTable.GetText(-1927963584)
-                GetProfileButton.Text = StringTable.GetText(-1927963602)
+                btnProfile.Text = StringTable.GetText(-1927963602)
             Case 2
                 DataTools.CultureName = StringTable.GetText(-1927969860)
                 DataTools.AppCulture = CultureInfo.CreateSpecificCulture(StringTable.GetText(-1927969860))
@@ -141,13 +141,13 @@ Partial Friend NotInheritable Class MainForm8
                 RadioOption1.Text = StringTable.GetText(-1927969932)
                 HelpTips.SetToolTip(RadioOption2, StringTable.GetText(-1927970047))
                 HelpTips.SetToolTip(RadioOption1, StringTable.GetText(-1927970586))
-                HelpTips.SetToolTip(GetMenuButton2, StringTable.GetText(-1927970750))
-                HelpTips.SetToolTip(GetMenuButton3, StringTable.GetText(-1927970778))
-                HelpTips.SetToolTip(GetMenuButton4, StringTable.GetText(-1927970328))
+                HelpTips.SetToolTip(LabMenu2, StringTable.GetText(-1927970750))
+                HelpTips.SetToolTip(LabMenu3, StringTable.GetText(-1927970778))
+                HelpTips.SetToolTip(LabMenu4, StringTable.GetText(-1927970328))
                 TitleText = StringTable.GetText(-1927970378)
                 ActiveLabel = StringTable.GetText(-1927970489)
                 InactiveLabel = StringTable.GetText(-1927970459)
-                GetProfileButton.Text = StringTable.GetText(-1927970554)
+                btnProfile.Text = StringTable.GetText(-1927970554)
             Case 3
                 DataTools.CultureName = StringTable.GetText(-1927970524)
                 DataTools.AppCulture = CultureInfo.CreateSpecificCulture(StringTable.GetText(-1927970524))
@@ -157,13 +157,13 @@ Partial Friend NotInheritable Class MainForm8
                 RadioOption1.Text = StringTable.GetText(-1927969055)
                 HelpTips.SetToolTip(RadioOption2, StringTable.GetText(-1927969145))
                 HelpTips.SetToolTip(RadioOption1, StringTable.GetText(-1927969182))
-                HelpTips.SetToolTip(GetMenuButton2, StringTable.GetText(-1927968815))
-                HelpTips.SetToolTip(GetMenuButton3, StringTable.GetText(-1927968872))
-                HelpTips.SetToolTip(GetMenuButton4, StringTable.GetText(-1927968907))
+                HelpTips.SetToolTip(LabMenu2, StringTable.GetText(-1927968815))
+                HelpTips.SetToolTip(LabMenu3, StringTable.GetText(-1927968872))
+                HelpTips.SetToolTip(LabMenu4, StringTable.GetText(-1927968907))
                 TitleText = StringTable.GetText(-1927969598)
                 ActiveLabel = StringTable.GetText(-1927969581)
                 InactiveLabel = StringTable.GetText(-1927969551)
-                GetProfileButton.Text = StringTable.GetText(-1927969641)
+                btnProfile.Text = StringTable.GetText(-1927969641)
             Case 4
                 DataTools.CultureName = StringTable.GetText(-1927969610)
                 DataTools.AppCulture = CultureInfo.CreateSpecificCulture(StringTable.GetText(-1927969610))
@@ -173,13 +173,13 @@ Partial Friend NotInheritable Class MainForm8
                 RadioOption1.Text = StringTable.GetText(-1927969685)
                 HelpTips.SetToolTip(RadioOption2, StringTable.GetText(-1927969791))
                 HelpTips.SetToolTip(RadioOption1, StringTable.GetText(-1927969300))
-                HelpTips.SetToolTip(GetMenuButton2, StringTable.GetText(-1927969448))
-                HelpTips.SetToolTip(GetMenuButton3, StringTable.GetText(-1927969509))
-                HelpTips.SetToolTip(GetMenuButton4, StringTable.GetText(-1927968019))
+                HelpTips.SetToolTip(LabMenu2, StringTable.GetText(-1927969448))
+                HelpTips.SetToolTip(LabMenu3, StringTable.GetText(-1927969509))
+                HelpTips.SetToolTip(LabMenu4, StringTable.GetText(-1927968019))
                 TitleText = StringTable.GetText(-1927968073)
                 ActiveLabel = StringTable.GetText(-1927968192)
                 InactiveLabel = StringTable.GetText(-1927968156)
-                GetProfileButton.Text = StringTable.GetText(-1927968136)
+                btnProfile.Text = StringTable.GetText(-1927968136)
             Case Else
                 DataTools.AppCulture = CultureInfo.CreateSpecificCulture(StringTable.GetText(-1927963284))
                 DataTools.LanguageTag = StringTable.GetText(-1927898040)
@@ -189,31 +189,31 @@ Partial Friend NotInheritable Class MainForm8
                 RadioOption1.Text = StringTable.GetText(-1927964435)
                 HelpTips.SetToolTip(RadioOption2, StringTable.GetText(-1927963392))
                 HelpTips.SetToolTip(RadioOption1, StringTable.GetText(-1927970089))
-                HelpTips.SetToolTip(GetMenuButton2, StringTable.GetText(-1927970132))
-                HelpTips.SetToolTip(GetMenuButton3, StringTable.GetText(-1927970284))
-                HelpTips.SetToolTip(GetMenuButton4, StringTable.GetText(-1927969841))
+                HelpTips.SetToolTip(LabMenu2, StringTable.GetText(-1927970132))
+                HelpTips.SetToolTip(LabMenu3, StringTable.GetText(-1927970284))
+                HelpTips.SetToolTip(LabMenu4, StringTable.GetText(-1927969841))
                 TitleText = StringTable.GetText(-1927969911)
                 ActiveLabel = StringTable.GetText(-1927970489)
                 InactiveLabel = StringTable.GetText(-1927970459)
-                GetProfileButton.Text = StringTable.GetText(-1927963602)
+                btnProfile.Text = StringTable.GetText(-1927963602)
         End Select
 
         ' The demo flag decides the description text, the home image and whether ContactButton is
         ' enabled.
         DataTools.ReadDemoFlag()
         If Not DataTools.IsDemoMode Then
-            GetDescriptionBox.Text = ActiveLabel
+            DescriptionBox.Text = ActiveLabel
             HomePicture.Image = My.Resources.HomeImage()
             ContactButton.Enabled = True
             DataTools.IsDemoMode = False
         Else
-            GetDescriptionBox.Text = InactiveLabel
+            DescriptionBox.Text = InactiveLabel
             ContactButton.Enabled = False
             HomePicture.Image = My.Resources.HomeImageLocked()
             DataTools.IsDemoMode = True
         End If
 
-        GetToolPanel.Font = New System.Drawing.Font(StringTable.GetText(-1927846798), 10.0F, FontStyle.Bold)
+        GroupTool.Font = New System.Drawing.Font(StringTable.GetText(-1927846798), 10.0F, FontStyle.Bold)
         ' Starts in the error state and not ready. Only a successful licence branch below clears
         ' HasFatalError, so every other path ends showing the error text.
         DataTools.HasFatalError = True
@@ -240,27 +240,27 @@ Partial Friend NotInheritable Class MainForm8
             Case 1
                 DataTools.ReportFileName = StringTable.GetText(-1927967869)
                 siteSuffix = StringTable.GetText(-1927967815)
-                HeadingLabel1.Text = StringTable.GetText(-1927967921)
-                BrowseButton2.Text = StringTable.GetText(-1927967901)
-                HeadingLabel3.Text = StringTable.GetText(-1927967879)
+                labMenu1.Text = StringTable.GetText(-1927967921)
+                labMenu5.Text = StringTable.GetText(-1927967901)
+                labMenu6.Text = StringTable.GetText(-1927967879)
             Case 2
                 DataTools.ReportFileName = StringTable.GetText(-1927967979)
                 siteSuffix = StringTable.GetText(-1927967815)
-                HeadingLabel1.Text = StringTable.GetText(-1927968565)
-                BrowseButton2.Text = StringTable.GetText(-1927968523)
-                HeadingLabel3.Text = StringTable.GetText(-1927968625)
+                labMenu1.Text = StringTable.GetText(-1927968565)
+                labMenu5.Text = StringTable.GetText(-1927968523)
+                labMenu6.Text = StringTable.GetText(-1927968625)
             Case 3
                 DataTools.ReportFileName = StringTable.GetText(-1927968601)
                 siteSuffix = StringTable.GetText(-1927968665)
-                HeadingLabel1.Text = StringTable.GetText(-1927968651)
-                BrowseButton2.Text = StringTable.GetText(-1927968750)
-                HeadingLabel3.Text = StringTable.GetText(-1927968726)
+                labMenu1.Text = StringTable.GetText(-1927968651)
+                labMenu5.Text = StringTable.GetText(-1927968750)
+                labMenu6.Text = StringTable.GetText(-1927968726)
             Case 4
                 DataTools.ReportFileName = StringTable.GetText(-1927968320)
                 siteSuffix = StringTable.GetText(-1927968371)
-                HeadingLabel1.Text = StringTable.GetText(-1927968356)
-                BrowseButton2.Text = StringTable.GetText(-1927968322)
-                HeadingLabel3.Text = StringTable.GetText(-1927968430)
+                labMenu1.Text = StringTable.GetText(-1927968356)
+                labMenu5.Text = StringTable.GetText(-1927968322)
+                labMenu6.Text = StringTable.GetText(-1927968430)
         End Select
 
         ' RowMenu needs at least three items, and UiTexts must reach index 1721 or these lookups
@@ -269,18 +269,18 @@ Partial Friend NotInheritable Class MainForm8
         RowMenu.Items(0).Text = DataTools.UiTexts(1721)
         RowMenu.Items(2).Text = DataTools.ReportFileName
 
-        GetMenuButton2.Text = StringTable.GetText(-1927843332) & Trim(DataTools.UiTexts(166))
-        GetMenuButton3.Text = StringTable.GetText(-1927843332) & Trim(DataTools.UiTexts(3))
-        GetMenuButton4.Text = StringTable.GetText(-1927843332) & Trim(DataTools.UiTexts(18))
+        LabMenu2.Text = StringTable.GetText(-1927843332) & Trim(DataTools.UiTexts(166))
+        LabMenu3.Text = StringTable.GetText(-1927843332) & Trim(DataTools.UiTexts(3))
+        LabMenu4.Text = StringTable.GetText(-1927843332) & Trim(DataTools.UiTexts(18))
         DescriptionLabel.Text = Trim(DataTools.UiTexts(1242))
         BrowseButton.Text = Trim(DataTools.UiTexts(1571)) & siteSuffix
 
         ' Cleared first so the four fixed entries are not added twice if this runs again.
-        CategoryCombo.Items.Clear()
-        CategoryCombo.Items.Add(StringTable.GetText(-1927968395))
-        CategoryCombo.Items.Add(StringTable.GetText(-1927968389))
-        CategoryCombo.Items.Add(StringTable.GetText(-1927968503))
-        CategoryCombo.Items.Add(StringTable.GetText(-1927968488))
+        myInterface.Items.Clear()
+        myInterface.Items.Add(StringTable.GetText(-1927968395))
+        myInterface.Items.Add(StringTable.GetText(-1927968389))
+        myInterface.Items.Add(StringTable.GetText(-1927968503))
+        myInterface.Items.Add(StringTable.GetText(-1927968488))
 
         ResolutionLabel.Text = UCase(DataTools.UiTexts(1292))
         CountLabel2.Text = DataTools.UiTexts(316)
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class MainForm8
         LogoPicture.Text = UCase(DataTools.UiTexts(1569))
         CancelButton.Text = UCase(DataTools.UiTexts(1572))
         ReportHtmlLabel.Text = UCase(DataTools.UiTexts(1573))
-        CategoryCombo.Text = UCase(DataTools.UiTexts(1574))
+        myInterface.Text = UCase(DataTools.UiTexts(1574))
 
         ' UpdateCorpusView runs with ImportCode 971. The code is reset to 0 straight after, so
         ' later calls do not see it.

@@ -13,35 +13,35 @@ Partial Friend NotInheritable Class MainForm8
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
         Panel_Results.Visible = False
-        GetDataGrid.Visible = False
-        GetGridTabs.Visible = False
+        DataGrid.Visible = False
+        GridTabs.Visible = False
 
-        FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(GetMenuButton2.Text)
+        FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(LabMenu2.Text)
 
         ' Each handler writes its own SectionIndex, 2 to 5, for later steps to read.
         DataTools.SectionIndex = 2
-        Button_Table.Text = Trim(DataTools.MessageTexts(29))
-        InfoLabel.Text = Trim(DataTools.MessageTexts(36))
+        mnuItem1.Text = Trim(DataTools.MessageTexts(29))
+        mnuItem2.Text = Trim(DataTools.MessageTexts(36))
 
-        WarningLabel.Text = Trim(DataTools.MessageTexts(34))
+        mnuItem3.Text = Trim(DataTools.MessageTexts(34))
 
-        ErrorLabel2.Text = Trim(DataTools.MessageTexts(1579))
-        HoverLabel.Text = Trim(DataTools.MessageTexts(33))
-        HoverLabel.Visible = True
+        mnuItem4.Text = Trim(DataTools.MessageTexts(1579))
+        mnuItem5.Text = Trim(DataTools.MessageTexts(33))
+        mnuItem5.Visible = True
 
         ' With no ResultPath, every option is disabled and the handler exits before colours and
         ' tooltips are set. Those keep whatever the previous handler set. A LanguageIndex outside
         ' 1..4 shows no message.
         If DataTools.ResultPath = String.Empty Then
 
-            Button_Table.Enabled = False
+            mnuItem1.Enabled = False
 
-            InfoLabel.Enabled = False
+            mnuItem2.Enabled = False
 
-            WarningLabel.Enabled = False
+            mnuItem3.Enabled = False
 
-            ErrorLabel2.Enabled = False
-            HoverLabel.Enabled = False
+            mnuItem4.Enabled = False
+            mnuItem5.Enabled = False
 
             ThumbnailBox10.Visible = True
 
@@ -59,18 +59,18 @@ Partial Friend NotInheritable Class MainForm8
         End If
 
         ' All options are re-enabled first because the size checks below only ever disable them.
-        Button_Table.Enabled = True
+        mnuItem1.Enabled = True
 
-        InfoLabel.Enabled = True
-        WarningLabel.Enabled = True
+        mnuItem2.Enabled = True
+        mnuItem3.Enabled = True
 
-        ErrorLabel2.Enabled = True
-        HoverLabel.Enabled = True
+        mnuItem4.Enabled = True
+        mnuItem5.Enabled = True
 
         ' All five panels get the same colour, which marks this selection. The other handlers use
         ' their own colours, and the neutral one uses silver.
         ThumbnailBox13.BackColor = System.Drawing.Color.FromArgb(CType(234, Byte), CType(67, Byte), CType(53, Byte))
-        GetBannerPicture.BackColor = System.Drawing.Color.FromArgb(CType(234, Byte), CType(67, Byte), CType(53, Byte))
+        BannerPicture.BackColor = System.Drawing.Color.FromArgb(CType(234, Byte), CType(67, Byte), CType(53, Byte))
         ThumbnailBox12.BackColor = System.Drawing.Color.FromArgb(CType(234, Byte), CType(67, Byte), CType(53, Byte))
         ThumbnailBox11.BackColor = System.Drawing.Color.FromArgb(CType(234, Byte), CType(67, Byte), CType(53, Byte))
         ThumbnailBox10.BackColor = System.Drawing.Color.FromArgb(CType(234, Byte), CType(67, Byte), CType(53, Byte))
@@ -85,15 +85,15 @@ Partial Friend NotInheritable Class MainForm8
             ' Outside 10..5000 the three size-bound options are disabled. For example, 9 or 5001
             ' entries disables all three.
             If DataTools.ProbeSize < 10 Or DataTools.ProbeSize > 5000 Then
-                Button_Table.Enabled = False
-                InfoLabel.Enabled = False
-                WarningLabel.Enabled = False
+                mnuItem1.Enabled = False
+                mnuItem2.Enabled = False
+                mnuItem3.Enabled = False
             End If
 
-            ' Only a small count turns HoverLabel off; a count above 5000 leaves it enabled.
+            ' Only a small count turns mnuItem5 off; a count above 5000 leaves it enabled.
             If DataTools.ProbeSize < 10 Then
 
-                HoverLabel.Enabled = False
+                mnuItem5.Enabled = False
 
             End If
 
@@ -111,13 +111,13 @@ Partial Friend NotInheritable Class MainForm8
         HelpTips.AutoPopDelay = 3000
         HelpTips.InitialDelay = 100
 
-        HelpTips.SetToolTip(Button_Table, DataTools.MessageTexts(451))
-        HelpTips.SetToolTip(InfoLabel, DataTools.MessageTexts(452))
-        HelpTips.SetToolTip(WarningLabel, DataTools.MessageTexts(304))
+        HelpTips.SetToolTip(mnuItem1, DataTools.MessageTexts(451))
+        HelpTips.SetToolTip(mnuItem2, DataTools.MessageTexts(452))
+        HelpTips.SetToolTip(mnuItem3, DataTools.MessageTexts(304))
 
-        HelpTips.SetToolTip(ErrorLabel2, DataTools.MessageTexts(170) & StringTable.GetString(-1928038399))
+        HelpTips.SetToolTip(mnuItem4, DataTools.MessageTexts(170) & StringTable.GetString(-1928038399))
 
-        HelpTips.SetToolTip(HoverLabel, DataTools.MessageTexts(1172))
+        HelpTips.SetToolTip(mnuItem5, DataTools.MessageTexts(1172))
 
         Button_Selection.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
@@ -128,32 +128,32 @@ Partial Friend NotInheritable Class MainForm8
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
         Panel_Results.Visible = False
-        GetDataGrid.Visible = False
-        GetGridTabs.Visible = False
+        DataGrid.Visible = False
+        GridTabs.Visible = False
 
-        FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(GetMenuButton3.Text)
+        FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(LabMenu3.Text)
 
         DataTools.SectionIndex = 3
-        Button_Table.Text = Trim(DataTools.MessageTexts(24))
-        InfoLabel.Text = Trim(DataTools.MessageTexts(1430))
-        WarningLabel.Text = Trim(DataTools.MessageTexts(30))
+        mnuItem1.Text = Trim(DataTools.MessageTexts(24))
+        mnuItem2.Text = Trim(DataTools.MessageTexts(1430))
+        mnuItem3.Text = Trim(DataTools.MessageTexts(30))
 
-        ErrorLabel2.Text = Trim(DataTools.MessageTexts(1528))
+        mnuItem4.Text = Trim(DataTools.MessageTexts(1528))
 
-        HoverLabel.Text = Trim(DataTools.MessageTexts(35))
-        HoverLabel.Visible = True
+        mnuItem5.Text = Trim(DataTools.MessageTexts(35))
+        mnuItem5.Visible = True
 
         ' Language 3 replaces the caption taken from MessageTexts, so this must come after that
         ' assignment.
-        If DataTools.LanguageIndex = 3 Then Button_Table.Text = StringTable.GetString(-1928038368)
+        If DataTools.LanguageIndex = 3 Then mnuItem1.Text = StringTable.GetString(-1928038368)
 
         If DataTools.ResultPath = String.Empty Then
 
-            Button_Table.Enabled = False
-            InfoLabel.Enabled = False
-            WarningLabel.Enabled = False
-            ErrorLabel2.Enabled = False
-            HoverLabel.Enabled = False
+            mnuItem1.Enabled = False
+            mnuItem2.Enabled = False
+            mnuItem3.Enabled = False
+            mnuItem4.Enabled = False
+            mnuItem5.Enabled = False
 
             ThumbnailBox10.Visible = True
 
@@ -170,16 +170,16 @@ Partial Friend NotInheritable Class MainForm8
             Exit Sub
         End If
 
-        Button_Table.Enabled = True
-        InfoLabel.Enabled = True
-        WarningLabel.Enabled = True
-        ErrorLabel2.Enabled = True
-        HoverLabel.Enabled = True
+        mnuItem1.Enabled = True
+        mnuItem2.Enabled = True
+        mnuItem3.Enabled = True
+        mnuItem4.Enabled = True
+        mnuItem5.Enabled = True
 
         ThumbnailBox10.Visible = True
 
         ThumbnailBox13.BackColor = System.Drawing.Color.FromArgb(CType(66, Byte), CType(133, Byte), CType(244, Byte))
-        GetBannerPicture.BackColor = System.Drawing.Color.FromArgb(CType(66, Byte), CType(133, Byte), CType(244, Byte))
+        BannerPicture.BackColor = System.Drawing.Color.FromArgb(CType(66, Byte), CType(133, Byte), CType(244, Byte))
         ThumbnailBox12.BackColor = System.Drawing.Color.FromArgb(CType(66, Byte), CType(133, Byte), CType(244, Byte))
         ThumbnailBox11.BackColor = System.Drawing.Color.FromArgb(CType(66, Byte), CType(133, Byte), CType(244, Byte))
         ThumbnailBox10.BackColor = System.Drawing.Color.FromArgb(CType(66, Byte), CType(133, Byte), CType(244, Byte))
@@ -194,36 +194,36 @@ Partial Friend NotInheritable Class MainForm8
 
             DataTools.QueryText = StringTable.GetString(-1927941384) : DataTools.ProbeSize = 0 : DataTools.ExecuteScalarQuery(DataTools.QueryText, DataTools.ProbeSize)
 
-            ' Button_Table and WarningLabel need 30..5000 entries. InfoLabel needs 50..5000 and is
+            ' mnuItem1 and mnuItem3 need 30..5000 entries. mnuItem2 needs 50..5000 and is
             ' re-enabled explicitly when inside that range.
             If DataTools.ProbeSize < 30 Or DataTools.ProbeSize > 5000 Then
-                Button_Table.Enabled = False
-                WarningLabel.Enabled = False
+                mnuItem1.Enabled = False
+                mnuItem3.Enabled = False
             End If
 
             If DataTools.ProbeSize < 50 Or DataTools.ProbeSize > 5000 Then
-                InfoLabel.Enabled = False
+                mnuItem2.Enabled = False
             Else
-                InfoLabel.Enabled = True
+                mnuItem2.Enabled = True
             End If
 
         End If
 
         ' ProbeSize here still holds the result of the last query that ran. That is the IndWrd
         ' count when that table exists, otherwise the same value already tested in
-        ' TrnFlwConditionsA. This test alone decides WarningLabel and overrides the earlier
+        ' TrnFlwConditionsA. This test alone decides mnuItem3 and overrides the earlier
         ' disable.
         If TrnFlwConditionsA And DataTools.ProbeSize >= 30 And DataTools.ProbeSize <= 5000 Then
-            WarningLabel.Enabled = True
+            mnuItem3.Enabled = True
         Else
-            WarningLabel.Enabled = False
+            mnuItem3.Enabled = False
         End If
 
         DataTools.QueryText = StringTable.GetString(-1928037924) : DataTools.ProbeSize = 0 : DataTools.ExecuteScalarQuery(DataTools.QueryText, DataTools.ProbeSize)
 
-        ' This check only ever disables, so an earlier disable of Button_Table stays. The allowed
+        ' This check only ever disables, so an earlier disable of mnuItem1 stays. The allowed
         ' total is 50..300000.
-        If DataTools.ProbeSize < 50 Or DataTools.ProbeSize > 300000 Then Button_Table.Enabled = False
+        If DataTools.ProbeSize < 50 Or DataTools.ProbeSize > 300000 Then mnuItem1.Enabled = False
         ' NumberOfVariables is only a flag here: 3 means the stored variable tables are dropped
         ' below.
         Dim NumberOfVariables As Int16 = 0
@@ -268,13 +268,13 @@ Partial Friend NotInheritable Class MainForm8
         HelpTips.AutoPopDelay = 3000
         HelpTips.InitialDelay = 100
 
-        HelpTips.SetToolTip(Button_Table, DataTools.MessageTexts(450))
-        HelpTips.SetToolTip(InfoLabel, DataTools.MessageTexts(1431) & MsgAnswers)
-        HelpTips.SetToolTip(WarningLabel, DataTools.MessageTexts(329))
+        HelpTips.SetToolTip(mnuItem1, DataTools.MessageTexts(450))
+        HelpTips.SetToolTip(mnuItem2, DataTools.MessageTexts(1431) & MsgAnswers)
+        HelpTips.SetToolTip(mnuItem3, DataTools.MessageTexts(329))
 
-        HelpTips.SetToolTip(ErrorLabel2, DataTools.MessageTexts(1529))
+        HelpTips.SetToolTip(mnuItem4, DataTools.MessageTexts(1529))
 
-        HelpTips.SetToolTip(HoverLabel, DataTools.MessageTexts(8))
+        HelpTips.SetToolTip(mnuItem5, DataTools.MessageTexts(8))
 
         Button_Selection.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
@@ -285,16 +285,16 @@ Partial Friend NotInheritable Class MainForm8
         If DataTools.ConfigLoaded And Not CanProceed() Then : MsgBox(StringTable.GetString(-1928037577)) : Exit Sub : End If
 
         Panel_Results.Visible = False
-        GetDataGrid.Visible = False
-        GetGridTabs.Visible = False
+        DataGrid.Visible = False
+        GridTabs.Visible = False
 
-        FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(GetMenuButton4.Text)
+        FileNameLabel.Text = StringTable.GetString(-1928040234) & Trim(LabMenu4.Text)
 
         DataTools.SectionIndex = 4
 
         Dim ExtraCaption As String = String.Empty
         ' Languages 1 and 2 share one caption. Any other index leaves ExtraCaption empty, which
-        ' blanks HoverLabel in extended mode.
+        ' blanks mnuItem5 in extended mode.
         Select Case DataTools.LanguageIndex
             Case 1
                 ExtraCaption = StringTable.GetString(-1928038076)
@@ -306,25 +306,25 @@ Partial Friend NotInheritable Class MainForm8
                 ExtraCaption = StringTable.GetString(-1928038114)
         End Select
 
-        Button_Table.Text = Trim(DataTools.MessageTexts(23))
-        InfoLabel.Text = Trim(DataTools.MessageTexts(21))
-        WarningLabel.Text = Trim(DataTools.MessageTexts(20))
-        ErrorLabel2.Text = Trim(DataTools.MessageTexts(32))
+        mnuItem1.Text = Trim(DataTools.MessageTexts(23))
+        mnuItem2.Text = Trim(DataTools.MessageTexts(21))
+        mnuItem3.Text = Trim(DataTools.MessageTexts(20))
+        mnuItem4.Text = Trim(DataTools.MessageTexts(32))
 
         If DataTools.ExtendedMode Then
-            HoverLabel.Text = ExtraCaption
+            mnuItem5.Text = ExtraCaption
         Else
-            HoverLabel.Text = Trim(DataTools.MessageTexts(50))
+            mnuItem5.Text = Trim(DataTools.MessageTexts(50))
         End If
-        HoverLabel.Visible = True
+        mnuItem5.Visible = True
 
         If DataTools.ResultPath = String.Empty Then
 
-            Button_Table.Enabled = False
-            InfoLabel.Enabled = False
-            WarningLabel.Enabled = False
-            ErrorLabel2.Enabled = False
-            HoverLabel.Enabled = False
+            mnuItem1.Enabled = False
+            mnuItem2.Enabled = False
+            mnuItem3.Enabled = False
+            mnuItem4.Enabled = False
+            mnuItem5.Enabled = False
 
             ThumbnailBox10.Visible = True
 
@@ -341,16 +341,16 @@ Partial Friend NotInheritable Class MainForm8
             Exit Sub
         End If
 
-        Button_Table.Enabled = True
-        InfoLabel.Enabled = True
-        WarningLabel.Enabled = True
-        ErrorLabel2.Enabled = True
-        HoverLabel.Enabled = True
+        mnuItem1.Enabled = True
+        mnuItem2.Enabled = True
+        mnuItem3.Enabled = True
+        mnuItem4.Enabled = True
+        mnuItem5.Enabled = True
 
         ThumbnailBox10.Visible = True
 
         ThumbnailBox13.BackColor = System.Drawing.Color.FromArgb(CType(52, Byte), CType(168, Byte), CType(83, Byte))
-        GetBannerPicture.BackColor = System.Drawing.Color.FromArgb(CType(52, Byte), CType(168, Byte), CType(83, Byte))
+        BannerPicture.BackColor = System.Drawing.Color.FromArgb(CType(52, Byte), CType(168, Byte), CType(83, Byte))
         ThumbnailBox12.BackColor = System.Drawing.Color.FromArgb(CType(52, Byte), CType(168, Byte), CType(83, Byte))
         ThumbnailBox11.BackColor = System.Drawing.Color.FromArgb(CType(52, Byte), CType(168, Byte), CType(83, Byte))
         ThumbnailBox10.BackColor = System.Drawing.Color.FromArgb(CType(52, Byte), CType(168, Byte), CType(83, Byte))
@@ -362,34 +362,34 @@ Partial Friend NotInheritable Class MainForm8
 
             DataTools.QueryText = StringTable.GetString(-1927941384) : DataTools.ProbeSize = 0 : DataTools.ExecuteScalarQuery(DataTools.QueryText, DataTools.ProbeSize)
             ' WordCount stays 0 when the IndWrd table is missing. Every later "WordCount <= 5000"
-            ' test then passes, and the extended-mode "WordCount <= 50" test disables HoverLabel.
+            ' test then passes, and the extended-mode "WordCount <= 50" test disables mnuItem5.
             WordCount = CInt(DataTools.ProbeSize)
 
-            ' The word-count range for Button_Table and InfoLabel here is 10..10000.
+            ' The word-count range for mnuItem1 and mnuItem2 here is 10..10000.
             If DataTools.ProbeSize < 10 Or DataTools.ProbeSize > 10000 Then
-                Button_Table.Enabled = False
-                InfoLabel.Enabled = False
+                mnuItem1.Enabled = False
+                mnuItem2.Enabled = False
             End If
 
         End If
 
         Dim GroupTable As String = StringTable.GetString(-1927872107)
-        ' Can re-enable InfoLabel after the word-count check disabled it. For example, 5 words and
-        ' a total under 10000 passes here. Without the group table, Button_Table, WarningLabel and
-        ' ErrorLabel2 are always off.
+        ' Can re-enable mnuItem2 after the word-count check disabled it. For example, 5 words and
+        ' a total under 10000 passes here. Without the group table, mnuItem1, mnuItem3 and
+        ' mnuItem4 are always off.
         If Not DataTools.TableExists(GroupTable) Then
 
             DataTools.QueryText = StringTable.GetString(-1928037924) : DataTools.ProbeSize = 0 : DataTools.ExecuteScalarQuery(DataTools.QueryText, DataTools.ProbeSize)
 
             If DataTools.ProbeSize < 10000 And WordCount <= 5000 Then
-                InfoLabel.Enabled = True
+                mnuItem2.Enabled = True
             Else
-                InfoLabel.Enabled = False
+                mnuItem2.Enabled = False
             End If
 
-            Button_Table.Enabled = False
-            WarningLabel.Enabled = False
-            ErrorLabel2.Enabled = False
+            mnuItem1.Enabled = False
+            mnuItem3.Enabled = False
+            mnuItem4.Enabled = False
 
         End If
 
@@ -397,19 +397,19 @@ Partial Friend NotInheritable Class MainForm8
         ' any case, the word-count query has since overwritten ProbeSize.
         DataTools.QueryText = StringTable.GetString(-1928037924) : DataTools.ProbeSize = 0 : DataTools.ExecuteScalarQuery(DataTools.QueryText, DataTools.ProbeSize)
 
-        ' Outside extended mode, HoverLabel keeps the Enabled = True set above. Inside it,
-        ' HoverLabel needs WordCount 51..5000 and a total of 101..300000. For example, 50 words or
+        ' Outside extended mode, mnuItem5 keeps the Enabled = True set above. Inside it,
+        ' mnuItem5 needs WordCount 51..5000 and a total of 101..300000. For example, 50 words or
         ' a total of 100 disables it.
         If DataTools.ExtendedMode Then
 
             If WordCount <= 5000 And DataTools.ProbeSize <= 300000 Then
-                HoverLabel.Enabled = True
+                mnuItem5.Enabled = True
             Else
-                HoverLabel.Enabled = False
+                mnuItem5.Enabled = False
             End If
 
             If WordCount <= 50 Or DataTools.ProbeSize <= 100 Then
-                HoverLabel.Enabled = False
+                mnuItem5.Enabled = False
             End If
 
         End If
@@ -460,13 +460,13 @@ Partial Friend NotInheritable Class MainForm8
                 ' gives 120.
                 Dim MaxGroupSize As Integer = 100 + DataTools.ReservedCount
 
-                ' This is the final decision for InfoLabel in this handler. ProbeSize now holds
+                ' This is the final decision for mnuItem2 in this handler. ProbeSize now holds
                 ' the maximum from QueryMaxValue, not a count. The test needs at least one group
                 ' and a maximum within MaxGroupSize.
                 If NumberOfGroups >= 1 And DataTools.ProbeSize <= MaxGroupSize Then
-                    InfoLabel.Enabled = True
+                    mnuItem2.Enabled = True
                 Else
-                    InfoLabel.Enabled = False
+                    mnuItem2.Enabled = False
                 End If
 
             End If
@@ -481,13 +481,13 @@ Partial Friend NotInheritable Class MainForm8
         HelpTips.AutoPopDelay = 3000
         HelpTips.InitialDelay = 100
 
-        HelpTips.SetToolTip(Button_Table, DataTools.MessageTexts(1173))
-        HelpTips.SetToolTip(InfoLabel, DataTools.MessageTexts(454))
-        HelpTips.SetToolTip(WarningLabel, DataTools.MessageTexts(453))
+        HelpTips.SetToolTip(mnuItem1, DataTools.MessageTexts(1173))
+        HelpTips.SetToolTip(mnuItem2, DataTools.MessageTexts(454))
+        HelpTips.SetToolTip(mnuItem3, DataTools.MessageTexts(453))
 
-        HelpTips.SetToolTip(ErrorLabel2, DataTools.MessageTexts(445))
+        HelpTips.SetToolTip(mnuItem4, DataTools.MessageTexts(445))
 
-        HelpTips.SetToolTip(HoverLabel, ExtraCaption & StringTable.GetString(-1928036513))
+        HelpTips.SetToolTip(mnuItem5, ExtraCaption & StringTable.GetString(-1928036513))
 
         Button_Selection.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
@@ -501,70 +501,70 @@ Partial Friend NotInheritable Class MainForm8
         Button_Selection.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
 
         Panel_Results.Visible = False
-        GetDataGrid.Visible = False
-        GetGridTabs.Visible = False
+        DataGrid.Visible = False
+        GridTabs.Visible = False
 
         ' Unlike the other handlers, this caption is upper-cased.
-        FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(BrowseButton2.Text))
+        FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(labMenu5.Text))
 
         DataTools.SectionIndex = 5
 
         ' Stays Nothing for a LanguageIndex outside 1..4. "&" then treats it as empty, and
-        ' HoverLabel keeps its previous text.
+        ' mnuItem5 keeps its previous text.
         Dim GraphicSuffix As String = Nothing
         Select Case DataTools.LanguageIndex
             Case 1
                 GraphicSuffix = StringTable.GetString(-1928036487)
-                HoverLabel.Text = StringTable.GetString(-1928036580)
+                mnuItem5.Text = StringTable.GetString(-1928036580)
             Case 2
                 GraphicSuffix = StringTable.GetString(-1928037181)
-                HoverLabel.Text = StringTable.GetString(-1928037149)
+                mnuItem5.Text = StringTable.GetString(-1928037149)
             Case 3
                 GraphicSuffix = StringTable.GetString(-1928037222)
-                HoverLabel.Text = StringTable.GetString(-1928037191)
+                mnuItem5.Text = StringTable.GetString(-1928037191)
             Case 4
                 GraphicSuffix = StringTable.GetString(-1928037270)
-                HoverLabel.Text = StringTable.GetString(-1928037366)
+                mnuItem5.Text = StringTable.GetString(-1928037366)
         End Select
 
-        InfoLabel.Text = Trim(DataTools.MessageTexts(46)) & GraphicSuffix
-        Button_Table.Text = StringTable.GetString(-1928037317) & Trim(DataTools.MessageTexts(38))
-        WarningLabel.Text = Trim(DataTools.MessageTexts(43))
-        ErrorLabel2.Text = Trim(DataTools.MessageTexts(42))
+        mnuItem2.Text = Trim(DataTools.MessageTexts(46)) & GraphicSuffix
+        mnuItem1.Text = StringTable.GetString(-1928037317) & Trim(DataTools.MessageTexts(38))
+        mnuItem3.Text = Trim(DataTools.MessageTexts(43))
+        mnuItem4.Text = Trim(DataTools.MessageTexts(42))
 
-        ' Must follow the language Select, since the tooltip copies whatever HoverLabel.Text holds
+        ' Must follow the language Select, since the tooltip copies whatever mnuItem5.Text holds
         ' now.
-        HelpTips.SetToolTip(HoverLabel, HoverLabel.Text)
+        HelpTips.SetToolTip(mnuItem5, mnuItem5.Text)
 
         ThumbnailBox13.BackColor = System.Drawing.Color.Silver
-        GetBannerPicture.BackColor = System.Drawing.Color.Silver
+        BannerPicture.BackColor = System.Drawing.Color.Silver
         ThumbnailBox12.BackColor = System.Drawing.Color.Silver
         ThumbnailBox11.BackColor = System.Drawing.Color.Silver
         ThumbnailBox10.BackColor = System.Drawing.Color.Silver
 
-        ' Unlike the other handlers, an empty ResultPath only disables InfoLabel and does not
+        ' Unlike the other handlers, an empty ResultPath only disables mnuItem2 and does not
         ' exit.
         If DataTools.ResultPath = String.Empty Then
-            Button_Table.Enabled = True
-            InfoLabel.Enabled = False
-            WarningLabel.Enabled = True
-            ErrorLabel2.Enabled = True
-            HoverLabel.Enabled = True
+            mnuItem1.Enabled = True
+            mnuItem2.Enabled = False
+            mnuItem3.Enabled = True
+            mnuItem4.Enabled = True
+            mnuItem5.Enabled = True
         Else
-            Button_Table.Enabled = True
-            InfoLabel.Enabled = True
-            WarningLabel.Enabled = True
-            ErrorLabel2.Enabled = True
-            HoverLabel.Enabled = True
+            mnuItem1.Enabled = True
+            mnuItem2.Enabled = True
+            mnuItem3.Enabled = True
+            mnuItem4.Enabled = True
+            mnuItem5.Enabled = True
 
             ThumbnailBox13.BackColor = System.Drawing.Color.Silver
-            GetBannerPicture.BackColor = System.Drawing.Color.Silver
+            BannerPicture.BackColor = System.Drawing.Color.Silver
             ThumbnailBox12.BackColor = System.Drawing.Color.Silver
             ThumbnailBox11.BackColor = System.Drawing.Color.Silver
             ThumbnailBox10.BackColor = System.Drawing.Color.Silver
         End If
 
-        HoverLabel.Visible = True
+        mnuItem5.Visible = True
         ThumbnailBox10.Visible = True
 
         Dim TableTip As String = Nothing
@@ -587,11 +587,11 @@ Partial Friend NotInheritable Class MainForm8
         HelpTips.AutoPopDelay = 3000
         HelpTips.InitialDelay = 100
 
-        HelpTips.SetToolTip(InfoLabel, DataTools.MessageTexts(889))
-        HelpTips.SetToolTip(Button_Table, TableTip)
-        HelpTips.SetToolTip(WarningLabel, DataTools.MessageTexts(420))
+        HelpTips.SetToolTip(mnuItem2, DataTools.MessageTexts(889))
+        HelpTips.SetToolTip(mnuItem1, TableTip)
+        HelpTips.SetToolTip(mnuItem3, DataTools.MessageTexts(420))
 
-        HelpTips.SetToolTip(ErrorLabel2, DataTools.MessageTexts(1120))
+        HelpTips.SetToolTip(mnuItem4, DataTools.MessageTexts(1120))
     End Sub
 
 #End Region

@@ -15,62 +15,62 @@ Partial Friend NotInheritable Class MainForm8
             ' no control is changed.
             MsgBox(StringTable.GetString(-1928037577))
         Else
-            LanguageButton.ImageAlign = ContentAlignment.MiddleLeft
-            LanguageButton.TextImageRelation = TextImageRelation.ImageBeforeText
+            Button_Selection.ImageAlign = ContentAlignment.MiddleLeft
+            Button_Selection.TextImageRelation = TextImageRelation.ImageBeforeText
             ActiveWordLabel.Visible = False
-            GetDataGrid().Visible = False
-            GetGridTabs().Visible = False
-            FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(ProjectNameLabel.Text))
+            DataGrid.Visible = False
+            GridTabs.Visible = False
+            FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(labMenu6.Text))
             DataTools.SectionIndex = 6
             Dim wordTip, optionTip As String
             wordTip = String.Empty
-            ' For a LanguageIndex outside 1 to 4, InfoLabel keeps its old text, wordTip stays
+            ' For a LanguageIndex outside 1 to 4, mnuItem2 keeps its old text, wordTip stays
             ' empty and optionTip stays Nothing.
             optionTip = Nothing
             Select Case DataTools.LanguageIndex
                 Case 1
-                    InfoLabel.Text = StringTable.GetString(-1928043801)
+                    mnuItem2.Text = StringTable.GetString(-1928043801)
                     wordTip = StringTable.GetString(-1928043900)
                     optionTip = StringTable.GetString(-1928043967)
                 Case 2
-                    InfoLabel.Text = StringTable.GetString(-1928043942)
+                    mnuItem2.Text = StringTable.GetString(-1928043942)
                     wordTip = StringTable.GetString(-1928044028)
                     optionTip = StringTable.GetString(-1928043569)
                 Case 3
-                    InfoLabel.Text = StringTable.GetString(-1928043543)
+                    mnuItem2.Text = StringTable.GetString(-1928043543)
                     wordTip = StringTable.GetString(-1928043632)
                     optionTip = StringTable.GetString(-1928043665)
                 Case 4
-                    InfoLabel.Text = StringTable.GetString(-1928043760)
+                    mnuItem2.Text = StringTable.GetString(-1928043760)
                     wordTip = StringTable.GetString(-1928043715)
                     optionTip = StringTable.GetString(-1928044407)
             End Select
-            UserFieldOption.Text = Trim(DataTools.Messages(1498))
-            WarningLabel.Text = Trim(DataTools.Messages(50))
-            ErrorLabel2.Text = Trim(DataTools.Messages(39))
+            mnuItem1.Text = Trim(DataTools.Messages(1498))
+            mnuItem3.Text = Trim(DataTools.Messages(50))
+            mnuItem4.Text = Trim(DataTools.Messages(39))
             ThumbnailBox10.Visible = False
-            HoverLabel.Visible = False
-            ' With no result path, the three options are disabled but ErrorLabel2 stays enabled,
+            mnuItem5.Visible = False
+            ' With no result path, the three options are disabled but mnuItem4 stays enabled,
             ' and the HelpTips settings below are not applied.
             check = (DataTools.ResultPath = String.Empty)
             If check Then
-                UserFieldOption.Enabled = False
-                InfoLabel.Enabled = False
-                WarningLabel.Enabled = False
-                ErrorLabel2.Enabled = True
-                HelpTips.SetToolTip(ErrorLabel2, optionTip)
+                mnuItem1.Enabled = False
+                mnuItem2.Enabled = False
+                mnuItem3.Enabled = False
+                mnuItem4.Enabled = True
+                HelpTips.SetToolTip(mnuItem4, optionTip)
             Else
-                UserFieldOption.Enabled = True
-                InfoLabel.Enabled = True
-                WarningLabel.Enabled = True
-                ErrorLabel2.Enabled = True
+                mnuItem1.Enabled = True
+                mnuItem2.Enabled = True
+                mnuItem3.Enabled = True
+                mnuItem4.Enabled = True
                 ThumbnailBox13.BackColor = Color.Silver
-                GetBannerPicture().BackColor = Color.Silver
+                BannerPicture.BackColor = Color.Silver
                 ThumbnailBox12.BackColor = Color.Silver
                 ThumbnailBox11.BackColor = Color.Silver
                 ThumbnailBox10.Visible = False
                 Dim tableName As String = StringTable.GetString(-1927872107)
-                ' UserFieldOption is enabled only when the table exists and the scalar query
+                ' mnuItem1 is enabled only when the table exists and the scalar query
                 ' returns at least 1. This overrides the True set above.
                 check = DataTools.TableExists(tableName)
                 If check Then
@@ -80,12 +80,12 @@ Partial Friend NotInheritable Class MainForm8
                     DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     check = (DataTools.ScalarResult >= 1)
                     If check Then
-                        UserFieldOption.Enabled = True
+                        mnuItem1.Enabled = True
                     Else
-                        UserFieldOption.Enabled = False
+                        mnuItem1.Enabled = False
                     End If
                 Else
-                    UserFieldOption.Enabled = False
+                    mnuItem1.Enabled = False
                 End If
                 HelpTips.UseFading = True
                 HelpTips.UseAnimation = True
@@ -94,10 +94,10 @@ Partial Friend NotInheritable Class MainForm8
                 ' Tips stay up for 3000 ms (3 s) and appear after 100 ms.
                 HelpTips.AutoPopDelay = 3000
                 HelpTips.InitialDelay = 100
-                HelpTips.SetToolTip(UserFieldOption, DataTools.Messages(1171))
-                HelpTips.SetToolTip(InfoLabel, wordTip)
-                HelpTips.SetToolTip(WarningLabel, DataTools.Messages(337))
-                HelpTips.SetToolTip(ErrorLabel2, optionTip)
+                HelpTips.SetToolTip(mnuItem1, DataTools.Messages(1171))
+                HelpTips.SetToolTip(mnuItem2, wordTip)
+                HelpTips.SetToolTip(mnuItem3, DataTools.Messages(337))
+                HelpTips.SetToolTip(mnuItem4, optionTip)
             End If
         End If
     End Sub
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class MainForm8
         If check Then
             Exit Sub
         End If
-        Dim selectedText As String = CategoryCombo.Text
+        Dim selectedText As String = myInterface.Text
         ' The texts map to indexes 1, 4, 3 and 2 in that order. Unmatched text leaves
         ' LanguageIndex unchanged.
         check = (selectedText = StringTable.GetString(-1927968395))

@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class MainForm8
                             lines.RemoveAt(foundIndex)
                         End If
                         System.IO.File.WriteAllLines(listPath, lines.ToArray())
-                        GetDataGrid.Rows.Remove(GetDataGrid.CurrentRow)
+                        DataGrid.Rows.Remove(DataGrid.CurrentRow)
                         LoadRecordList()
                         Exit Sub
                     End If

@@ -148,10 +148,10 @@ Partial Friend NotInheritable Class MainForm8
                 End If
 
                 ' This assumes the list holds at least one row.
-                GetDataGrid.CurrentCell = GetDataGrid.Rows(0).Cells(0)
+                DataGrid.CurrentCell = DataGrid.Rows(0).Cells(0)
                 DataTools.IsIdle = True
 
-                If GetDataGrid.Visible Then
+                If DataGrid.Visible Then
                     PaneCornus6.Visible = True
                     MsgBox(DataTools.Messages(1446))
                 End If
@@ -383,16 +383,16 @@ Partial Friend NotInheritable Class MainForm8
     Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles contextMenu1.ItemClicked
 
         Dim S70 As String
-        Dim cr As Short = GetDataGrid.CurrentCell.RowIndex
+        Dim cr As Short = DataGrid.CurrentCell.RowIndex
         Dim ex As String = e.ClickedItem.ToString
-        Dim x As String = GetDataGrid.CurrentRow.Cells(0).Value & StringTable.GetString(-1928044539)
+        Dim x As String = DataGrid.CurrentRow.Cells(0).Value & StringTable.GetString(-1928044539)
 
         RowMenu.Hide()
 
         Select Case ex
             Case DataTools.Messages(1715)
 
-                x = GetDataGrid.CurrentRow.Cells(1).Value
+                x = DataGrid.CurrentRow.Cells(1).Value
                 ' The project that is currently open cannot be deleted.
                 If x = DataTools.ResultPath Then
                     MsgBox(StringTable.GetString(-1928041315) & x & StringTable.GetString(-1928041282))
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' deleted, and finally the line in the project list file is removed.
                 DataTools.RunSqlStatement(x)
 
-                x = GetDataGrid.CurrentRow.Cells(1).Value
+                x = DataGrid.CurrentRow.Cells(1).Value
 
                 Dim FazX As String = x
                 DataTools.DeleteFile(FazX)
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class MainForm8
                 FazX = x
                 DataTools.DeleteFile(FazX)
 
-                x = GetDataGrid.CurrentRow.Cells(0).Value & StringTable.GetString(-1928044539)
+                x = DataGrid.CurrentRow.Cells(0).Value & StringTable.GetString(-1928044539)
 
                 Dim Folder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & StringTable.GetString(-1928044219)
 
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 ' The row is removed from the grid and the list is then reloaded from the list
                 ' file.
-                GetDataGrid.Rows.Remove(GetDataGrid.CurrentRow)
+                DataGrid.Rows.Remove(DataGrid.CurrentRow)
 
                 LoadRecordList()
 
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class MainForm8
                     Exit Sub
                 End If
 
-                x = GetDataGrid.CurrentRow.Cells(1).Value
+                x = DataGrid.CurrentRow.Cells(1).Value
                 Dim OX As Integer
                 OX = MsgBox(StringTable.GetString(-1928041196), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, StringTable.GetString(-1927846943))
                 If OX = MsgBoxResult.No Then
@@ -491,9 +491,9 @@ Partial Friend NotInheritable Class MainForm8
 
             Case DataTools.Messages(1721)
                 ' Open
-                DataTools.ResultPath = GetDataGrid.CurrentRow.Cells(1).Value.ToString
+                DataTools.ResultPath = DataGrid.CurrentRow.Cells(1).Value.ToString
 
-                Dim ErgonX As String = GetDataGrid.CurrentRow.Cells(0).Value.ToString & StringTable.GetString(-1928044539)
+                Dim ErgonX As String = DataGrid.CurrentRow.Cells(0).Value.ToString & StringTable.GetString(-1928044539)
 
                 ' The file name from column 0 is appended only when the path does not already end
                 ' with the suffix.
@@ -594,7 +594,7 @@ Partial Friend NotInheritable Class MainForm8
 
             Case DataTools.ReportFileName
                 ' Duplicate, save a copy
-                x = GetDataGrid.CurrentRow.Cells(1).Value
+                x = DataGrid.CurrentRow.Cells(1).Value
                 ' The project that is currently open cannot be copied.
                 If x = DataTools.ResultPath Then
                     MsgBox(StringTable.GetString(-1928047654) & x)

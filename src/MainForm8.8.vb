@@ -27,8 +27,8 @@ Partial Friend NotInheritable Class MainForm8
 
         ' The grid must be unbound before Rows.Clear, which throws on a data-bound DataGridView.
         ' Clearing here also keeps the row index kount0 in step with the rows added below.
-        GetDataGrid.DataSource = Nothing
-        GetDataGrid.Rows.Clear()
+        DataGrid.DataSource = Nothing
+        DataGrid.Rows.Clear()
 
         Dim jFile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + StringTable.GetString(-1928044219)
         Dim tmp3 As String = Nothing
@@ -51,12 +51,12 @@ Partial Friend NotInheritable Class MainForm8
             End Select
             ' Columns are added only once, so repeated calls don't duplicate them. The headers are
             ' still reset on every call so they follow the current LanguageIndex.
-            If GetDataGrid.Columns.Count < 2 Then
-                GetDataGrid.Columns.Add(StringTable.GetString(-1928046734), tmp3)
-                GetDataGrid.Columns.Add(StringTable.GetString(-1927863521), tmp4)
+            If DataGrid.Columns.Count < 2 Then
+                DataGrid.Columns.Add(StringTable.GetString(-1928046734), tmp3)
+                DataGrid.Columns.Add(StringTable.GetString(-1927863521), tmp4)
             End If
-            GetDataGrid.Columns.Item(0).HeaderCell.Value = tmp3
-            GetDataGrid.Columns.Item(1).HeaderCell.Value = tmp4
+            DataGrid.Columns.Item(0).HeaderCell.Value = tmp3
+            DataGrid.Columns.Item(1).HeaderCell.Value = tmp4
 
             Dim myStream As New StreamReader(jFile)
             kount0 = 0
@@ -70,12 +70,12 @@ Partial Friend NotInheritable Class MainForm8
                         line = line.Replace(StringTable.GetString(-1927968230), StringTable.GetString(-1927968212))
                     End If
                     vect = Split(line, StringTable.GetString(-1927825843), -1)
-                    GetDataGrid.Rows.Add(vect)
-                    tmp1 = CStr(GetDataGrid.Rows(kount0).Cells(0).Value)
+                    DataGrid.Rows.Add(vect)
+                    tmp1 = CStr(DataGrid.Rows(kount0).Cells(0).Value)
                     ' Drops the last four characters of the first field, e.g. "abcdefgh" becomes
                     ' "abcd". The first field needs at least four characters, because Strings.Left
                     ' throws on a negative length.
-                    GetDataGrid.Rows(kount0).Cells(0).Value = Strings.Left(tmp1, Len(tmp1) - 4)
+                    DataGrid.Rows(kount0).Cells(0).Value = Strings.Left(tmp1, Len(tmp1) - 4)
                     kount0 = kount0 + 1
                 End If
             Loop
@@ -97,37 +97,37 @@ Partial Friend NotInheritable Class MainForm8
                 myStream.Dispose()
 
                 GridLabel.Visible = False
-                GetDataGrid.Visible = False
-                GetGridTabs.Visible = False
+                DataGrid.Visible = False
+                GridTabs.Visible = False
                 DataTools.DeleteFileSafe(jFile)
 
             Else
-                GetGridTabs.Visible = True
-                GetGridTabs.Refresh()
+                GridTabs.Visible = True
+                GridTabs.Refresh()
 
                 ' The widths use floating division converted to Integer. A 510-pixel grid gives
                 ' 122 and 347.
-                GetDataGrid.Columns(0).Width = GetDataGrid.Width * 24 / 100
-                GetDataGrid.Columns(1).Width = GetDataGrid.Width * 68 / 100
+                DataGrid.Columns(0).Width = DataGrid.Width * 24 / 100
+                DataGrid.Columns(1).Width = DataGrid.Width * 68 / 100
                 ' Sorting happens only after every row is added and trimmed, so it orders the
                 ' trimmed names and doesn't disturb the row indexing in the loop.
-                GetDataGrid.Sort(GetDataGrid.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
+                DataGrid.Sort(DataGrid.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
 
                 ' Height is the row count plus one, times the row height, plus the header. For
                 ' example, 5 rows of 22 with a 23 header gives 6*22+23 = 155, which is used as is.
                 ' Any result over 200 is set to 260.
-                xh = GetDataGrid.RowCount + 1
-                hgt = xh * GetDataGrid.RowTemplate.Height + GetDataGrid.ColumnHeadersHeight
+                xh = DataGrid.RowCount + 1
+                hgt = xh * DataGrid.RowTemplate.Height + DataGrid.ColumnHeadersHeight
                 If hgt <= 200 Then
-                    GetDataGrid.Height = hgt
+                    DataGrid.Height = hgt
                 Else
-                    GetDataGrid.Height = 260
+                    DataGrid.Height = 260
                 End If
                 GridLabel.Visible = True
-                GetDataGrid.Refresh()
-                GetDataGrid.Visible = True
-                GetGridTabs.Visible = True
-                GetGridTabs.Refresh()
+                DataGrid.Refresh()
+                DataGrid.Visible = True
+                GridTabs.Visible = True
+                GridTabs.Refresh()
 
                 myStream.Close()
                 myStream.Dispose()
@@ -148,8 +148,8 @@ Partial Friend NotInheritable Class MainForm8
                         MsgBox(StringTable.GetString(-1928047390), vbOKOnly)
                 End Select
                 GridLabel.Visible = False
-                GetDataGrid.Visible = False
-                GetGridTabs.Visible = False
+                DataGrid.Visible = False
+                GridTabs.Visible = False
                 DataTools.ErrorCode = 7115
 
             End If
@@ -278,25 +278,25 @@ Partial Friend NotInheritable Class MainForm8
         AvatarPicture.Refresh()
 
         ResolutionLabel.Refresh()
-        SearchBox.Refresh()
+        riepUnita.Refresh()
         CountLabel2.Refresh()
-        UserBox.Refresh()
+        riepRecord.Refresh()
         DateLabel2.Refresh()
-        PathBox.Refresh()
+        riepSegmenti.Refresh()
         StatusLabel2.Refresh()
-        PasswordBox.Refresh()
+        riepLemmi.Refresh()
         PathLabel.Refresh()
-        FilterBox.Refresh()
+        riepForme.Refresh()
         SizeLabel2.Refresh()
-        NotesBox.Refresh()
+        riepBase.Refresh()
 
 
         GridLabel.Visible = False
-        GetDataGrid.Visible = False
-        GetGridTabs.Visible = False
+        DataGrid.Visible = False
+        GridTabs.Visible = False
 
         SearchPanel.Refresh()
-        GetDataGrid.Refresh()
+        DataGrid.Refresh()
 
         Cursor.Current = Cursors.WaitCursor
         DatabaseSetup.RunReplacementPipeline()
@@ -315,10 +315,10 @@ Partial Friend NotInheritable Class MainForm8
             ent.Close()
             SearchPanel.Visible = False
             GridLabel.Visible = True
-            GetDataGrid.Visible = True
-            GetGridTabs.Visible = True
+            DataGrid.Visible = True
+            GridTabs.Visible = True
             SearchPanel.Refresh()
-            GetDataGrid.Refresh()
+            DataGrid.Refresh()
             Cursor.Current = Cursors.Default
         Else
 
@@ -336,13 +336,13 @@ Partial Friend NotInheritable Class MainForm8
                 ContentPanel.Visible = True
 
                 SearchPanel.Refresh()
-                GetDataGrid.Refresh()
+                DataGrid.Refresh()
                 Cursor.Current = Cursors.Default
 
                 ToolbarPanel.Visible = True
                 GridLabel.Visible = True
-                GetDataGrid.Visible = True
-                GetGridTabs.Visible = True
+                DataGrid.Visible = True
+                GridTabs.Visible = True
                 OnFormResize(Me, New EventArgs())
                 TimeLabel.Text = String.Empty
                 DataTools.ResultPath = String.Empty
@@ -412,21 +412,21 @@ Partial Friend NotInheritable Class MainForm8
                 ToolbarPanel.Visible = True
                 FileNameLabel.Visible = True
                 GridLabel.Visible = True
-                GetDataGrid.Visible = True
-                GetGridTabs.Visible = True
+                DataGrid.Visible = True
+                GridTabs.Visible = True
                 SearchPanel.Refresh()
-                GetDataGrid.Refresh()
+                DataGrid.Refresh()
 
                 ContentPanel.Visible = True
 
                 DataTools.IsEditing = False
 
-                SearchBox.Text = StringTable.GetString(-1927862557)
-                UserBox.Text = StringTable.GetString(-1927862557)
-                PathBox.Text = StringTable.GetString(-1927862557)
-                PasswordBox.Text = StringTable.GetString(-1927862557)
-                FilterBox.Text = StringTable.GetString(-1927862557)
-                NotesBox.Text = StringTable.GetString(-1927862557)
+                riepUnita.Text = StringTable.GetString(-1927862557)
+                riepRecord.Text = StringTable.GetString(-1927862557)
+                riepSegmenti.Text = StringTable.GetString(-1927862557)
+                riepLemmi.Text = StringTable.GetString(-1927862557)
+                riepForme.Text = StringTable.GetString(-1927862557)
+                riepBase.Text = StringTable.GetString(-1927862557)
 
                 If DataTools.SplitMode = True Then
 

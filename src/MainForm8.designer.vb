@@ -119,162 +119,17 @@ Partial Friend NotInheritable Class MainForm8
     Friend WithEvents SizeLabel2 As System.Windows.Forms.Label
     Friend WithEvents ProgressGauge As System.Windows.Forms.ProgressBar
 
-    ' The other names under which the code reaches these controls.
     ' The section buttons: labMenu1 to labMenu6 select sections 1 to 6 (SectionIndex).
-    Friend ReadOnly Property GetMenuButton2 As System.Windows.Forms.Button
-        Get
-            Return LabMenu2
-        End Get
-    End Property
-    Friend ReadOnly Property GetMenuButton3 As System.Windows.Forms.Button
-        Get
-            Return LabMenu3
-        End Get
-    End Property
-    Friend ReadOnly Property GetMenuButton4 As System.Windows.Forms.Button
-        Get
-            Return LabMenu4
-        End Get
-    End Property
-    Friend ReadOnly Property HeadingLabel1 As System.Windows.Forms.Button
-        Get
-            Return labMenu1
-        End Get
-    End Property
-    Friend ReadOnly Property BrowseButton2 As System.Windows.Forms.Button
-        Get
-            Return labMenu5
-        End Get
-    End Property
-    Friend ReadOnly Property HeadingLabel3 As System.Windows.Forms.Button
-        Get
-            Return labMenu6
-        End Get
-    End Property
-    Friend ReadOnly Property ProjectNameLabel As System.Windows.Forms.Button
-        Get
-            Return labMenu6
-        End Get
-    End Property
     ' The five option buttons of the shown section, mnuItem1 to mnuItem5, each beside its colour bar.
-    Friend ReadOnly Property Button_Table As System.Windows.Forms.Label
-        Get
-            Return mnuItem1
-        End Get
-    End Property
-    Friend ReadOnly Property UserFieldOption As System.Windows.Forms.Label
-        Get
-            Return mnuItem1
-        End Get
-    End Property
-    Friend ReadOnly Property InfoLabel As System.Windows.Forms.Label
-        Get
-            Return mnuItem2
-        End Get
-    End Property
-    Friend ReadOnly Property WarningLabel As System.Windows.Forms.Label
-        Get
-            Return mnuItem3
-        End Get
-    End Property
-    Friend ReadOnly Property ErrorLabel2 As System.Windows.Forms.Label
-        Get
-            Return mnuItem4
-        End Get
-    End Property
-    Friend ReadOnly Property HoverLabel As System.Windows.Forms.Label
-        Get
-            Return mnuItem5
-        End Get
-    End Property
-    Friend ReadOnly Property LanguageButton As System.Windows.Forms.Button
-        Get
-            Return Button_Selection
-        End Get
-    End Property
-    Friend ReadOnly Property GetProfileButton As System.Windows.Forms.ToolStripButton
-        Get
-            Return btnProfile
-        End Get
-    End Property
-    Friend ReadOnly Property GetDescriptionBox As System.Windows.Forms.ToolStripTextBox
-        Get
-            Return DescriptionBox
-        End Get
-    End Property
-    Friend ReadOnly Property GetToolPanel As System.Windows.Forms.Panel
-        Get
-            Return GroupTool
-        End Get
-    End Property
-    Friend ReadOnly Property GetDataGrid As System.Windows.Forms.DataGridView
-        Get
-            Return DataGrid
-        End Get
-    End Property
-    Friend ReadOnly Property GetGridTabs As System.Windows.Forms.TabControl
-        Get
-            Return GridTabs
-        End Get
-    End Property
-    Friend ReadOnly Property GetBannerPicture As System.Windows.Forms.PictureBox
-        Get
-            Return BannerPicture
-        End Get
-    End Property
-    ' The interface language list (ApplyLanguageSelection).
-    Friend ReadOnly Property CategoryCombo As System.Windows.Forms.ComboBox
-        Get
-            Return myInterface
-        End Get
-    End Property
-    ' The project list's menu (OnMenuItemClicked).
+    ' The interface language list is myInterface (ApplyLanguageSelection).
+    ' The counters of the import view, riepUnita, riepRecord, riepSegmenti, riepLemmi, riepForme and
+    ' riepBase, are reset after each import; the first is the document count DatabaseSetup writes.
+    ' The wait text of the import view, attendere, DatabaseSetup rewrites at each import step.
+    ' The progress bar of the import view is ProgressGauge (DataTools.AdvanceProgressBar).
+    ' The project list's menu (OnMenuItemClicked), which the code reaches as RowMenu.
     Friend ReadOnly Property RowMenu As System.Windows.Forms.ContextMenuStrip
         Get
             Return contextMenu1
-        End Get
-    End Property
-    ' The counters of the import view, reset after each import; the first is the document count DatabaseSetup writes.
-    Friend ReadOnly Property SearchBox As System.Windows.Forms.TextBox
-        Get
-            Return riepUnita
-        End Get
-    End Property
-    Friend ReadOnly Property UserBox As System.Windows.Forms.TextBox
-        Get
-            Return riepRecord
-        End Get
-    End Property
-    Friend ReadOnly Property PathBox As System.Windows.Forms.TextBox
-        Get
-            Return riepSegmenti
-        End Get
-    End Property
-    Friend ReadOnly Property PasswordBox As System.Windows.Forms.TextBox
-        Get
-            Return riepLemmi
-        End Get
-    End Property
-    Friend ReadOnly Property FilterBox As System.Windows.Forms.TextBox
-        Get
-            Return riepForme
-        End Get
-    End Property
-    Friend ReadOnly Property NotesBox As System.Windows.Forms.TextBox
-        Get
-            Return riepBase
-        End Get
-    End Property
-    ' The wait text of the import view, which DatabaseSetup rewrites at each import step.
-    Friend ReadOnly Property Label1 As System.Windows.Forms.Label
-        Get
-            Return attendere
-        End Get
-    End Property
-    ' The progress bar of the import view (DataTools.AdvanceProgressBar).
-    Friend ReadOnly Property WaitProgressBar As System.Windows.Forms.ProgressBar
-        Get
-            Return ProgressGauge
         End Get
     End Property
 

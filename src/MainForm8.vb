@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class MainForm8
     ' ------------------------------------------------------------------ start-up steps
 
     ''' <summary>
-    ''' Section 1, the corpus section (labMenu1, whose caption is HeadingLabel1): a project file, the
+    ''' Section 1, the corpus section (labMenu1): a project file, the
     ''' project list, a new corpus and a demo corpus, none of which needs an open project, so every
     ''' option is enabled. The start-up shows it first, with ImportCode 971, which skips the access
     ''' message as ImportCode 23 skips the message of LoadRecordList.
@@ -62,16 +62,16 @@ Partial Friend NotInheritable Class MainForm8
         ToolbarPanel.Visible = True
         FileNameLabel.Visible = True
         Panel_Results.Visible = False
-        FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(HeadingLabel1.Text))
+        FileNameLabel.Text = StringTable.GetString(-1928040234) & UCase(Trim(labMenu1.Text))
         DataTools.SectionIndex = 1
-        Button_Table.Enabled = True
-        InfoLabel.Enabled = True
-        WarningLabel.Enabled = True
-        ErrorLabel2.Enabled = True
-        HoverLabel.Visible = False
+        mnuItem1.Enabled = True
+        mnuItem2.Enabled = True
+        mnuItem3.Enabled = True
+        mnuItem4.Enabled = True
+        mnuItem5.Visible = False
         ThumbnailBox10.Visible = False
         ThumbnailBox13.BackColor = Color.Silver
-        GetBannerPicture.BackColor = Color.Silver
+        BannerPicture.BackColor = Color.Silver
         ThumbnailBox12.BackColor = Color.Silver
         ThumbnailBox11.BackColor = Color.Silver
     End Sub
@@ -238,9 +238,9 @@ Partial Friend NotInheritable Class MainForm8
     ''' LoadRecordList sets them, when the window changes size.
     ''' </summary>
     Private Sub OnFormResize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
-        If GetDataGrid Is Nothing OrElse GetDataGrid.Columns.Count < 2 Then Exit Sub
-        GetDataGrid.Columns(0).Width = GetDataGrid.Width * 24 / 100
-        GetDataGrid.Columns(1).Width = GetDataGrid.Width * 68 / 100
+        If DataGrid Is Nothing OrElse DataGrid.Columns.Count < 2 Then Exit Sub
+        DataGrid.Columns(0).Width = DataGrid.Width * 24 / 100
+        DataGrid.Columns(1).Width = DataGrid.Width * 68 / 100
     End Sub
 
 End Class

@@ -104,7 +104,7 @@ Public Class LibrariesTests
                    DataTools.LanguageCodes(20) = StringTable.bst(-1927968395)
                    Invoke(Nothing, GetType(DatabaseSetup), "StemWords", 3L, english, englishStems)
                    Assert.Equal({"connect", "run", "cat", "cat"}, englishStems)
-                   Assert.Equal(StringTable.bst(-1927366514), My.Forms.MainForm8.Label1.Text)
+                   Assert.Equal(StringTable.bst(-1927366514), My.Forms.MainForm8.attendere.Text)
 
                    ' The index bound is inclusive: e = 1 stems the first two words only.
                    Dim italian As String() = {"abbandonata", "gattini", "re"}
