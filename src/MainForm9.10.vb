@@ -11,9 +11,9 @@ Partial Friend NotInheritable Class MainForm9
 
         ' An empty selection falls back to message 328. Both selections are passed to DataTools
         ' through LanguageCodes(5) and (7).
-        If ComboWords_6_1.Text = String.Empty Then ComboWords_6_1.Text = [UCase](DataTools.Messages(328))
-        DataTools.LanguageCodes(5) = ComboWords_6_1.Text
-        DataTools.LanguageCodes(7) = ComboVar_6_1.Text
+        If MeasureBox.Text = String.Empty Then MeasureBox.Text = [UCase](DataTools.Messages(328))
+        DataTools.LanguageCodes(5) = MeasureBox.Text
+        DataTools.LanguageCodes(7) = ModeBox.Text
 
         Cursor.Current = Cursors.Default
 
@@ -100,11 +100,11 @@ Partial Friend NotInheritable Class MainForm9
             PEtable_6_1.PeString.SubsetLabels(0) = StringTable.GetString(-1927807136) & [UCase](DataTools.Messages(322)) & StringTable.GetString(-1927846139) & [UCase](DataTools.Messages(276)) & StringTable.GetString(-1927850543) & [UCase](DataTools.LanguageCodes(4)) & StringTable.GetString(-1927850533)
             PEtable_6_1.PeString.SubsetLabels(1) = StringTable.GetString(-1927807114) & [UCase](DataTools.Messages(276)) & [UCase](DataTools.Messages(1401))
         Else
-            PEtable_6_1.PeString.SubsetLabels(0) = ComboWords_6_1.Text
-            PEtable_6_1.PeString.SubsetLabels(1) = StringTable.GetString(-1927807227) & ComboWords_6_1.Text
+            PEtable_6_1.PeString.SubsetLabels(0) = MeasureBox.Text
+            PEtable_6_1.PeString.SubsetLabels(1) = StringTable.GetString(-1927807227) & MeasureBox.Text
             If DataTools.DisplayMode = 2 Then
                 PEtable_6_1.PeString.SubsetLabels(0) = [UCase](DataTools.Messages(328))
-                PEtable_6_1.PeString.SubsetLabels(1) = StringTable.GetString(-1927807227) & [UCase](DataTools.Messages(328)) & StringTable.GetString(-1927855088) & [UCase](DataTools.Messages(1538)) & StringTable.GetString(-1927807222) & ComboWords_6_1.Text & StringTable.GetString(-1927847559)
+                PEtable_6_1.PeString.SubsetLabels(1) = StringTable.GetString(-1927807227) & [UCase](DataTools.Messages(328)) & StringTable.GetString(-1927855088) & [UCase](DataTools.Messages(1538)) & StringTable.GetString(-1927807222) & MeasureBox.Text & StringTable.GetString(-1927847559)
             End If
         End If
 
@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' Values are fractions, so the Y axis is pinned to 0..0.999 unless item 5 or message 322
         ' is selected.
-        If ComboWords_6_1.Text <> ComboWords_6_1.Items(5).ToString And ComboVar_6_1.Text <> [UCase](DataTools.Messages(322)) Then
+        If MeasureBox.Text <> MeasureBox.Items(5).ToString And ModeBox.Text <> [UCase](DataTools.Messages(322)) Then
             PEtable_6_1.PeGrid.Configure.ManualScaleControlY = 2
             PEtable_6_1.PeGrid.Configure.ManualScaleControlY = Gigasoft.ProEssentials.Enums.ManualScaleControl.MinMax
             PEtable_6_1.PeGrid.Configure.ManualMinY = 0.0#

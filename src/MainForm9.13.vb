@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.IsDemoMode Then
             GetChart().PeColor.Desk = Color.White : GetChart().PeColor.GraphBackground = Color.White
         End If
-        GetWordListView().Visible = False : GetTableView().Visible = False : GetChart().Visible = True
+        GetWordListView().Visible = False : SidePanel.Visible = False : GetChart().Visible = True
         Cursor.Current = Cursors.Default
         GetExportButton().Enabled = True : GetCancelButton().Enabled = True
 
@@ -172,31 +172,31 @@ Partial Friend NotInheritable Class MainForm9
 
         If DataTools.ErrorCode = 1111 Then DataTools.ErrorCode = 0 : Exit Sub
 
-        If DataTools.EventsEnabled = False Or GetKeywordBox().Text = DataTools.LanguageCodes(5) Then Exit Sub
+        If DataTools.EventsEnabled = False Or MeasureBox.Text = DataTools.LanguageCodes(5) Then Exit Sub
 
         If DataTools.AnalysisMode = 3 Then
 
-            If GetKeywordBox().Text <> _labels(1) Then GetResultsGrid().Dock = DockStyle.Fill : GetPreviewBrowser().Visible = False
-            If GetKeywordBox().Text = _labels(1) Then
+            If MeasureBox.Text <> _labels(1) Then GetResultsGrid().Dock = DockStyle.Fill : GetPreviewBrowser().Visible = False
+            If MeasureBox.Text = _labels(1) Then
                 RunMainAction(Me, New System.EventArgs())
-            ElseIf GetKeywordBox().Text = _labels(12) Then
+            ElseIf MeasureBox.Text = _labels(12) Then
                 LoadReportTable() : Exit Sub
-            ElseIf GetKeywordBox().Text = _labels(4) Then
+            ElseIf MeasureBox.Text = _labels(4) Then
                 FormatResultGrid(_labels(8)) : Exit Sub
-            ElseIf GetKeywordBox().Text = _labels(5) Then
+            ElseIf MeasureBox.Text = _labels(5) Then
                 BuildReportData2()
-            ElseIf GetKeywordBox().Text = _labels(2) Then
+            ElseIf MeasureBox.Text = _labels(2) Then
                 LoadHighlightedGrid()
-            ElseIf GetKeywordBox().Text = _labels(3) Then
+            ElseIf MeasureBox.Text = _labels(3) Then
                 RunAnalysis(Me, New System.EventArgs())
-            ElseIf GetKeywordBox().Text = _labels(6) Then
+            ElseIf MeasureBox.Text = _labels(6) Then
                 ExportToFile3()
-            ElseIf GetKeywordBox().Text = _labels(9) Then
+            ElseIf MeasureBox.Text = _labels(9) Then
                 If DataTools.PendingJobs <> 0 Then MsgBox(StringTable.GetString(-1927821469)) : Exit Sub
                 FormatGridValues() : Exit Sub
-            ElseIf GetKeywordBox().Text = _labels(13) Then
+            ElseIf MeasureBox.Text = _labels(13) Then
                 LoadDetailPage()
-            ElseIf GetKeywordBox().Text = _labels(16) Then
+            ElseIf MeasureBox.Text = _labels(16) Then
                 LoadChartData()
             End If
 
@@ -208,9 +208,9 @@ Partial Friend NotInheritable Class MainForm9
 
         End If
 
-        If DataTools.LanguageCodes(5) = GetKeywordBox().Text And DataTools.LanguageCodes(7) = GetDisplayBox().Text Then DataTools.StateFlags(25) = 0 Else DataTools.StateFlags(25) = 5
+        If DataTools.LanguageCodes(5) = MeasureBox.Text And DataTools.LanguageCodes(7) = GetDisplayBox().Text Then DataTools.StateFlags(25) = 0 Else DataTools.StateFlags(25) = 5
 
-        If Strings.Left(GetKeywordBox().Text, 2) = StringTable.GetString(-1927821544) Then
+        If Strings.Left(MeasureBox.Text, 2) = StringTable.GetString(-1927821544) Then
 
             DataTools.CurrentCommand = StringTable.GetString(-1927866208) : DataTools.CountResult = 0 : DataTools.ExecuteCount(DataTools.CurrentCommand, DataTools.CountResult)
             Dim wordCount As Integer = DataTools.CountResult
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class MainForm9
                 Dim distanceScale As Single
                 Dim coordinates(,) As Double
                 ReDim DataTools.DistanceMatrix(matrixSize, matrixSize) : Dim workMatrix(matrixSize, matrixSize) As Double
-                queryKey = UCase(GetKeywordBox().Text)
+                queryKey = UCase(MeasureBox.Text)
                 ReportExporter.BuildDistanceMatrix(queryKey, distanceScale, coordinates, DataTools.DistanceMatrix)
                 DataTools.StateFlags(38) = 38
                 ReportExporter.RunClustering(distanceScale, coordinates, DataTools.DistanceMatrix, workMatrix, DataTools.ClusterMethod)
@@ -247,11 +247,11 @@ Partial Friend NotInheritable Class MainForm9
 
         DataTools.EventsEnabled = False
         GetDisplayBox().Items.Clear()
-        GetDisplayBox().Items.Add(DataTools.Messages(363)) : GetDisplayBox().Items.Add(GetKeywordBox().Text) : GetDisplayBox().Items.Add(UCase(DataTools.Messages(322))) : GetDisplayBox().Items.Add(DataTools.Messages(1309))
+        GetDisplayBox().Items.Add(DataTools.Messages(363)) : GetDisplayBox().Items.Add(MeasureBox.Text) : GetDisplayBox().Items.Add(UCase(DataTools.Messages(322))) : GetDisplayBox().Items.Add(DataTools.Messages(1309))
         DataTools.StateFlags(47) = 33
         If Not GetSecondChart().Visible Then
             Dim subsetColor As Color : subsetColor = GetChart().PeColor.SubsetColors(1)
-            If subsetColor.Equals(Color.FromArgb(100, 173, 255, 47)) Then GetDisplayBox().Text = GetKeywordBox().Text Else GetDisplayBox().Text = UCase(DataTools.Messages(322))
+            If subsetColor.Equals(Color.FromArgb(100, 173, 255, 47)) Then GetDisplayBox().Text = MeasureBox.Text Else GetDisplayBox().Text = UCase(DataTools.Messages(322))
         Else
             GetDisplayBox().Text = DataTools.Messages(363)
         End If

@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.AnalysisType = 3 Then Exit Sub
         If DataTools.AnalysisType = 2 Then Exit Sub
 
-        Select Case GetAnalysisLabel().Text
+        Select Case ModeBox.Text
             Case UCase(DataTools.Messages(796))
                 ' Only message 796 forces mode 1. Message 890 reapplies whatever mode is current.
                 ScaleMode = 1
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' Branches are tested in order, and the same menu index means different actions depending
         ' on the analysis type and the label text.
-        If e.MenuIndex = 0 And DataTools.AnalysisType = 3 And GetAnalysisLabel().Text = DataTools.Messages(1309) Then
+        If e.MenuIndex = 0 And DataTools.AnalysisType = 3 And ModeBox.Text = DataTools.Messages(1309) Then
             If e.SubmenuIndex = 1 Then
                 DataTools.ShowLabels = True
                 ' BuildChart3 sees RedrawCode 88 only for the length of this call.
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.RedrawCode = 0
             End If
 
-        ElseIf e.MenuIndex = 1 And DataTools.AnalysisType = 3 And GetAnalysisLabel().Text = DataTools.Messages(1309) Then
+        ElseIf e.MenuIndex = 1 And DataTools.AnalysisType = 3 And ModeBox.Text = DataTools.Messages(1309) Then
             If e.SubmenuIndex >= 1 Then
                 DataTools.LanguageCodes(11) = StringTable.GetString(-1927820488)
                 DataTools.LanguageCodes(4) = SubmenuTitles(e.SubmenuIndex)
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.RedrawCode = 0
             End If
 
-        ElseIf e.MenuIndex = 2 And DataTools.AnalysisType = 3 And GetAnalysisLabel().Text = DataTools.Messages(1309) Then
+        ElseIf e.MenuIndex = 2 And DataTools.AnalysisType = 3 And ModeBox.Text = DataTools.Messages(1309) Then
             If e.SubmenuIndex = 1 Then
                 DataTools.LanguageCodes(7) = StringTable.GetString(-1927839922)
                 DataTools.ShowLabels = False
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class MainForm9
                 LoadAnalysis()
             End If
 
-        ElseIf e.MenuIndex = 0 And DataTools.AnalysisType = 3 And (GetAnalysisLabel().Text = StringTable.GetString(-1927865801) Or GetAnalysisLabel().Text = _labels(15)) Then
+        ElseIf e.MenuIndex = 0 And DataTools.AnalysisType = 3 And (ModeBox.Text = StringTable.GetString(-1927865801) Or ModeBox.Text = _labels(15)) Then
             If e.SubmenuIndex = 1 Then
                 DataTools.LanguageCodes(11) = StringTable.GetString(-1927839922)
                 RenderChart()
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class MainForm9
                 RenderChart()
             End If
 
-        ElseIf e.MenuIndex = 1 And DataTools.AnalysisType = 3 And (GetAnalysisLabel().Text = StringTable.GetString(-1927865801) Or GetAnalysisLabel().Text = _labels(15)) Then
+        ElseIf e.MenuIndex = 1 And DataTools.AnalysisType = 3 And (ModeBox.Text = StringTable.GetString(-1927865801) Or ModeBox.Text = _labels(15)) Then
             If e.SubmenuIndex = 1 Then
                 ValidateAndOpenDialog()
             Else
@@ -356,7 +356,7 @@ Partial Friend NotInheritable Class MainForm9
                 RenderChart()
             End If
 
-        ElseIf e.MenuIndex = 2 And DataTools.AnalysisType = 3 And (GetAnalysisLabel().Text = StringTable.GetString(-1927865801) Or GetAnalysisLabel().Text = _labels(15)) Then
+        ElseIf e.MenuIndex = 2 And DataTools.AnalysisType = 3 And (ModeBox.Text = StringTable.GetString(-1927865801) Or ModeBox.Text = _labels(15)) Then
             If e.SubmenuIndex = 1 Then
                 DataTools.LanguageCodes(7) = StringTable.GetString(-1927839922)
                 RenderChart()
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class MainForm9
 
             GetAuxiliaryChart().Visible = False
 
-            If DataTools.AnalysisType = 1 And e.MenuIndex = 0 And GetAnalysisLabel().Text = DataTools.Messages(1309) Then
+            If DataTools.AnalysisType = 1 And e.MenuIndex = 0 And ModeBox.Text = DataTools.Messages(1309) Then
                 ShowFilterDialog()
 
             ElseIf DataTools.AnalysisType <> 4 Then
@@ -525,14 +525,14 @@ Partial Friend NotInheritable Class MainForm9
                 ApplyMainTitle(Me, New System.EventArgs())
                 DataTools.RedrawCode = 0
             Case 3
-                If GetAnalysisLabel().Text = StringTable.GetString(-1927865801) Or GetAnalysisLabel().Text = _labels(15) Then
+                If ModeBox.Text = StringTable.GetString(-1927865801) Or ModeBox.Text = _labels(15) Then
                     DataTools.LanguageCodes(11) = String.Empty
                     tableName = StringTable.GetString(-1927866218)
                     DataTools.DropTable(tableName)
                     tableName = StringTable.GetString(-1927850051)
                     DataTools.DropTable(tableName)
                     RenderChart()
-                ElseIf GetAnalysisLabel().Text = UCase(DataTools.Messages(796)) Or GetAnalysisLabel().Text = UCase(DataTools.Messages(890)) Then
+                ElseIf ModeBox.Text = UCase(DataTools.Messages(796)) Or ModeBox.Text = UCase(DataTools.Messages(890)) Then
                     BuildGraph()
                     ApplyScaleLimits()
                 ElseIf HasPointLabels Then

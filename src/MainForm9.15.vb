@@ -6,25 +6,25 @@ Partial Friend NotInheritable Class MainForm9
     Private Sub ExportMenuItemClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cms10.ItemClicked
         Dim Selezione As String = eventArgs.ClickedItem.ToString()
         If DataTools.ViewMode = 3 And GetResultsGrid().Visible Then
-            Call GetNasconderPannelloDestra().Hide()
+            Call GetOutputMenu().Hide()
             If Selezione = StringTable.GetString(-1927827367) Then
                 Call DataTools.CopiaDati(GetResultsGrid(), StringTable.GetString(-1927863636))
             ElseIf Selezione = StringTable.GetString(-1927827330) Then
                 Call DataTools.CopiaDatiConIntestazioni(GetResultsGrid(), "DataGridViewDocsTermsSimilarity.txt")
             End If
         Else
-            Dim AppcvsTterms As DataGridView = GetDgvCorrelazioniTermini()
+            Dim AppcvsTterms As DataGridView = WordsGrid
             Dim Terms As String = If(AppcvsTterms.CurrentRow Is Nothing, String.Empty, AppcvsTterms.CurrentRow.Cells(1).Value)
             If AppcvsTterms.RowCount < 10 Then
                 MsgBox(StringTable.GetString(-1927827437))
                 Exit Sub
             End If
-            Call GetNasconderPannelloTermini().Hide()
+            Call GetOutputMenu().Hide()
             Dim Dialog As New SaveFileDialog()
             If Selezione = StringTable.GetString(-1927827330) Then
                 If DataTools.ViewMode = 2 Then
-                    Dialog.FileName = GetComboTermUno().Text +
-                    StringTable.GetString(-1927842872) + GetComboTermDue().Text + "_Docs.txt"
+                    Dialog.FileName = FirstWordBox.Text +
+                    StringTable.GetString(-1927842872) + SecondWordBox.Text + "_Docs.txt"
                 Else
                     Dialog.FileName = DataTools.LanguageCodes(4) + "_Docs.txt"
                 End If
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class MainForm9
                 System.Windows.Forms.Cursor.Current = Cursors.Default
             ElseIf Selezione = StringTable.GetString(-1927827367) Then
                 If DataTools.ViewMode = 2 Then
-                    Terms = GetComboTermUno().Text + StringTable.GetString(-1927842872) + GetComboTermDue().Text + "_Docs"
+                    Terms = FirstWordBox.Text + StringTable.GetString(-1927842872) + SecondWordBox.Text + "_Docs"
                     DataTools.CurrentCommand = StringTable.GetString(-1927826953)
                 Else
                     Terms = DataTools.LanguageCodes(4) + "_Docs"
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class MainForm9
                     If Reply = MsgBoxResult.No Then Exit Sub
                     Dim Ar(5000, 5000) As Double
                     Dialog.FileName = "ExportFile_[" +
-                                        UCase(GetTextBox7().Text) + "].txt"
+                                        UCase(FirstWordBox.Text) + "].txt"
                     Dialog.Filter = "txt files (*.txt)|*.txt|Excel files |*.xls"
                     Dialog.Title = StringTable.GetString(-1927826984)
                     Dialog.InitialDirectory = DataTools.InitialDirectory
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class MainForm9
                                 DataTools.CurrentCommand = "SELECT DocID FROM TextPreserved;"
                                 Dim Dta As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                 If Dta.Rows.Count > 5000 Then ReDim Ar(Dta.Rows.Count, Dta.Rows.Count)
-                                Call ReportExporter.BuildTermMatrix(UCase(GetTextBox7().Text), AxisX, AxisY, Ar)
+                                Call ReportExporter.BuildTermMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar)
                                 Dim ArrDocId(Dta.Rows.Count) As String
                                 For _rowIndex = 0 To Dta.Rows.Count - 1
                                     ArrDocId(_rowIndex + 1) = Dta.Rows(_rowIndex).Item(0)
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class MainForm9
                                 Dim Ar1(Dta.Rows.Count, Dta.Rows.Count) As Double
                                 Dim Ar2(Dta.Rows.Count, Dta.Rows.Count) As Double
                                 Dim Ar3(,) As Double
-                                Call ReportExporter.BuildTermMatrix(UCase(GetTextBox7().Text), AxisX, AxisY, Ar1)
+                                Call ReportExporter.BuildTermMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar1)
                                 Call ReportExporter.ProjectSecondAxis(AxisX, AxisY, Ar1, Ar2, Ar3)
                                 For _rowIndex = 1 To Dta.Rows.Count
                                     Terms3 = String.Empty

@@ -23,12 +23,12 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     Private Sub HandleMenuItemClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cms3.ItemClicked
-        Dim Rw As Integer = GetMainGrid().CurrentCell.RowIndex
+        Dim Rw As Integer = WordsGrid.CurrentCell.RowIndex
         Dim Row As String = e.ClickedItem.ToString
-        Dim Wrd As String = GetMainGrid().CurrentRow.Cells(0).Value
+        Dim Wrd As String = WordsGrid.CurrentRow.Cells(0).Value
 
         ' The menu is hidden before any dialog or message box opens.
-        GetContextMenu().Hide()
+        GetWordMenu().Hide()
 
         ' Items are matched by their displayed text, so menu captions must equal these Messages
         ' entries exactly.
@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 '   Open Context
                 '   ====================
-                If GetContextMenu().Items(0).Text = DataTools.Messages(1718) & StringTable.GetString(-1927871654) Then
+                If GetWordMenu().Items(0).Text = DataTools.Messages(1718) & StringTable.GetString(-1927871654) Then
                     MsgBox(DataTools.Messages(1739))
                     Exit Sub
                 Else
@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class MainForm9
                         Exit Sub
                     End If
                     ' Needs a current row with a non-Nothing first cell, or ToString throws.
-                    DataTools.LanguageCodes(12) = GetMainGrid().CurrentRow.Cells(0).Value.ToString
+                    DataTools.LanguageCodes(12) = WordsGrid.CurrentRow.Cells(0).Value.ToString
                     If DataTools.ViewMode = 4 And DataTools.CallerId <> 1 Then
                         DataTools.LanguageCodes(8) = StringTable.GetString(-1927834057)
                         DataTools.LanguageCodes(10) = DataTools.LanguageCodes(12)
@@ -62,19 +62,19 @@ Partial Friend NotInheritable Class MainForm9
                             Dim dt As DataTable
                             dt = DataTools.QueryTable(DataTools.CurrentCommand)
                             '   ----------------
-                            GetMainGrid().DataSource = Nothing
-                            GetMainGrid().Rows.Clear()
-                            GetMainGrid().DataSource = dt
+                            WordsGrid.DataSource = Nothing
+                            WordsGrid.Rows.Clear()
+                            WordsGrid.DataSource = dt
                             ' Width takes an Integer, so the Double result is rounded. For
                             ' example, width 801 gives 600.75, which becomes 601, and 160.2, which
                             ' becomes 160.
-                            GetMainGrid().Columns(0).Width = GetMainGrid().Width * 75 / 100
-                            GetMainGrid().Columns(1).Width = GetMainGrid().Width * 20 / 100
-                            GetMainGrid().Columns(0).ReadOnly = True
-                            GetMainGrid().Columns(1).ReadOnly = True
-                            GetMainGrid().Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                            GetMainGrid().Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                            GetMainGrid().Cursor = Cursors.Hand
+                            WordsGrid.Columns(0).Width = WordsGrid.Width * 75 / 100
+                            WordsGrid.Columns(1).Width = WordsGrid.Width * 20 / 100
+                            WordsGrid.Columns(0).ReadOnly = True
+                            WordsGrid.Columns(1).ReadOnly = True
+                            WordsGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                            WordsGrid.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                            WordsGrid.Cursor = Cursors.Hand
                             If DataTools.SelectedValue = 98 Then
                                 DataTools.LanguageCodes(6) = DataTools.LanguageCodes(12)
                                 BuildGraph2()
@@ -104,11 +104,11 @@ Partial Friend NotInheritable Class MainForm9
                 Exit Sub
 
             Case DataTools.Messages(1737)
-                DataTools.ExportGrid(GetMainGrid(), StringTable.GetString(-1927825801))
+                DataTools.ExportGrid(WordsGrid, StringTable.GetString(-1927825801))
                 Exit Sub
 
             Case DataTools.Messages(1736)
-                DataTools.SaveGrid(GetMainGrid(), StringTable.GetString(-1927863256))
+                DataTools.SaveGrid(WordsGrid, StringTable.GetString(-1927863256))
                 Exit Sub
 
             Case Else
@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class MainForm9
     Private Sub HandleSecondaryMenuClick(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles RowMenu.ItemClicked
         Dim Row As String = e.ClickedItem.ToString
 
-        GetContextMenu().Hide()
+        GetWordMenu().Hide()
         Select Case Row
 
             Case DataTools.Messages(1737)

@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class MainForm9
 
         If _labels(16) <> StringTable.GetText(-1927831720) AndAlso _
             (DataTools.AnalysisType <> 3 OrElse _
-               GetViewSelector().Text <> _labels(4)) Then
+               MeasureBox.Text <> _labels(4)) Then
 
         ElseIf e.RowIndex < 0 Then
 
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class MainForm9
 
     Private Sub ShowContextMenu(ByVal sender As System.Object, ByVal e As MouseEventArgs) Handles dg4.MouseClick
 
-        GetGridMenu().Show(CType(sender, Control), e.Location)
+        GetWordMenu().Show(CType(sender, Control), e.Location)
 
     End Sub
 
@@ -375,24 +375,24 @@ Partial Friend NotInheritable Class MainForm9
                     DataTools.CommandText = StringTable.GetText(-1927834053)
                     detailsTable = DataTools.GetTable(DataTools.CommandText)
 
-                    GetDetailsGrid().DataSource = Nothing
-                    GetDetailsGrid().Rows.Clear()
+                    WordsGrid.DataSource = Nothing
+                    WordsGrid.Rows.Clear()
 
-                    GetDetailsGrid().DataSource = detailsTable
+                    WordsGrid.DataSource = detailsTable
 
-                    GetDetailsGrid().Columns(0).Width = CInt(GetDetailsGrid().Width * 75 / 100)
-                    GetDetailsGrid().Columns(1).Width = CInt(GetDetailsGrid().Width * 20 / 100)
+                    WordsGrid.Columns(0).Width = CInt(WordsGrid.Width * 75 / 100)
+                    WordsGrid.Columns(1).Width = CInt(WordsGrid.Width * 20 / 100)
 
-                    GetDetailsGrid().Columns(0).ReadOnly = True
-                    GetDetailsGrid().Columns(1).ReadOnly = True
+                    WordsGrid.Columns(0).ReadOnly = True
+                    WordsGrid.Columns(1).ReadOnly = True
 
-                    GetDetailsGrid().Columns(0).DefaultCellStyle.Alignment = _
+                    WordsGrid.Columns(0).DefaultCellStyle.Alignment = _
                                  DataGridViewContentAlignment.MiddleLeft
 
-                    GetDetailsGrid().Columns(1).DefaultCellStyle.Alignment = _
+                    WordsGrid.Columns(1).DefaultCellStyle.Alignment = _
                                 DataGridViewContentAlignment.MiddleRight
 
-                    GetDetailsGrid().Cursor = Cursors.Hand
+                    WordsGrid.Cursor = Cursors.Hand
 
                     If DataTools.SelectionIndex = 98 Then
 

@@ -15,8 +15,8 @@ Partial Friend NotInheritable Class MainForm9
         Dim altezza_schermo As Double
         Dim larghezza_schermo As Double
 
-        RadioButton1.Items.Item(0).Text = DataTools.Messages(1733)
-        RadioButton1.Items.Item(1).Text = DataTools.Messages(1732)
+        GetOutputMenu().Items.Item(0).Text = DataTools.Messages(1733)
+        GetOutputMenu().Items.Item(1).Text = DataTools.Messages(1732)
 
         larghezza_schermo = ProEssentials1.Width
         altezza_schermo = ProEssentials1.Height
@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         ' Any group text other than Messages(796) selects group 2.
-        If GroupSelector.Text = DataTools.Messages(796) Then
+        If ModeBox.Text = DataTools.Messages(796) Then
             ScaleMode = 1
         Else
             ScaleMode = 2

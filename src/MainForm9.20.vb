@@ -165,7 +165,7 @@ Partial Class MainForm9
             PeX.PePlot.Allow.Bubble = True : PeX.PePlot.Method = CType(7, SGraphPlottingMethod)
         End If
 
-        If DataTools.drl = 1 Then PeX.PeString.MainTitle = DataTools.Messages(769) Else PeX.PeString.MainTitle = DataTools.Messages(771) + KW + DataTools.Messages(770) + Trim(MinT1.Text) + DataTools.Messages(768) + Trim(MinT2.Text) + DataTools.Messages(509)
+        If DataTools.drl = 1 Then PeX.PeString.MainTitle = DataTools.Messages(769) Else PeX.PeString.MainTitle = DataTools.Messages(771) + KW + DataTools.Messages(770) + Trim(cbxTabMin.Text) + DataTools.Messages(768) + Trim(cbxTabMax.Text) + DataTools.Messages(509)
 
         Dim Filename As String = DataTools.LanguageCodes(19) : DataTools.CurrentCommand = DataTools.Messages(774) & Filename & DataTools.Messages(799) : DataTools.ScalarResult = 0
         DataTools.fkOpen(DataTools.CurrentCommand, DataTools.ScalarResult)

@@ -241,7 +241,7 @@ Partial Class MainForm9
         Dim chartMode As Short = 1
         PointCount = wordCount
 
-        If MethodOption.Text = Trim(UCase(DataTools.Messages(21))) Then
+        If ViewBox.Text = Trim(UCase(DataTools.Messages(21))) Then
             _statusText = "1"
         Else
             _statusText = "0"

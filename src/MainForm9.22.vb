@@ -2,7 +2,7 @@ Partial Friend NotInheritable Class MainForm9
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Rebuilds the chart for the view chosen in cb02. It runs nothing while ChartsReady is False.
+    ''' Rebuilds the chart for the view chosen in ViewBox. It runs nothing while ChartsReady is False.
     ''' Each branch sets the data mode its view needs before it draws.
     ''' </summary>
     Private Sub HandleModeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewBox.SelectedIndexChanged
@@ -11,58 +11,58 @@ Partial Friend NotInheritable Class MainForm9
         GetResultsGrid().Visible = False
         Dim query As String = StringTable.GetText(-1927850051)
         DataTools.ExecuteSql(query)
-        If cb02.Text = String.Empty Then Exit Sub
+        If ViewBox.Text = String.Empty Then Exit Sub
         ' For analysis kind 3, the Messages(1309) view is skipped and nothing is redrawn.
-        If DataTools.AnalysisKind = 3 And cb02.Text = DataTools.Messages(1309) Then Exit Sub
-        ' The term view is matched against the trimmed upper-case form of the message, so cb02
+        If DataTools.AnalysisKind = 3 And ViewBox.Text = DataTools.Messages(1309) Then Exit Sub
+        ' The term view is matched against the trimmed upper-case form of the message, so ViewBox
         ' must hold that exact form.
-        If cb02.Text = Trim(UCase(DataTools.Messages(21))) Then
+        If ViewBox.Text = Trim(UCase(DataTools.Messages(21))) Then
             If DataTools.DataMode = 1 Then
                 ToggleDataMode()
             End If
-            ' Kept False while the chart and cb05 are rebuilt, so a nested change event returns at
+            ' Kept False while the chart and _factorCombo are rebuilt, so a nested change event returns at
             ' the guard above.
             DataTools.ChartsReady = False
             InitializeGraph()
             hl01.Refresh()
-            cb03.Enabled = True
-            cb04.Enabled = True
-            cb05.Items.Clear()
+            _primoCombo.Enabled = True
+            _secondoCombo.Enabled = True
+            _factorCombo.Items.Clear()
             For _rowIndex = 1 To DataTools.ItemCount
                 ' Str puts a leading space before positive numbers, so item 5 shows as " 5".
-                cb05.Items.Add(Str(_rowIndex))
+                _factorCombo.Items.Add(Str(_rowIndex))
             Next
-            cb05.Text = StringTable.GetText(-1927850582)
-            cb05.Visible = True
-            cb05.Enabled = True
+            _factorCombo.Text = StringTable.GetText(-1927850582)
+            _factorCombo.Visible = True
+            _factorCombo.Enabled = True
             DataTools.ChartsReady = True
         End If
-        If cb02.Text = DataTools.Messages(1309) Then
+        If ViewBox.Text = DataTools.Messages(1309) Then
             DataTools.ChartsReady = False
-            cb03.Enabled = False
-            cb04.Enabled = False
-            cb05.Items.Clear()
-            cb05.Items.Add(StringTable.GetText(-1927850582))
-            cb05.Items.Add(StringTable.GetText(-1927850574))
-            cb05.Text = StringTable.GetText(-1927850582)
-            cb05.Enabled = True
+            _primoCombo.Enabled = False
+            _secondoCombo.Enabled = False
+            _factorCombo.Items.Clear()
+            _factorCombo.Items.Add(StringTable.GetText(-1927850582))
+            _factorCombo.Items.Add(StringTable.GetText(-1927850574))
+            _factorCombo.Text = StringTable.GetText(-1927850582)
+            _factorCombo.Enabled = True
             ' The combination view needs DataMode 1. The term view above needs DataMode 0.
             If DataTools.DataMode = 0 Then ToggleDataMode()
             InitializeGraph()
             hl01.Refresh()
             DataTools.ChartsReady = True
         End If
-        If cb02.Text = DataTools.Messages(1310) Then
-            cb03.Enabled = False
-            cb04.Enabled = False
-            cb05.Enabled = False
+        If ViewBox.Text = DataTools.Messages(1310) Then
+            _primoCombo.Enabled = False
+            _secondoCombo.Enabled = False
+            _factorCombo.Enabled = False
             PlotResultsGraph()
             hl01.Refresh()
         End If
-        If cb02.Text = DataTools.Messages(218) Then
-            cb03.Enabled = False
-            cb04.Enabled = False
-            cb05.Enabled = False
+        If ViewBox.Text = DataTools.Messages(218) Then
+            _primoCombo.Enabled = False
+            _secondoCombo.Enabled = False
+            _factorCombo.Enabled = False
             BuildGraph2()
         End If
     End Sub
@@ -295,16 +295,16 @@ Partial Friend NotInheritable Class MainForm9
                     parts(0) = StringTable.GetText(-1927907776)
                     ' The selections are trimmed, which drops the leading space that Str added to
                     ' the combo entries.
-                    parts(1) = Trim(cb03.Text)
+                    parts(1) = Trim(_primoCombo.Text)
                     parts(2) = StringTable.GetText(-1927855199)
-                    parts(3) = Trim(cb04.Text)
+                    parts(3) = Trim(_secondoCombo.Text)
                     parts(4) = StringTable.GetText(-1927907830)
                     DataTools.CurrentCommand = parts(0) & parts(1) & parts(2) & parts(3) & parts(4)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     parts(0) = StringTable.GetText(-1927907776)
-                    parts(1) = Trim(cb03.Text)
+                    parts(1) = Trim(_primoCombo.Text)
                     parts(2) = StringTable.GetText(-1927855199)
-                    parts(3) = Trim(cb04.Text)
+                    parts(3) = Trim(_secondoCombo.Text)
                     parts(4) = StringTable.GetText(-1927907779)
                     DataTools.CurrentCommand = parts(0) & parts(1) & parts(2) & parts(3) & parts(4)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -358,11 +358,11 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetText(-1927908231)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        cb03.Items.Clear() : cb04.Items.Clear() : cb05.Items.Clear()
+        _primoCombo.Items.Clear() : _secondoCombo.Items.Clear() : _factorCombo.Items.Clear()
         For _rowIndex = 1 To DataTools.ItemCount
-            cb03.Items.Add(Str(_rowIndex)) : cb04.Items.Add(Str(_rowIndex)) : cb05.Items.Add(Str(_rowIndex))
+            _primoCombo.Items.Add(Str(_rowIndex)) : _secondoCombo.Items.Add(Str(_rowIndex)) : _factorCombo.Items.Add(Str(_rowIndex))
         Next
-        cb03.Text = StringTable.GetText(-1927850582) : cb04.Text = StringTable.GetText(-1927850574) : cb05.Text = StringTable.GetText(-1927850582) : cb05.Visible = True
+        _primoCombo.Text = StringTable.GetText(-1927850582) : _secondoCombo.Text = StringTable.GetText(-1927850574) : _factorCombo.Text = StringTable.GetText(-1927850582) : _factorCombo.Visible = True
         itemTotal = DataTools.ItemCount
         tableName = StringTable.GetText(-1927907894)
         DataTools.DropTable(tableName)

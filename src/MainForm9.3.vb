@@ -220,12 +220,12 @@ Partial Friend NotInheritable Class MainForm9
         Dim marker As Rectangle
         Dim textBounds As System.Drawing.RectangleF
 
-        itemText = GetDataBox().Items(e.Index)
+        itemText = ModeBox.Items(e.Index)
         ' Every branch, including Case Else, assigns a colour, so this empty value is never drawn.
         markerColor = New System.Drawing.Color() 'background 
 
         'font 
-        Dim itemValue As String = GetDataBox().Items(e.Index).ToString
+        Dim itemValue As String = ModeBox.Items(e.Index).ToString
         ' Matching is exact and case-sensitive, and the first Case that matches wins. Labels are
         ' compared in upper case, so items must be stored in upper case to get orange. _labels(15)
         ' is compared as it stands.
@@ -426,11 +426,11 @@ Partial Friend NotInheritable Class MainForm9
         Dim marker As Rectangle
         Dim textBounds As System.Drawing.RectangleF
 
-        itemText = GetSplitBox().Items(e.Index)
+        itemText = MeasureBox.Items(e.Index)
         markerColor = New System.Drawing.Color() 'Background
 
         'font 
-        Dim itemValue As String = GetSplitBox().Items(e.Index).ToString
+        Dim itemValue As String = MeasureBox.Items(e.Index).ToString
         Select Case itemValue
             Case UCase(_labels(1))
                 fontSize = 8 'font size
@@ -469,7 +469,7 @@ Partial Friend NotInheritable Class MainForm9
         ' This comes after the first Select so that gray replaces orange for _labels(9) when the
         ' feature is off.
         If DataTools.IsFeatureEnabled(featureKey) = False Then
-            Select Case GetSplitBox().Items(e.Index).ToString
+            Select Case MeasureBox.Items(e.Index).ToString
                 Case UCase(_labels(9))
                     fontSize = 8 'font size
                     markerColor = System.Drawing.Color.Gray 'background

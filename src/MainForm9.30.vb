@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.FormMode = 98
                 SelectMatchingRow()
                 DataTools.ErrorCode = 0
-                GetMainPanel.BringToFront()
+                SidePanel.BringToFront()
             End If
         End If
     End Sub
@@ -183,9 +183,9 @@ Partial Friend NotInheritable Class MainForm9
         Dim found As Short = 0
         Dim rowIdx As Integer
         '
-        For rowIdx = 0 To GetFileGrid.RowCount - 1
+        For rowIdx = 0 To WordsGrid.RowCount - 1
             ' The scan runs to the end of the grid. Every match stores the same value.
-            If GetFileGrid.Rows(rowIdx).Cells(0).Value = DataTools.LanguageCodes(10) Then
+            If WordsGrid.Rows(rowIdx).Cells(0).Value = DataTools.LanguageCodes(10) Then
                 _selectedName = DataTools.LanguageCodes(10)
                 found = 1
             End If
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class MainForm9
             LoadView()
             ' When no row matches, the first grid row becomes the selection. This needs at least
             ' one row after LoadView.
-            _selectedName = CStr(GetFileGrid.Rows(0).Cells(0).Value)
+            _selectedName = CStr(WordsGrid.Rows(0).Cells(0).Value)
             DataTools.LanguageCodes(10) = _selectedName
             RefreshGrid()
         Else

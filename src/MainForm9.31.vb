@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class MainForm9
                     ' The column's presence means results already exist. The progress window is
                     ' closed first so it does not hide the question. An answer of 6 is Yes.
                     If hasColumn = 1 Then
-                        TextsList.Close()
+                        My.Forms.ProgressForm.Close()
                         answer = MsgBox(DataTools.Messages(1133) & StringTable.bst(-1927841309) & DataTools.Messages(1209), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
                         If answer = MsgBoxResult.Yes Then
                             DataTools.CurrentCommand = StringTable.bst(-1927931278)
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
         ' Runs on every path, so the progress window closes even when no statistics were built.
-        TextsList.Close()
+        My.Forms.ProgressForm.Close()
 
         If DataTools.LanguageCodes(11) <> "" Then
             If DataTools.LanguageCodes(11) = StringTable.bst(-1927931233) Then
@@ -438,21 +438,21 @@ Partial Friend NotInheritable Class MainForm9
 
         ' The window is closed before it is reconfigured and shown, so it reappears as a progress
         ' display with only the label and progress bar visible.
-        TextsList.Close()
-        TextsList.Text = DataTools.Messages(1410)
-        TextsList.TextLine2.Visible = False
-        TextsList.TextLine1.Text = DataTools.Messages(422)
-        TextsList.TextLine1.Visible = True
+        My.Forms.ProgressForm.Close()
+        My.Forms.ProgressForm.Text = DataTools.Messages(1410)
+        My.Forms.ProgressForm.TextLine2.Visible = False
+        My.Forms.ProgressForm.TextLine1.Text = DataTools.Messages(422)
+        My.Forms.ProgressForm.TextLine1.Visible = True
 
-        TextsList.Choice1.Visible = False
-        TextsList.Choice2.Visible = False
-        TextsList.Choice3.Visible = False
-        TextsList.Choice4.Visible = False
-        TextsList.OkChoice.Visible = False
+        My.Forms.ProgressForm.Choice1.Visible = False
+        My.Forms.ProgressForm.Choice2.Visible = False
+        My.Forms.ProgressForm.Choice3.Visible = False
+        My.Forms.ProgressForm.Choice4.Visible = False
+        My.Forms.ProgressForm.OkChoice.Visible = False
 
-        TextsList.BusyBar.Visible = True
-        TextsList.Show()
-        TextsList.Refresh()
+        My.Forms.ProgressForm.BusyBar.Visible = True
+        My.Forms.ProgressForm.Show()
+        My.Forms.ProgressForm.Refresh()
 
         Cursor.Current = Cursors.WaitCursor
 

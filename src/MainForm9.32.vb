@@ -336,7 +336,7 @@ Fine:
         GetResultsGrid().DataSource = Nothing
         GetResultsGrid().Rows.Clear()
         GetResultsGrid().DataSource = save_input_1
-        CType(GetPictureBox(), Control).Visible = False
+        CType(PBClip, Control).Visible = False
         GetSidePanel().Visible = True
     End Sub
 End Class

@@ -7,8 +7,8 @@ Partial Friend NotInheritable Class MainForm9
 
     Public Sub RenderChart()
 
-        ContextMenu.Items(0).Text = "Show Hotspot dataTips"
-        ContextMenu.Items(1).Text = "Visualize ALL TEXTS as hotspot tips"
+        ChartMenu.Items(0).Text = "Show Hotspot dataTips"
+        ChartMenu.Items(1).Text = "Visualize ALL TEXTS as hotspot tips"
 
         HotSpotDataTipsToolStripMenuItem.Visible = False
 

@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class MainForm9
 
             ' And evaluates both operands, so the label text and _labels are read even when the
             ' mode is not 3. _labels must hold at least 16 entries.
-            If DataTools.AnalysisMode = 3 And GetModeLabel().Text = UCase(_labels(11)) Then
+            If DataTools.AnalysisMode = 3 And ModeBox.Text = UCase(_labels(11)) Then
 
                 If Not DataTools.TableExists(StringTable.GetString(-1927865448)) Then
                     PrepareData()
@@ -60,10 +60,10 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.LanguageCodes(12) = savedLanguage
                 DataTools.ItemCount = CShort(savedCount)
                 ' Switching the label sends the next call to the selection branch below.
-                GetModeLabel().Text = DataTools.Messages(1309)
+                ModeBox.Text = DataTools.Messages(1309)
                 Cursor.Current = Cursors.Default
 
-            ElseIf DataTools.AnalysisMode = 3 And GetModeLabel().Text = DataTools.Messages(1309) Then
+            ElseIf DataTools.AnalysisMode = 3 And ModeBox.Text = DataTools.Messages(1309) Then
 
                 DataTools.LanguageCodes(20) = String.Empty
                 DataTools.CurrentCommand = StringTable.GetString(-1927865502)
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class MainForm9
                     BuildChart3()
                 End If
 
-            ElseIf DataTools.AnalysisMode = 3 And GetModeLabel().Text = UCase(_labels(7)) Then
+            ElseIf DataTools.AnalysisMode = 3 And ModeBox.Text = UCase(_labels(7)) Then
 
                 DataTools.CurrentCommand = StringTable.GetString(-1927865562)
                 DataTools.ScalarResult = 0
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class MainForm9
                     End If
                 End If
 
-            ElseIf DataTools.AnalysisMode = 3 And GetModeLabel().Text = UCase(_labels(10)) Then
+            ElseIf DataTools.AnalysisMode = 3 And ModeBox.Text = UCase(_labels(10)) Then
 
                 DataTools.CurrentCommand = StringTable.GetString(-1927865562)
                 DataTools.ScalarResult = 0
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 ' Runs only when at least one of the two inputs holds text.
                 If GetFirstInput().Text <> String.Empty Or GetSecondInput().Text <> String.Empty Then
-                    If GetModeLabel().Text = DataTools.Messages(595) Then
+                    If ModeBox.Text = DataTools.Messages(595) Then
                         BuildChart2()
                     Else
                         LoadAnalysis()
@@ -183,13 +183,13 @@ Partial Friend NotInheritable Class MainForm9
 
                 ' Cases are tried in order and the first match wins. Most compare against
                 ' upper-case text, so the label must be upper case to match them.
-                Select Case GetModeLabel().Text
+                Select Case ModeBox.Text
 
                     Case DataTools.Messages(363)
                         SelectedView = 1
                         LoadAndPlot()
 
-                    Case UCase(GetOptionLabel().Text)
+                    Case UCase(MeasureBox.Text)
                         SelectedView = 2
                         ShowDefaultChart()
 

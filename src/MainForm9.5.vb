@@ -76,10 +76,10 @@ Partial Friend Class MainForm9
                 GetMainToolTip().SetToolTip(GetCloseButton(), StringTable.GetString(-1927871855))
                 GetCloseButton().Text = StringTable.GetString(-1927871919)
         End Select
-        GetMainMenu().Items(0).Text = DataTools.Messages(1718) & StringTable.GetString(-1927871654)
-        GetMainMenu().Items(1).Text = DataTools.Messages(1742)
-        GetMainMenu().Items(2).Text = DataTools.Messages(1737)
-        GetMainMenu().Items(3).Text = DataTools.Messages(1736)
+        GetWordMenu().Items(0).Text = DataTools.Messages(1718) & StringTable.GetString(-1927871654)
+        GetWordMenu().Items(1).Text = DataTools.Messages(1742)
+        GetWordMenu().Items(2).Text = DataTools.Messages(1737)
+        GetWordMenu().Items(3).Text = DataTools.Messages(1736)
         GetRowMenu().Items(0).Text = DataTools.Messages(1737)
         GetRowMenu().Items(1).Text = DataTools.Messages(1736)
         GetOutputMenu().Items(0).Text = DataTools.Messages(1733)
@@ -157,12 +157,12 @@ Partial Friend Class MainForm9
             Text = DataTools.Messages(1240)
             GetMainToolTip().SetToolTip(GetSaveButton(), DataTools.Messages(1112))
             GetGraphButton().Text = DataTools.Messages(164)
-            GetMainToolTip().SetToolTip(GetTableExportButton(), DataTools.Messages(185))
+            GetMainToolTip().SetToolTip(ExportButton, DataTools.Messages(185))
             GetMeasureBox().Text = DataTools.Messages(328)
             GetMainToolTip().SetToolTip(GetCancelButton(), DataTools.Messages(891))
             GetModeGroup().Text = DataTools.Messages(485)
             GetResultLabel().Text = DataTools.Messages(1409)
-            GetPathLabel().Text = UCase(DataTools.ResultPath)
+            TextBox3.Text = UCase(DataTools.ResultPath)
             Select Case DataTools.TaskType
                 Case 1
                     Text = DataTools.Messages(1056)
@@ -215,9 +215,9 @@ Partial Friend Class MainForm9
                     GetSecondLabel().Text = DataTools.Messages(658)
                     GetRunButton().Text = StringTable.GetString(-1927871739) & DataTools.Messages(1409)
                     GetGraphButton().Text = DataTools.Messages(164)
-                    GetMainToolTip().SetToolTip(GetReportButton(), StringTable.GetString(-1927850118) & DataTools.Messages(1478))
+                    GetMainToolTip().SetToolTip(PrintButton, StringTable.GetString(-1927850118) & DataTools.Messages(1478))
                     GetMainToolTip().SetToolTip(GetCancelButton(), DataTools.Messages(891))
-                    GetPathLabel().Text = UCase(DataTools.ResultPath)
+                    TextBox3.Text = UCase(DataTools.ResultPath)
                     SelectedView = 1
                     DataTools.CurrentStep = 1
                     LoadEntries()
@@ -279,7 +279,7 @@ Partial Friend Class MainForm9
         If DataTools.TaskType = 1 Then
             LoadAndPlot()
         End If
-        GetReportButton().Enabled = True
+        PrintButton.Enabled = True
         GetPrintButton().Enabled = True
         ' The start form is hidden once this window is set up. ResetPanels has already minimized
         ' it for TaskType 5.
@@ -302,7 +302,7 @@ Partial Friend Class MainForm9
     ''' </summary>
     Private Sub ResetPanels()
         Dim heading As String
-        GetMainMenu().Items(1).Enabled = False
+        GetWordMenu().Items(1).Enabled = False
         GetFirstLabel().Visible = False
         GetSecondLabel().Visible = False
         GetFirstValueBox().Visible = False
@@ -323,7 +323,7 @@ Partial Friend Class MainForm9
         GetViewBox().Items.Add(DataTools.Messages(1309))
         GetViewBox().Items.Add(Trim(UCase(DataTools.Messages(21))))
         GetViewBox().Text = DataTools.Messages(595) & StringTable.GetString(-1927865382)
-        GetPathLabel().Text = UCase(DataTools.ProjectPath)
+        TextBox3.Text = UCase(DataTools.ProjectPath)
         DataTools.SelectedRow = 0
         ' For a LanguageIndex outside 1–4, ExtraLabel and _actionHint keep their previous values
         ' and the clear button gets no new tooltip.
@@ -373,7 +373,7 @@ Partial Friend Class MainForm9
         GetFilterGroup().Text = UCase(DataTools.Messages(1432)) & StringTable.GetString(-1927846139) & DataTools.Messages(1427)
         GetMainToolTip().SetToolTip(GetPrintButton(), StringTable.GetString(-1927850118) & DataTools.Messages(1478))
         GetResetButton().Text = DataTools.Messages(1433)
-        GetPathLabel().Text = UCase(DataTools.ProjectPath)
+        TextBox3.Text = UCase(DataTools.ProjectPath)
         GetSearchButton().Text = UCase(DataTools.Messages(1524))
         DataTools.SelectedRow = 0
         GetPlotControl().Visible = False

@@ -66,34 +66,34 @@ Partial Class MainForm9
         _labels(10) = UCase(ChrW(1064) & ChrW(1072) & ChrW(1073) & ChrW(1083) & ChrW(1086) & ChrW(1085))
 
         ' Strings.Left returns the whole message when it is shorter than 4 characters. _labels(15)
-        ' is the default entry of the database list (see ComboBoxChoice_DATABASE.Text below), so
+        ' is the default entry of the database list (see ModeBox.Text below), so
         ' its text must match the first item exactly.
         id = Strings.Left(Messages(796), 4)
         lin = Strings.Left(Messages(890), 4)
         _labels(15) = ChrW(34) & ChrW(34) & ChrW(32) & ChrW(34) & id & ChrW(34) & ChrW(32) & ChrW(34) & lin & ChrW(34)
 
-        ComboBoxA.Items.Clear()
-        ComboBoxA.Items.Add(UCase(_labels(1)))
-        ComboBoxA.Items.Add(UCase(_labels(13)))
-        ComboBoxA.Items.Add(UCase(_labels(9)))
+        MeasureBox.Items.Clear()
+        MeasureBox.Items.Add(UCase(_labels(1)))
+        MeasureBox.Items.Add(UCase(_labels(13)))
+        MeasureBox.Items.Add(UCase(_labels(9)))
 
         give = 0
         If fan(ChrW(34) & ChrW(34)) Then give = 1
-        Dim lang As Integer = ComboBoxA.Items.Count
+        Dim lang As Integer = MeasureBox.Items.Count
         ' The five extra analysis types are added only when drh is 0 and fan returned True.
         ' Otherwise the list keeps its three base entries.
         If drh = 0 And give = 1 Then
-            If ComboBoxA.Items.Count < 5 Then
-                ComboBoxA.Items.Add(UCase(_labels(3)))
-                ComboBoxA.Items.Add(UCase(_labels(12)))
-                ComboBoxA.Items.Add(UCase(_labels(4)))
-                ComboBoxA.Items.Add(UCase(_labels(5)))
-                ComboBoxA.Items.Add(UCase(_labels(6)))
+            If MeasureBox.Items.Count < 5 Then
+                MeasureBox.Items.Add(UCase(_labels(3)))
+                MeasureBox.Items.Add(UCase(_labels(12)))
+                MeasureBox.Items.Add(UCase(_labels(4)))
+                MeasureBox.Items.Add(UCase(_labels(5)))
+                MeasureBox.Items.Add(UCase(_labels(6)))
             End If
         End If
 
         ' The analysis list always starts on its first entry, _labels(1).
-        ComboBoxA.Text = UCase(_labels(1))
+        MeasureBox.Text = UCase(_labels(1))
         ' dor stays False while the lists and grid are filled and is set True again once loading
         ' is done.
         dor = False
@@ -108,13 +108,13 @@ Partial Class MainForm9
         If Not ImportCode = 91 Then
 
             GroupBoxA.Location = New System.Drawing.Point(3, 30)
-            Button1.Location = New System.Drawing.Point(3, 57)
-            ButtonExcel.Location = New System.Drawing.Point(3, 84)
+            ClearButton.Location = New System.Drawing.Point(3, 57)
+            ChartButton.Location = New System.Drawing.Point(3, 84)
 
             Text = Messages(1030)
             ToolTip1.SetToolTip(GetSaveButton(), Messages(1112))
-            ButtonExcel.Text = Messages(164)
-            ToolTip1.SetToolTip(ButtonB, Messages(185))
+            ChartButton.Text = Messages(164)
+            ToolTip1.SetToolTip(ExportButton, Messages(185))
             ToolTip1.SetToolTip(GetCancelButton(), Messages(891))
             ' The tooltip starts with the range 1-4 ahead of the text of Messages(1478).
             ToolTip1.SetToolTip(TextBoxD, "1-4" & ChrW(13) & Messages(1478))
@@ -137,9 +137,9 @@ Partial Class MainForm9
             Me.Text = Messages(1030) & ChrW(160) & ChrW(40) & UCase(Messages(324)) & ChrW(160) & ChrW(183) & ChrW(160) & UCase(_mapName) & ChrW(160) & ChrW(183) & ChrW(160) & UCase(Messages(979)) & ChrW(160) & ChrW(183) & ChrW(160) & LanguageCodes(3) & ChrW(41)
         End If
 
-        Button1.Text = ChrW(80) & ChrW(101) & ChrW(55369) & ChrW(56592) & ChrW(74) & ChrW(114) & ChrW(55345) & ChrW(56507) & ChrW(107) & ChrW(56348) & ChrW(122) & ChrW(56346) & ChrW(107) & ChrW(55306) & ChrW(56394) & ChrW(98) & ChrW(56509) & ChrW(64) & ChrW(116) & ChrW(103)
-        Button1.Image = My.Resources.ebf()
-        Button1.ImageAlign = Drawing.ContentAlignment.MiddleLeft
+        ClearButton.Text = ChrW(80) & ChrW(101) & ChrW(55369) & ChrW(56592) & ChrW(74) & ChrW(114) & ChrW(55345) & ChrW(56507) & ChrW(107) & ChrW(56348) & ChrW(122) & ChrW(56346) & ChrW(107) & ChrW(55306) & ChrW(56394) & ChrW(98) & ChrW(56509) & ChrW(64) & ChrW(116) & ChrW(103)
+        ClearButton.Image = My.Resources.ebf()
+        ClearButton.ImageAlign = Drawing.ContentAlignment.MiddleLeft
 
         GetOpenButton().Text = ChrW(84) & ChrW(69) & ChrW(83) & ChrW(84) & ChrW(32) & ChrW(67) & ChrW(79) & ChrW(77) & ChrW(80) & ChrW(76) & ChrW(69) & ChrW(84) & ChrW(69)
 
@@ -148,35 +148,35 @@ Partial Class MainForm9
 
         Dim lab(0 To 1) As String
 
-        ComboBoxChoice_DATABASE.Items.Clear()
-        ComboBoxChoice_DATABASE.Items.Add(_labels(15))
-        ComboBoxChoice_DATABASE.Items.Add(UCase(Messages(796)))
-        ComboBoxChoice_DATABASE.Items.Add(UCase(Messages(890)))
-        ComboBoxChoice_DATABASE.Items.Add(ChrW(67) & ChrW(111) & ChrW(109) & ChrW(98) & ChrW(105) & ChrW(110) & ChrW(101) & ChrW(100))
-        ComboBoxChoice_DATABASE.Items.Add(ChrW(83) & ChrW(105) & ChrW(117) & ChrW(99) & ChrW(104) & ChrW(97) & ChrW(110))
+        ModeBox.Items.Clear()
+        ModeBox.Items.Add(_labels(15))
+        ModeBox.Items.Add(UCase(Messages(796)))
+        ModeBox.Items.Add(UCase(Messages(890)))
+        ModeBox.Items.Add(ChrW(67) & ChrW(111) & ChrW(109) & ChrW(98) & ChrW(105) & ChrW(110) & ChrW(101) & ChrW(100))
+        ModeBox.Items.Add(ChrW(83) & ChrW(105) & ChrW(117) & ChrW(99) & ChrW(104) & ChrW(97) & ChrW(110))
 
-        ComboBoxChoice_DATABASE.Text = _labels(15)
+        ModeBox.Text = _labels(15)
 
         ' With OwnerDrawFixed the combo boxes paint no item text themselves, so items appear only
         ' through a DrawItem handler.
-        ComboBoxChoice_DATABASE.DrawMode = DrawMode.OwnerDrawFixed
-        ComboBoxA.DrawMode = DrawMode.OwnerDrawFixed
+        ModeBox.DrawMode = DrawMode.OwnerDrawFixed
+        MeasureBox.DrawMode = DrawMode.OwnerDrawFixed
 
         GetOpenButton().Text = Trim(UCase(Messages(32)))
         ToolTip1.SetToolTip(GetOpenButton(), ChrW(80) & ChrW(114) & ChrW(101) & ChrW(112) & ChrW(97) & ChrW(114) & ChrW(97) & ChrW(116) & ChrW(105) & ChrW(111) & ChrW(110) & ChrW(32) & ChrW(111) & ChrW(102) & ChrW(32) & ChrW(119) & ChrW(111) & ChrW(114) & ChrW(100) & ChrW(115) & ChrW(46) & ChrW(13) & ChrW(87) & ChrW(97) & ChrW(114) & ChrW(110) & ChrW(105) & ChrW(110) & ChrW(103) & ChrW(58) & ChrW(32) & ChrW(99) & ChrW(108) & ChrW(111) & ChrW(115) & ChrW(101) & ChrW(32) & ChrW(97) & ChrW(108) & ChrW(108) & ChrW(32) & ChrW(119) & ChrW(111) & ChrW(114) & ChrW(100) & ChrW(32) & ChrW(112) & ChrW(114) & ChrW(111) & ChrW(99) & ChrW(101) & ChrW(115) & ChrW(115) & ChrW(101) & ChrW(115) & ChrW(46))
 
-        ButtonExcel.Enabled = False
+        ChartButton.Enabled = False
         If Not drh = 1 Then
-            ButtonExcel.Enabled = False
+            ChartButton.Enabled = False
         Else
-            ButtonExcel.Enabled = True
+            ChartButton.Enabled = True
 
         End If
 
         If LanguageCodes(1) = ChrW(87) & ChrW(111) & ChrW(114) & ChrW(100) Then
-            ButtonExcel.Enabled = True
+            ChartButton.Enabled = True
         Else
-            ButtonExcel.Enabled = False
+            ChartButton.Enabled = False
         End If
 
         '... prepare commands ...
@@ -203,10 +203,10 @@ Partial Class MainForm9
             End If
         End If
         '... clear Grid1 ...
-        DataGridView_DATABASE.DataSource = Nothing
+        WordsGrid.DataSource = Nothing
         ' DataSource must be cleared first, because Rows.Clear throws InvalidOperationException
         ' while the grid is still bound to a table.
-        DataGridView_DATABASE.Rows.Clear()
+        WordsGrid.Rows.Clear()
         Try
             ' Only SqlException is caught here. Any other exception from the query leaves this
             ' method.
@@ -224,14 +224,14 @@ Partial Class MainForm9
             ' The first column's header carries the row count. Str puts a leading space before a
             ' non-negative number, so 250 rows appear as " 250" inside the brackets.
             dt.Columns(0).ColumnName = ChrW(68) & ChrW(97) & ChrW(116) & ChrW(97) & ChrW(98) & ChrW(97) & ChrW(115) & ChrW(101) & ChrW(32) & ChrW(40) & Str(dt.Rows.Count) & ChrW(41)
-            DataGridView_DATABASE.DataSource = dt
+            WordsGrid.DataSource = dt
 
         Catch SqlEx As Data.SqlClient.SqlException
             MessageBox.Show(SqlEx.Message)
         End Try
 
-        If DataGridView_DATABASE.Rows.Count > 0 AndAlso DataGridView_DATABASE.Rows(0).Cells(0).Value IsNot Nothing Then
-            LanguageCodes(4) = DataGridView_DATABASE.Rows(0).Cells(0).Value.ToString
+        If WordsGrid.Rows.Count > 0 AndAlso WordsGrid.Rows(0).Cells(0).Value IsNot Nothing Then
+            LanguageCodes(4) = WordsGrid.Rows(0).Cells(0).Value.ToString
         End If
 
         TextBox1.Visible = True
@@ -244,19 +244,19 @@ Partial Class MainForm9
         '... repaint the Grid1 ...
         Cursor.Current = Cursors.Default
 
-        DataGridView_DATABASE.Refresh()
+        WordsGrid.Refresh()
         ' The widths are 75% and 20% of the grid width, leaving 5% spare. A 400-pixel grid gives
         ' 300 and 80. A failed query leaves the grid without columns, and the layout is skipped.
-        If DataGridView_DATABASE.Columns.Count > 1 Then
-            DataGridView_DATABASE.Columns(0).Width = DataGridView_DATABASE.Width * 75 / 100
-            DataGridView_DATABASE.Columns(1).Width = DataGridView_DATABASE.Width * 20 / 100
+        If WordsGrid.Columns.Count > 1 Then
+            WordsGrid.Columns(0).Width = WordsGrid.Width * 75 / 100
+            WordsGrid.Columns(1).Width = WordsGrid.Width * 20 / 100
             ' Both columns are read-only, so the grid only shows the counts.
-            DataGridView_DATABASE.Columns(0).ReadOnly = True
-            DataGridView_DATABASE.Columns(1).ReadOnly = True
-            DataGridView_DATABASE.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-            DataGridView_DATABASE.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            WordsGrid.Columns(0).ReadOnly = True
+            WordsGrid.Columns(1).ReadOnly = True
+            WordsGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            WordsGrid.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         End If
-        DataGridView_DATABASE.Cursor = Cursors.Hand
+        WordsGrid.Cursor = Cursors.Hand
 
         My.Forms.ProgressForm.Dispose()
 

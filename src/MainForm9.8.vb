@@ -19,29 +19,29 @@ Partial Friend NotInheritable Class MainForm9
 
         If _isReady Then
 
-            ' In mode 3 without cmn_oSx the form is made fully transparent and the handler returns
-            ' at once, so fn_s1 is neither touched nor hidden.
-            If cmn_i0 = 3 And Not cmn_oSx Then
+            ' In mode 3 without DataTools.ResizeEnabled the form is made fully transparent and the handler returns
+            ' at once, so My.Forms.MainForm8 is neither touched nor hidden.
+            If DataTools.TaskType = 3 And Not DataTools.ResizeEnabled Then
 
                 Me.Opacity = 0
                 Exit Sub
             End If
 
-            ' This checks fn_s1's state before the next line may minimize it. Modes 3 and 5 are
+            ' This checks My.Forms.MainForm8's state before the next line may minimize it. Modes 3 and 5 are
             ' never minimized here.
-            If fn_s1.WindowState = FormWindowState.Minimized Then fn_s1.Visible = False
+            If My.Forms.MainForm8.WindowState = FormWindowState.Minimized Then My.Forms.MainForm8.Visible = False
 
-            If cmn_oSx And cmn_i0 <> 3 And cmn_i0 <> 5 Then fn_s1.WindowState = FormWindowState.Minimized
-            fn_s1.ShowInTaskbar = False
+            If DataTools.ResizeEnabled And DataTools.TaskType <> 3 And DataTools.TaskType <> 5 Then My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+            My.Forms.MainForm8.ShowInTaskbar = False
 
             ' Example: form height 700, Ta_Panel17 height 200, mode 1 gives 700 - 200 - 120 = 380.
-            If cmn_i0 = 2 Then
+            If DataTools.TaskType = 2 Then
                 Panel2.Height = Me.Height - Ta_Panel17.Height - 90
             Else
-                If cmn_i0 = 1 Or cmn_i0 = 3 Then Panel2.Height = Me.Height - Ta_Panel17.Height - 120 Else Panel2.Height = Me.Height - Ta_Panel17.Height - 100
+                If DataTools.TaskType = 1 Or DataTools.TaskType = 3 Then Panel2.Height = Me.Height - Ta_Panel17.Height - 120 Else Panel2.Height = Me.Height - Ta_Panel17.Height - 100
             End If
 
-            If cmn_i0 = 1 Or cmn_i0 = 3 Then
+            If DataTools.TaskType = 1 Or DataTools.TaskType = 3 Then
                 Ta_Panel17.Location = New Point(Panel2.Location.X.ToString, Panel2.Height + 25)
             Else
                 Ta_Panel17.Location = New Point(Panel2.Location.X.ToString, Panel2.Height + 45)
@@ -57,16 +57,16 @@ Partial Friend NotInheritable Class MainForm9
             ProEssentials1.Height = Panel2.Height + Ta_Panel17.Height - 3
             Pesgo2.Height = ProEssentials1.Height
 
-            Ta_TextBox3.Text = UCase(ResultPath)
+            TextBox3.Text = UCase(ResultPath)
 
-            If cmn_i0 = 2 Then
-                Ta_TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height - 8)
+            If DataTools.TaskType = 2 Then
+                TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height - 8)
             Else
-                Ta_TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height + 8)
+                TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height + 8)
             End If
-            Ta_TextBox3.Width = Me.Width
+            TextBox3.Width = Me.Width
 
-            If cmn_i0 = 3 Then
+            If DataTools.TaskType = 3 Then
 
                 Ta_Panel29.Top = 5
                 Ta_TextBox5.Top = Ta_Panel29.Top + Ta_Panel29.Height
@@ -80,9 +80,9 @@ Partial Friend NotInheritable Class MainForm9
 
 
             ' Mode 5 ends in Exit Sub on both paths, so the preview sizing, the shared height
-            ' block and the final ShowInTaskbar and fn_s1.Hide() never run for mode 5 once
+            ' block and the final ShowInTaskbar and My.Forms.MainForm8.Hide() never run for mode 5 once
             ' _isReady is set.
-            If cmn_i0 = 5 Then
+            If DataTools.TaskType = 5 Then
 
                 StatusPanel.Visible = True
                 Ta_RootImage8.Visible = True
@@ -104,11 +104,11 @@ Partial Friend NotInheritable Class MainForm9
                 Ta_RootImage8.Location = New Point(StatusPanel.Location.X.ToString, StatusPanel.Top + StatusPanel.Height - 10)
 
                 ' This replaces the Y coordinate just set on the line above.
-                Ta_RootImage8.Top = Ta_TextBox3.Top - Ta_RootImage8.Height - 5
+                Ta_RootImage8.Top = TextBox3.Top - Ta_RootImage8.Height - 5
 
                 Dim hs As Double
 
-                If cmn_oSx Then
+                If DataTools.ResizeEnabled Then
 
                     If cmn_t1 Then
 
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class MainForm9
                         End If
 
                         Ta_RootImage8.Top = StatusPanel.Top + StatusPanel.Height
-                        Ta_TextBox3.Top = Ta_RootImage8.Top + Ta_RootImage8.Height
+                        TextBox3.Top = Ta_RootImage8.Top + Ta_RootImage8.Height
                         FooterPanel.Top = MainToolStrip.Height + 5
 
                         FooterPanel.Height = hs
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class MainForm9
                     hs = Ta_RootImage8.Top
                 End If
 
-                Ta_TextBox3.Top = Ta_RootImage8.Top + Ta_RootImage8.Height + 15
+                TextBox3.Top = Ta_RootImage8.Top + Ta_RootImage8.Height + 15
 
                 FooterPanel.Top = MainToolStrip.Height + 5
                 FooterPanel.Height = hs
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class MainForm9
 
             End If
 
-            If cmn_i0 = 4 Then
+            If DataTools.TaskType = 4 Then
 
                 SidePanel.Top = Panel2.Top
                 If Me.Width > 350 Then SidePanel.Width = Me.Width - 293
@@ -184,7 +184,7 @@ Partial Friend NotInheritable Class MainForm9
 
             Else
 
-                If cmn_i0 = 2 Then
+                If DataTools.TaskType = 2 Then
                     HeaderPanel.Location = New Point(Ta_Panel17.Location.X.ToString, Ta_Panel17.Top + Ta_Panel17.Height - 60)
                 Else
                     HeaderPanel.Location = New Point(Ta_Panel17.Location.X.ToString, Ta_Panel17.Top + Ta_Panel17.Height - 40)
@@ -193,11 +193,11 @@ Partial Friend NotInheritable Class MainForm9
             End If
 
             ' This overrides the HeaderPanel position set for modes other than 2 and 4.
-            If cmn_i0 = 1 Or cmn_i0 = 3 Then
+            If DataTools.TaskType = 1 Or DataTools.TaskType = 3 Then
 
                 HeaderPanel.Location = New Point(Ta_Panel17.Location.X.ToString, Ta_Panel17.Top + Ta_Panel17.Height - 15)
 
-                If cmn_i0 = 1 Then
+                If DataTools.TaskType = 1 Then
 
                     Ta_Panel29.Top = Ta_TextBox5.Top + 39
                     DetailsGroup.Top = Ta_Panel29.Top + 40
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 OpenButton.Visible = True
 
-                Ta_TextBox3.Location = New Point(0, HeaderPanel.Top + 45)
+                TextBox3.Location = New Point(0, HeaderPanel.Top + 45)
 
                 Dt_DateTimePicker3.Enabled = False
 
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class MainForm9
             End If
 
             ' This replaces the OpenButton.Top value set for mode 3 in the block above.
-            If cmn_i0 = 3 Then
+            If DataTools.TaskType = 3 Then
 
                 OpenButton.Top = (HeaderPanel.Top - 20)
                 SidePanel.Top = Panel2.Top
@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class MainForm9
             End If
 
             ' CancelButton is only ever enabled in this handler, never disabled.
-            If cmn_i0 = 3 And ResultsGrid.Visible = True Then CancelButton.Enabled = True
+            If DataTools.TaskType = 3 And ResultsGrid.Visible = True Then CancelButton.Enabled = True
 
             FooterPanel.Left = SidePanel.Left
 
@@ -237,26 +237,26 @@ Partial Friend NotInheritable Class MainForm9
 
             ' When not ready, mode 3 is grouped with neither the 120 margin nor the 25 offset,
             ' unlike in the ready branch.
-            If cmn_i0 = 3 And Not cmn_oSx Then
+            If DataTools.TaskType = 3 And Not DataTools.ResizeEnabled Then
 
                 Me.Opacity = 0
                 Exit Sub
             End If
 
 
-            If fn_s1.WindowState = FormWindowState.Minimized Then fn_s1.Visible = False
+            If My.Forms.MainForm8.WindowState = FormWindowState.Minimized Then My.Forms.MainForm8.Visible = False
 
-            If cmn_oSx And cmn_i0 <> 3 And cmn_i0 <> 5 Then fn_s1.WindowState = FormWindowState.Minimized
-            fn_s1.ShowInTaskbar = False
+            If DataTools.ResizeEnabled And DataTools.TaskType <> 3 And DataTools.TaskType <> 5 Then My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+            My.Forms.MainForm8.ShowInTaskbar = False
 
 
-            If cmn_i0 = 2 Then
+            If DataTools.TaskType = 2 Then
                 Panel2.Height = Me.Height - Ta_Panel17.Height - 90
             Else
-                If cmn_i0 = 1 Then Panel2.Height = Me.Height - Ta_Panel17.Height - 120 Else Panel2.Height = Me.Height - Ta_Panel17.Height - 100
+                If DataTools.TaskType = 1 Then Panel2.Height = Me.Height - Ta_Panel17.Height - 120 Else Panel2.Height = Me.Height - Ta_Panel17.Height - 100
             End If
 
-            If cmn_i0 = 1 Then
+            If DataTools.TaskType = 1 Then
                 Ta_Panel17.Location = New Point(Panel2.Location.X.ToString, Panel2.Height + 25)
             Else
                 Ta_Panel17.Location = New Point(Panel2.Location.X.ToString, Panel2.Height + 45)
@@ -270,16 +270,16 @@ Partial Friend NotInheritable Class MainForm9
             ProEssentials1.Height = Panel2.Height + Ta_Panel17.Height - 3
             Pesgo2.Height = ProEssentials1.Height
 
-            Ta_TextBox3.Text = UCase(ResultPath)
+            TextBox3.Text = UCase(ResultPath)
 
-            If cmn_i0 = 2 Then
-                Ta_TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height - 8)
+            If DataTools.TaskType = 2 Then
+                TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height - 8)
             Else
-                Ta_TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height + 8)
+                TextBox3.Location = New Point(0, Panel2.Location.Y.ToString + ProEssentials1.Height + 8)
             End If
-            Ta_TextBox3.Width = Me.Width
+            TextBox3.Width = Me.Width
 
-            If cmn_i0 = 3 Then
+            If DataTools.TaskType = 3 Then
 
                 Ta_Panel29.Top = 5
                 Ta_TextBox5.Top = Ta_Panel29.Top + Ta_Panel29.Height
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class MainForm9
 
             End If
 
-            If cmn_i0 = 5 Then
+            If DataTools.TaskType = 5 Then
 
                 StatusPanel.Visible = True
                 Ta_RootImage8.Visible = True
@@ -313,10 +313,10 @@ Partial Friend NotInheritable Class MainForm9
                 StatusPanel.Location = New Point(Panel2.Location.X.ToString, Panel2.Height + 30)
                 Ta_RootImage8.Location = New Point(StatusPanel.Location.X.ToString, StatusPanel.Top + StatusPanel.Height - 10)
 
-                Ta_RootImage8.Top = Ta_TextBox3.Top - Ta_RootImage8.Height - 5
-                ' ShowSummaryGrid or FnTyx runs only with cmn_oSx. Either way the handler returns
+                Ta_RootImage8.Top = TextBox3.Top - Ta_RootImage8.Height - 5
+                ' ShowSummaryGrid or FnTyx runs only with DataTools.ResizeEnabled. Either way the handler returns
                 ' without the shared layout below.
-                If cmn_oSx Then
+                If DataTools.ResizeEnabled Then
                     If Me.ResultsGrid.Visible Then
                         ShowSummaryGrid()
                     Else
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class MainForm9
                 Exit Sub
             End If
 
-            If cmn_i0 = 4 Then
+            If DataTools.TaskType = 4 Then
 
                 SidePanel.Top = Panel2.Top
                 If Me.Width > 350 Then SidePanel.Width = Me.Width - 280
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class MainForm9
                 HeaderPanel.Location = New Point(Ta_Panel26.Location.X.ToString, Ta_Panel26.Top + Ta_Panel26.Height)
             Else
 
-                If cmn_i0 = 2 Then
+                If DataTools.TaskType = 2 Then
                     HeaderPanel.Location = New Point(Ta_Panel17.Location.X.ToString, Ta_Panel17.Top + Ta_Panel17.Height - 60)
                 Else
                     HeaderPanel.Location = New Point(Ta_Panel17.Location.X.ToString, Ta_Panel17.Top + Ta_Panel17.Height - 40)
@@ -349,13 +349,13 @@ Partial Friend NotInheritable Class MainForm9
 
             End If
 
-            If cmn_i0 = 1 Then
+            If DataTools.TaskType = 1 Then
 
                 HeaderPanel.Location = New Point(Ta_Panel17.Location.X.ToString, Ta_Panel17.Top + Ta_Panel17.Height - 15)
                 OpenButton.Top = (HeaderPanel.Top - 22)
                 OpenButton.Visible = True
 
-                Ta_TextBox3.Location = New Point(0, HeaderPanel.Top + 45)
+                TextBox3.Location = New Point(0, HeaderPanel.Top + 45)
 
                 Dt_DateTimePicker3.Enabled = False
 
@@ -387,25 +387,25 @@ Partial Friend NotInheritable Class MainForm9
 
         End If
 
-        ' hs6 stays 0 when cmn_i0 is above 5, which collapses the panels below to the toolstrip
+        ' hs6 stays 0 when DataTools.TaskType is above 5, which collapses the panels below to the toolstrip
         ' adjustment alone.
         Dim hs6 As Double
 
 
-        If cmn_i0 <= 3 Then
+        If DataTools.TaskType <= 3 Then
 
             ' Example: HeaderPanel Top 500 and Height 60 give 440.
             hs6 = HeaderPanel.Top - HeaderPanel.Height
 
-            Ta_TextBox3.Top = HeaderPanel.Top + HeaderPanel.Height
+            TextBox3.Top = HeaderPanel.Top + HeaderPanel.Height
 
-        ElseIf cmn_i0 = 4 Then
+        ElseIf DataTools.TaskType = 4 Then
             hs6 = HeaderPanel.Top - HeaderPanel.Height
-            Ta_TextBox3.Top = HeaderPanel.Top + HeaderPanel.Height
-        ElseIf cmn_i0 = 5 Then
+            TextBox3.Top = HeaderPanel.Top + HeaderPanel.Height
+        ElseIf DataTools.TaskType = 5 Then
 
             hs6 = Ta_RootImage8.Top - Ta_RootImage8.Height
-            Ta_TextBox3.Top = Ta_RootImage8.Top + Ta_RootImage8.Height
+            TextBox3.Top = Ta_RootImage8.Top + Ta_RootImage8.Height
         End If
 
 
@@ -414,17 +414,17 @@ Partial Friend NotInheritable Class MainForm9
 
             hs6 = hs6 + MainToolStrip.Height + 10
 
-            If cmn_i0 = 2 Or cmn_i0 = 4 Then
+            If DataTools.TaskType = 2 Or DataTools.TaskType = 4 Then
                 Panel2.Height = Panel2.Height + OpenButton.Height
             End If
 
         End If
 
         ' Mode 1 repositions HeaderPanel a final time from Panel2, after the toolstrip adjustment.
-        If cmn_i0 = 1 Then
+        If DataTools.TaskType = 1 Then
 
             HeaderPanel.Location = New Point(Panel2.Location.X.ToString, Panel2.Height + Ta_Panel17.Height + 15)
-            Ta_TextBox3.Top = HeaderPanel.Top + HeaderPanel.Height + 5
+            TextBox3.Top = HeaderPanel.Top + HeaderPanel.Height + 5
 
         End If
 
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class MainForm9
         SidePanel.Height = hs6
         ' This is reached only when no mode returned early above.
         Me.ShowInTaskbar = True
-        fn_s1.Hide()
+        My.Forms.MainForm8.Hide()
 
     End Sub
 

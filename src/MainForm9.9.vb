@@ -39,8 +39,8 @@ Partial Friend NotInheritable Class MainForm9
         length_X = PeFunction1.Width
         length_y = PeFunction1.Height
 
-        DataTools.LanguageCodes(5) = tb_url_FILTER.Text
-        DataTools.LanguageCodes(7) = tb_testo_FILTER.Text
+        DataTools.LanguageCodes(5) = MeasureBox.Text
+        DataTools.LanguageCodes(7) = ModeBox.Text
         cmdFrequency.Visible = False
 
         DataTools.CurrentCommand = StringTable.Lookup(-1927808475)

@@ -252,17 +252,6 @@ Partial Friend NotInheritable Class MainForm9
 
     ' The table-view switch (BindResultsGrid/LoadSummaryPage hide the charts and show the side
     ' panel; BuildChart2 hides it to show the chart).
-    Private ReadOnly Property GetTableView As Panel
-        Get
-            Return SidePanel
-        End Get
-    End Property
-
-    Private ReadOnly Property GetMainPanel As Panel
-        Get
-            Return SidePanel
-        End Get
-    End Property
 
     Private ReadOnly Property GetPreviewBrowser As WebBrowser
         Get
@@ -277,19 +266,6 @@ Partial Friend NotInheritable Class MainForm9
     End Property
 
     Private ReadOnly Property GetViewBox As ComboBox
-        Get
-            Return ViewBox
-        End Get
-    End Property
-
-    ' cb02 / MethodOption: the view chosen in ViewBox (Trim(UCase(Messages(21))), Messages(1309)).
-    Private ReadOnly Property cb02 As ComboBox
-        Get
-            Return ViewBox
-        End Get
-    End Property
-
-    Private ReadOnly Property MethodOption As ComboBox
         Get
             Return ViewBox
         End Get
@@ -350,20 +326,8 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property Button1 As Button
-        Get
-            Return ClearButton
-        End Get
-    End Property
-
     ' Print and report share the tooltip StringTable(-1927850118) & Messages(1478).
     Private ReadOnly Property GetPrintButton As Button
-        Get
-            Return PrintButton
-        End Get
-    End Property
-
-    Private ReadOnly Property GetReportButton As Button
         Get
             Return PrintButton
         End Get
@@ -405,20 +369,8 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    ' The export button carries the tooltip Messages(185) under all three names.
+    ' The export button carries the tooltip Messages(185).
     Private ReadOnly Property GetExportButton As Button
-        Get
-            Return ExportButton
-        End Get
-    End Property
-
-    Private ReadOnly Property GetTableExportButton As Button
-        Get
-            Return ExportButton
-        End Get
-    End Property
-
-    Private ReadOnly Property ButtonB As Button
         Get
             Return ExportButton
         End Get
@@ -456,23 +408,6 @@ Partial Friend NotInheritable Class MainForm9
     End Property
 
     ' The path line at the bottom (UCase(ResultPath) / UCase(ProjectPath)).
-    Private ReadOnly Property GetPathLabel As TextBox
-        Get
-            Return TextBox3
-        End Get
-    End Property
-
-    Private ReadOnly Property Ta_TextBox3 As TextBox
-        Get
-            Return TextBox3
-        End Get
-    End Property
-
-    Private ReadOnly Property GetPictureBox As PictureBox
-        Get
-            Return PBClip
-        End Get
-    End Property
 
     ' The word list at the left: lemmas/words with their counts, read by CurrentRow.Cells(0).
     Private ReadOnly Property WordsGrid As DataGridView
@@ -487,62 +422,9 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property GetMainGrid As DataGridView
-        Get
-            Return dg4
-        End Get
-    End Property
-
-    Private ReadOnly Property GetDetailsGrid As DataGridView
-        Get
-            Return dg4
-        End Get
-    End Property
-
-    Private ReadOnly Property GetDgvCorrelazioniTermini As DataGridView
-        Get
-            Return dg4
-        End Get
-    End Property
-
-    Private ReadOnly Property GetFileGrid As DataGridView
-        Get
-            Return dg4
-        End Get
-    End Property
-
-    Private ReadOnly Property DataGridView_DATABASE As DataGridView
-        Get
-            Return dg4
-        End Get
-    End Property
-
-    Private ReadOnly Property dgwTable As DataGridView
-        Get
-            Return dg4
-        End Get
-    End Property
-
     ' The word list's menu (four items: Messages 1718, 1742, 1737, 1736).
-    Private ReadOnly Property GetMainMenu As ContextMenuStrip
-        Get
-            Return cms3
-        End Get
-    End Property
-
-    Private ReadOnly Property GetContextMenu As ContextMenuStrip
-        Get
-            Return cms3
-        End Get
-    End Property
 
     Private ReadOnly Property GetWordMenu As ContextMenuStrip
-        Get
-            Return cms3
-        End Get
-    End Property
-
-    Private ReadOnly Property GetGridMenu As ContextMenuStrip
         Get
             Return cms3
         End Get
@@ -556,24 +438,6 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property RadioButton1 As ContextMenuStrip
-        Get
-            Return cms10
-        End Get
-    End Property
-
-    Private ReadOnly Property GetNasconderPannelloDestra As ContextMenuStrip
-        Get
-            Return cms10
-        End Get
-    End Property
-
-    Private ReadOnly Property GetNasconderPannelloTermini As ContextMenuStrip
-        Get
-            Return cms10
-        End Get
-    End Property
-
     ' The measure/analysis box (Messages 328, 364, ... or _labels 1-16).
     Private ReadOnly Property GetMeasureBox As ComboBox
         Get
@@ -581,49 +445,7 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property GetKeywordBox As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
-    Private ReadOnly Property GetOptionLabel As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
-    Private ReadOnly Property GetSplitBox As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
-    Private ReadOnly Property GetViewSelector As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
     Private ReadOnly Property GetMeasureSelector As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
-    Private ReadOnly Property ComboWords_6_1 As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
-    Private ReadOnly Property ComboBoxA As ComboBox
-        Get
-            Return MeasureBox
-        End Get
-    End Property
-
-    Private ReadOnly Property tb_url_FILTER As ComboBox
         Get
             Return MeasureBox
         End Get
@@ -642,18 +464,6 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property GetModeLabel As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
-    Private ReadOnly Property GetDataBox As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
     Private ReadOnly Property GetModeSelector As ComboBox
         Get
             Return ModeBox
@@ -666,37 +476,7 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property GetAnalysisLabel As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
     Private ReadOnly Property GetTestSelector As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
-    Private ReadOnly Property ComboVar_6_1 As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
-    Private ReadOnly Property ComboBoxChoice_DATABASE As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
-    Private ReadOnly Property GroupSelector As ComboBox
-        Get
-            Return ModeBox
-        End Get
-    End Property
-
-    Private ReadOnly Property tb_testo_FILTER As ComboBox
         Get
             Return ModeBox
         End Get
@@ -726,7 +506,7 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    ' The chart button carries Messages(164) under all three names.
+    ' The chart button carries Messages(164) under both names.
     Private ReadOnly Property GetChartButton As Button
         Get
             Return ChartButton
@@ -734,12 +514,6 @@ Partial Friend NotInheritable Class MainForm9
     End Property
 
     Private ReadOnly Property GetGraphButton As Button
-        Get
-            Return ChartButton
-        End Get
-    End Property
-
-    Private ReadOnly Property ButtonExcel As Button
         Get
             Return ChartButton
         End Get
@@ -781,19 +555,6 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    ' The two thresholds (RunMainAction stores them in dqg(1)/(2); InitializeChart titles with them).
-    Private ReadOnly Property MinT1 As ComboBox
-        Get
-            Return cbxTabMin
-        End Get
-    End Property
-
-    Private ReadOnly Property MinT2 As ComboBox
-        Get
-            Return cbxTabMax
-        End Get
-    End Property
-
     ' The two words of the comparison (MainForm9.11.vb): labels Messages(656)/(658).
     Private ReadOnly Property GetFirstLabel As Label
         Get
@@ -831,12 +592,6 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property GetComboTermUno As TextBox
-        Get
-            Return FirstWordBox
-        End Get
-    End Property
-
     Private ReadOnly Property GetSecondWordBox As TextBox
         Get
             Return SecondWordBox
@@ -856,12 +611,6 @@ Partial Friend NotInheritable Class MainForm9
     End Property
 
     Private ReadOnly Property GetSecondSearchBox As TextBox
-        Get
-            Return SecondWordBox
-        End Get
-    End Property
-
-    Private ReadOnly Property GetComboTermDue As TextBox
         Get
             Return SecondWordBox
         End Get
@@ -892,34 +641,10 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    Private ReadOnly Property GetTextBox7 As TextBox
-        Get
-            Return FirstWordBox
-        End Get
-    End Property
-
     ' The map options: the two axis/category boxes, the factor box and their frame.
     Private ReadOnly Property GetMapPanel As GroupBox
         Get
             Return _affFrame
-        End Get
-    End Property
-
-    Private ReadOnly Property cb03 As ComboBox
-        Get
-            Return _primoCombo
-        End Get
-    End Property
-
-    Private ReadOnly Property cb04 As ComboBox
-        Get
-            Return _secondoCombo
-        End Get
-    End Property
-
-    Private ReadOnly Property cb05 As ComboBox
-        Get
-            Return _factorCombo
         End Get
     End Property
 
@@ -1042,40 +767,6 @@ Partial Friend NotInheritable Class MainForm9
     Private ReadOnly Property GetLegendChart As Gigasoft.ProEssentials.Pego
         Get
             Return PegoCloud1
-        End Get
-    End Property
-
-    ' The chart menu (RenderChart titles its first two items).
-    Private Shadows ReadOnly Property ContextMenu As ContextMenuStrip
-        Get
-            Return ChartMenu
-        End Get
-    End Property
-
-    ' The shared wait window, shown as a progress display while BuildReportData runs.
-    Private ReadOnly Property TextsList As ProgressForm
-        Get
-            Return My.Forms.ProgressForm
-        End Get
-    End Property
-
-    ' HandleFormResize lays the form out by task (1-5, as InitializeView does), once the resize
-    ' is switched on (ResetPanels), and hides the start form.
-    Private ReadOnly Property cmn_i0 As Integer
-        Get
-            Return DataTools.TaskType
-        End Get
-    End Property
-
-    Private ReadOnly Property cmn_oSx As Boolean
-        Get
-            Return DataTools.ResizeEnabled
-        End Get
-    End Property
-
-    Private ReadOnly Property fn_s1 As Form
-        Get
-            Return My.Forms.MainForm8
         End Get
     End Property
 

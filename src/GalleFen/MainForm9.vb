@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class MainForm9
             Case 3
                 DataTools.LanguageCodes(12) = StringTable.bst(-1927824879)
                 ' Mode 3 requires a current row in dgwTable and takes its first cell.
-                DataTools.LanguageCodes(4) = dgwTable.CurrentRow.Cells(0).Value.ToString
+                DataTools.LanguageCodes(4) = WordsGrid.CurrentRow.Cells(0).Value.ToString
         End Select
 
         ' Values stored above are kept even when this exits before any window opens.
