@@ -23,7 +23,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeFunction.ReinitializeResetImage()
         GetPegoControl().PeFunction.Reset()
         GetPegoControl().Visible = False
-        GetVisualsControl().Visible = False
+        PepcoControl.Visible = False
         GetPegoControl().PeData.Subsets = 1
         GetPegoControl().PeData.Points = DataTools.CorpusMaxLemmas
         Dim i, t, f, n As Integer
@@ -229,7 +229,7 @@ Partial Public Class FormTabCharts
         ResizeCharts(Me, New EventArgs())
         GetHistogramButton().Visible = False
         GetPieButton().Visible = False
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         GetPegoControl().Visible = True
         GetPegoControl().Refresh()
     End Sub

@@ -132,7 +132,7 @@ Partial Public Class FormTabCharts
             End If
 
             GetPegoControl().Visible = False
-            GetConfigureChart().Visible = False
+            PepcoControl.Visible = False
             GetPesgoControl().Visible = False
 
             ' Reset, resize and reinitialize run before the data is loaded, so the chart starts
@@ -230,11 +230,11 @@ Partial Public Class FormTabCharts
             GetPegoControl().PeUserInterface.Menu.ShowLegend = MenuControl.Hide
             GetPegoControl().PeUserInterface.Menu.GraphPlusTable = MenuControl.Show
             GetPegoControl().PeTable.Show = GraphPlusTable.Graph
-            GetConfigureChart().Visible = False
+            PepcoControl.Visible = False
             GetPesgoControl().Visible = False
             GetHistogramButton().Visible = False
             GetPieButton().Visible = False
-            GetAggregaButton().Visible = False
+            AggregateButton.Visible = False
 
             ShortHelp.Left = 1
             GetPegoControl().Visible = True

@@ -8,7 +8,7 @@ Partial Public Class FormTabCharts
     ''' Pie Chart - Diagramma a torta (Frequenza parole)
     ''' </summary>
     Private Sub Chart_ParFreq_Torta()
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         Dim a, b, appo, rws, i, i1, i3 As Integer
         Dim perc(50) As Double
         Dim nomi(50) As String
@@ -71,115 +71,115 @@ Partial Public Class FormTabCharts
         ' loop is skipped, i stays 1 and rws is 0.
         rws = i - 1
 
-        GetPepsoControl().Visible = False
+        PepcoControl.Visible = False
         GetPegoControl().Visible = True
 
         ' Clears the settings and image left by the previous chart before the new point count and
         ' values are loaded.
-        GetPepsoControl().PeFunction.Reinitialize()
-        GetPepsoControl().PeFunction.ReinitializeResetImage()
-        GetPepsoControl().PeFunction.Reset()
+        PepcoControl.PeFunction.Reinitialize()
+        PepcoControl.PeFunction.ReinitializeResetImage()
+        PepcoControl.PeFunction.Reset()
         ' Both controls stay hidden while the chart is rebuilt; Pepso is shown again only after
         ' every setting is applied.
         GetPegoControl().Visible = False
-        GetPepsoControl().Visible = False
+        PepcoControl.Visible = False
 
         ''' <summary>First determine how many values will be plotted</summary>
-        GetPepsoControl().PeData.Subsets = 0
-        GetPepsoControl().PeData.Points = rws
+        PepcoControl.PeData.Subsets = 0
+        PepcoControl.PeData.Points = rws
         ''' <summary>Set the values for each subset followed by the single value</summary>
         a = 0
         For b = 1 To rws
-            GetPepsoControl().PeString.PointLabels(a) = nomi(b)
-            GetPepsoControl().PeData.X(0, a) = num(b)
+            PepcoControl.PeString.PointLabels(a) = nomi(b)
+            PepcoControl.PeData.X(0, a) = num(b)
             a = a + 1
         Next
         ' Sixteen fixed colors at indices 0 to 15. Chart_ParSim_Torta repeats the same list, so a
         ' change belongs in both.
-        GetPepsoControl().PeColor.SubsetColors(0) = Color.FromArgb(255, 198, 0, 0)
-        GetPepsoControl().PeColor.SubsetColors(1) = Color.FromArgb(255, 0, 198, 0)
-        GetPepsoControl().PeColor.SubsetColors(2) = Color.FromArgb(255, 198, 198, 0)
-        GetPepsoControl().PeColor.SubsetColors(3) = Color.FromArgb(255, 0, 0, 198)
-        GetPepsoControl().PeColor.SubsetColors(4) = Color.FromArgb(255, 198, 0, 198)
-        GetPepsoControl().PeColor.SubsetColors(5) = Color.FromArgb(255, 0, 198, 198)
-        GetPepsoControl().PeColor.SubsetColors(6) = Color.FromArgb(255, 192, 192, 192)
-        GetPepsoControl().PeColor.SubsetColors(7) = Color.FromArgb(255, 148, 0, 0)
-        GetPepsoControl().PeColor.SubsetColors(8) = Color.FromArgb(255, 0, 148, 0)
-        GetPepsoControl().PeColor.SubsetColors(9) = Color.FromArgb(255, 148, 148, 0)
-        GetPepsoControl().PeColor.SubsetColors(10) = Color.FromArgb(255, 0, 148, 148)
-        GetPepsoControl().PeColor.SubsetColors(11) = Color.FromArgb(255, 0, 122, 122)
-        GetPepsoControl().PeColor.SubsetColors(12) = Color.FromArgb(255, 0, 100, 0)
-        GetPepsoControl().PeColor.SubsetColors(13) = Color.FromArgb(255, 139, 0, 139)
-        GetPepsoControl().PeColor.SubsetColors(14) = Color.FromArgb(255, 75, 0, 130)
-        GetPepsoControl().PeColor.SubsetColors(15) = Color.FromArgb(255, 255, 215, 0)
+        PepcoControl.PeColor.SubsetColors(0) = Color.FromArgb(255, 198, 0, 0)
+        PepcoControl.PeColor.SubsetColors(1) = Color.FromArgb(255, 0, 198, 0)
+        PepcoControl.PeColor.SubsetColors(2) = Color.FromArgb(255, 198, 198, 0)
+        PepcoControl.PeColor.SubsetColors(3) = Color.FromArgb(255, 0, 0, 198)
+        PepcoControl.PeColor.SubsetColors(4) = Color.FromArgb(255, 198, 0, 198)
+        PepcoControl.PeColor.SubsetColors(5) = Color.FromArgb(255, 0, 198, 198)
+        PepcoControl.PeColor.SubsetColors(6) = Color.FromArgb(255, 192, 192, 192)
+        PepcoControl.PeColor.SubsetColors(7) = Color.FromArgb(255, 148, 0, 0)
+        PepcoControl.PeColor.SubsetColors(8) = Color.FromArgb(255, 0, 148, 0)
+        PepcoControl.PeColor.SubsetColors(9) = Color.FromArgb(255, 148, 148, 0)
+        PepcoControl.PeColor.SubsetColors(10) = Color.FromArgb(255, 0, 148, 148)
+        PepcoControl.PeColor.SubsetColors(11) = Color.FromArgb(255, 0, 122, 122)
+        PepcoControl.PeColor.SubsetColors(12) = Color.FromArgb(255, 0, 100, 0)
+        PepcoControl.PeColor.SubsetColors(13) = Color.FromArgb(255, 139, 0, 139)
+        PepcoControl.PeColor.SubsetColors(14) = Color.FromArgb(255, 75, 0, 130)
+        PepcoControl.PeColor.SubsetColors(15) = Color.FromArgb(255, 255, 215, 0)
 
-        GetPepsoControl().PeString.MainTitle = stwn.stw_getTranslation(469) ' "parole più frequenti" 
-        GetPepsoControl().PeFonts.MainTitle.Font = "Arial"
+        PepcoControl.PeString.MainTitle = stwn.stw_getTranslation(469) ' "parole più frequenti" 
+        PepcoControl.PeFonts.MainTitle.Font = "Arial"
 
-        GetPepsoControl().PeString.SubTitle = stwn.stw_getTranslation(470) & DataTools.Messages(1396) & stwn.stw_getTranslation(1523) ' "Primi " & " parole"
-        GetPepsoControl().PeFonts.SubTitle.Font = "Arial"
+        PepcoControl.PeString.SubTitle = stwn.stw_getTranslation(470) & DataTools.Messages(1396) & stwn.stw_getTranslation(1523) ' "Primi " & " parole"
+        PepcoControl.PeFonts.SubTitle.Font = "Arial"
 
-        GetPepsoControl().PeUserInterface.Allow.FocalRect = False
-        GetPepsoControl().PeData.Precision = Gigasoft.ProEssentials.Enums.DataPrecision.OneDecimal
+        PepcoControl.PeUserInterface.Allow.FocalRect = False
+        PepcoControl.PeData.Precision = Gigasoft.ProEssentials.Enums.DataPrecision.OneDecimal
 
-        GetPepsoControl().PePlot.DataShadows = Gigasoft.ProEssentials.Enums.DataShadows.ThreeDimensional
-        GetPepsoControl().PePlot.Show3DShadow = False
-        GetPepsoControl().PeUserInterface.AutoExplode = Gigasoft.ProEssentials.Enums.AutoExplode.AllSubsets
-        GetPepsoControl().PeConfigure.PrepareImages = True
-        GetPepsoControl().PeConfigure.CacheBmp = True
-        GetPepsoControl().PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
-        GetPepsoControl().PeFonts.Fixed = True
+        PepcoControl.PePlot.DataShadows = Gigasoft.ProEssentials.Enums.DataShadows.ThreeDimensional
+        PepcoControl.PePlot.Show3DShadow = False
+        PepcoControl.PeUserInterface.AutoExplode = Gigasoft.ProEssentials.Enums.AutoExplode.AllSubsets
+        PepcoControl.PeConfigure.PrepareImages = True
+        PepcoControl.PeConfigure.CacheBmp = True
+        PepcoControl.PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
+        PepcoControl.PeFonts.Fixed = True
 
-        GetPepsoControl().PeColor.BitmapGradientMode = True
-        GetPepsoControl().PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
-        GetPepsoControl().PeString.TextShadows = Gigasoft.ProEssentials.Enums.TextShadows.BoldText
+        PepcoControl.PeColor.BitmapGradientMode = True
+        PepcoControl.PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
+        PepcoControl.PeString.TextShadows = Gigasoft.ProEssentials.Enums.TextShadows.BoldText
 
         ' MainTitle BOLD
-        GetPepsoControl().PeFonts.MainTitle.Bold = True
+        PepcoControl.PeFonts.MainTitle.Bold = True
         ' SubTitle BOLD
-        GetPepsoControl().PeFonts.SubTitle.Bold = True
+        PepcoControl.PeFonts.SubTitle.Bold = True
         ' MESBOX BOLD
-        GetPepsoControl().PeFonts.Label.Bold = True
+        PepcoControl.PeFonts.Label.Bold = True
 
-        GetPepsoControl().PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
+        PepcoControl.PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
 
-        GetPepsoControl().PeSpecial.DpiX = 600
-        GetPepsoControl().PeSpecial.DpiY = 600
+        PepcoControl.PeSpecial.DpiX = 600
+        PepcoControl.PeSpecial.DpiY = 600
 
-        GetPepsoControl().PeConfigure.RenderEngine = Gigasoft.ProEssentials.Enums.RenderEngine.GdiPlus
+        PepcoControl.PeConfigure.RenderEngine = Gigasoft.ProEssentials.Enums.RenderEngine.GdiPlus
 
         ' Turn on Anti_Aliasing of Text and Graphics.
-        GetPepsoControl().PeConfigure.AntiAliasText = True
-        GetPepsoControl().PeConfigure.AntiAliasGraphics = True
+        PepcoControl.PeConfigure.AntiAliasText = True
+        PepcoControl.PeConfigure.AntiAliasGraphics = True
 
         ' Reinitialize image so the above take effect.
-        GetPepsoControl().PeFunction.ReinitializeResetImage()
+        PepcoControl.PeFunction.ReinitializeResetImage()
 
         ' Turns off the gradient switched on above. The values set last, including FontSize Large
         ' below, are the ones the final ReinitializeResetImage draws.
-        GetPepsoControl().PeColor.BitmapGradientMode = False
-        GetPepsoControl().PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
+        PepcoControl.PeColor.BitmapGradientMode = False
+        PepcoControl.PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
 
         ' Image Adjust is turned ON for all charts.
-        GetPepsoControl().PeConfigure.ImageAdjustLeft = 100
-        GetPepsoControl().PeConfigure.ImageAdjustRight = 100
-        GetPepsoControl().PeConfigure.ImageAdjustBottom = 100
+        PepcoControl.PeConfigure.ImageAdjustLeft = 100
+        PepcoControl.PeConfigure.ImageAdjustRight = 100
+        PepcoControl.PeConfigure.ImageAdjustBottom = 100
 
-        GetPepsoControl().PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
-        GetPepsoControl().PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)
-        GetPepsoControl().PeColor.GraphForeground = Color.FromArgb(255, 255, 255, 255)
-        GetPepsoControl().PeColor.Text = Color.FromArgb(255, 255, 255, 255)
+        PepcoControl.PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
+        PepcoControl.PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)
+        PepcoControl.PeColor.GraphForeground = Color.FromArgb(255, 255, 255, 255)
+        PepcoControl.PeColor.Text = Color.FromArgb(255, 255, 255, 255)
         ' Same color as Desk and GraphBackground, so the form around the chart does not show as a
         ' separate border.
         Me.BackColor = ColorTranslator.FromOle(RGB(102, 153, 255))
 
-        GetPepsoControl().PeFonts.SizeTitleCntl = 0.8F
-        GetPepsoControl().PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Large
-        GetPepsoControl().PeUserInterface.Dialog.ExportTypeDef = Gigasoft.ProEssentials.Enums.ExportTypeDef.Bmp
+        PepcoControl.PeFonts.SizeTitleCntl = 0.8F
+        PepcoControl.PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Large
+        PepcoControl.PeUserInterface.Dialog.ExportTypeDef = Gigasoft.ProEssentials.Enums.ExportTypeDef.Bmp
 
         Cursor.Current = Cursors.Default
-        GetPepsoControl().Visible = True
-        GetPepsoControl().PeFunction.ReinitializeResetImage()
+        PepcoControl.Visible = True
+        PepcoControl.PeFunction.ReinitializeResetImage()
 
         Me.Text = stwn.stw_getTranslation(33) & " - " & stwn.stw_getTranslation(469)
         ' Only this chart sets the flag; Chart_ParSim_Torta leaves it unchanged.
@@ -192,7 +192,7 @@ Partial Public Class FormTabCharts
     Private Sub Chart_ParSim_Torta()
         ' Hides all three chart controls first; Pego and Pesgo are not shown again in this method.
         GetPegoControl().Visible = False
-        GetPepsoControl().Visible = False
+        PepcoControl.Visible = False
         GetPesgoControl().Visible = False
         Dim a, i1 As Integer
         Dim Titolo As String
@@ -202,10 +202,10 @@ Partial Public Class FormTabCharts
         ' MyShowYearlyChartDials draws the values as bars.
         If DataTools.G_SingleNgram = 2 And UCase(DataTools.G_NgramFrequency(2)) = DataTools.Messages(1298) Then
             MsgBox(stwn.stw_getTranslation(1525))
-            GetPepsoControl().Visible = True
+            PepcoControl.Visible = True
             MyShowYearlyChartDials()
         Else
-            GetAggregaButton().Visible = False
+            AggregateButton.Visible = False
             ShortHelp.Left = 280
             GetPegoControl().Visible = False
 
@@ -213,7 +213,7 @@ Partial Public Class FormTabCharts
             rws = DataTools.ResultCount
 
             ' First determine how many values will be plotted
-            GetPepsoControl().PeData.Subsets = 0
+            PepcoControl.PeData.Subsets = 0
 
             Totale = 0
             For i1 = 1 To rws
@@ -228,100 +228,100 @@ Partial Public Class FormTabCharts
             Next
 
             ' Set only after every value has passed the check above.
-            GetPepsoControl().PeData.Points = rws
+            PepcoControl.PeData.Points = rws
 
             ' Set the values for each subset followed by the single value
             a = 0
             For i1 = 1 To rws
-                GetPepsoControl().PeString.PointLabels(a) = DataTools.ResultRows(i1)
+                PepcoControl.PeString.PointLabels(a) = DataTools.ResultRows(i1)
                 ' Shares are fractions of 1, not percentages as in Chart_ParFreq_Torta: values 3
                 ' and 1 give 0.75 and 0.25. Only negatives are rejected above, so if every value
                 ' is 0, Totale is 0 and each share is NaN.
-                GetPepsoControl().PeData.X(0, a) = Val(DataTools.ResultValues(i1)) / Totale
+                PepcoControl.PeData.X(0, a) = Val(DataTools.ResultValues(i1)) / Totale
                 a = a + 1
             Next
 
-            GetPepsoControl().PeFunction.Reinitialize()
-            GetPepsoControl().PeFunction.ReinitializeResetImage()
-            GetPepsoControl().Visible = False
-            GetPepsoControl().Visible = True
+            PepcoControl.PeFunction.Reinitialize()
+            PepcoControl.PeFunction.ReinitializeResetImage()
+            PepcoControl.Visible = False
+            PepcoControl.Visible = True
 
-            GetPepsoControl().PeColor.SubsetColors(0) = Color.FromArgb(255, 198, 0, 0)
-            GetPepsoControl().PeColor.SubsetColors(1) = Color.FromArgb(255, 0, 198, 0)
-            GetPepsoControl().PeColor.SubsetColors(2) = Color.FromArgb(255, 198, 198, 0)
-            GetPepsoControl().PeColor.SubsetColors(3) = Color.FromArgb(255, 0, 0, 198)
-            GetPepsoControl().PeColor.SubsetColors(4) = Color.FromArgb(255, 198, 0, 198)
-            GetPepsoControl().PeColor.SubsetColors(5) = Color.FromArgb(255, 0, 198, 198)
-            GetPepsoControl().PeColor.SubsetColors(6) = Color.FromArgb(255, 192, 192, 192)
-            GetPepsoControl().PeColor.SubsetColors(7) = Color.FromArgb(255, 148, 0, 0)
-            GetPepsoControl().PeColor.SubsetColors(8) = Color.FromArgb(255, 0, 148, 0)
-            GetPepsoControl().PeColor.SubsetColors(9) = Color.FromArgb(255, 148, 148, 0)
-            GetPepsoControl().PeColor.SubsetColors(10) = Color.FromArgb(255, 0, 148, 148)
-            GetPepsoControl().PeColor.SubsetColors(11) = Color.FromArgb(255, 0, 122, 122)
-            GetPepsoControl().PeColor.SubsetColors(12) = Color.FromArgb(255, 0, 100, 0)
-            GetPepsoControl().PeColor.SubsetColors(13) = Color.FromArgb(255, 139, 0, 139)
-            GetPepsoControl().PeColor.SubsetColors(14) = Color.FromArgb(255, 75, 0, 130)
-            GetPepsoControl().PeColor.SubsetColors(15) = Color.FromArgb(255, 255, 215, 0)
+            PepcoControl.PeColor.SubsetColors(0) = Color.FromArgb(255, 198, 0, 0)
+            PepcoControl.PeColor.SubsetColors(1) = Color.FromArgb(255, 0, 198, 0)
+            PepcoControl.PeColor.SubsetColors(2) = Color.FromArgb(255, 198, 198, 0)
+            PepcoControl.PeColor.SubsetColors(3) = Color.FromArgb(255, 0, 0, 198)
+            PepcoControl.PeColor.SubsetColors(4) = Color.FromArgb(255, 198, 0, 198)
+            PepcoControl.PeColor.SubsetColors(5) = Color.FromArgb(255, 0, 198, 198)
+            PepcoControl.PeColor.SubsetColors(6) = Color.FromArgb(255, 192, 192, 192)
+            PepcoControl.PeColor.SubsetColors(7) = Color.FromArgb(255, 148, 0, 0)
+            PepcoControl.PeColor.SubsetColors(8) = Color.FromArgb(255, 0, 148, 0)
+            PepcoControl.PeColor.SubsetColors(9) = Color.FromArgb(255, 148, 148, 0)
+            PepcoControl.PeColor.SubsetColors(10) = Color.FromArgb(255, 0, 148, 148)
+            PepcoControl.PeColor.SubsetColors(11) = Color.FromArgb(255, 0, 122, 122)
+            PepcoControl.PeColor.SubsetColors(12) = Color.FromArgb(255, 0, 100, 0)
+            PepcoControl.PeColor.SubsetColors(13) = Color.FromArgb(255, 139, 0, 139)
+            PepcoControl.PeColor.SubsetColors(14) = Color.FromArgb(255, 75, 0, 130)
+            PepcoControl.PeColor.SubsetColors(15) = Color.FromArgb(255, 255, 215, 0)
 
-            GetPepsoControl().PeString.MainTitle = UCase(Titolo)
-            GetPepsoControl().PeFonts.MainTitle.Font = "Arial"
+            PepcoControl.PeString.MainTitle = UCase(Titolo)
+            PepcoControl.PeFonts.MainTitle.Font = "Arial"
             ' Unlike Chart_ParFreq_Torta, Messages(1396) is upper-cased here.
-            GetPepsoControl().PeString.SubTitle = stwn.stw_getTranslation(470) & UCase(DataTools.Messages(1396)) & stwn.stw_getTranslation(1523) ' "Primi " & " parole"
-            GetPepsoControl().PeFonts.SubTitle.Font = "Arial"
+            PepcoControl.PeString.SubTitle = stwn.stw_getTranslation(470) & UCase(DataTools.Messages(1396)) & stwn.stw_getTranslation(1523) ' "Primi " & " parole"
+            PepcoControl.PeFonts.SubTitle.Font = "Arial"
 
-            GetPepsoControl().PeUserInterface.Allow.FocalRect = False
+            PepcoControl.PeUserInterface.Allow.FocalRect = False
 
-            GetPepsoControl().PeData.Precision = Gigasoft.ProEssentials.Enums.DataPrecision.OneDecimal
+            PepcoControl.PeData.Precision = Gigasoft.ProEssentials.Enums.DataPrecision.OneDecimal
 
-            GetPepsoControl().PePlot.DataShadows = Gigasoft.ProEssentials.Enums.DataShadows.ThreeDimensional
-            GetPepsoControl().PePlot.Show3DShadow = False
+            PepcoControl.PePlot.DataShadows = Gigasoft.ProEssentials.Enums.DataShadows.ThreeDimensional
+            PepcoControl.PePlot.Show3DShadow = False
 
-            GetPepsoControl().PeUserInterface.AutoExplode = Gigasoft.ProEssentials.Enums.AutoExplode.AllSubsets
-            GetPepsoControl().PeConfigure.PrepareImages = True
-            GetPepsoControl().PeConfigure.CacheBmp = True
+            PepcoControl.PeUserInterface.AutoExplode = Gigasoft.ProEssentials.Enums.AutoExplode.AllSubsets
+            PepcoControl.PeConfigure.PrepareImages = True
+            PepcoControl.PeConfigure.CacheBmp = True
 
-            GetPepsoControl().PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
-            GetPepsoControl().PeFonts.Fixed = True
+            PepcoControl.PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
+            PepcoControl.PeFonts.Fixed = True
 
-            GetPepsoControl().PeColor.BitmapGradientMode = True
-            GetPepsoControl().PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
-            GetPepsoControl().PeString.TextShadows = Gigasoft.ProEssentials.Enums.TextShadows.BoldText
+            PepcoControl.PeColor.BitmapGradientMode = True
+            PepcoControl.PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
+            PepcoControl.PeString.TextShadows = Gigasoft.ProEssentials.Enums.TextShadows.BoldText
 
-            GetPepsoControl().PeFonts.MainTitle.Bold = True
-            GetPepsoControl().PeFonts.SubTitle.Bold = True
-            GetPepsoControl().PeFonts.Label.Bold = True
-            GetPepsoControl().PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
+            PepcoControl.PeFonts.MainTitle.Bold = True
+            PepcoControl.PeFonts.SubTitle.Bold = True
+            PepcoControl.PeFonts.Label.Bold = True
+            PepcoControl.PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Medium
 
-            GetPepsoControl().PeSpecial.DpiX = 600
-            GetPepsoControl().PeSpecial.DpiY = 600
+            PepcoControl.PeSpecial.DpiX = 600
+            PepcoControl.PeSpecial.DpiY = 600
 
-            GetPepsoControl().PeConfigure.RenderEngine = Gigasoft.ProEssentials.Enums.RenderEngine.GdiPlus
-            GetPepsoControl().PeConfigure.AntiAliasText = True
-            GetPepsoControl().PeConfigure.AntiAliasGraphics = True
+            PepcoControl.PeConfigure.RenderEngine = Gigasoft.ProEssentials.Enums.RenderEngine.GdiPlus
+            PepcoControl.PeConfigure.AntiAliasText = True
+            PepcoControl.PeConfigure.AntiAliasGraphics = True
 
             ' As in the other chart, this turns off the gradient set above, and FontSize Large
             ' below overrides the earlier Medium settings.
-            GetPepsoControl().PeColor.BitmapGradientMode = False
-            GetPepsoControl().PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
+            PepcoControl.PeColor.BitmapGradientMode = False
+            PepcoControl.PeColor.QuickStyle = Gigasoft.ProEssentials.Enums.QuickStyle.MediumInset
 
             ' Image Adjust is turned ON for all charts.
-            GetPepsoControl().PeConfigure.ImageAdjustLeft = 100
-            GetPepsoControl().PeConfigure.ImageAdjustRight = 100
-            GetPepsoControl().PeConfigure.ImageAdjustBottom = 100
+            PepcoControl.PeConfigure.ImageAdjustLeft = 100
+            PepcoControl.PeConfigure.ImageAdjustRight = 100
+            PepcoControl.PeConfigure.ImageAdjustBottom = 100
 
             ' change the colors
-            GetPepsoControl().PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
-            GetPepsoControl().PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)
-            GetPepsoControl().PeColor.GraphForeground = Color.FromArgb(255, 255, 255, 255)
-            GetPepsoControl().PeColor.Text = Color.FromArgb(255, 255, 255, 255)
+            PepcoControl.PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
+            PepcoControl.PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)
+            PepcoControl.PeColor.GraphForeground = Color.FromArgb(255, 255, 255, 255)
+            PepcoControl.PeColor.Text = Color.FromArgb(255, 255, 255, 255)
 
-            GetPepsoControl().PeFonts.SizeTitleCntl = 0.8F
-            GetPepsoControl().PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Large
-            GetPepsoControl().PeUserInterface.Dialog.ExportTypeDef = Gigasoft.ProEssentials.Enums.ExportTypeDef.Bmp
+            PepcoControl.PeFonts.SizeTitleCntl = 0.8F
+            PepcoControl.PeFonts.FontSize = Gigasoft.ProEssentials.Enums.FontSize.Large
+            PepcoControl.PeUserInterface.Dialog.ExportTypeDef = Gigasoft.ProEssentials.Enums.ExportTypeDef.Bmp
 
             Cursor.Current = Cursors.Default
-            GetPepsoControl().Visible = True
-            GetPepsoControl().PeFunction.ReinitializeResetImage()
+            PepcoControl.Visible = True
+            PepcoControl.PeFunction.ReinitializeResetImage()
             Me.BackColor = ColorTranslator.FromOle(RGB(102, 153, 255))
         End If
     End Sub

@@ -173,7 +173,7 @@ Partial Public Class FormTabCharts
         PieChart.PeFunction.ReinitializeResetImage()
         Me.Text = Trim(UCase(DataTools.Messages(1528)))
 
-        AggregaButton.Visible = False
+        AggregateButton.Visible = False
         'titolo categorie 
         If DataTools.AnalysisType = 5 Then PieChart.PeString.MainTitle = PieChart.PeString.MainTitle + StringTable.GetString(-1927850543) + UCase(DataTools.LanguageCodes(3)) + StringTable.GetString(-1927850533)
 
@@ -185,7 +185,7 @@ Partial Public Class FormTabCharts
     ''' Builds the bar chart with its table, from the stored matrix or from computed values.
     ''' </summary>
     Private Sub esu()
-        AggregaButton.Visible = False
+        AggregateButton.Visible = False
         HistogramButton.Visible = True
         PieButton.Visible = True
 

@@ -7,7 +7,7 @@ Partial Public Class FormTabCharts
 #Region "Pie chart"
     Private Sub InitializeChart()
         Dim count As Integer
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         GetHistogramButton().Visible = True
         GetPieButton().Visible = True
         Dim pointIndex As Integer
@@ -137,7 +137,7 @@ Partial Public Class FormTabCharts
 
 #Region "Significance chart"
     Private Sub BuildSignificanceChart()
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         ShortHelp.Left = 280
         GetPieChart().Visible = False
         GetPegoControl().Visible = True

@@ -11,7 +11,7 @@ Partial Public Class FormTabCharts
     ''' PIE
     ''' </summary>
     Private Sub PopulateChart4()
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         ShortHelp.Left = 280
 
         GetPegoControl().Visible = False
@@ -347,7 +347,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().Refresh()
 
         GetPegoControl().Visible = True
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         Cursor.Current = Cursors.Default
         GetPegoControl().Visible = True
         GetPegoControl().PeFunction.ReinitializeResetImage()

@@ -14,8 +14,8 @@ Partial Public Class FormTabCharts
         Dim I, y As Integer
         Dim Etik As String
 
-        GetAggregaButton().Visible = False
-        GetTallPegoControl().Visible = False
+        AggregateButton.Visible = False
+        PepcoControl.Visible = False
         GetPegoControl().Visible = True
         GetHistogramButton().Visible = False
         GetPieButton().Visible = False
@@ -118,9 +118,9 @@ Partial Public Class FormTabCharts
         Dim I, y As Integer
         Dim Etik As String
 
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         ShortHelp.Left = 280
-        GetTallPegoControl().Visible = False
+        PepcoControl.Visible = False
         GetPegoControl().Visible = True
         Etik = DataTools.LanguageCodes(7)
         Dim nCategoricalData As Integer
@@ -227,12 +227,12 @@ Partial Public Class FormTabCharts
             GetPegoControl().PeUserInterface.Allow.Customization = True
             Dim PopResult As Integer
             PopResult = GetPegoControl().PeFunction.Dialog.PopupMenu(1, 1)
-        ElseIf GetTallPegoControl().Visible = True Then
-            GetTallPegoControl().Focus()
-            GetTallPegoControl().PeUserInterface.Allow.Popup = True
-            GetTallPegoControl().PeUserInterface.Allow.Customization = True
+        ElseIf PepcoControl.Visible = True Then
+            PepcoControl.Focus()
+            PepcoControl.PeUserInterface.Allow.Popup = True
+            PepcoControl.PeUserInterface.Allow.Customization = True
             Dim PopResult As Integer
-            PopResult = GetTallPegoControl().PeFunction.Dialog.PopupMenu(1, 1)
+            PopResult = PepcoControl.PeFunction.Dialog.PopupMenu(1, 1)
         ElseIf GetPesgoControl().Visible = True Then
             GetPesgoControl().Focus()
             GetPesgoControl().PeUserInterface.Allow.Popup = True
@@ -314,7 +314,7 @@ Partial Public Class FormTabCharts
 
         For DvF = 1 To DataTools.PrecVariableFrequence
             GetPegoControl().Visible = False
-            GetTallPegoControl().Visible = False
+            PepcoControl.Visible = False
             Etic(DvF) = StringTable.GetString(-1927975722) + Str(DvF)
             ' pdvf is filled from row 0 upward, so category DvF takes the label of row DvF - 1.
             ' The query result needs at least PrecVariableFrequence rows for every category label

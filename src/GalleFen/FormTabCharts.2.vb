@@ -27,7 +27,7 @@ Partial Public Class FormTabCharts
             LoadChartData2()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1928162231) Then
             est()
-        ElseIf Me.GetSplashControl.Visible = True Then
+        ElseIf Me.PepcoControl.Visible = True Then
         End If
     End Sub
 #End Region
@@ -37,7 +37,7 @@ Partial Public Class FormTabCharts
         Dim nDef As Integer
         Me.GetHistogramButton.Visible = False
         Me.GetPieButton.Visible = False
-        Me.GetAggregaButton.Visible = False
+        Me.AggregateButton.Visible = False
         Dim icorX As Single
         Dim nR, nC, lC, lN As Integer
         Dim nG As Long()
@@ -83,7 +83,7 @@ Partial Public Class FormTabCharts
                 Next k
             Next j
 
-            Me.GetPegoControl.Visible = False : Me.GetSplashControl.Visible = False : Me.GetPesgoControl.Visible = False
+            Me.GetPegoControl.Visible = False : Me.PepcoControl.Visible = False : Me.GetPesgoControl.Visible = False
             Me.GetPegoControl.PeFunction.Reinitialize()
             Me.GetPegoControl.PeFunction.ReinitializeResetImage()                                 ' reset everything except graph positions
             Me.GetPegoControl.PeFunction.Reset()
@@ -164,7 +164,7 @@ Partial Public Class FormTabCharts
             Me.GetPegoControl.PeUserInterface.Menu.ShowLegend = MenuControl.Hide
             Me.GetPegoControl.PeUserInterface.Menu.GraphPlusTable = MenuControl.Hide
 
-            Me.GetSplashControl.Visible = False : Me.GetPesgoControl.Visible = False
+            Me.PepcoControl.Visible = False : Me.GetPesgoControl.Visible = False
             Me.GetPegoControl.Visible = True
         Else
             sOut = DataTools.Messages(647) & UCase(aMx) & DataTools.Messages(146) & Str(lS) & StringTable.GetString(-1927981502) & DataTools.Messages(527)

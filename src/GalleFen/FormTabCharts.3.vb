@@ -16,7 +16,7 @@ Partial Public Class FormTabCharts
     ''' </summary>
     Private Sub PopulateChart()
 
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         Dim labels(10) As String
         GetHistogramButton().Visible = True
         GetPieButton().Visible = True

@@ -16,13 +16,13 @@ Partial Public Class FormTabCharts
         ' Create charts of essential stopwords versus frequency
         GetHistogramButton().Visible = False
         GetPieButton().Visible = False
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         ShortHelp.Visible = False
 
         Dim AnnotationIndex As Integer
         Dim NomiRighe(25) As String
 
-        GetAuxChartControl().Visible = False
+        PepcoControl.Visible = False
         ChartConfigurator.BuildSequenceTables()
 
         GetPegoControl().PeFunction.Reinitialize()
@@ -358,9 +358,9 @@ Partial Public Class FormTabCharts
 
         GetPegoControl().PeFunction.Reinitialize()
         GetPegoControl().PeFunction.ReinitializeResetImage()
-        GetAuxChartControl().Visible = False
+        PepcoControl.Visible = False
         GetPesgoControl().Visible = False
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         GetPegoControl().PeFunction.Reset()
 
         DataTools.CurrentCommand = StringTable.bst(-1928160737)

@@ -23,9 +23,9 @@ Partial Public Class FormTabCharts
 
         ' The aggregate button is enabled only for analysis type 4 in project mode 0.
         If DataTools.AnalysisType = 4 And DataTools.ProjectMode = 0 Then
-            Me.GetAggregaButton().Enabled = True
+            Me.AggregateButton.Enabled = True
         Else
-            Me.GetAggregaButton().Enabled = False
+            Me.AggregateButton.Enabled = False
         End If
 
         Me.Icon = My.Forms.MainForm8.Icon
@@ -60,8 +60,8 @@ Partial Public Class FormTabCharts
             Case StringTable.GetString(-1927909850)
 
                 If DataTools.OptionValues(16) = 2 Then
-                    Me.GetAggregaButton().Text = StringTable.GetString(-1928051772)
-                    Me.GetAggregaButton().Visible = True
+                    Me.AggregateButton.Text = StringTable.GetString(-1928051772)
+                    Me.AggregateButton.Visible = True
                 End If
 
                 Me.Text = UCase(Trim(DataTools.Messages(36)))
@@ -155,9 +155,9 @@ Partial Public Class FormTabCharts
         ' aggregate button.
         If DataTools.LanguageCodes(12) = StringTable.GetString(-1927909850) _
                 And DataTools.OptionValues(16) = 2 Then
-            Me.GetAggregaButton().Visible = True
+            Me.AggregateButton.Visible = True
         Else
-            Me.GetAggregaButton().Visible = False
+            Me.AggregateButton.Visible = False
         End If
 
     End Sub
@@ -165,7 +165,7 @@ Partial Public Class FormTabCharts
     '
     Private Sub LoadChartData()
 
-        Me.GetAggregaButton().Visible = False
+        Me.AggregateButton.Visible = False
 
         ' Grafico. -----------------------------------------------------
 
@@ -249,7 +249,7 @@ Partial Public Class FormTabCharts
         Me.GetPegoControl().PeFunction.Reinitialize()
         Me.GetPegoControl().PeFunction.ReinitializeResetImage()
         Me.GetPegoControl().PeFunction.Reset()
-        Me.GetCloudControl().Visible = False
+        Me.PepcoControl.Visible = False
         Me.GetPegoControl().Visible = False
 
         Me.GetPegoControl().PeData.Subsets = 0
@@ -325,13 +325,13 @@ Partial Public Class FormTabCharts
 
             Me.GetPegoControl().PeColor.Desk = Color.White
             Me.GetPegoControl().PeColor.GraphBackground = Color.White
-            Me.GetCloudControl().PeColor.Desk = Color.White
-            Me.GetCloudControl().PeColor.GraphBackground = Color.White
+            Me.PepcoControl.PeColor.Desk = Color.White
+            Me.PepcoControl.PeColor.GraphBackground = Color.White
             GetPesgoControl().PeColor.Desk = Color.White
             GetPesgoControl().PeColor.GraphBackground = Color.White
             GetPesgoControl().PeConfigure.BorderTypes = Enums.TABorder.NoBorder
             GetPesgoControl().Refresh()
-            Me.GetCloudControl().Refresh()
+            Me.PepcoControl.Refresh()
             Me.GetPegoControl().Refresh()
 
         End If
@@ -353,17 +353,17 @@ Partial Public Class FormTabCharts
             _initialized = False
         End If
 
-        Me.GetCloudControl().Width = Me.Width
+        Me.PepcoControl.Width = Me.Width
         Me.GetPegoControl().Width = Me.Width
         Me.GetPesgoControl().Width = Me.Width
 
-        Me.GetCloudControl().Top = 50
+        Me.PepcoControl.Top = 50
         Me.GetPegoControl().Top = 50
         Me.GetPesgoControl().Top = 50
 
         ' The charts start at Top 50 and are 100 shorter than the form, leaving 50 below them. A
         ' 637-high form gives charts from 50 to 587.
-        Me.GetCloudControl().Height = Me.Height - 100
+        Me.PepcoControl.Height = Me.Height - 100
         Me.GetPegoControl().Height = Me.Height - 100
         Me.GetPesgoControl().Height = Me.Height - 100
 

@@ -13,7 +13,7 @@ Partial Public Class FormTabCharts
     Private Sub ShowSummaryChart()
         '-----------------------
 
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         Dim strvarname(10) As String
 
         GetHistogramButton().Visible = True
@@ -73,7 +73,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeFunction.Reinitialize()
         GetPegoControl().PeFunction.ReinitializeResetImage()
         GetPegoControl().PeFunction.Reset()
-        GetGraphControl().Visible = False
+        PepcoControl.Visible = False
 
         GetPegoControl().Visible = False
         GetPegoControl().PeData.Subsets = 1

@@ -66,7 +66,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeFunction.Reinitialize()
         GetPegoControl().PeFunction.ReinitializeResetImage()
         GetPegoControl().PeFunction.Reset()
-        GetCoMChart().Visible = False
+        PepcoControl.Visible = False
         GetPegoControl().Visible = False
         GetPegoControl().PeData.Subsets = 0
         GetPegoControl().PeData.Points = Rec
@@ -131,7 +131,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().Visible = True
         GetPegoControl().PeFunction.ReinitializeResetImage()
         Me.Text = Trim(UCase(DataTools.Messages(1528)))
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
         ' On tab 5, the language code is added to the title, matching the query chosen above.
         If DataTools.TABA = 5 Then
             GetPegoControl().PeString.MainTitle = GetPegoControl().PeString.MainTitle & StringTable.GetString(-1927909407) & UCase(DataTools.LanguageCodes(3)) & StringTable.GetString(-1927838482)

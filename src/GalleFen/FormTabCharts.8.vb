@@ -239,7 +239,7 @@ Partial Public Class FormTabCharts
         GetPesgoControl().PeGrid.Option.ShowYAxis = CType(5, ShowAxis)
 
         GetPegoControl().Visible = False
-        GetTimeviewControl().Visible = False
+        PepcoControl.Visible = False
 
         GetPesgoControl().Refresh()
         GetPesgoControl().Visible = True
@@ -254,9 +254,9 @@ Partial Public Class FormTabCharts
         GetHistogramButton().Visible = True
 
         If DataTools.AnalysisMode <> 1 Then
-            GetAggregaButton().Visible = True
+            AggregateButton.Visible = True
         Else
-            GetAggregaButton().Visible = False
+            AggregateButton.Visible = False
         End If
 
     End Sub

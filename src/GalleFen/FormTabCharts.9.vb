@@ -213,11 +213,11 @@ Partial Public Class FormTabCharts
 
         GetHistogramButton().Visible = False
         GetPieButton().Visible = False
-        GetAggregaButton().Visible = False
+        AggregateButton.Visible = False
 
         ShortHelp.Left = 1
         GetPegoControl().Visible = False
-        GetAlternateChart().Visible = False
+        PepcoControl.Visible = False
         GetPesgoControl().Visible = True
 
         If DataTools.AnalysisType = 5 Then

@@ -29,12 +29,6 @@ Partial Public Class FormTabCharts
         End Get
     End Property
 
-    Friend ReadOnly Property GetPepsoControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
     Friend ReadOnly Property GetPieChart As Pepco
         Get
             Return PepcoControl
@@ -42,66 +36,6 @@ Partial Public Class FormTabCharts
     End Property
 
     Friend ReadOnly Property PieChart As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetTallPegoControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetCloudControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetSplashControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetAuxChartControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetGraphControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetCoMChart As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetConfigureChart As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetVisualsControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetTimeviewControl As Pepco
-        Get
-            Return PepcoControl
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetAlternateChart As Pepco
         Get
             Return PepcoControl
         End Get
@@ -126,18 +60,6 @@ Partial Public Class FormTabCharts
     Friend ReadOnly Property GetPieButton As ToolStripButton
         Get
             Return PieButton
-        End Get
-    End Property
-
-    Friend ReadOnly Property GetAggregaButton As ToolStripButton
-        Get
-            Return AggregateButton
-        End Get
-    End Property
-
-    Friend ReadOnly Property AggregaButton As ToolStripButton
-        Get
-            Return AggregateButton
         End Get
     End Property
 
