@@ -212,8 +212,8 @@ Partial Friend NotInheritable Class AnalysisForm
         ' The form is disposed here, so the steps below must touch only shared state and never
         ' members of this form.
         Me.Dispose()
-        ' The main window is shown and maximized again for every dqf value except 5.
-        If DataTools.dqf <> 5 Then
+        ' The main window is shown and maximized again for every AnalysisMode value except 5.
+        If DataTools.AnalysisMode <> 5 Then
             My.Forms.MainForm8.Visible = True
             My.Forms.MainForm8.ShowInTaskbar = True
             My.Forms.MainForm8.WindowState = FormWindowState.Maximized

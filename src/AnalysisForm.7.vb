@@ -228,9 +228,9 @@ Partial Friend NotInheritable Class AnalysisForm
         SecondChartControl.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
         Dim axesText As String = Trim(AxisComboBox.Text) & StringTable.GetString(-1927855096) & Trim(SeriesComboBox.Text)
         SecondChartControl.PeString.MainTitle = LegendComboBox.Text
-        ' The subtitle indexes VariableNames by the chosen variable numbers, which the checks
+        ' The subtitle indexes AxisInertia by the chosen variable numbers, which the checks
         ' above limit to 1 through VariableCount.
-        SecondChartControl.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(AxisComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(Val(Trim(AxisComboBox.Text))))) & StringTable.GetString(-1927855064) & Str(Val(Trim(SeriesComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(Val(Trim(SeriesComboBox.Text))))) & StringTable.GetString(-1927854651)
+        SecondChartControl.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(AxisComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(AxisComboBox.Text))))) & StringTable.GetString(-1927855064) & Str(Val(Trim(SeriesComboBox.Text))) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(SeriesComboBox.Text))))) & StringTable.GetString(-1927854651)
         SecondChartControl.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
         SecondChartControl.PeFont.SubTitle.Bold = False
         SecondChartControl.PeFont.MainTitle.Font = StringTable.GetString(-1927846798)

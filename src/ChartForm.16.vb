@@ -323,9 +323,9 @@ Partial Friend NotInheritable Class ChartForm
         ' This replaces the subtitle set above with one that names both axes and their column
         ' labels.
         PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(Val(Trim(TopLevelComboBox.Text))) & StringTable.GetString(-1927855088) & _
-            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(Val(Trim(TopLevelComboBox.Text))))) & _
+            String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(TopLevelComboBox.Text))))) & _
             StringTable.GetString(-1927855064) & Str(Val(Trim(LowLevelComboBox.Text))) & StringTable.GetString(-1927855088) & _
-            String.Format(StringTable.GetString(-1927855079), DataTools.ColumnLabels(CInt(Val(Trim(LowLevelComboBox.Text))))) & _
+            String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(Val(Trim(LowLevelComboBox.Text))))) & _
             StringTable.GetString(-1927854651)
         '
         u = 0

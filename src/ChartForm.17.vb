@@ -556,8 +556,8 @@ Partial Friend NotInheritable Class ChartForm
         PesgoViewer.PeString.MainTitle = StringTable.GetString(-1927950994) & Str(ctG) & UCase(DataTools.Messages(1623))
 
         ' CDbl and CInt do not fail here because both boxes passed the integer checks. The
-        ' converted numbers index SegmentLabels directly.
-        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(TopLevelComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.SegmentLabels(CInt(CDbl(TopLevelComboBox.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(LowLevelComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.SegmentLabels(CInt(CDbl(LowLevelComboBox.Text)))) & StringTable.GetString(-1927854651)
+        ' converted numbers index AxisInertia directly.
+        PesgoViewer.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(TopLevelComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(TopLevelComboBox.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(LowLevelComboBox.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(LowLevelComboBox.Text)))) & StringTable.GetString(-1927854651)
 
         PesgoViewer.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
 

@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.CurrentCommand = StringTable.bst(-1928117426)
                     DataTools.dut(DataTools.CurrentCommand)
                     '
-                    If DataTools.dpk(13) = 3 Then
+                    If DataTools.OptionValues(13) = 3 Then
 
                         Dim d5 As Short = 0
                         '
@@ -319,7 +319,7 @@ Partial Friend NotInheritable Class ChartForm
                             DataTools.CurrentCommand = StringTable.bst(-1928021792)
                             DataTools.dut(DataTools.CurrentCommand)
                         End If
-                    End If   '  If dpk(13) = 3 Then , No GalleFen-Plus
+                    End If   '  If OptionValues(13) = 3 Then , No GalleFen-Plus
 
                     Cursor.Current = Cursors.Default
                     '

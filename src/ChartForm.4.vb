@@ -16,9 +16,9 @@ Partial Class ChartForm
         xy()
         My.Forms.FormatDialog.disz.Visible = True
 
-        My.Forms.FormatDialog.qp1.Text = DataTools.dom(1255)  '<--"Calculating number of words in the corpus..."
+        My.Forms.FormatDialog.qp1.Text = DataTools.Messages(1255)  '<--"Calculating number of words in the corpus..."
         My.Forms.FormatDialog.qp1.Visible = True
-        My.Forms.FormatDialog.nc().Text = UCase(DataTools.dom(443))  '"PLEASE, WAIT!"
+        My.Forms.FormatDialog.nc().Text = UCase(DataTools.Messages(443))  '"PLEASE, WAIT!"
         My.Forms.FormatDialog.nc().Visible = True
         My.Forms.FormatDialog.ShowDialog()
 
@@ -162,7 +162,7 @@ Partial Class ChartForm
                     writer.Close()
                 End Using
 
-                MessageBox.Show(DataTools.dom(1709))
+                MessageBox.Show(DataTools.Messages(1709))
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
@@ -338,7 +338,7 @@ Partial Class ChartForm
 
                 End Using
 
-                MessageBox.Show(DataTools.dom(1709))
+                MessageBox.Show(DataTools.Messages(1709))
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try

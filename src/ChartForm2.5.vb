@@ -401,8 +401,8 @@ Partial Friend NotInheritable Class ChartForm2
             labd = Trim(AxisCombo.Text) & StringTable.GetString(-1927855096) & Trim(SeriesCombo.Text)
             SecondaryChart.PeString.MainTitle = LegendCombo.Text
             ' Axis and series numbers are converted again with CDbl and CInt here. The same
-            ' numbers then index DataTools.VariableNames.
-            SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AxisCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(CDbl(AxisCombo.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(SeriesCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(CDbl(SeriesCombo.Text)))) & StringTable.GetString(-1927854651)
+            ' numbers then index DataTools.AxisInertia.
+            SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AxisCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(AxisCombo.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(SeriesCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(SeriesCombo.Text)))) & StringTable.GetString(-1927854651)
             SecondaryChart.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
             SecondaryChart.PeFont.SubTitle.Bold = False
             SecondaryChart.PeFont.FontSize = CType(1, Gigasoft.ProEssentials.Enums.FontSize)
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class ChartForm2
         Else ' dalla mappa temi mentali
             labd = Trim(AxisCombo.Text) & StringTable.GetString(-1927855096) & Trim(SeriesCombo.Text)
             SecondaryChart.PeString.MainTitle = LegendCombo.Text
-            SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AxisCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(CDbl(AxisCombo.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(SeriesCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.VariableNames(CInt(CDbl(SeriesCombo.Text)))) & StringTable.GetString(-1927854651)
+            SecondaryChart.PeString.SubTitle = StringTable.GetString(-1927848409) & Str(CDbl(AxisCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(AxisCombo.Text)))) & StringTable.GetString(-1927855064) & Str(CDbl(SeriesCombo.Text)) & StringTable.GetString(-1927855088) & String.Format(StringTable.GetString(-1927855079), DataTools.AxisInertia(CInt(CDbl(SeriesCombo.Text)))) & StringTable.GetString(-1927854651)
             SecondaryChart.PeFont.SubTitle.Font = StringTable.GetString(-1927846798)
             SecondaryChart.PeFont.SubTitle.Bold = False
             SecondaryChart.PeFont.FontSize = CType(1, Gigasoft.ProEssentials.Enums.FontSize)

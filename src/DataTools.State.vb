@@ -6,19 +6,14 @@
 Partial Module DataTools
 
     ' ----------------------------------------------------------------- one value, several names
-    ' The message table: UiTexts (MainForm8.2), MessageTexts (MainForm8.3, MainForm9.18) and dom
-    ' (ChartForm.4) read the same texts by the same indexes as Messages.
+    ' The message table: UiTexts (MainForm8.2) and MessageTexts (MainForm8.3, MainForm9.18) read the
+    ' same texts by the same indexes as Messages.
     Public ReadOnly Property UiTexts As String()
         Get
             Return Messages
         End Get
     End Property
     Public ReadOnly Property MessageTexts As String()
-        Get
-            Return Messages
-        End Get
-    End Property
-    Public ReadOnly Property dom As String()
         Get
             Return Messages
         End Get
@@ -36,8 +31,8 @@ Partial Module DataTools
     End Property
     ' The connection string parts, set in MainForm8.5 as ProviderString, ExtendedProperties and
     ' DataSourceString and in MainForm8.7 as ConnectionPrefix, ConnectionOptions and
-    ' ConnectionSource (the same hidden strings), read in ReportExporter as dnw/dnx/dny and as
-    ' ConnectionPrefix, ConnectionDatabase, ConnectionSuffix.
+    ' ConnectionSource (the same hidden strings), read in ReportExporter under the first
+    ' names and as ConnectionPrefix, ConnectionDatabase, ConnectionSuffix.
     Public ProviderString As String
     Public ExtendedProperties As String
     Public DataSourceString As String
@@ -66,21 +61,6 @@ Partial Module DataTools
             DataSourceString = value
         End Set
     End Property
-    Public ReadOnly Property dnw As String
-        Get
-            Return ProviderString
-        End Get
-    End Property
-    Public ReadOnly Property dnx As String
-        Get
-            Return ExtendedProperties
-        End Get
-    End Property
-    Public ReadOnly Property dny As String
-        Get
-            Return DataSourceString
-        End Get
-    End Property
     Public ReadOnly Property ConnectionDatabase As String
         Get
             Return ExtendedProperties
@@ -97,22 +77,9 @@ Partial Module DataTools
             Return ProviderString & ExtendedProperties & DataSourceString
         End Get
     End Property
-    Public ReadOnly Property cCn1 As String
-        Get
-            Return ConnectionString
-        End Get
-    End Property
-    ' The database server part: DatabasePath in MainForm8.2 and dpz in DatabaseSetup, with the same
+    ' The database server part: DatabasePath in MainForm8.2 and DatabaseSetup, with the same
     ' hidden strings around it.
     Public DatabasePath As String
-    Public Property dpz As String
-        Get
-            Return DatabasePath
-        End Get
-        Set(ByVal value As String)
-            DatabasePath = value
-        End Set
-    End Property
     ' The work folder (set by LoadPaths). The same file names (hidden strings) are appended to it
     ' under each of these names: dpp, TempFolder, vbPrjDir, Output, OutputFolder, WorkingFolder,
     ' WorkFolder, WorkingPath and DataFolder.
@@ -192,43 +159,10 @@ Partial Module DataTools
             ProjectFolder = value
         End Set
     End Property
-    ' The share of each axis, shown in the chart subtitles as String.Format(<H>, X(axis)) under a
-    ' different name in each form. ColumnLabels and ResultLabels are the names under which it is
+    ' The share of each axis, shown in the chart subtitles as String.Format(<H>, X(axis)). It is
     ' cleared (ReDim 50) before ReportBuilder.Export, after which MainForm reads it as ClusterShares.
     Public AxisInertia() As Double
-    Public Property VariableNames As Double()
-        Get
-            Return AxisInertia
-        End Get
-        Set(ByVal value As Double())
-            AxisInertia = value
-        End Set
-    End Property
     Public Property FactorValues As Double()
-        Get
-            Return AxisInertia
-        End Get
-        Set(ByVal value As Double())
-            AxisInertia = value
-        End Set
-    End Property
-    Public Property SegmentLabels As Double()
-        Get
-            Return AxisInertia
-        End Get
-        Set(ByVal value As Double())
-            AxisInertia = value
-        End Set
-    End Property
-    Public Property ColumnLabels As Double()
-        Get
-            Return AxisInertia
-        End Get
-        Set(ByVal value As Double())
-            AxisInertia = value
-        End Set
-    End Property
-    Public Property ResultLabels As Double()
         Get
             Return AxisInertia
         End Get
@@ -494,15 +428,6 @@ Partial Module DataTools
     Public dpw As Boolean
     Public dpx As Integer
     Public dpy As Integer
-    ' The analysis mode; ExportForm.2's fifth picture checks it as its twins in ExportForm.4 check AnalysisMode.
-    Public Property dqf As Integer
-        Get
-            Return AnalysisMode
-        End Get
-        Set(ByVal value As Integer)
-            AnalysisMode = value
-        End Set
-    End Property
     Public dqj As Integer
     Public dqm As Integer
     Public dqw As Integer
@@ -511,30 +436,12 @@ Partial Module DataTools
     Public DragDropMode As Boolean
     Public drb As Integer
     Public drg As Integer
-    ' The criterion; ExportForm.2's fifth picture checks it as its twins in ExportForm.4 check SelectedCriterion.
-    Public Property drh As Integer
-        Get
-            Return SelectedCriterion
-        End Get
-        Set(ByVal value As Integer)
-            SelectedCriterion = value
-        End Set
-    End Property
     Public drk As Integer
     Public drl As Integer
     Public drm As Integer
     Public dro As Double
     Public drp As Boolean
     Public dsg As String
-    ' The export kind; ExportForm.2's fifth picture sets it as its twins in ExportForm.4 set ClusterSource.
-    Public Property dsj As Integer
-        Get
-            Return ClusterSource
-        End Get
-        Set(ByVal value As Integer)
-            ClusterSource = value
-        End Set
-    End Property
     Public dsr As Boolean
     Public dss As Boolean
     Public dst As Integer
@@ -975,14 +882,9 @@ Partial Module DataTools
     Public DistanceMatrix(,) As Double
     Public doz(49) As Integer
     Public dpd(50) As Integer
-    ' dpk and Parameters are OptionValues under the names the import's readers use: slot 1 the file
+    ' Parameters is OptionValues under the name the import's readers use: slot 1 the file
     ' size (the 30000 limit), 5 the mode, 6 the unit level, 8, 11 the key, 13, 15 and 16 the same
     ' choices.
-    Public ReadOnly Property dpk As Integer()
-        Get
-            Return OptionValues
-        End Get
-    End Property
     Public dqg(50) As String
     Public dqv() As String
     Public drc(1) As String

@@ -61,7 +61,7 @@ Partial Module DatabaseSetup
 
 
         'DETERMINA IL LIVELLO DELLE UNITA'!
-        Select Case DataTools.dpk(6)
+        Select Case DataTools.OptionValues(6)
             Case 1
                 i3 = 1
             Case 2
@@ -86,8 +86,8 @@ Partial Module DatabaseSetup
         End If
 
         ' With i4 set, the bounds become 2300 and 2300 * 80 / 100 = 1840. This applies only when
-        ' dpk(6) is 3, so level 3 rules are used with a wider window.
-        If DataTools.dpk(2) <> 2 And DataTools.dpk(6) = 3 Then
+        ' OptionValues(6) is 3, so level 3 rules are used with a wider window.
+        If DataTools.OptionValues(2) <> 2 And DataTools.OptionValues(6) = 3 Then
             i4 = 1
             l_word_level = 2300
             u_word_level = l_word_level * 80 / 100
@@ -612,7 +612,7 @@ Partial Module DatabaseSetup
                         paragraph_1 = tab_text_1.Rows(CInt(f1))(1)
                         'CASI PARTICOLARI:
 
-                        If DataTools.dpk(1) <= 30000 And DataTools.dpk(5) = 1 Then
+                        If DataTools.OptionValues(1) <= 30000 And DataTools.OptionValues(5) = 1 Then
                             ' Here the text is split on spaces only. A line holding the row index
                             ' and column 0 is written before the tokens.
                             section_1 = paragraph_1.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
@@ -728,8 +728,8 @@ Partial Module DatabaseSetup
 
         Call DataTools.duq(DataTools.dpp & DataTools.Messages(2577))
 
-        ' The report is offered only when dpk(1) is at most 30000 and dpk(7) is 1.
-        If DataTools.dpk(1) <= 30000 And DataTools.dpk(7) = 1 Then
+        ' The report is offered only when OptionValues(1) is at most 30000 and OptionValues(7) is 1.
+        If DataTools.OptionValues(1) <= 30000 And DataTools.OptionValues(7) = 1 Then
 
             Dim dlg_1 As Integer
             dlg_1 = MsgBox(DataTools.Messages(1214) & " " & DataTools.Messages(717) & " " & DataTools.Messages(409), MsgBoxStyle.Question + MsgBoxStyle.YesNo)

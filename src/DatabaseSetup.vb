@@ -200,13 +200,13 @@ Partial Module DatabaseSetup
             sizeClass = StringTable.bst(-1927383722)
         End If
         '
-        If DataTools.dpz.Contains(StringTable.bst(-1927968230)) Then
-            DataTools.dpz = DataTools.dpz.Replace(StringTable.bst(-1927968230), StringTable.bst(-1927968212))
+        If DataTools.DatabasePath.Contains(StringTable.bst(-1927968230)) Then
+            DataTools.DatabasePath = DataTools.DatabasePath.Replace(StringTable.bst(-1927968230), StringTable.bst(-1927968212))
         End If
         '
         Dim connectionPrefix As String = StringTable.bst(-1927968203)
         Dim connectionCatalog As String = StringTable.bst(-1927967797)
-        Dim connectionServer As String = StringTable.bst(-1927967765) + DataTools.dpz
+        Dim connectionServer As String = StringTable.bst(-1927967765) + DataTools.DatabasePath
         connectionServer += StringTable.bst(-1927383707)
         Dim connectionString As String = (connectionPrefix + connectionCatalog + connectionServer)
         connection = New SqlConnection(connectionString)
@@ -290,7 +290,7 @@ Partial Module DatabaseSetup
             DataTools.AdvanceProgressBar()
             ' Word replacement needs all three conditions. Because dpm is below 7 here, the Select
             ' below always assigns a word query for dpm 1 to 6.
-            If DataTools.dpk(7) <> 3 And DataTools.dpm < 7 And Not sizeClass = StringTable.bst(-1927383722) Then
+            If DataTools.OptionValues(7) <> 3 And DataTools.dpm < 7 And Not sizeClass = StringTable.bst(-1927383722) Then
                 '
                 useWordTable = True
                 '

@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class ExportForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' This saves the list box text and then, depending on dqf, exports a square item matrix with
+    ''' This saves the list box text and then, depending on AnalysisMode, exports a square item matrix with
     ''' labels on the first row and the first column.
     ''' </summary>
     Private Sub ExportListToFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton1.Click
@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class ExportForm
 
         ' This runs whether or not the list file above was saved, because cancelling that dialog
         ' does not leave the method.
-        If DataTools.dqf = 5 Then
+        If DataTools.AnalysisMode = 5 Then
             Cursor.Current = Cursors.WaitCursor
 
             Dim cellule_ban As Boolean = False
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class ExportForm
     ''' </summary>
     Private Sub ReloadItems(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton2.Click
 
-        If DataTools.dqf = 5 Then
+        If DataTools.AnalysisMode = 5 Then
             ReportExporter.edq()
         End If
 
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class ExportForm
     ' The gallery's fifth picture: this check sets 5 where ExportForm.4's checks set their export kind; a choice.
     Private Sub ValidateAndStart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imageBox5.Click
 
-        If DataTools.dqf = 3 And DataTools.drh <> 0 Then
+        If DataTools.AnalysisMode = 3 And DataTools.SelectedCriterion <> 0 Then
             MsgBox(StringTable.bst(-1928087655))
             Exit Sub
         End If
@@ -366,13 +366,13 @@ Partial Friend NotInheritable Class ExportForm
             DataTools.ScalarResult = 0
         End If
 
-        ' Clustering starts only for 20 to 100 items inclusive, and dsj is set before it runs.
+        ' Clustering starts only for 20 to 100 items inclusive, and ClusterSource is set before it runs.
         If DataTools.ScalarResult < 20 Then
             MsgBox(StringTable.bst(-1928087727))
         ElseIf DataTools.ScalarResult > 100 Then
             MsgBox(StringTable.bst(-1928087699))
         Else
-            DataTools.dsj = 5
+            DataTools.ClusterSource = 5
             RunClusteringAndExport()
         End If
     End Sub

@@ -233,7 +233,7 @@ Public NotInheritable Class ListViewHelper
 
         Lv.Font = New Font("Courier New", 8, FontStyle.Bold)
 
-        Dim myCommandSQL As New SqlDataAdapter(FileNameDOC, DataTools.cCn1)
+        Dim myCommandSQL As New SqlDataAdapter(FileNameDOC, DataTools.ConnectionString)
         Dim myDataTable As New DataTable
 
         ' Fill opens and closes the connection itself when it is not already open.

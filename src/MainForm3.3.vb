@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm3
         ' Back to the slots the Load shows them from: Option12 is 2 in OptionValues(5); key two is 2 in OptionValues(11).
         DataTools.OptionValues(5) = If(Option12.Checked, 2, 1)
         DataTools.OptionValues(11) = If(OptionKeyTwoRadio.Checked, 2, If(OptionKeyOneRadio.Checked, 1, 0))
-        ' A choice: Group2 is the unit level (dpk(6)) in its order (Load checks Option5, longer units, above 5000 and drops Option3 above 15000).
+        ' A choice: Group2 is the unit level (OptionValues(6)) in its order (Load checks Option5, longer units, above 5000 and drops Option3 above 15000).
         DataTools.OptionValues(6) = If(Option3.Checked, 1, If(SampleOption2.Checked, 2, 3))
         DataTools.ImportCode = 999
         Me.Close()

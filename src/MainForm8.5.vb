@@ -411,7 +411,7 @@ Partial Friend NotInheritable Class MainForm8
 
                     ' ReDim without Preserve clears earlier labels and gives 51 elements, indexes
                     ' 0 to 50.
-                    ReDim DataTools.ResultLabels(50)
+                    ReDim DataTools.AxisInertia(50)
                     ' IsBusy is set before Export; if Export leaves it False, the progress form
                     ' closes and the results form is not shown.
                     DataTools.IsBusy = True

@@ -367,7 +367,7 @@ Partial Class MainForm9
                     Next
 
                     Dim arg As Integer = 11
-                    DataTools.dpk(15) = 2
+                    DataTools.OptionValues(15) = 2
                     DataTools.dss = True
                     'usa cluster
 

@@ -156,9 +156,9 @@ Partial Friend NotInheritable Class MainForm9
         Dim anvL As String = UCase(Trim(vLeft))
         Dim anvR As String = UCase(Trim(vRight))
         Dim vDataBase As String = String.Empty
-        ' Any dqf value other than 1 or 3 leaves vDataBase empty.
-        If DataTools.dqf = 1 Then vDataBase = "MemoryDB"
-        If DataTools.dqf = 3 Then vDataBase = "BigTempCorpus"
+        ' Any AnalysisMode value other than 1 or 3 leaves vDataBase empty.
+        If DataTools.AnalysisMode = 1 Then vDataBase = "MemoryDB"
+        If DataTools.AnalysisMode = 3 Then vDataBase = "BigTempCorpus"
         If DataTools.LanguageCodes(1) = vDataBase Then
             If DataTools.LanguageCodes(2) = "PIPELINE_TOKENS" Then
                 DataTools.CurrentCommand = "' WORKING WITH TOKENS" : DataTools.dut(DataTools.CurrentCommand)

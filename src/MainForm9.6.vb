@@ -80,9 +80,9 @@ Partial Class MainForm9
         give = 0
         If fan(ChrW(34) & ChrW(34)) Then give = 1
         Dim lang As Integer = MeasureBox.Items.Count
-        ' The five extra analysis types are added only when drh is 0 and fan returned True.
+        ' The five extra analysis types are added only when SelectedCriterion is 0 and fan returned True.
         ' Otherwise the list keeps its three base entries.
-        If drh = 0 And give = 1 Then
+        If SelectedCriterion = 0 And give = 1 Then
             If MeasureBox.Items.Count < 5 Then
                 MeasureBox.Items.Add(UCase(_labels(3)))
                 MeasureBox.Items.Add(UCase(_labels(12)))
@@ -166,7 +166,7 @@ Partial Class MainForm9
         ToolTip1.SetToolTip(GetOpenButton(), ChrW(80) & ChrW(114) & ChrW(101) & ChrW(112) & ChrW(97) & ChrW(114) & ChrW(97) & ChrW(116) & ChrW(105) & ChrW(111) & ChrW(110) & ChrW(32) & ChrW(111) & ChrW(102) & ChrW(32) & ChrW(119) & ChrW(111) & ChrW(114) & ChrW(100) & ChrW(115) & ChrW(46) & ChrW(13) & ChrW(87) & ChrW(97) & ChrW(114) & ChrW(110) & ChrW(105) & ChrW(110) & ChrW(103) & ChrW(58) & ChrW(32) & ChrW(99) & ChrW(108) & ChrW(111) & ChrW(115) & ChrW(101) & ChrW(32) & ChrW(97) & ChrW(108) & ChrW(108) & ChrW(32) & ChrW(119) & ChrW(111) & ChrW(114) & ChrW(100) & ChrW(32) & ChrW(112) & ChrW(114) & ChrW(111) & ChrW(99) & ChrW(101) & ChrW(115) & ChrW(115) & ChrW(101) & ChrW(115) & ChrW(46))
 
         ChartButton.Enabled = False
-        If Not drh = 1 Then
+        If Not SelectedCriterion = 1 Then
             ChartButton.Enabled = False
         Else
             ChartButton.Enabled = True
@@ -186,9 +186,9 @@ Partial Class MainForm9
             CurrentCommand = ChrW(83) & ChrW(69) & ChrW(76) & ChrW(69) & ChrW(67) & ChrW(84) & ChrW(32) & ChrW(39) & ChrW(32) & ChrW(39) & ChrW(32) & ChrW(67) & ChrW(79) & ChrW(85) & ChrW(78) & ChrW(84) & ChrW(95) & ChrW(87) & ChrW(79) & ChrW(82) & ChrW(68) & ChrW(83) & ChrW(44) & ChrW(39) & ChrW(32) & ChrW(39) & ChrW(32) & ChrW(70) & ChrW(82)
 
         Else
-            ' Not binds tighter than And here, so this reads (drh <> 1) And (Phase = 1); fax is
+            ' Not binds tighter than And here, so this reads (SelectedCriterion <> 1) And (Phase = 1); fax is
             ' called only when both hold.
-            If Not drh = 1 And Phase = 1 Then
+            If Not SelectedCriterion = 1 And Phase = 1 Then
                 If fax(blank, testo) Then
                     CurrentCommand = ChrW(83) & ChrW(69) & ChrW(76) & ChrW(69) & ChrW(67) & ChrW(84) & ChrW(32) & ChrW(33) & ChrW(40) & ChrW(41) & ChrW(123) & ChrW(33) & ChrW(125) & ChrW(44) & ChrW(39) & ChrW(32) & ChrW(124) & ChrW(124)
 

@@ -207,8 +207,8 @@ Module ReportBuilder
 
         DataTools.duu(StringTable.bst(-1927810744))
 
-        ' The preparation up to the numbering check runs only when drh is not 1.
-        If DataTools.drh <> 1 Then
+        ' The preparation up to the numbering check runs only when SelectedCriterion is not 1.
+        If DataTools.SelectedCriterion <> 1 Then
             DataTools.CurrentCommand = StringTable.bst(-1927450621)
             DataTools.dut(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927809831))

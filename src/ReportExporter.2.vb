@@ -290,7 +290,7 @@ Partial Module ReportExporter
         Dim newRow As DataRow
 
         DataTools.duu(StringTable.bst(-1927810975))
-        If DataTools.dqf <> 3 Then
+        If DataTools.AnalysisMode <> 3 Then
             DataTools.duu(StringTable.bst(-1927869289))
             If DataTools.LanguageCodes(1) = "" Then
                 DataTools.CurrentCommand = StringTable.bst(-1927342162)
@@ -400,7 +400,7 @@ Partial Module ReportExporter
         DataTools.CurrentCommand = StringTable.bst(-1927341931)
         DataTools.dut(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927341973)
-        connectionString = DataTools.dnw & DataTools.dnx & DataTools.dny
+        connectionString = DataTools.ProviderString & DataTools.ExtendedProperties & DataTools.DataSourceString
         adapter = New SqlDataAdapter
         connection = New SqlConnection(connectionString)
         frequencyTable = New DataTable

@@ -152,7 +152,7 @@ Module SimilarityAnalyzer
         End If
         duu("HMatVoci")
         duu("HSimVoci")
-        If dpk(16) = 1 Then
+        If OptionValues(16) = 1 Then
             Try
                 CurrentCommand = "Truncate Table HSimVoci"
                 dut(CurrentCommand)

@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class ChartForm2
         DataTools.RunScript(DataTools.CurrentCommand)
 
         ' Leaves 51 empty labels (0 to 50) for Export.
-        ReDim DataTools.ColumnLabels(50)
+        ReDim DataTools.AxisInertia(50)
         ' Export can clear IsBusy. If it does, the method stops with the progress form still open
         ' and no viewer.
         DataTools.IsBusy = True

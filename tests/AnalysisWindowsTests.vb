@@ -414,7 +414,7 @@ Public Class AnalysisWindowsTests
     Public Sub CorpusScreenGoesOnAfterItsCountQueryFails()
         Ui.FreshDatabase()
         DataTools.ExecuteCommand("CREATE TABLE " & ChrW(65) & ChrW(66) & ChrW(67) & " (" & ChrW(84) & " TEXT)")
-        DataTools.drh = 0 : DataTools.Phase = 1 : DataTools.LanguageCodes(4) = String.Empty
+        DataTools.SelectedCriterion = 0 : DataTools.Phase = 1 : DataTools.LanguageCodes(4) = String.Empty
         Ui.Run(Sub()
                    Using f As New MainForm9()
                        Dim init = f.GetType().GetMethod("InitializeScreen", BindingFlags.NonPublic Or BindingFlags.Instance)

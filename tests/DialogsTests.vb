@@ -145,7 +145,7 @@ Public Class DialogsTests
         Ui.Run(Sub()
                    DataTools.dot = 0
                    My.Forms.FormatDialog.disz.Visible = True
-                   My.Forms.FormatDialog.qp1.Text = DataTools.dom(1255)
+                   My.Forms.FormatDialog.qp1.Text = DataTools.Messages(1255)
                    My.Forms.FormatDialog.qp1.Visible = True
                    My.Forms.FormatDialog.nc().Visible = True
                    Ui.CloseDialogs(Sub() My.Forms.FormatDialog.ShowDialog(), Sub(f) DirectCast(f, FormatDialog).FormatButton3.PerformClick())
@@ -163,7 +163,7 @@ Public Class DialogsTests
         Ui.Run(Sub()
                    DataTools.dot = 0
                    My.Forms.FormatDialog.disz.Visible = True
-                   My.Forms.FormatDialog.qp1.Text = DataTools.dom(1255)
+                   My.Forms.FormatDialog.qp1.Text = DataTools.Messages(1255)
                    My.Forms.FormatDialog.qp1.Visible = True
                    Ui.CloseDialogs(Sub() My.Forms.FormatDialog.ShowDialog(), Sub(f) Raise(DirectCast(f, FormatDialog).CaptionLabel, "OnClick", EventArgs.Empty))
                    My.Forms.FormatDialog.Close()

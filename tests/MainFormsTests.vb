@@ -233,10 +233,10 @@ Public Class MainFormsTests
                    f.OptionKeyOneRadio.Checked = True
                    f.Option3.Checked = True
                    f.Button2.PerformClick()
-                   ' As the import reads them: the key as Parameters(11), the mode as Parameters(5), the unit level as dpk(6).
+                   ' As the import reads them: the key as Parameters(11), the mode as Parameters(5), the unit level as OptionValues(6).
                    Assert.Equal(1, DataTools.Parameters(11))
                    Assert.Equal(1, DataTools.Parameters(5))
-                   Assert.Equal(1, DataTools.dpk(6))
+                   Assert.Equal(1, DataTools.OptionValues(6))
                End Sub)
     End Sub
 

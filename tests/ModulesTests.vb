@@ -65,7 +65,7 @@ Public Class ModulesTests
     Public Sub ImportReadsTheTokenizedCorpusThenStopsAtTheDocumentTableStatement()
         Dim folder As String = FreshWorkFolder()
         File.WriteAllText(folder & "Corpus_Tokenized.txt", "The cat sat on the mat. The dog ran away." & vbCrLf & "A bird sang." & vbCrLf)
-        DataTools.dpk(6) = 1 : DataTools.dpk(2) = 0 : DataTools.dpx = 0
+        DataTools.OptionValues(6) = 1 : DataTools.OptionValues(2) = 0 : DataTools.dpx = 0
         Dim documents As String = DataTools.Messages(2167)
         DataTools.ExecuteSql("CREATE TABLE " & documents & " (x INT)")
 
@@ -85,7 +85,7 @@ Public Class ModulesTests
     Public Sub ImportStopsWithCode991WhenAUnitHasNoBreakInItsWindow()
         Dim folder As String = FreshWorkFolder()
         File.WriteAllText(folder & "Corpus_Tokenized.txt", New String("x"c, 450) & vbCrLf)
-        DataTools.dpk(6) = 1 : DataTools.dpk(2) = 0 : DataTools.dpx = 0
+        DataTools.OptionValues(6) = 1 : DataTools.OptionValues(2) = 0 : DataTools.dpx = 0
 
         Dim shown As Integer
         Dim thrown As Exception = RunJob(Sub() DatabaseSetup.ImportAndExportText(), shown)

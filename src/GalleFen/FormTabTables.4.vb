@@ -8,7 +8,7 @@ Namespace GalleFen
             Dim CTab As DataTable, DC As DataColumn, CTab2 As DataTable
             Dim colarray() As String
             ' Any value other than 1 takes the two-group path.
-            If DataTools.dqf = 1 Then
+            If DataTools.AnalysisMode = 1 Then
                 If DataTools.dpc = 2 Then
                     ' LanguageIndex is only consulted when dpc is not 2.
                     DataTools.CurrentCommand = StringTable.bst(-1928249060)
@@ -77,12 +77,12 @@ Namespace GalleFen
             GetWordIndex().Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             GetWordIndex().Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             GetWordIndex().Columns(4).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            If DataTools.dqf = 1 Then
+            If DataTools.AnalysisMode = 1 Then
                 ' Column 1 gets the number format only for a single corpus.
                 GetWordIndex().Columns(1).DefaultCellStyle.Format = StringTable.bst(-1927840687)
             End If
             GetWordIndex().Columns(4).DefaultCellStyle.Format = StringTable.bst(-1927840687)
-            If DataTools.dqf = 1 Then
+            If DataTools.AnalysisMode = 1 Then
                 ' Width * 3 / 8 is floating-point division, rounded when assigned. With an 800 px
                 ' grid this gives 300, 100, 100, 100, 100, plus 100 for column 5.
                 GetWordIndex().Columns(0).Width = GetWordIndex().Width * 3 / 8

@@ -3,7 +3,7 @@ Partial Friend NotInheritable Class MainForm9
 
     Private Sub RunMainAction(ByVal e As Object, ByVal as2 As System.EventArgs)
 
-        Select Case DataTools.dqf
+        Select Case DataTools.AnalysisMode
             Case 1      'work on a selection of words
                 SelectedView = 4
                 DataTools.LanguageCodes(12) = StringTable.bst(-1927824893)
@@ -25,9 +25,9 @@ Partial Friend NotInheritable Class MainForm9
         ' Values stored above are kept even when this exits before any window opens.
         If DataTools.LanguageCodes(1) = StringTable.bst(-1927866583) And DataTools.LanguageCodes(2) = String.Empty Then Exit Sub
 
-        ' Mode 1 opens the dialog; every other dqf value, including ones outside 1 to 3, shows the
+        ' Mode 1 opens the dialog; every other AnalysisMode value, including ones outside 1 to 3, shows the
         ' tables.
-        If DataTools.dqf = 1 Then
+        If DataTools.AnalysisMode = 1 Then
             Dim frm As New ProgressForm
 
             frm.Text = DataTools.Messages(1056)
