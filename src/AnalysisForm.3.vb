@@ -103,13 +103,6 @@ Partial Friend NotInheritable Class AnalysisForm
             Return ExitButton
         End Get
     End Property
-    ' The index selector under the name ReportBuilder reaches it by (My.Forms.AnalysisForm
-    ' .RadioButton1): its text picks 3.84 or 1.96 as here.
-    Friend ReadOnly Property RadioButton1 As System.Windows.Forms.ComboBox
-        Get
-            Return SelIndiciBox
-        End Get
-    End Property
     ' The names the handlers use for controls InitializeComponent creates under other names.
     ' The tools panel, in whose place ApplyLayout puts BottomPanel in display mode 2.
     Friend ReadOnly Property OptionsPanel As System.Windows.Forms.Panel

@@ -64,7 +64,7 @@ Partial Module ReportBuilder
                 End If
 
                 ' 3.84 = chi-2 at 5% (1 Df); 1.96 = z at 5%
-                If My.Forms.AnalysisForm.RadioButton1.Text = DataTools.Messages(1298) Then
+                If My.Forms.AnalysisForm.SelIndiciBox.Text = DataTools.Messages(1298) Then
                     Ns08 = 3.84
                 Else
                     Ns08 = 1.96

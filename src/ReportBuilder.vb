@@ -39,7 +39,7 @@ Partial Module ReportBuilder
                 '*****************************************************************************************************
                 'T-test t > 1,96 oppure t > 3,84
                 '*****************************************************************************************************
-                If My.Forms.AnalysisForm.RadioButton1.Text = DataTools.Messages(1298) Then
+                If My.Forms.AnalysisForm.SelIndiciBox.Text = DataTools.Messages(1298) Then
                     soglia_fissa = 3.84
                 Else
                     soglia_fissa = 1.96
