@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class ChartForm
             tableName = StringTable.bst(-1927998975)
             DataTools.duu(tableName)
             DataTools.CurrentCommand = StringTable.bst(-1928048702)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             statsTable = New DataTable
             statsTable.Columns.Add(StringTable.bst(-1927949685))
@@ -139,9 +139,9 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1928020724)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928027449)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             ' Label and partition tables are built only when the error code is neither 45 nor
             ' 1431.
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class ChartForm
                     tableName = StringTable.bst(-1927926511)
                     DataTools.duu(tableName)
                     DataTools.CurrentCommand = StringTable.bst(-1928027647)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     labelTable = New DataTable
                     labelTable.Columns.Add(StringTable.bst(-1927842226))
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class ChartForm
                     If groupCount < DataTools.dpb Then
                         DataTools.duu(Paths(1))
                         DataTools.CurrentCommand = StringTable.bst(-1928027647)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         extraLabelTable = New DataTable
                         extraLabelTable.Columns.Add(StringTable.bst(-1927842226))
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1928027759)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927937294)
             DataTools.ScalarResult = 0
             DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
@@ -627,7 +627,7 @@ Partial Friend NotInheritable Class ChartForm
                     tableName = StringTable.bst(-1927998975)
                     DataTools.duu(tableName)
                     DataTools.CurrentCommand = StringTable.bst(-1928048702)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     legacyStatsTable = New DataTable
                     legacyStatsTable.Columns.Add(StringTable.bst(-1927949685))
@@ -671,9 +671,9 @@ Partial Friend NotInheritable Class ChartForm
                     End If
 
                     DataTools.CurrentCommand = StringTable.bst(-1928020724)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1928027449)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     ' Only error code 45 is checked here, so 1431 does not skip the label block in
                     ' this branch.
@@ -681,7 +681,7 @@ Partial Friend NotInheritable Class ChartForm
                         tableName = StringTable.bst(-1928055731)
                         DataTools.duu(tableName)
                         DataTools.CurrentCommand = StringTable.bst(-1928024782)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         legacyLabelTable = New DataTable
                         legacyLabelTable.Columns.Add(StringTable.bst(-1927842226))
@@ -714,7 +714,7 @@ Partial Friend NotInheritable Class ChartForm
                             tableName = StringTable.bst(-1928055731)
                             DataTools.duu(tableName)
                             DataTools.CurrentCommand = StringTable.bst(-1928024782)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                             legacyExtraTable = New DataTable
                             legacyExtraTable.Columns.Add(StringTable.bst(-1927842226))
@@ -756,7 +756,7 @@ Partial Friend NotInheritable Class ChartForm
                     End If
 
                     DataTools.CurrentCommand = StringTable.bst(-1928027759)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1928050629)
                     DataTools.ScalarResult = 0
                     DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)

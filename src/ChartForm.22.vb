@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class ChartForm
                 Dim name01 As Short = DataTools.dpb   '  file number for double input
                 '
                 DataTools.CurrentCommand = StringTable.bst(-1928117273)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 '  Riempio DataTable csv  per la costruzione di uno standard catalogo
                 '  sono : CaseName , ItemName
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class ChartForm
                     '  TITOLI DEI CAPITOLI
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928117426)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     If DataTools.OptionValues(13) = 3 Then
 
@@ -283,10 +283,10 @@ Partial Friend NotInheritable Class ChartForm
                         If d5 <> 1 Then
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928021241)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928021792)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
 
 
@@ -295,13 +295,13 @@ Partial Friend NotInheritable Class ChartForm
                         '  correla nomefile a c_titolo e c_indice (n_num)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928021851) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928021933)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         xu = StringTable.bst(-1927840667)
                         DataTools.duu(xu)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928021972)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         xu = StringTable.bst(-1928021617)
                         DataTools.duu(xu)
@@ -314,10 +314,10 @@ Partial Friend NotInheritable Class ChartForm
                         If d1 = 0 Then
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928021241)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928021792)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                     End If   '  If OptionValues(13) = 3 Then , No GalleFen-Plus
 
@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class ChartForm
                              StringTable.bst(-1928118123) & Trim(Str(DataTools.dpb)) & _
                              StringTable.bst(-1928118168)
                     '
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021504)
                     Dim sp100 As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -350,19 +350,19 @@ Partial Friend NotInheritable Class ChartForm
                         Dim name100b As String = StringTable.bst(-1927840578)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928117788) & ColName1 & StringTable.bst(-1928117884) & name100a & StringTable.bst(-1928117880)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1928117788) & ColName2 & StringTable.bst(-1928117884) & name100b & StringTable.bst(-1928117880)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     End If
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928117862)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     xu = StringTable.bst(-1927926439)
                     DataTools.duu(xu)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021323)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     xu = StringTable.bst(-1928022924)
                     DataTools.duu(xu)
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class ChartForm
                     _currentIndex = r1 - 1           '  ultima volta NO COMMA
                     DataTools.CurrentCommand &= StringTable.bst(-1927861861) & xt01.Rows(_currentIndex)(1) & StringTable.bst(-1928021134)
                     '
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     DataTools.dul(sp102t, StringTable.bst(-1927926415))  ' S T A M P A    T A B E L L A  sp102
                     '
@@ -490,10 +490,10 @@ Partial Friend NotInheritable Class ChartForm
             If dt1.Columns.Count = 7 Then  '  eliminare campo
                 '
                 DataTools.CurrentCommand = StringTable.bst(-1928116730)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 '
                 DataTools.CurrentCommand = StringTable.bst(-1928116680)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             xu = StringTable.bst(-1927842126)
@@ -668,10 +668,10 @@ Partial Friend NotInheritable Class ChartForm
                         If dt0.Columns.Count = 7 Then
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928116730)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928116680)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             '
                         End If
                         '
@@ -781,14 +781,14 @@ Partial Friend NotInheritable Class ChartForm
                         If j = MsgBoxResult.Yes Then ' si, sono sicuro :
 
                             DataTools.CurrentCommand = StringTable.bst(-1928117013)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
 
                             DataTools.CurrentCommand = StringTable.bst(-1928117180)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1927930976)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         Else  ' non è questa la tabella o il file
                             g = 0  '   non aggiunge la tabella
@@ -805,19 +805,19 @@ Partial Friend NotInheritable Class ChartForm
 
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931024)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931096)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931688)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931767)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928117246)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         '
                         '   ricerca titolo capitolo, digitato con progressivo
@@ -837,16 +837,16 @@ Partial Friend NotInheritable Class ChartForm
                         '
                         If v = 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1928117189) + name101 + StringTable.bst(-1928116843)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         Else
                             DataTools.CurrentCommand = StringTable.bst(-1928116868) + name101 + StringTable.bst(-1928106415)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.bst(-1928115648)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928115218)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
 
                         '   conta il numero di righe sp200
@@ -857,13 +857,13 @@ Partial Friend NotInheritable Class ChartForm
                         DataTools.duu(xu)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930200)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930271)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927929862)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         '
                         xu = StringTable.bst(-1927929923)
@@ -885,24 +885,24 @@ Partial Friend NotInheritable Class ChartForm
                         '
                         If b = 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1927930081)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                         '
                         '   attribuzione del progressivo al testo RAD
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930655) & CStr(r1) & StringTable.bst(-1927847559)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930710)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930778)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930861)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     End If
 
@@ -943,14 +943,14 @@ Partial Friend NotInheritable Class ChartForm
                         If answ = Windows.Forms.DialogResult.Yes Then
                             '
                             DataTools.CurrentCommand = StringTable.bst(-1928115371)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                             DataTools.CurrentCommand = StringTable.bst(-1928117180)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
 
                             DataTools.CurrentCommand = StringTable.bst(-1927930976)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         Else
                             g = 0
@@ -965,19 +965,19 @@ Partial Friend NotInheritable Class ChartForm
 
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931024)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931096)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931688)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931767)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931713)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
 
                         '
@@ -990,13 +990,13 @@ Partial Friend NotInheritable Class ChartForm
                         Dim name201 As Object = sp201.Columns(2).ColumnName
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928115419) + name201 + StringTable.bst(-1928106415)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1928116120)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1928115218)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
 
                         '   conta il numero di righe sp200
@@ -1007,13 +1007,13 @@ Partial Friend NotInheritable Class ChartForm
                         DataTools.duu(xu)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930200)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930271)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927929862)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         '
                         xu = StringTable.bst(-1927929923)
@@ -1028,16 +1028,16 @@ Partial Friend NotInheritable Class ChartForm
 
                         '   attribuzione del progressivo
                         DataTools.CurrentCommand = StringTable.bst(-1927930655) & CStr(r1) & StringTable.bst(-1927847559)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930710)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930778)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930861)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     End If
 
@@ -1097,10 +1097,10 @@ Partial Friend NotInheritable Class ChartForm
             If dt1.Columns.Count = 7 Then  '  eliminare campo
                 '
                 DataTools.CurrentCommand = StringTable.bst(-1928116730)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 '
                 DataTools.CurrentCommand = StringTable.bst(-1928116680)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             xu = StringTable.bst(-1927842126)

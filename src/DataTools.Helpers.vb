@@ -45,8 +45,8 @@ Partial Module DataTools
         End Try
     End Sub
 
-    ''' <summary>The form without an argument (DataTools.2.vb, after a file format check fails)
-    ''' runs the current command, the text every other call of dut passes.</summary>
+    ''' <summary>dut, the form without an argument (DataTools.2.vb, after a file format check
+    ''' fails), runs the current command, the text most calls of ExecuteCommand pass.</summary>
     Public Sub dut()
         ExecuteCommand(CurrentCommand)
     End Sub

@@ -5,9 +5,6 @@
 Partial Module DataTools
 
     ' EXEC: a statement that returns no rows (body: ExecuteCommand)
-    Public Sub dut(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
     Public Sub ExecuteSql(ByRef sql As String)
         ExecuteCommand(sql)
     End Sub

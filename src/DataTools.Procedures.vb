@@ -12,7 +12,7 @@ Imports System.IO
 ' The DataTools procedures the callers use that are not one of the query/table/file helper
 ' families (those live in DataTools.Helpers.vb). Several names here are the same routine under
 ' the name each caller gives it; they reach one body. Where a routine hands work to a helper
-' family, it calls the family's original name: dut (run a statement), duu (drop a table), dup
+' family, it calls the family's body or original name: ExecuteCommand (run a statement), duu (drop a table), dup
 ' (scalar into a ByRef variable), fan (table exists), fax (two-name test), dul (store a
 ' DataTable as a table), duq (delete a file if present), duv (text clean-up), dun (prepare a
 ' chart).
@@ -282,7 +282,7 @@ Partial Module DataTools
     ''' Runs a statement given as text.
     ''' </summary>
     Public Sub DoWait(ByVal statement As String)
-        dut(statement)
+        ExecuteCommand(statement)
     End Sub
 
     ''' <summary>

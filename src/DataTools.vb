@@ -33,7 +33,7 @@ Partial Module DataTools
         Dim pDS As String
         duu(_root)
         CurrentCommand = StringTable.bst(-1928319049) + _root + StringTable.bst(-1928319156)
-        dut(CurrentCommand)
+        ExecuteCommand(CurrentCommand)
 
         ' These two fixed columns come first, so the indexed columns start at position 2. A name
         ' already in the table throws.
@@ -46,7 +46,7 @@ Partial Module DataTools
             For i As Integer = 1 To columnCount
                 pDS = StringTable.bst(-1927842194) + i.ToString
                 CurrentCommand = StringTable.bst(-1928167929) + _root + StringTable.bst(-1928319105) + pDS + StringTable.bst(-1927842782)
-                dut(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
                 Dim mycolumn As New System.Data.DataColumn
                 mycolumn.ColumnName = pDS
                 mytable.Columns.Add(mycolumn)
@@ -321,7 +321,7 @@ Partial Module DataTools
             partCopy = statementPart
             ' Only SqlException is caught, so any other failure propagates.
             CurrentCommand = StringTable.bst(-1928319170) + statementPart + StringTable.bst(-1928319797)
-            dut(CurrentCommand)
+            ExecuteCommand(CurrentCommand)
             Return True
         Catch ex As SqlException
             MessageBox.Show(ex.Message)
@@ -334,7 +334,7 @@ Partial Module DataTools
             partCopy = statementPart
             ' Only SqlException is caught, so any other failure propagates.
             CurrentCommand = StringTable.bst(-1928319772) + statementPart + StringTable.bst(-1928319866)
-            dut(CurrentCommand)
+            ExecuteCommand(CurrentCommand)
             Return True
         Catch ex As SqlException
             MessageBox.Show(ex.Message)

@@ -461,7 +461,7 @@ Partial Module DatabaseSetup
         step_name = DataTools.Messages(2167)
         Call DataTools.duu(step_name)
         DataTools.CurrentCommand = DataTools.Messages(2167)
-        Call DataTools.dut(DataTools.CurrentCommand)
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         Dim bv As New DataTable("word_doc")
         bv.Columns.Add("name_doc")
@@ -492,7 +492,7 @@ Partial Module DatabaseSetup
         step_name = DataTools.Messages(1917)
         Call DataTools.duu(step_name)
         DataTools.CurrentCommand = DataTools.Messages(1917)
-        Call DataTools.dut(DataTools.CurrentCommand)
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         str1 = DataTools.Messages(1917)
         obj_temp = id
@@ -527,7 +527,7 @@ Partial Module DatabaseSetup
         step_name = DataTools.Messages(169)
         Call DataTools.duu(step_name)
         DataTools.CurrentCommand = DataTools.Messages(2109)
-        Call DataTools.dut(DataTools.CurrentCommand)
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         My.Forms.MainForm8.riepUnita.Text = Str(doc)
         My.Forms.MainForm8.riepUnita.Refresh()
@@ -757,7 +757,7 @@ Partial Module DatabaseSetup
         ' start at 0.
         If Not DataTools.ErrorCode = 564 Then
             DataTools.CurrentCommand = DataTools.Messages(2586)
-            Call DataTools.dut(DataTools.CurrentCommand)
+            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.ErrorCode = 0

@@ -79,7 +79,7 @@ Partial Module DatabaseSetup
             DataTools.doi = StringTable.bst(-1927383889)
             '
             DataTools.doc = StringTable.bst(-1927384060)
-            DataTools.dut(DataTools.doc)
+            DataTools.ExecuteCommand(DataTools.doc)
             '
             table = New System.Data.DataTable
             table.Columns.Add(StringTable.bst(-1927847745))

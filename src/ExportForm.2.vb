@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class ExportForm
             DataTools.duu(syntax)
 
             DataTools.CurrentCommand = StringTable.bst(-1928082220)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             syntax = StringTable.bst(-1928082293)
             DataTools.duu(syntax)
@@ -167,9 +167,9 @@ Partial Friend NotInheritable Class ExportForm
                     DataTools.duu(syntax)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928080937)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1928076960)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     syntax = StringTable.bst(-1927869289)
                     If DataTools.fan(syntax) Then
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class ExportForm
                     Else
                         DataTools.CurrentCommand = StringTable.bst(-1928088694)
                     End If
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928089411)
                     Dim sheet_long As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -199,9 +199,9 @@ Partial Friend NotInheritable Class ExportForm
                     DataTools.duu(syntax)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928080937)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1928080966)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928081027)
                     Dim dv_cogency As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -312,19 +312,19 @@ Partial Friend NotInheritable Class ExportForm
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1928087860)
             End If
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         ElseIf DataTools.dst = 8 Then
             ReportExporter.edr()
             DataTools.CurrentCommand = StringTable.bst(-1928087925)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Else
             ReportExporter.eds()
             If DataTools.dst = 1 Then
                 DataTools.CurrentCommand = StringTable.bst(-1928087925)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1928088045)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
         End If
 

@@ -22,11 +22,11 @@ Partial Friend NotInheritable Class MainForm6
         If DataTools.LanguageCodes(1) = StringTable.bst(-1928238252) Then
             DataTools.duu(StringTable.bst(-1927869218))
             DataTools.CurrentCommand = StringTable.bst(-1927997798) & p_File & StringTable.bst(-1928237086) & p_File & StringTable.bst(-1928002387) & p_ColonnaA & StringTable.bst(-1927843274)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         If DataTools.Phase = 1 Then
-            ' If p_ColonnaB matches no case, CurrentCommand keeps its earlier value and dut runs
+            ' If p_ColonnaB matches no case, CurrentCommand keeps its earlier value and ExecuteCommand runs
             ' it again.
             Select Case p_ColonnaB
                 Case StringTable.bst(-1928238236)
@@ -50,14 +50,14 @@ Partial Friend NotInheritable Class MainForm6
                     DataTools.CurrentCommand = StringTable.bst(-1928243549)
             End Select
         End If
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(StringTable.bst(-1928243278))
         DataTools.CurrentCommand = StringTable.bst(-1928243391)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927809053))
         DataTools.CurrentCommand = StringTable.bst(-1928243422)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         v_TabellaDestino = New DataTable
         v_TabellaDestino.Columns.Add(StringTable.bst(-1928243993))
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class MainForm6
         If DataTools.LanguageCodes(1) = StringTable.bst(-1928238252) Then
             DataTools.duu(StringTable.bst(-1927869218))
             DataTools.CurrentCommand = StringTable.bst(-1927997798) & p_File & StringTable.bst(-1928237086) & p_File & StringTable.bst(-1928002387) & p_ColonnaA & StringTable.bst(-1927843274)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         v_campo = String.Empty
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class MainForm6
             v_campo = StringTable.bst(-1927998239)
         End If
 
-        ' An unmatched p_Tipo leaves CurrentCommand as it was, and dut runs it again.
+        ' An unmatched p_Tipo leaves CurrentCommand as it was, and ExecuteCommand runs it again.
         Select Case p_Tipo
             Case StringTable.bst(-1927949665)
                 DataTools.CurrentCommand = StringTable.bst(-1927998224) & p_File & StringTable.bst(-1927998283) & v_campo & StringTable.bst(-1927998073) & p_File & StringTable.bst(-1927998047)
@@ -190,14 +190,14 @@ Partial Friend NotInheritable Class MainForm6
                 DataTools.CurrentCommand = StringTable.bst(-1928242375) & p_File & StringTable.bst(-1927998283) & v_campo & StringTable.bst(-1927998073) & p_File & StringTable.bst(-1928242946)
             Case StringTable.bst(-1927896342)
                 DataTools.CurrentCommand = StringTable.bst(-1927997798) & p_File & StringTable.bst(-1927998112) & p_File & StringTable.bst(-1927998170) & p_ColonnaA & StringTable.bst(-1927843274)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927998224) & p_ColonnaB & StringTable.bst(-1927998167) & v_campo & StringTable.bst(-1927998073) & p_ColonnaB & StringTable.bst(-1927996881)
             Case StringTable.bst(-1928238260)
                 DataTools.CurrentCommand = StringTable.bst(-1927997798) & p_File & StringTable.bst(-1927998112) & p_File & StringTable.bst(-1927998170) & p_ColonnaA & StringTable.bst(-1927843274)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1928242375) & p_ColonnaB & StringTable.bst(-1927998167) & v_campo & StringTable.bst(-1927998073) & p_ColonnaB & StringTable.bst(-1928243011)
         End Select
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         v_vuoto = String.Empty
         DataTools.duu(DataTools.FilterText, v_vuoto)

@@ -80,7 +80,7 @@ Partial Class MainForm9
                     exportTable.Rows.Add(newRow)
                 Next
                 DataTools.CurrentCommand = "drop table word_age_rip_dat_ti_tab_"
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.dul(exportTable, "word_word_tp_dat_")
 
 
@@ -101,7 +101,7 @@ Partial Class MainForm9
                             ' Single quotes are doubled so the word stays a single SQL string
                             ' literal.
                             DataTools.CurrentCommand = "update word_word_tp_dat_ set word ='" & UCase(replacement).Replace("'", "''") & "' where id = "
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
 
                         Next
@@ -110,11 +110,11 @@ Partial Class MainForm9
 
                 DataTools.duu("doc_cod_dw_equ")
                 DataTools.CurrentCommand = "drop table word_word_dw_equ_apl"
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             Else
                 DataTools.CurrentCommand = "drop table word_rip_dat_for_import_A"
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
         Else
             Dim equivalenceFlag As Byte = 0
@@ -126,15 +126,15 @@ Partial Class MainForm9
             If equivalenceFlag = 1 Then
                 DataTools.duu("word_word_tp_dat_")
                 DataTools.CurrentCommand = "drop table word_rip_dat_for_import_A"
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 If DataTools.fan("") Then
                     DataTools.duu("")
                     DataTools.CurrentCommand = ""
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     Try
                         DataTools.CurrentCommand = ""
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         Dim codeTable As New DataTable
                         codeTable.Columns.Add("")
                         codeTable.Columns.Add("")
@@ -150,11 +150,11 @@ Partial Class MainForm9
                         DataTools.dul(codeTable, "")
 
                         DataTools.CurrentCommand = ""
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = ""
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = ""
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.duu("")
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
@@ -388,7 +388,7 @@ Partial Class MainForm9
             If useClusterColors Then
                 DataTools.duu("drop table word_hie_dis_cla_for_bp_plo")
                 DataTools.CurrentCommand = ""
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 Dim colorTable As New DataTable
                 colorTable.Columns.Add("")
@@ -500,7 +500,7 @@ Partial Class MainForm9
 
             Next
             DataTools.CurrentCommand = "drop table word_hie_dis_cla_for_bp_plo"
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu("drop table word_hie_dis_cla_for_bp_plo")
         Else
             For _rowIndex = 1 To wordCount

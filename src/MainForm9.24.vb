@@ -53,12 +53,12 @@ Partial Friend NotInheritable Class MainForm9
 
             vParts = New String() {StringTable.bst(-1927907776), VB.Trim(GetLeftCategoryBox().Text), StringTable.bst(-1927855199), VB.Trim(GetRightCategoryBox().Text), StringTable.bst(-1927907830)}
             DataTools.CurrentCommand = String.Concat(vParts)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             ' This command is the same as the previous one except for its closing fragment.
             vParts = New String() {StringTable.bst(-1927907776), VB.Trim(GetLeftCategoryBox().Text), StringTable.bst(-1927855199), VB.Trim(GetRightCategoryBox().Text), StringTable.bst(-1927907779)}
             DataTools.CurrentCommand = String.Concat(vParts)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         End If
 
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class MainForm9
         vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
 
         DataTools.CurrentCommand = "' Working files: " & vFilesName & ""
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         Dim anvL As String = UCase(Trim(vLeft))
         Dim anvR As String = UCase(Trim(vRight))
@@ -161,17 +161,17 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.AnalysisMode = 3 Then vDataBase = "BigTempCorpus"
         If DataTools.LanguageCodes(1) = vDataBase Then
             If DataTools.LanguageCodes(2) = "PIPELINE_TOKENS" Then
-                DataTools.CurrentCommand = "' WORKING WITH TOKENS" : DataTools.dut(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.bst(-1927906895) & anvL & StringTable.bst(-1927905705) : DataTools.dut(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = "' WORKING WITH TOKENS" : DataTools.ExecuteCommand(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = StringTable.bst(-1927906895) & anvL & StringTable.bst(-1927905705) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
-                DataTools.CurrentCommand = "' DO links NOT APPLY" : DataTools.dut(DataTools.CurrentCommand)
-                DataTools.CurrentCommand = StringTable.bst(-1927905507) & anvL & StringTable.bst(-1927905705) : DataTools.dut(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = "' DO links NOT APPLY" : DataTools.ExecuteCommand(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = StringTable.bst(-1927905507) & anvL & StringTable.bst(-1927905705) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
         Else
-            DataTools.CurrentCommand = "' No links Analysis: SELECTION IS NOT AN IMAP " : DataTools.dut(DataTools.CurrentCommand)
-            DataTools.CurrentCommand = StringTable.bst(-1927905951) & anvL & StringTable.bst(-1927912777) : DataTools.dut(DataTools.CurrentCommand)
+            DataTools.CurrentCommand = "' No links Analysis: SELECTION IS NOT AN IMAP " : DataTools.ExecuteCommand(DataTools.CurrentCommand)
+            DataTools.CurrentCommand = StringTable.bst(-1927905951) & anvL & StringTable.bst(-1927912777) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
-        DataTools.CurrentCommand = "'---------------------------------------------" : DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = "'---------------------------------------------" : DataTools.ExecuteCommand(DataTools.CurrentCommand)
         vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
         vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
 

@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class MainForm9
         ' existing list is kept.
         If Not DataTools.fan(keyName) Then
             DataTools.CurrentCommand = StringTable.bst(-1927924324)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927924424)
             tabsTable = DataTools.fao(DataTools.CurrentCommand)
             rowCount = CInt(CStr(tabsTable.Rows.Count))
@@ -69,33 +69,33 @@ Partial Friend NotInheritable Class MainForm9
             Next
 
             DataTools.CurrentCommand = StringTable.bst(-1927923011)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             listName = StringTable.bst(-1927918066)
             DataTools.ExportTableToFile(listTable, listName)
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927926484)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         keyName = StringTable.bst(-1927869317)
         DataTools.duu(keyName)
         keyName = StringTable.bst(-1927928910)
         DataTools.duu(keyName)
         DataTools.CurrentCommand = StringTable.bst(-1927933266)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933412)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933067)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         keyName = StringTable.bst(-1927918066)
         DataTools.duu(keyName)
         DataTools.CurrentCommand = StringTable.bst(-1927933809) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1927933881)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933898)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933537)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933616)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         ' When fan finds the list, one statement replaces the whole alternative build in the Else
         ' branch.
@@ -107,28 +107,28 @@ Partial Friend NotInheritable Class MainForm9
 
         If hasList = 1 Then
             DataTools.CurrentCommand = StringTable.bst(-1927933688)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Else
             keyName = StringTable.bst(-1927869308)
             DataTools.duu(keyName)
             keyName = StringTable.bst(-1927868958)
             DataTools.duu(keyName)
             DataTools.CurrentCommand = StringTable.bst(-1927925541)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927925745)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             If DataTools.LanguageCodes(1) = StringTable.bst(-1927872092) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927924034)
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927923838)
             End If
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927923939)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927932261)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927931970)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927924507)
@@ -140,17 +140,17 @@ Partial Friend NotInheritable Class MainForm9
             keyName = StringTable.bst(-1927868958)
             DataTools.duu(keyName)
             DataTools.CurrentCommand = StringTable.bst(-1927923838)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927923939)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927932727)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         keyName = StringTable.bst(-1927810695)
         DataTools.duu(keyName)
         DataTools.CurrentCommand = StringTable.bst(-1927932444)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         emptyText = ""
         DataTools.duu(DataTools.FilterText, emptyText)
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class MainForm9
 
         tableName = StringTable.bst(-1927926415)
         DataTools.CurrentCommand = StringTable.bst(-1927840716) & tableName & columnsText
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.ExportTableToFile(resultTable, tableName)
 
         DataTools.LanguageCodes(11) = StringTable.bst(-1927931233)
@@ -221,11 +221,11 @@ Partial Friend NotInheritable Class MainForm9
                         answer = MsgBox(DataTools.Messages(1133) & StringTable.bst(-1927841309) & DataTools.Messages(1209), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
                         If answer = MsgBoxResult.Yes Then
                             DataTools.CurrentCommand = StringTable.bst(-1927931278)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.bst(-1927930928)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.bst(-1927930976)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             If DataTools.LanguageCodes(11) <> StringTable.bst(-1927931233) Then
                                 DataTools.LanguageCodes(11) = StringTable.bst(-1927843272)
                             Else
@@ -241,33 +241,33 @@ Partial Friend NotInheritable Class MainForm9
                         keyName = StringTable.bst(-1927931033)
                         DataTools.duu(keyName)
                         DataTools.CurrentCommand = StringTable.bst(-1927931024)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931096)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931688)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931767)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931713)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         keyName = StringTable.bst(-1927869399)
                         DataTools.duu(keyName)
                         DataTools.CurrentCommand = StringTable.bst(-1927931785)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931456)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931612)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         keyName = StringTable.bst(-1927930228)
                         DataTools.duu(keyName)
                         keyName = StringTable.bst(-1927930212)
                         DataTools.duu(keyName)
                         DataTools.CurrentCommand = StringTable.bst(-1927930200)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927930271)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927929862)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         keyName = StringTable.bst(-1927929923)
                         DataTools.duu(keyName)
                         keyName = StringTable.bst(-1927931033)
@@ -285,21 +285,21 @@ Partial Friend NotInheritable Class MainForm9
                         End If
                         If found = 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1927930081)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                         If found = 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1927930081)
-                            DataTools.dut(DataTools.CurrentCommand)
+                            DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930655) & CStr(scalarValue) & Chr(13)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927930710)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927930778)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927930861)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     End If
                 End If
             End If

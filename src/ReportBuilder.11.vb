@@ -30,7 +30,7 @@ Partial Module ReportBuilder
             If DataTools.dqm = 4 Then DataTools.CurrentCommand = StringTable.bst(-1927464771)
         End If
 
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(DataTools.FilterText, Nothing)
         Dim sourceTable As DataTable = DataTools.fao(DataTools.FilterText)
@@ -47,7 +47,7 @@ Partial Module ReportBuilder
             DataTools.CurrentCommand = DataTools.CurrentCommand & StringTable.bst(-1927462958) & Trim(CStr(classIndex)) & StringTable.bst(-1927462940)
         Next
         DataTools.CurrentCommand &= StringTable.bst(-1927847559)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         Dim resultTable As New DataTable()
         resultTable.Columns.Add(StringTable.bst(-1927820605))
@@ -87,7 +87,7 @@ Partial Module ReportBuilder
         DataTools.dul(StringTable.bst(-1927977691), DataTools.dpb)
 
         DataTools.CurrentCommand = StringTable.bst(-1927462936)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         ' These arrays have fixed bounds of 50, so a class or variable number above 50 raises
         ' IndexOutOfRangeException. Slot 0 is never used.
@@ -108,10 +108,10 @@ Partial Module ReportBuilder
                 Else
                     DataTools.CurrentCommand = StringTable.bst(-1927463694)
                 End If
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927463462)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927470366)
@@ -125,7 +125,7 @@ Partial Module ReportBuilder
             If DataTools.drk = 1 Then
                 DataTools.duu(StringTable.bst(-1927810695))
                 DataTools.CurrentCommand = StringTable.bst(-1927470417)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.duu(DataTools.FilterText, Nothing)
                 Dim filteredTable As DataTable = DataTools.fao(DataTools.FilterText)
                 DataTools.CurrentCommand = StringTable.bst(-1927849390)
@@ -139,9 +139,9 @@ Partial Module ReportBuilder
             ReportExporter.BuildStatisticsReport(StringTable.bst(-1927977691), classSizes)
 
             DataTools.CurrentCommand = StringTable.bst(-1927470229)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927470299)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.CurrentCommand = StringTable.bst(-1928264523)
             Dim totalsTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -157,7 +157,7 @@ Partial Module ReportBuilder
             Next
 
             DataTools.CurrentCommand = StringTable.bst(-1927470876)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.dul(totalsTable, StringTable.bst(-1927977691))
 
             DataTools.CurrentCommand = StringTable.bst(-1927470976)
@@ -186,7 +186,7 @@ Partial Module ReportBuilder
                 If DataTools.dqw = 2 Then classCountText = CStr(DataTools.dqj)
 
                 DataTools.CurrentCommand = StringTable.bst(-1927471024)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927337259)
                 Dim centroidSource As DataTable = DataTools.fao(DataTools.CurrentCommand)
 
@@ -215,7 +215,7 @@ Partial Module ReportBuilder
                 DataTools.dul(centroidTable, StringTable.bst(-1927842126))
 
                 DataTools.CurrentCommand = StringTable.bst(-1927471074)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927470626)
                 Dim contributionSource As DataTable = DataTools.fao(DataTools.CurrentCommand)
 
@@ -668,7 +668,7 @@ Partial Module ReportBuilder
 
                 DataTools.duu(StringTable.bst(-1927976295))
                 DataTools.CurrentCommand = StringTable.bst(-1927467099)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 Dim distanceTable As New DataTable()
                 distanceTable.Columns.Add(StringTable.bst(-1927820605))

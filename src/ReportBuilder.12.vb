@@ -29,7 +29,7 @@ Partial Module ReportBuilder
         DataTools.duu(StringTable.bst(-1928041538))
 
         DataTools.CurrentCommand = StringTable.bst(-1927467636)
-        Call DataTools.dut(DataTools.CurrentCommand) : ltmy = New DataTable
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand) : ltmy = New DataTable
         ltmy.Columns.Add(StringTable.bst(-1927384741))
 
         ' COLUMNS
@@ -37,7 +37,7 @@ Partial Module ReportBuilder
             Arg = ltmpb1.Columns(col).ColumnName.ToString
 
             DataTools.CurrentCommand = StringTable.bst(-1927467590) & Arg & StringTable.bst(-1927462940)
-            Call DataTools.dut(DataTools.CurrentCommand)
+            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
             ltmy.Columns.Add(StringTable.bst(-1927861861) _
             & Arg & StringTable.bst(-1927861904))
         Next
@@ -66,7 +66,7 @@ Partial Module ReportBuilder
         DataTools.duu(StringTable.bst(-1928041723))
 
         DataTools.CurrentCommand = StringTable.bst(-1927467666)
-        Call DataTools.dut(DataTools.CurrentCommand) : prom = New DataTable
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand) : prom = New DataTable
         prom.Columns.Add(StringTable.bst(-1927474485))
         prom.Columns.Add(StringTable.bst(-1927474466))
         prom.Columns.Add(StringTable.bst(-1927474461))
@@ -106,7 +106,7 @@ Partial Module ReportBuilder
             DataTools.CurrentCommand = StringTable.bst(-1927474576) _
             & Arg & StringTable.bst(-1927474657) _
             & Arg & StringTable.bst(-1927474345)
-            Call DataTools.dut(DataTools.CurrentCommand)
+            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Next col
 
         DataTools.duu(StringTable.bst(-1928041648))
@@ -128,24 +128,24 @@ Partial Module ReportBuilder
             DataTools.CurrentCommand = StringTable.bst(-1927474732)
         End If
 
-        Call DataTools.dut(DataTools.CurrentCommand)
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927474818)
-        Call DataTools.dut(DataTools.CurrentCommand)
+        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(StringTable.bst(-1928041618))
 
-        DataTools.CurrentCommand = StringTable.bst(-1927474901) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927474901) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927473506)
         ltmp2 = DataTools.fao(DataTools.CurrentCommand)
         ltmucb1 = ltmp2.Rows.Count
 
-        DataTools.CurrentCommand = StringTable.bst(-1927473629) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927473629) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(StringTable.bst(-1927849265))
 
-        DataTools.CurrentCommand = StringTable.bst(-1927473170) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927473170) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1928060076)
         DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
@@ -181,13 +181,13 @@ Partial Module ReportBuilder
             Arg = ltmp2.Rows(row)(1)
 
             DataTools.CurrentCommand = StringTable.bst(-1927473387) & Arg & StringTable.bst(-1927462940)
-            Call DataTools.dut(DataTools.CurrentCommand)
+            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.CurrentCommand = StringTable.bst(-1927473346) _
             & Arg & StringTable.bst(-1927473941) _
             & Arg & StringTable.bst(-1927474039)
 
-            Call DataTools.dut(DataTools.CurrentCommand)
+            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Next row
 
         DataTools.CurrentCommand = StringTable.bst(-1927474062)
@@ -251,12 +251,12 @@ Partial Module ReportBuilder
             t1sampled(i8) = ltmp18.Rows(i8 - 1)(0)
         Next i8
 
-        DataTools.CurrentCommand = StringTable.bst(-1927472623) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927472623) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.CurrentCommand = StringTable.bst(-1927472191) : Call DataTools.dut(DataTools.CurrentCommand)
-        DataTools.CurrentCommand = StringTable.bst(-1927472143) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927472191) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927472143) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.CurrentCommand = StringTable.bst(-1927472383) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927472383) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927473007)
         ltmp11 = DataTools.fao(DataTools.CurrentCommand)
@@ -278,15 +278,15 @@ Partial Module ReportBuilder
             k(yv + 1) = ltmp11.Rows(yv)(2)
         Next
 
-        DataTools.CurrentCommand = StringTable.bst(-1927472709) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927472709) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927472779)
 
         DataTools.duu(StringTable.bst(-1927850723))
 
-        DataTools.CurrentCommand = StringTable.bst(-1927472857) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927472857) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.CurrentCommand = StringTable.bst(-1927471132) : Call DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927471132) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         ' Every array passed here is filled above. Only the cap at 150000 stops this call from
         ' being reached.

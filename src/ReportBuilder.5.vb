@@ -62,7 +62,7 @@ Partial Module ReportBuilder
 
             Try
                 DataTools.CurrentCommand = StringTable.bst(-1927375841)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 dtChi2 = New DataTable
                 dtChi2.Columns.Add(StringTable.bst(-1927815461))
@@ -139,7 +139,7 @@ Partial Module ReportBuilder
 
                 DataTools.duu(StringTable.bst(-1927808409))
                 DataTools.CurrentCommand = StringTable.bst(-1927374126)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 RunChiSquareTest()
                 If DataTools.ErrorCode = 999 Then
@@ -222,7 +222,7 @@ Partial Module ReportBuilder
 
             DataTools.duu(StringTable.bst(-1928116571))
             DataTools.CurrentCommand = StringTable.bst(-1927374221)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.CurrentCommand = StringTable.bst(-1927373856)
             DataTools.ScalarResult = 0
@@ -240,7 +240,7 @@ Partial Module ReportBuilder
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927373919)
             End If
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927875342)
@@ -248,9 +248,9 @@ Partial Module ReportBuilder
         NumLemmi = dtRisultati.Rows.Count
         If dtRisultati.Columns.Count <= 5 Then
             DataTools.CurrentCommand = StringTable.bst(-1927374635)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927374711)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.duu(StringTable.bst(-1927809415))
@@ -265,28 +265,28 @@ Partial Module ReportBuilder
 
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
             DataTools.CurrentCommand = StringTable.bst(-1927374830)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Else
             DataTools.CurrentCommand = StringTable.bst(-1927374830)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927374573)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927373166)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927373251)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(StringTable.bst(-1927374734))
         DataTools.duu(StringTable.bst(-1927374846))
 
         DataTools.CurrentCommand = StringTable.bst(-1927372935)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927373671)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927373419)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
             DataTools.CurrentCommand = StringTable.bst(-1927380259)
@@ -297,7 +297,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927380739)
             End If
         End If
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(StringTable.bst(-1927374779))
         DataTools.duu(StringTable.bst(-1927374762))
@@ -305,10 +305,10 @@ Partial Module ReportBuilder
         DataTools.duu(StringTable.bst(-1927374779))
 
         DataTools.CurrentCommand = StringTable.bst(-1927380575)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927809477))
         DataTools.CurrentCommand = StringTable.bst(-1927379261)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927374779))
 
         EsisteB = 0
@@ -320,24 +320,24 @@ Partial Module ReportBuilder
             nomeCampo = StringTable.bst(-1927379327)
             If Not DataTools.fax(nomeTabella, nomeCampo) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927379306)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
             DataTools.CurrentCommand = StringTable.bst(-1927379353)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927379035)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.duu(StringTable.bst(-1927379739))
         DataTools.CurrentCommand = StringTable.bst(-1927379735)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         dtElenco = New DataTable
         dtElenco.Columns.Add(StringTable.bst(-1927820605))
         dtElenco.Columns.Add(StringTable.bst(-1927935771))
 
         DataTools.CurrentCommand = StringTable.bst(-1927379800)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927379852)
         dtParole = DataTools.fao(DataTools.CurrentCommand)
@@ -383,7 +383,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = DataTools.CurrentCommand & StringTable.bst(-1927861861) & Trim(Parole(i)) & StringTable.bst(-1927811756)
             Next i
             DataTools.CurrentCommand = DataTools.CurrentCommand & StringTable.bst(-1927861861) & Trim(Parole(NumParole)) & StringTable.bst(-1927840729)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             dtMatrice = New DataTable
             dtMatrice.Columns.Add(StringTable.bst(-1927935771))
@@ -449,7 +449,7 @@ Partial Module ReportBuilder
 
             DataTools.duu(StringTable.bst(-1927377947))
             DataTools.CurrentCommand = StringTable.bst(-1927377932)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             dtChi2 = New DataTable
             dtChi2.Columns.Add(StringTable.bst(-1927865697))
@@ -494,7 +494,7 @@ Partial Module ReportBuilder
         End Try
 
         DataTools.CurrentCommand = StringTable.bst(-1927378004)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927377947))
     End Sub
     '

@@ -36,7 +36,7 @@ Module ReportBuilder
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
             Perc = 100
             DataTools.CurrentCommand = StringTable.bst(-1927378746)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Else
             ' Perc becomes 80 only in this branch, when doz(1) is not positive. It is spliced as
             ' text into the commands below.
@@ -46,7 +46,7 @@ Module ReportBuilder
                 Perc = 80
             End If
             DataTools.CurrentCommand = StringTable.bst(-1927378760)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         ' The weight table is built only when Found is 0 and the count from duo exceeds 10.
@@ -54,7 +54,7 @@ Module ReportBuilder
         If Found = 0 And TotDoc > 10 Then
             BuildWeightTable()
             DataTools.CurrentCommand = StringTable.bst(-1927832554) & Perc & StringTable.bst(-1927378490)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927362931))
         Else
             If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
@@ -62,13 +62,13 @@ Module ReportBuilder
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927377161) & Perc & StringTable.bst(-1927377005)
             End If
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927377739)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927377814) & Perc & StringTable.bst(-1927816488)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         FrmTemp = New SettingsDialog
         ' ShowDialog blocks until the dialog closes. ErrorCode is read only after that, and the
@@ -84,7 +84,7 @@ Module ReportBuilder
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927377567)
             End If
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927957825))
         End If
 
@@ -146,7 +146,7 @@ Module ReportBuilder
 
         DataTools.duu(StringTable.bst(-1927362931))
         DataTools.CurrentCommand = StringTable.bst(-1927362880)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         OutTable = New DataTable
         OutTable.Columns.Add(StringTable.bst(-1928194861))
@@ -210,13 +210,13 @@ Module ReportBuilder
         ' The preparation up to the numbering check runs only when SelectedCriterion is not 1.
         If DataTools.SelectedCriterion <> 1 Then
             DataTools.CurrentCommand = StringTable.bst(-1927450621)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927809831))
             DataTools.CurrentCommand = StringTable.bst(-1928103215)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927809207))
             DataTools.CurrentCommand = StringTable.bst(-1927826451)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927810684))
 
             TableName = StringTable.bst(-1927809207)
@@ -230,9 +230,9 @@ Module ReportBuilder
             ' repeat them.
             If HasColumn = 0 Then
                 DataTools.CurrentCommand = StringTable.bst(-1928046195)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1928046150)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             If DataTools.LanguageCodes(1) <> StringTable.bst(-1927868844) Then
@@ -245,7 +245,7 @@ Module ReportBuilder
                     DataTools.duu(StringTable.bst(-1927869218))
                     DataTools.CurrentCommand = StringTable.bst(-1927337189) & Trim(DataTools.LanguageCodes(3)) & StringTable.bst(-1927843274)
                 End If
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.duu(StringTable.bst(-1927809207))
 
                 If DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
@@ -253,9 +253,9 @@ Module ReportBuilder
                 Else
                     DataTools.CurrentCommand = StringTable.bst(-1927448991) & DataTools.LanguageCodes(2) & StringTable.bst(-1927448652) & DataTools.LanguageCodes(2) & StringTable.bst(-1928002387) & DataTools.LanguageCodes(3) & StringTable.bst(-1927843274)
                 End If
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927448740)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 TableName = StringTable.bst(-1927809207)
                 ColumnName = StringTable.bst(-1928194861)
@@ -266,9 +266,9 @@ Module ReportBuilder
                 End If
                 If HasColumn = 0 Then
                     DataTools.CurrentCommand = StringTable.bst(-1928046195)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1928046150)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 End If
                 DataTools.dul(StringTable.bst(-1927809207))
                 BuildGroupTable()
@@ -281,7 +281,7 @@ Module ReportBuilder
                 DataTools.duu(StringTable.bst(-1927869289))
                 DataTools.duu(StringTable.bst(-1927809207))
                 DataTools.CurrentCommand = StringTable.bst(-1927826451)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.duu(StringTable.bst(-1927810744))
                 Progress.Dispose()
                 Exit Sub
@@ -292,16 +292,16 @@ Module ReportBuilder
             DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
             TotRows = CInt(DataTools.ScalarResult)
             DataTools.CurrentCommand = StringTable.bst(-1927448805)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927449460)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.duu(StringTable.bst(-1927449213))
             DataTools.CurrentCommand = StringTable.bst(-1927449200)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927809207))
             DataTools.CurrentCommand = StringTable.bst(-1927449338)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927449213))
             DataTools.duu(StringTable.bst(-1928074346))
 
@@ -311,19 +311,19 @@ Module ReportBuilder
             NumItems = CInt(DataTools.ScalarResult)
             ' NumItems is read after the commands above and spliced into the next command as text.
             DataTools.CurrentCommand = StringTable.bst(-1927448061) & CStr(NumItems) & StringTable.bst(-1927447616)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             If DataTools.LanguageCodes(1) = StringTable.bst(-1927868844) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927941384)
                 DataTools.ScalarResult = 0
                 DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
                 DataTools.CurrentCommand = StringTable.bst(-1927447562) & CStr(DataTools.ScalarResult) & StringTable.bst(-1927447641)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.ScalarResult = 0
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927447737)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         Found = 0
@@ -340,7 +340,7 @@ Module ReportBuilder
             If FirstValue < 30 Then
                 DataTools.duu(StringTable.bst(-1927865460))
                 DataTools.CurrentCommand = StringTable.bst(-1927448473)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 Counter = 0
                 DataTools.CurrentCommand = StringTable.bst(-1927448538)
                 SourceTable = DataTools.fao(DataTools.CurrentCommand)
@@ -395,7 +395,7 @@ Module ReportBuilder
         DataTools.CurrentCommand = StringTable.bst(-1927448201)
         DataTools.duu(StringTable.bst(-1927811031))
         DataTools.CurrentCommand = StringTable.bst(-1927446803)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         TripleTable = New DataTable
         TripleTable.Columns.Add(StringTable.bst(-1927446968), System.Type.GetType(StringTable.bst(-1927862110)))
@@ -446,10 +446,10 @@ Module ReportBuilder
 
         DataTools.duu(StringTable.bst(-1927869289))
         DataTools.CurrentCommand = StringTable.bst(-1927447005)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927342948))
         DataTools.CurrentCommand = StringTable.bst(-1927342932)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         My.Forms.ProgressForm.Close()
 
         Flag = 0
@@ -475,21 +475,21 @@ Module ReportBuilder
                 Else
                     DataTools.duu(StringTable.bst(-1927337627))
                     DataTools.CurrentCommand = StringTable.bst(-1927446621)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1927447339)
                 End If
             Else
                 DataTools.duu(StringTable.bst(-1927352434))
                 DataTools.CurrentCommand = StringTable.bst(-1927447495)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.duu(StringTable.bst(-1927447225))
                 DataTools.CurrentCommand = StringTable.bst(-1927447216)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.duu(StringTable.bst(-1927454127))
                 DataTools.CurrentCommand = StringTable.bst(-1927454091)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927454154)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 If DataTools.LanguageCodes(1) = String.Empty Then
                     DataTools.CurrentCommand = StringTable.bst(-1927453871)
                 ElseIf DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
@@ -542,7 +542,7 @@ Module ReportBuilder
 
         DataTools.duu(StringTable.bst(-1927810946))
         DataTools.CurrentCommand = StringTable.bst(-1927452995)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.doi = StringTable.bst(-1927810946)
         DataTools.ExportTableToFile(GroupTable, DataTools.doi)
         DataTools.duu(StringTable.bst(-1927342948))

@@ -40,7 +40,7 @@ Partial Module ReportExporter
         If e Then
             DataTools.duu(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1927306728)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927306280)
             firstTable = DataTools.fao(DataTools.CurrentCommand)
             ' Three columns are excluded from the field count, so a table with 10 columns gives
@@ -71,7 +71,7 @@ Partial Module ReportExporter
 
             DataTools.duu(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1928314439) & fieldList & StringTable.bst(-1927306356) & lastField & StringTable.bst(-1927871041) & savedSetting & StringTable.bst(-1927306423)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.CurrentCommand = StringTable.bst(-1927306400)
             DataTools.ScalarResult = 0
@@ -87,7 +87,7 @@ Partial Module ReportExporter
 
             DataTools.duu(StringTable.bst(-1927307068))
             DataTools.CurrentCommand = StringTable.bst(-1927307052)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             ' Collect the values of each field
             valueTable = New DataTable()
@@ -116,7 +116,7 @@ Partial Module ReportExporter
             For i = lastColumnIndex To 0 Step -1
                 dropField = StringTable.bst(-1927834497) & Trim(Str(i))
                 DataTools.CurrentCommand = StringTable.bst(-1927307144) & dropField & StringTable.bst(-1927307239) & dropField & ""
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Next
         End If
 
@@ -129,7 +129,7 @@ Partial Module ReportExporter
 
             DataTools.duu(StringTable.bst(-1927307003))
             DataTools.CurrentCommand = StringTable.bst(-1927306991)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             groupTable = New DataTable()
             groupTable.Columns.Add(StringTable.bst(-1927305527))
@@ -150,21 +150,21 @@ Partial Module ReportExporter
 
             DataTools.duu(StringTable.bst(-1927808317))
             DataTools.CurrentCommand = StringTable.bst(-1927305308)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927305430) & Trim(Str(lastColumnIndex)) & StringTable.bst(-1927306000)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927306145) & Trim(Str(lastColumnIndex - 1)) & StringTable.bst(-1927306000)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.duu(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1927306203)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927808317))
             DataTools.CurrentCommand = StringTable.bst(-1927305746)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1927306203)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1927808317))
             DataTools.duu(StringTable.bst(-1927307003))
 
@@ -181,7 +181,7 @@ Partial Module ReportExporter
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927305948)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         nodesTable = New DataTable()
         edgesTable = New DataTable()
@@ -207,18 +207,18 @@ Partial Module ReportExporter
 
         DataTools.duu(StringTable.bst(-1927304442))
         DataTools.CurrentCommand = StringTable.bst(-1927304438)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927305188))
         DataTools.CurrentCommand = StringTable.bst(-1927305184)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927304877)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927303463)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927303589)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927303642) & nodeCount & StringTable.bst(-1927847559)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         ' Edges
         DataTools.CurrentCommand = StringTable.bst(-1927303217)

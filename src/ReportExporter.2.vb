@@ -38,11 +38,11 @@ Partial Module ReportExporter
             If sourceName <> StringTable.bst(-1927843111) Then
                 DataTools.duu(StringTable.bst(-1927869218))
                 DataTools.CurrentCommand = StringTable.bst(-1927997798) & sourceName & StringTable.bst(-1928237086) & sourceName & StringTable.bst(-1928002387) & fieldName & StringTable.bst(-1927843274)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
                 DataTools.duu(StringTable.bst(-1927869218))
                 DataTools.CurrentCommand = StringTable.bst(-1927337189) & Trim(DataTools.LanguageCodes(3)) & StringTable.bst(-1927843274)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
         End If
 
@@ -52,21 +52,21 @@ Partial Module ReportExporter
             If DataTools.LanguageCodes(2) = StringTable.bst(-1927843111) Then
                 DataTools.duu(StringTable.bst(-1927337627))
                 DataTools.CurrentCommand = StringTable.bst(-1927337601)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927336288) & groupName & StringTable.bst(-1927335999)
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927336096) & groupName & StringTable.bst(-1927336761) & groupName & StringTable.bst(-1927336856)
             End If
         End If
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.duu(StringTable.bst(-1927337627))
         DataTools.duu(StringTable.bst(-1928243278))
         DataTools.CurrentCommand = StringTable.bst(-1927336550)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927809053))
         DataTools.CurrentCommand = StringTable.bst(-1928243422)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         'number the groups in order of appearance
         groupTable = New DataTable
@@ -160,7 +160,7 @@ Partial Module ReportExporter
 
         DataTools.duu(StringTable.bst(-1927344061))
         DataTools.CurrentCommand = StringTable.bst(-1927344046)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         ReDim itemFrequencies(CInt(itemCount))
         ReDim itemLabels(CInt(itemCount))
         DataTools.CurrentCommand = StringTable.bst(-1927343709)
@@ -179,7 +179,7 @@ Partial Module ReportExporter
         If outputMode = StringTable.bst(-1927984834) Then
             DataTools.duu(StringTable.bst(-1927809415))
             DataTools.CurrentCommand = StringTable.bst(-1927342401)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             frequencyTable = New DataTable
             frequencyTable.Columns.Add(StringTable.bst(-1927863618))
             frequencyTable.Columns.Add(StringTable.bst(-1927832923))
@@ -198,7 +198,7 @@ Partial Module ReportExporter
                     DataTools.CurrentCommand = DataTools.CurrentCommand & StringTable.bst(-1927861861) & Trim(itemLabels(i)) & StringTable.bst(-1927811756)
                 Next
                 DataTools.CurrentCommand = DataTools.CurrentCommand & StringTable.bst(-1927861861) & Trim(itemLabels(itemCount)) & StringTable.bst(-1927840729)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 matrixTable = New DataTable
                 matrixTable.Columns.Add(StringTable.bst(-1927935771))
@@ -223,7 +223,7 @@ Partial Module ReportExporter
         Else
             DataTools.duu(StringTable.bst(-1927869384))
             DataTools.CurrentCommand = StringTable.bst(-1927342129)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             listTable = New DataTable
             listTable.Columns.Add(StringTable.bst(-1927820605))
             listTable.Columns.Add(StringTable.bst(-1927342178))
@@ -297,12 +297,12 @@ Partial Module ReportExporter
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927342322)
             End If
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.duu(StringTable.bst(-1927342948))
         DataTools.CurrentCommand = StringTable.bst(-1927342932)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         hasOption = 0
         DataTools.CurrentCommand = StringTable.bst(-1927866208)
         DataTools.doe = 0
@@ -370,7 +370,7 @@ Partial Module ReportExporter
         DataTools.duu(StringTable.bst(-1927810514))
         DataTools.duu(StringTable.bst(-1927810946))
         DataTools.CurrentCommand = StringTable.bst(-1927341290)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         pairTable = New DataTable
         pairTable.Columns.Add(StringTable.bst(-1927937955))
         pairTable.Columns.Add(StringTable.bst(-1927937951))
@@ -395,10 +395,10 @@ Partial Module ReportExporter
         DataTools.duu(StringTable.bst(-1927810744))
         If DataTools.fax(StringTable.bst(-1927869289), StringTable.bst(-1928194861)) Then
             DataTools.CurrentCommand = StringTable.bst(-1927341861)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         DataTools.CurrentCommand = StringTable.bst(-1927341931)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927341973)
         connectionString = DataTools.ProviderString & DataTools.ExtendedProperties & DataTools.DataSourceString
         adapter = New SqlDataAdapter
@@ -422,13 +422,13 @@ Partial Module ReportExporter
 
         DataTools.duu(StringTable.bst(-1927810744))
         DataTools.CurrentCommand = StringTable.bst(-1927342019)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.doi = StringTable.bst(-1927810744)
         DataTools.ExportTableToFile(frequencyTable, DataTools.doi)
 
         DataTools.duu(StringTable.bst(-1927869289))
         DataTools.CurrentCommand = StringTable.bst(-1927341647)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927810744))
         DataTools.duu(StringTable.bst(-1927342948))
     End Sub

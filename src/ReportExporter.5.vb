@@ -81,10 +81,10 @@ Partial Module ReportExporter
 
         If e <> StringTable.bst(-1927912075) Then
             DataTools.CurrentCommand = StringTable.bst(-1927288607)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Else
             DataTools.CurrentCommand = StringTable.bst(-1927288362)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         found = 0
@@ -148,12 +148,12 @@ Partial Module ReportExporter
             End If
             If found = 1 Then
                 DataTools.CurrentCommand = StringTable.bst(-1927288386)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             DataTools.duu(StringTable.bst(-1927288456))
             DataTools.CurrentCommand = StringTable.bst(-1927288565)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             clusters = New String(kod) {}
 
             DataTools.CurrentCommand = StringTable.bst(-1927287117)
@@ -171,7 +171,7 @@ Partial Module ReportExporter
             If e <> StringTable.bst(-1927912075) Then
                 vcol = clusters(k)
                 DataTools.CurrentCommand = StringTable.bst(-1927287239)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927286886) & Trim(Str(k)) & StringTable.bst(-1927286933) & Trim(Str(k)) & StringTable.bst(-1927287572)
                 contextWords = DataTools.fao(DataTools.CurrentCommand)
                 ' Inserting a column at ordinal 0 shifts every returned column one place right, so
@@ -187,7 +187,7 @@ Partial Module ReportExporter
             Else
                 vcol = clusters(k)
                 DataTools.CurrentCommand = StringTable.bst(-1927287665) & UCase(vcol) & StringTable.bst(-1927287328)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927287407)
@@ -228,7 +228,7 @@ Partial Module ReportExporter
             Next
 
             DataTools.CurrentCommand = StringTable.bst(-1927287539)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             vocTableName = StringTable.bst(-1927342948)
             DataTools.dul(wordsCopy, vocTableName)
 
@@ -264,12 +264,12 @@ Partial Module ReportExporter
                     If found = 1 Then
                         DataTools.duu(StringTable.bst(-1927294278))
                         DataTools.CurrentCommand = StringTable.bst(-1927294377)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927294136) & currentCluster & StringTable.bst(-1927294817)
                     Else
                         DataTools.duu(StringTable.bst(-1927294278))
                         DataTools.CurrentCommand = StringTable.bst(-1927294377)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927294136) & currentCluster & StringTable.bst(-1927294817)
                     End If
                 Case StringTable.bst(-1928117526)
@@ -346,7 +346,7 @@ Partial Module ReportExporter
             If Not DataTools.fan(StringTable.bst(-1927869201)) Then
                 DataTools.duu(StringTable.bst(-1927869201))
                 DataTools.CurrentCommand = StringTable.bst(-1927292351)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 resultTable.Columns.Add(StringTable.bst(-1927291930))
                 resultTable.Columns.Add(StringTable.bst(-1927937955))
                 resultTable.Columns.Add(StringTable.bst(-1927291926))
@@ -383,7 +383,7 @@ Partial Module ReportExporter
         DataTools.duu(StringTable.bst(-1927288456))
         DataTools.duu(StringTable.bst(-1927869256))
         DataTools.CurrentCommand = StringTable.bst(-1927291988)
-        DataTools.dut(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.duu(StringTable.bst(-1927869289))
         DataTools.duu(StringTable.bst(-1927342948))
 

@@ -83,27 +83,27 @@ Partial Module ReportExporter
         ' A command is issued only when the table's extreme lies outside the widened range.
         If stat1 < Ax Then
             DataTools.CurrentCommand = StringTable.bst(-1927337367) & naxd & StringTable.bst(-1927337454) & naxd & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         If stat2 > Bx Then
             DataTools.CurrentCommand = StringTable.bst(-1927337367) & naxu & StringTable.bst(-1927337430) & naxu & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         If stat3 < Ay Then
             DataTools.CurrentCommand = StringTable.bst(-1927337022) & nayd & StringTable.bst(-1927336981) & nayd & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         If stat4 > By Then
             DataTools.CurrentCommand = StringTable.bst(-1927337022) & nayu & StringTable.bst(-1927337076) & nayu & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         If stat5 < Cx Then
             DataTools.CurrentCommand = StringTable.bst(-1927337052) & nazd & StringTable.bst(-1927337139) & nazd & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         If stat6 > Cy Then
             DataTools.CurrentCommand = StringTable.bst(-1927337052) & nazu & StringTable.bst(-1927337430) & nazu & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
         DataTools.dsr = True

@@ -155,7 +155,7 @@ Module SimilarityAnalyzer
         If OptionValues(16) = 1 Then
             Try
                 CurrentCommand = "Truncate Table HSimVoci"
-                dut(CurrentCommand)
+                ExecuteCommand(CurrentCommand)
                 Dim myDatax As New DataTable
 
                 myDatax.Columns.Add(StringTable.bst(-1927840598))
@@ -216,7 +216,7 @@ Module SimilarityAnalyzer
             Next
             CurrentCommand = CurrentCommand & StringTable.bst(-1927861861) & Replace(Trim(FC(Nc)), "'", "''") & StringTable.bst(-1927923503)
 
-            dut(CurrentCommand)
+            ExecuteCommand(CurrentCommand)
             Dim myData As New DataTable
             myData.Columns.Add("Voci")
             For i = 1 To Nc
@@ -282,7 +282,7 @@ Module SimilarityAnalyzer
         Next
         Try
             CurrentCommand = StringTable.bst(-1927335150)
-            dut(CurrentCommand)
+            ExecuteCommand(CurrentCommand)
 
             Dim myDatay As New DataTable
             myDatay.Columns.Add(StringTable.bst(-1927851933))
@@ -394,7 +394,7 @@ Module SimilarityAnalyzer
         Next
         duu(StringTable.bst(-1927809295))
         CurrentCommand = StringTable.bst(-1927335745)
-        dut(CurrentCommand)
+        ExecuteCommand(CurrentCommand)
         Tabella = New DataTable
         Tabella.Columns.Add(StringTable.bst(-1927842223))
         Tabella.Columns.Add(StringTable.bst(-1927853932))

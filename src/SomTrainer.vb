@@ -177,7 +177,7 @@ Module SomTrainer
         Next
         PrintLine(2, StringTable.bst(-1927846139)) : FileClose(2)
         DataTools.duu(StringTable.bst(-1927861486))
-        DataTools.CurrentCommand = StringTable.bst(-1927331449) : DataTools.dut(DataTools.CurrentCommand)
+        DataTools.CurrentCommand = StringTable.bst(-1927331449) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Dim dt As New DataTable
         dt.Columns.Add(StringTable.bst(-1927866458))
         dt.Columns.Add(StringTable.bst(-1927851933))

@@ -70,7 +70,7 @@ Partial Public Class FormTabTables
             ' adds the report after its current content instead of replacing it.
             Using writer As New System.IO.StreamWriter(su.FileName, True)
                 DataTools.duu(StringTable.bst(-1927998975))
-                DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.dut(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 docTable = New DataTable
                 docTable.Columns.Add(StringTable.bst(-1927949685))
@@ -113,16 +113,16 @@ Partial Public Class FormTabTables
 
 
                 DataTools.CurrentCommand = StringTable.bst(-1928020724)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-                DataTools.CurrentCommand = StringTable.bst(-1928027449) : DataTools.dut(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = StringTable.bst(-1928027449) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 ' The per-document info tables are built only when the preceding command did not
                 ' leave ErrorCode at 45.
                 If DataTools.ErrorCode <> 45 Then
 
                     DataTools.duu(StringTable.bst(-1927926511))
                     DataTools.CurrentCommand = StringTable.bst(-1928027647)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     infoTable = New DataTable : infoTable.Columns.Add(StringTable.bst(-1927842226)) : infoTable.Columns.Add(StringTable.bst(-1928027181))
 
@@ -153,7 +153,7 @@ Partial Public Class FormTabTables
                         DataTools.duu(StringTable.bst(-1927926511))
 
                         DataTools.CurrentCommand = StringTable.bst(-1928027647)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         varTable = New DataTable : varTable.Columns.Add(StringTable.bst(-1927842226)) : varTable.Columns.Add(StringTable.bst(-1928027181))
 
@@ -184,7 +184,7 @@ Partial Public Class FormTabTables
 
                 DataTools.CurrentCommand = StringTable.bst(-1928027759)
 
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 DataTools.CurrentCommand = StringTable.bst(-1927937294) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
                 totalCount = CInt(DataTools.ScalarResult)
@@ -491,7 +491,7 @@ Partial Public Class FormTabTables
 
             Using writer As New System.IO.StreamWriter(su.FileName, True)
                 DataTools.duu(StringTable.bst(-1927998975))
-                DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.dut(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 docTable = New DataTable
                 docTable.Columns.Add(StringTable.bst(-1927949685))
@@ -536,15 +536,15 @@ Partial Public Class FormTabTables
                 End If
 
                 DataTools.CurrentCommand = StringTable.bst(-1928020724)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-                DataTools.CurrentCommand = StringTable.bst(-1928027449) : DataTools.dut(DataTools.CurrentCommand)
+                DataTools.CurrentCommand = StringTable.bst(-1928027449) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 If DataTools.ErrorCode <> 45 Then
 
                     DataTools.duu(StringTable.bst(-1928055731))
 
                     DataTools.CurrentCommand = StringTable.bst(-1928024782)
-                    DataTools.dut(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     infoTable = New DataTable : infoTable.Columns.Add(StringTable.bst(-1927842226)) : infoTable.Columns.Add(StringTable.bst(-1928027181))
 
@@ -567,7 +567,7 @@ Partial Public Class FormTabTables
                         DataTools.duu(StringTable.bst(-1928055731))
 
                         DataTools.CurrentCommand = StringTable.bst(-1928024782)
-                        DataTools.dut(DataTools.CurrentCommand)
+                        DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         varTable = New DataTable : varTable.Columns.Add(StringTable.bst(-1927842226)) : varTable.Columns.Add(StringTable.bst(-1928027181))
 
@@ -596,7 +596,7 @@ Partial Public Class FormTabTables
 
                 DataTools.CurrentCommand = StringTable.bst(-1928027759)
 
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 DataTools.CurrentCommand = StringTable.bst(-1928050629) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
                 totalCount = CInt(DataTools.ScalarResult)

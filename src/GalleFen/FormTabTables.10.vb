@@ -177,7 +177,7 @@ Partial Public Class FormTabTables
         If DataTools.drk <> 1 Then
             If DataTools.dqw = 1 Then
                 ' Each dqm value from 1 to 4 picks one command. For any other value,
-                ' CurrentCommand keeps its previous text and dut runs that text.
+                ' CurrentCommand keeps its previous text and ExecuteCommand runs that text.
                 If DataTools.dqm = 1 And DataTools.drc(1) <> "" Then
                     DataTools.CurrentCommand = StringTable.bst(-1928258063) & LTrim(Str(Combo1.Items.Count)) & StringTable.bst(-1928258211) _
                         & LTrim(Str(Combo1.Items.Count)) & StringTable.bst(-1928264967) & Trim(Cb) & StringTable.bst(-1928265085)
@@ -195,7 +195,7 @@ Partial Public Class FormTabTables
                     DataTools.CurrentCommand = StringTable.bst(-1928265550) & Trim(Cb) & StringTable.bst(-1928265085)
                 End If
 
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
             If DataTools.dqw = 2 Then
                 Cb = StringTable.bst(-1927846139) & Cb
@@ -208,7 +208,7 @@ Partial Public Class FormTabTables
                 If DataTools.dqm = 2 Then DataTools.CurrentCommand = StringTable.bst(-1928263778) & Trim(Cb) & StringTable.bst(-1928264459)
                 If DataTools.dqm = 3 Then DataTools.CurrentCommand = StringTable.bst(-1928264050) & Trim(Cb) & StringTable.bst(-1928263709)
                 If DataTools.dqm = 4 Then DataTools.CurrentCommand = StringTable.bst(-1928265342) & Trim(Cb) & StringTable.bst(-1928263977)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1928264523)

@@ -262,15 +262,15 @@ Partial Friend NotInheritable Class MainForm7
             DataTools.duu(StringTable.bst(-1928204345))
             DataTools.duu(StringTable.bst(-1928204329))
             DataTools.CurrentCommand = StringTable.bst(-1928204315)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928204520)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928205230)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928205290)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928204808)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.duu(StringTable.bst(-1928204751))
             DataTools.duu(StringTable.bst(-1928204345))
             DataTools.duu(StringTable.bst(-1928204329))
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class MainForm7
             If (flag = 0) Then
 
                 DataTools.CurrentCommand = StringTable.bst(-1927881388)
-                DataTools.dut(DataTools.CurrentCommand)
+                DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             End If
 
@@ -514,7 +514,7 @@ Partial Friend NotInheritable Class MainForm7
             Dim rowName As String = StringTable.bst(-1927923032) & suffix
 
             DataTools.CurrentCommand = StringTable.bst(-1928211681) & rowName & StringTable.bst(-1928212252) & rowName & StringTable.bst(-1927992904) & CStr(nextNumber) & StringTable.bst(-1927847559)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             CodeComboBox.Text = String.Empty
 
@@ -547,7 +547,7 @@ Partial Friend NotInheritable Class MainForm7
             DataTools.duu(StringTable.bst(-1927810695))
 
             DataTools.CurrentCommand = StringTable.bst(-1928212241)
-            DataTools.dut(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             Dim sourceTable As DataTable
             Dim resultTable As DataTable
