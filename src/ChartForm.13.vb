@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class ChartForm
             licenseText = DataTools.LicenseKey
 
             tableName = StringTable.bst(-1927998975)
-            DataTools.duu(tableName)
+            DataTools.DropTable(tableName)
             DataTools.CurrentCommand = StringTable.bst(-1928048702)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class ChartForm
 
             ' Error code 45 skips this step and, below, the whole label and partition block.
             If DataTools.ErrorCode <> 45 Then
-                DataTools.duu(Paths(1))
+                DataTools.DropTable(Paths(1))
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1928020724)
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class ChartForm
             If DataTools.ErrorCode <> 45 Then
                 If DataTools.ErrorCode <> 1431 Then
                     tableName = StringTable.bst(-1927926511)
-                    DataTools.duu(tableName)
+                    DataTools.DropTable(tableName)
                     DataTools.CurrentCommand = StringTable.bst(-1928027647)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' If fewer rows are counted than there are groups, the label table is built a
                     ' second time from another query and stored under the same name.
                     If groupCount < DataTools.dpb Then
-                        DataTools.duu(Paths(1))
+                        DataTools.DropTable(Paths(1))
                         DataTools.CurrentCommand = StringTable.bst(-1928027647)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -576,7 +576,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         ' This runs only inside the dpx 5 section.
                         tableName = StringTable.bst(-1927998975)
-                        DataTools.duu(tableName)
+                        DataTools.DropTable(tableName)
                     End If
 
                     writer.WriteLine(StringTable.bst(-1927914015))
@@ -625,7 +625,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' file is already open for append.
                 Using legacyWriter As New StreamWriter(legacyDialog.FileName, True)
                     tableName = StringTable.bst(-1927998975)
-                    DataTools.duu(tableName)
+                    DataTools.DropTable(tableName)
                     DataTools.CurrentCommand = StringTable.bst(-1928048702)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -667,7 +667,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' This branch clears a fixed table name rather than Paths(1).
                     If DataTools.ErrorCode <> 45 Then
                         tableName = StringTable.bst(-1928055731)
-                        DataTools.duu(tableName)
+                        DataTools.DropTable(tableName)
                     End If
 
                     DataTools.CurrentCommand = StringTable.bst(-1928020724)
@@ -679,7 +679,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' this branch.
                     If DataTools.ErrorCode <> 45 Then
                         tableName = StringTable.bst(-1928055731)
-                        DataTools.duu(tableName)
+                        DataTools.DropTable(tableName)
                         DataTools.CurrentCommand = StringTable.bst(-1928024782)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -712,7 +712,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         If groupCount < DataTools.dpb Then
                             tableName = StringTable.bst(-1928055731)
-                            DataTools.duu(tableName)
+                            DataTools.DropTable(tableName)
                             DataTools.CurrentCommand = StringTable.bst(-1928024782)
                             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 

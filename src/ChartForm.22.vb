@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class ChartForm
                         xu = StringTable.bst(-1928010830)
                         ' The clear runs before OnCloseClick, and the Exit Sub below skips the
                         ' table building and the work-table clear.
-                        DataTools.duu(xu)       '  Clear del Workspace Previous Data
+                        DataTools.DropTable(xu)       '  Clear del Workspace Previous Data
                         '
                         DataTools.ImportCode = 3
                         Call OnCloseClick()      '   Full Tables
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class ChartForm
                     xu = StringTable.bst(-1928010830)
                     ' Runs for every answer that gets here. The previous data is cleared before
                     ' ImportCode chooses between add (1) and replace (3).
-                    DataTools.duu(xu)       '  Clear del Workspace Previous Data
+                    DataTools.DropTable(xu)       '  Clear del Workspace Previous Data
                     '
                     If a = MsgBoxResult.Yes Then
                         ' Any other result than Yes falls through to 3.
@@ -298,13 +298,13 @@ Partial Friend NotInheritable Class ChartForm
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         xu = StringTable.bst(-1927840667)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928021972)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         '
                         xu = StringTable.bst(-1928021617)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         '
                         Dim d1 As Short = 0
                         '
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class ChartForm
                     Cursor.Current = Cursors.Default
                     '
                     xu = StringTable.bst(-1928022924)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
                     '
                     ' ***************************************************************
                     ' costruisce la tabella sp102
@@ -359,13 +359,13 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     xu = StringTable.bst(-1927926439)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021323)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     xu = StringTable.bst(-1928022924)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021504)
                     Dim xt01 As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class ChartForm
                     xu = StringTable.bst(-1927926415) ' cancella tabella xt01 ( di appoggio )
                     ' The same name is removed here and written again from sp102t at the end of
                     ' this case. xt01 is still read below from its in-memory copy.
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021081)
                     '
@@ -429,24 +429,24 @@ Partial Friend NotInheritable Class ChartForm
                 Case 3
                     '
                     xu = StringTable.bst(-1927926454)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1927926439)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1927845828)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1927926415)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
-                    DataTools.duu(Paths(1))
+                    DataTools.DropTable(Paths(1))
 
                     xu = StringTable.bst(-1927926606)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1927869218)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
                     Exit Select
 
             End Select
@@ -459,29 +459,29 @@ Partial Friend NotInheritable Class ChartForm
             ' This clear runs after every case. The catalogue, chapter and word tables are kept so
             ' that more documents can be added later.
             xu = StringTable.bst(-1927850051)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116571)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928011000)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927840667)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850723)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928067545)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928068063)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928067993)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928068096)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928011218)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850710)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116555)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
 
             DataTools.CurrentCommand = StringTable.bst(-1928116670)
             Dim dt1 As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -497,34 +497,34 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             xu = StringTable.bst(-1927842126)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850665)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850656)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927942787)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927998975)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927840474)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850512)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850622)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850594)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116237)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116343)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927840302)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927869201)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
 
             xu = StringTable.bst(-1927869256)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             '
 
             Cursor.Current = Cursors.Default
@@ -610,57 +610,57 @@ Partial Friend NotInheritable Class ChartForm
 
                     If DataTools.ImportCode = 3 And DataTools.Progress = 1444 Then ' gallefen-w2v
                         xu = StringTable.bst(-1927850656)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927842126)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850665)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928011218)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928011000)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850723)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850512)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850622)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850594)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850051)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928055731)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927840474)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928064529)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927840667)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928054442)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927850710)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928116555)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927942787)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927998975)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928054418)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928067993)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928068096)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928054528)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928067545)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928116571)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1928068063)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
 
                         DataTools.CurrentCommand = StringTable.bst(-1928116670)
                         Dim dt0 As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -801,7 +801,7 @@ Partial Friend NotInheritable Class ChartForm
                         '   insert nuovo file in tabella esistente
                         '
                         xu = StringTable.bst(-1927931033)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
 
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931024)
@@ -852,9 +852,9 @@ Partial Friend NotInheritable Class ChartForm
                         '   conta il numero di righe sp200
 
                         xu = StringTable.bst(-1927930228)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927930212)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930200)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -867,9 +867,9 @@ Partial Friend NotInheritable Class ChartForm
 
                         '
                         xu = StringTable.bst(-1927929923)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927931033)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930046)
                         DataTools.ProbeSize = 0
@@ -961,7 +961,7 @@ Partial Friend NotInheritable Class ChartForm
                     If g = 1 And DataTools.dpo <> 0 Then
                         '
                         xu = StringTable.bst(-1927931033)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
 
 
                         DataTools.CurrentCommand = StringTable.bst(-1927931024)
@@ -1002,9 +1002,9 @@ Partial Friend NotInheritable Class ChartForm
                         '   conta il numero di righe sp200
 
                         xu = StringTable.bst(-1927930228)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927930212)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1927930200)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -1017,9 +1017,9 @@ Partial Friend NotInheritable Class ChartForm
 
                         '
                         xu = StringTable.bst(-1927929923)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
                         xu = StringTable.bst(-1927931033)
-                        DataTools.duu(xu)
+                        DataTools.DropTable(xu)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930046)
                         DataTools.ProbeSize = 0
@@ -1045,16 +1045,16 @@ Partial Friend NotInheritable Class ChartForm
                 Case 3
 
                     xu = StringTable.bst(-1928054418)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1928054442)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1928054528)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
                     xu = StringTable.bst(-1928055731)
-                    DataTools.duu(xu)
+                    DataTools.DropTable(xu)
 
             End Select  ' fine 3 possibili input : 1, 2, 3
 
@@ -1065,31 +1065,31 @@ Partial Friend NotInheritable Class ChartForm
 
             ' This clear runs after every case of the double-input path.
             xu = StringTable.bst(-1927850051)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116571)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928011000)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927840667)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850723)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928067545)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928068063)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928067993)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928068096)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928011218)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850710)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116555)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116237)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
 
             DataTools.CurrentCommand = StringTable.bst(-1928116670)
             Dim dt1 As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -1104,27 +1104,27 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             xu = StringTable.bst(-1927842126)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850665)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850656)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927942787)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927998975)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927840474)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928064529)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850512)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850622)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1927850594)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             xu = StringTable.bst(-1928116343)
-            DataTools.duu(xu)
+            DataTools.DropTable(xu)
             '
         End If
         '

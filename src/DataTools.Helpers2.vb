@@ -84,7 +84,8 @@ Partial Module DataTools
         ExecuteCommand(sql)
     End Sub
 
-    ' TBL: drop a table, no error when it is missing (body: DropTable)
+    ' TBL: drop a table, no error when it is missing (body: DropTable). duu stays for
+    ' CheckRegistrationValue (DataTools.Procedures.vb), which keeps the name registration code calls.
     Public Sub duu(ByRef tableName As String)
         DropTable(tableName)
     End Sub
@@ -787,9 +788,6 @@ Partial Module DataTools
     End Sub
 
     ' BUILDQ: the cross-table query of the work table into FilterText (body: BuildSelectQuery)
-    Public Sub duu(ByRef query As String, ByVal unused As String)
-        BuildSelectQuery(query, unused)
-    End Sub
     Public Sub ApplyFilter(ByRef query As String, ByVal unused As String)
         BuildSelectQuery(query, unused)
     End Sub

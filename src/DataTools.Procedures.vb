@@ -12,7 +12,8 @@ Imports System.IO
 ' The DataTools procedures the callers use that are not one of the query/table/file helper
 ' families (those live in DataTools.Helpers.vb). Several names here are the same routine under
 ' the name each caller gives it; they reach one body. Where a routine hands work to a helper
-' family, it calls the family's body or original name: ExecuteCommand (run a statement), duu (drop a table), dup
+' family, it calls the family's body or original name: ExecuteCommand (run a statement), DropTable
+' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu), dup
 ' (scalar into a ByRef variable), fan (table exists), fax (two-name test), dul (store a
 ' DataTable as a table), duq (delete a file if present), duv (text clean-up), dun (prepare a
 ' chart).
@@ -263,15 +264,15 @@ Partial Module DataTools
     ''' elsewhere. CheckRegistrationValue(key) is this routine under the name of the start-up one.
     ''' </summary>
     Public Sub pulisci_mt(ByVal tableName As String)
-        duu(tableName)
+        DropTable(tableName)
     End Sub
 
     Public Sub ResetTable(ByVal tableName As String)
-        duu(tableName)
+        DropTable(tableName)
     End Sub
 
     Public Sub UpdateStatus(ByVal tableName As String)
-        duu(tableName)
+        DropTable(tableName)
     End Sub
 
     Public Sub CheckRegistrationValue(ByVal tableName As String)

@@ -31,7 +31,7 @@ Partial Module DataTools
     Public Sub AddIndexedColumns(
                 ByVal mytable As System.Data.DataTable, ByRef columnCount As Integer, ByRef _root As String)
         Dim pDS As String
-        duu(_root)
+        DropTable(_root)
         CurrentCommand = StringTable.bst(-1928319049) + _root + StringTable.bst(-1928319156)
         ExecuteCommand(CurrentCommand)
 
@@ -77,12 +77,12 @@ Partial Module DataTools
                     currentValue = StringTable.bst(-1927840578)
                 End If
                 ' currentValue is either the expected string or empty, so this only tests the fax
-                ' result. On a mismatch, duu is applied to the checked name and mode falls back to
+                ' result. On a mismatch, DropTable is applied to the checked name and mode falls back to
                 ' 0.
                 If currentValue = StringTable.bst(-1927840578) Then
                 Else
                     checkName = StringTable.bst(-1927926511)
-                    duu(checkName)
+                    DropTable(checkName)
                     mode = 0
                 End If
             End If
@@ -100,7 +100,7 @@ Partial Module DataTools
                 If legacyValue = StringTable.bst(-1927840578) Then
                 Else
                     checkName = StringTable.bst(-1928055731)
-                    duu(checkName)
+                    DropTable(checkName)
                     mode = 0
                 End If
             End If

@@ -459,7 +459,7 @@ Partial Module DatabaseSetup
         End If
 
         step_name = DataTools.Messages(2167)
-        Call DataTools.duu(step_name)
+        Call DataTools.DropTable(step_name)
         DataTools.CurrentCommand = DataTools.Messages(2167)
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -490,7 +490,7 @@ Partial Module DatabaseSetup
         bv.Clear()
 
         step_name = DataTools.Messages(1917)
-        Call DataTools.duu(step_name)
+        Call DataTools.DropTable(step_name)
         DataTools.CurrentCommand = DataTools.Messages(1917)
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -525,7 +525,7 @@ Partial Module DatabaseSetup
         id.Clear()
 
         step_name = DataTools.Messages(169)
-        Call DataTools.duu(step_name)
+        Call DataTools.DropTable(step_name)
         DataTools.CurrentCommand = DataTools.Messages(2109)
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 

@@ -123,13 +123,13 @@ Partial Friend NotInheritable Class ExportForm
             End Try
 
             syntax = StringTable.bst(-1927808295)
-            DataTools.duu(syntax)
+            DataTools.DropTable(syntax)
 
             DataTools.CurrentCommand = StringTable.bst(-1928082220)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             syntax = StringTable.bst(-1928082293)
-            DataTools.duu(syntax)
+            DataTools.DropTable(syntax)
             Cursor.Current = Cursors.Default
 
         Else
@@ -162,9 +162,9 @@ Partial Friend NotInheritable Class ExportForm
                 If DataTools.dpc >= 3 Then
 
                     syntax = StringTable.bst(-1928088865)
-                    DataTools.duu(syntax)
+                    DataTools.DropTable(syntax)
                     syntax = StringTable.bst(-1928076810)
-                    DataTools.duu(syntax)
+                    DataTools.DropTable(syntax)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928080937)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class ExportForm
                     Next
                 Else
                     syntax = StringTable.bst(-1928076810)
-                    DataTools.duu(syntax)
+                    DataTools.DropTable(syntax)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928080937)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -276,9 +276,9 @@ Partial Friend NotInheritable Class ExportForm
                 End Try
 
                 syntax = StringTable.bst(-1928088865)
-                DataTools.duu(syntax)
+                DataTools.DropTable(syntax)
                 syntax = StringTable.bst(-1928076810)
-                DataTools.duu(syntax)
+                DataTools.DropTable(syntax)
 
             End If
         End If
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class ExportForm
         End If
 
         Dim syntax As String = StringTable.bst(-1927850051)
-        DataTools.duu(syntax)
+        DataTools.DropTable(syntax)
 
         ItemListBox.Items.Clear()
         ItemListBox.Refresh()

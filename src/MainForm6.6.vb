@@ -18,9 +18,9 @@ Partial Friend NotInheritable Class MainForm6
         Dim v_TabellaCoppie, v_TabellaOrigine As DataTable
         Dim v_riga_Da As DataRow
 
-        DataTools.duu(StringTable.bst(-1927809415))
+        DataTools.DropTable(StringTable.bst(-1927809415))
         If DataTools.LanguageCodes(1) = StringTable.bst(-1928238252) Then
-            DataTools.duu(StringTable.bst(-1927869218))
+            DataTools.DropTable(StringTable.bst(-1927869218))
             DataTools.CurrentCommand = StringTable.bst(-1927997798) & p_File & StringTable.bst(-1928237086) & p_File & StringTable.bst(-1928002387) & p_ColonnaA & StringTable.bst(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
@@ -52,10 +52,10 @@ Partial Friend NotInheritable Class MainForm6
         End If
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(StringTable.bst(-1928243278))
+        DataTools.DropTable(StringTable.bst(-1928243278))
         DataTools.CurrentCommand = StringTable.bst(-1928243391)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927809053))
+        DataTools.DropTable(StringTable.bst(-1927809053))
         DataTools.CurrentCommand = StringTable.bst(-1928243422)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -103,10 +103,10 @@ Partial Friend NotInheritable Class MainForm6
             End If
         Next
 
-        ' The numbered table is passed to dul under the same name given to duu before it was
+        ' The numbered table is passed to dul under the same name given to DropTable before it was
         ' built.
         DataTools.dul(v_TabellaDestino, StringTable.bst(-1927809053))
-        DataTools.duu(StringTable.bst(-1928243278))
+        DataTools.DropTable(StringTable.bst(-1928243278))
 
         If p_ColonnaB = StringTable.bst(-1928238228) Or p_ColonnaB = StringTable.bst(-1928238212) Then
             DataTools.CurrentCommand = StringTable.bst(-1928243937)
@@ -165,12 +165,12 @@ Partial Friend NotInheritable Class MainForm6
         Dim v_campo As String
         Dim v_vuoto As String
 
-        DataTools.duu(StringTable.bst(-1927810695))
-        DataTools.duu(StringTable.bst(-1927998265))
+        DataTools.DropTable(StringTable.bst(-1927810695))
+        DataTools.DropTable(StringTable.bst(-1927998265))
         Cursor.Current = Cursors.WaitCursor
 
         If DataTools.LanguageCodes(1) = StringTable.bst(-1928238252) Then
-            DataTools.duu(StringTable.bst(-1927869218))
+            DataTools.DropTable(StringTable.bst(-1927869218))
             DataTools.CurrentCommand = StringTable.bst(-1927997798) & p_File & StringTable.bst(-1928237086) & p_File & StringTable.bst(-1928002387) & p_ColonnaA & StringTable.bst(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class MainForm6
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         v_vuoto = String.Empty
-        DataTools.duu(DataTools.FilterText, v_vuoto)
+        DataTools.BuildSelectQuery(DataTools.FilterText, v_vuoto)
         v_TabellaOrigine = DataTools.fao(DataTools.FilterText)
 
         For _rowIndex = 0 To v_TabellaOrigine.Rows.Count - 1
@@ -212,8 +212,8 @@ Partial Friend NotInheritable Class MainForm6
             Next
         Next
 
-        DataTools.duu(StringTable.bst(-1927810695))
-        DataTools.duu(StringTable.bst(-1927998265))
+        DataTools.DropTable(StringTable.bst(-1927810695))
+        DataTools.DropTable(StringTable.bst(-1927998265))
         Cursor.Current = Cursors.Default
 
         Return v_TabellaOrigine

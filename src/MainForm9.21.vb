@@ -45,12 +45,12 @@ Partial Class MainForm9
             End If
 
 
-            DataTools.duu("word_word_tp_dat_")
+            DataTools.DropTable("word_word_tp_dat_")
             Dim equivalenceFlag As Byte = 0
             If DataTools.fan("doc_cod_dw_equ") = True Then
                 equivalenceFlag = 1
             End If
-            ' The flag is checked again after the duu call rather than reusing the result from the
+            ' The flag is checked again after the DropTable call rather than reusing the result from the
             ' outer test.
             If Not (equivalenceFlag = 1) Then
                 Dim exportTable As New DataTable
@@ -108,7 +108,7 @@ Partial Class MainForm9
                     End If
                 End If
 
-                DataTools.duu("doc_cod_dw_equ")
+                DataTools.DropTable("doc_cod_dw_equ")
                 DataTools.CurrentCommand = "drop table word_word_dw_equ_apl"
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -124,12 +124,12 @@ Partial Class MainForm9
 
 
             If equivalenceFlag = 1 Then
-                DataTools.duu("word_word_tp_dat_")
+                DataTools.DropTable("word_word_tp_dat_")
                 DataTools.CurrentCommand = "drop table word_rip_dat_for_import_A"
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 If DataTools.fan("") Then
-                    DataTools.duu("")
+                    DataTools.DropTable("")
                     DataTools.CurrentCommand = ""
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     Try
@@ -155,7 +155,7 @@ Partial Class MainForm9
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = ""
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                        DataTools.duu("")
+                        DataTools.DropTable("")
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                     End Try
@@ -386,7 +386,7 @@ Partial Class MainForm9
             End If
 
             If useClusterColors Then
-                DataTools.duu("drop table word_hie_dis_cla_for_bp_plo")
+                DataTools.DropTable("drop table word_hie_dis_cla_for_bp_plo")
                 DataTools.CurrentCommand = ""
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -464,7 +464,7 @@ Partial Class MainForm9
             If Not DataTools.fan("doc_cod_dw_equ") Then
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_cor_ana a"
             Else
-                DataTools.duu("")
+                DataTools.DropTable("")
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_bp_plo a"
             End If
 
@@ -501,7 +501,7 @@ Partial Class MainForm9
             Next
             DataTools.CurrentCommand = "drop table word_hie_dis_cla_for_bp_plo"
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu("drop table word_hie_dis_cla_for_bp_plo")
+            DataTools.DropTable("drop table word_hie_dis_cla_for_bp_plo")
         Else
             For _rowIndex = 1 To wordCount
 
@@ -686,7 +686,7 @@ Partial Class MainForm9
             End If
         End If
 
-        DataTools.duu("drop table word_age_rip_dat_gro_cla_")
+        DataTools.DropTable("drop table word_age_rip_dat_gro_cla_")
 
         ScatterChart.PeColor.GraphBackground = Color.FromArgb(255, 255, 255, 255)
         ScatterChart.PeColor.Desk = Color.FromArgb(255, 255, 255, 255)

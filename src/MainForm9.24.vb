@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.dor = False Then Exit Sub
         If GetMapPanel().Visible = True Then
             vLine = StringTable.bst(-1927850051)
-            DataTools.duu(vLine)
+            DataTools.DropTable(vLine)
             Call SaveEntryPair()
             Call InitializeGraph()
         End If
@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.dor = False Then Exit Sub
         If GetMapPanel().Visible = True Then
             vLine = StringTable.bst(-1927850051)
-            DataTools.duu(vLine)
+            DataTools.DropTable(vLine)
             Call SaveEntryPair()
             Call InitializeGraph()
         End If
@@ -47,9 +47,9 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.drl = 0 Then
 
             vLine = "'---------------------------------------------"
-            DataTools.duu(vLine)
+            DataTools.DropTable(vLine)
             vLine = "' Prevent errors in running the headers part"
-            DataTools.duu(vLine)
+            DataTools.DropTable(vLine)
 
             vParts = New String() {StringTable.bst(-1927907776), VB.Trim(GetLeftCategoryBox().Text), StringTable.bst(-1927855199), VB.Trim(GetRightCategoryBox().Text), StringTable.bst(-1927907830)}
             DataTools.CurrentCommand = String.Concat(vParts)
@@ -145,10 +145,10 @@ Partial Friend NotInheritable Class MainForm9
 
         Dim vErrorMessage As String
         ' This block is written again, unchanged, after the report is built.
-        vErrorMessage = "---------------------------------------------" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "' Errors in running the link analysis part for each files" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
+        vErrorMessage = "---------------------------------------------" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "' Errors in running the link analysis part for each files" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "'---------------------------------------------" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "'---------------------------------------------" : DataTools.DropTable(vErrorMessage)
 
         DataTools.CurrentCommand = "' Working files: " & vFilesName & ""
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -172,8 +172,8 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.CurrentCommand = StringTable.bst(-1927905951) & anvL & StringTable.bst(-1927912777) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         DataTools.CurrentCommand = "'---------------------------------------------" : DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
+        vErrorMessage = "'---------------------------------------------" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "'---------------------------------------------" : DataTools.DropTable(vErrorMessage)
 
 
         vKeyLeft_Long = VB.UCase(VB.Trim(vLeft)) & " = """ & VB.UCase(VB.Trim(vRight))
@@ -318,10 +318,10 @@ Partial Friend NotInheritable Class MainForm9
             GetPreviewBrowser().DocumentText = vQuery
         End Try
 
-        vErrorMessage = "---------------------------------------------" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "' Errors in running the link analysis part for each files" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
-        vErrorMessage = "'---------------------------------------------" : DataTools.duu(vErrorMessage)
+        vErrorMessage = "---------------------------------------------" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "' Errors in running the link analysis part for each files" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "'---------------------------------------------" : DataTools.DropTable(vErrorMessage)
+        vErrorMessage = "'---------------------------------------------" : DataTools.DropTable(vErrorMessage)
 
     End Sub
 

@@ -26,17 +26,17 @@ Partial Friend NotInheritable Class MainForm9
         Dim checkTable As DataTable
 
         Dim keyName As String = StringTable.bst(-1927926454)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927926606)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = "#WFileList#"
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927926439)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927926415)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927926511)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927918066)
 
         ' The numbered list is rebuilt only when fan reports that keyName is absent. Otherwise the
@@ -77,9 +77,9 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.CurrentCommand = StringTable.bst(-1927926484)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         keyName = StringTable.bst(-1927869317)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927928910)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         DataTools.CurrentCommand = StringTable.bst(-1927933266)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933412)
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.CurrentCommand = StringTable.bst(-1927933067)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         keyName = StringTable.bst(-1927918066)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         DataTools.CurrentCommand = StringTable.bst(-1927933809) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1927933881)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927933898)
@@ -110,9 +110,9 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Else
             keyName = StringTable.bst(-1927869308)
-            DataTools.duu(keyName)
+            DataTools.DropTable(keyName)
             keyName = StringTable.bst(-1927868958)
-            DataTools.duu(keyName)
+            DataTools.DropTable(keyName)
             DataTools.CurrentCommand = StringTable.bst(-1927925541)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927925745)
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class MainForm9
         ' A count below 3 from the scalar query repeats part of the build before continuing.
         If count < 3 Then
             keyName = StringTable.bst(-1927868958)
-            DataTools.duu(keyName)
+            DataTools.DropTable(keyName)
             DataTools.CurrentCommand = StringTable.bst(-1927923838)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927923939)
@@ -148,15 +148,15 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.CurrentCommand = StringTable.bst(-1927932727)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         keyName = StringTable.bst(-1927810695)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
         DataTools.CurrentCommand = StringTable.bst(-1927932444)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         emptyText = ""
-        DataTools.duu(DataTools.FilterText, emptyText)
+        DataTools.BuildSelectQuery(DataTools.FilterText, emptyText)
         resultTable = DataTools.fao(DataTools.FilterText)
         keyName = StringTable.bst(-1927810695)
-        DataTools.duu(keyName)
+        DataTools.DropTable(keyName)
 
         ' DBNull becomes 0 in every column except column 0, so later statements and the export see
         ' numbers. Column 0 is left as read.
@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class MainForm9
 
                     If proceed = 1 Then
                         keyName = StringTable.bst(-1927931033)
-                        DataTools.duu(keyName)
+                        DataTools.DropTable(keyName)
                         DataTools.CurrentCommand = StringTable.bst(-1927931024)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931096)
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class MainForm9
                         DataTools.CurrentCommand = StringTable.bst(-1927931713)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         keyName = StringTable.bst(-1927869399)
-                        DataTools.duu(keyName)
+                        DataTools.DropTable(keyName)
                         DataTools.CurrentCommand = StringTable.bst(-1927931785)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927931456)
@@ -259,9 +259,9 @@ Partial Friend NotInheritable Class MainForm9
                         DataTools.CurrentCommand = StringTable.bst(-1927931612)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         keyName = StringTable.bst(-1927930228)
-                        DataTools.duu(keyName)
+                        DataTools.DropTable(keyName)
                         keyName = StringTable.bst(-1927930212)
-                        DataTools.duu(keyName)
+                        DataTools.DropTable(keyName)
                         DataTools.CurrentCommand = StringTable.bst(-1927930200)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927930271)
@@ -269,9 +269,9 @@ Partial Friend NotInheritable Class MainForm9
                         DataTools.CurrentCommand = StringTable.bst(-1927929862)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         keyName = StringTable.bst(-1927929923)
-                        DataTools.duu(keyName)
+                        DataTools.DropTable(keyName)
                         keyName = StringTable.bst(-1927931033)
-                        DataTools.duu(keyName)
+                        DataTools.DropTable(keyName)
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930046)
                         DataTools.ScalarResult = 0

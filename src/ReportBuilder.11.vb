@@ -18,7 +18,7 @@ Partial Module ReportBuilder
 
         ' Every Exit Sub and the normal end put the default cursor back.
         Cursor.Current = Cursors.WaitCursor
-        DataTools.duu(StringTable.bst(-1927810695))
+        DataTools.DropTable(StringTable.bst(-1927810695))
 
         If DataTools.dqm = 1 Then DataTools.CurrentCommand = StringTable.bst(-1927465817)
         If DataTools.dqm = 2 Then DataTools.CurrentCommand = StringTable.bst(-1927465616)
@@ -32,15 +32,15 @@ Partial Module ReportBuilder
 
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(DataTools.FilterText, Nothing)
+        DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
         Dim sourceTable As DataTable = DataTools.fao(DataTools.FilterText)
 
-        DataTools.duu(StringTable.bst(-1927810695))
+        DataTools.DropTable(StringTable.bst(-1927810695))
 
         ' This must run before dpb is used to size the class columns and loops below.
         If DataTools.dqw = 2 Then DataTools.dpb = DataTools.dqj
 
-        DataTools.duu(StringTable.bst(-1927977691))
+        DataTools.DropTable(StringTable.bst(-1927977691))
 
         DataTools.CurrentCommand = StringTable.bst(-1927463393)
         For classIndex As Integer = 1 To DataTools.dpb
@@ -123,10 +123,10 @@ Partial Module ReportBuilder
             Next
 
             If DataTools.drk = 1 Then
-                DataTools.duu(StringTable.bst(-1927810695))
+                DataTools.DropTable(StringTable.bst(-1927810695))
                 DataTools.CurrentCommand = StringTable.bst(-1927470417)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.duu(DataTools.FilterText, Nothing)
+                DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
                 Dim filteredTable As DataTable = DataTools.fao(DataTools.FilterText)
                 DataTools.CurrentCommand = StringTable.bst(-1927849390)
                 Dim layoutTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
@@ -666,7 +666,7 @@ Partial Module ReportBuilder
                     writer.WriteLine(StringTable.bst(-1927467053))
                 Next
 
-                DataTools.duu(StringTable.bst(-1927976295))
+                DataTools.DropTable(StringTable.bst(-1927976295))
                 DataTools.CurrentCommand = StringTable.bst(-1927467099)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 

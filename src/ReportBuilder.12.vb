@@ -17,16 +17,16 @@ Partial Module ReportBuilder
         Dim freq(,) As Single
         Dim j(), k(), co1() As Single
 
-        DataTools.duu(StringTable.bst(-1927850512))
-        DataTools.duu(StringTable.bst(-1927850622))
-        DataTools.duu(StringTable.bst(-1927850594))
+        DataTools.DropTable(StringTable.bst(-1927850512))
+        DataTools.DropTable(StringTable.bst(-1927850622))
+        DataTools.DropTable(StringTable.bst(-1927850594))
 
         DataTools.CurrentCommand = StringTable.bst(-1927849390)
         ltmpb1 = DataTools.fao(DataTools.CurrentCommand)
 
         Dim ltmucb1 As Long = ltmpb1.Columns.Count
         Dim ltmxrowsc As Long = ltmpb1.Rows.Count
-        DataTools.duu(StringTable.bst(-1928041538))
+        DataTools.DropTable(StringTable.bst(-1928041538))
 
         DataTools.CurrentCommand = StringTable.bst(-1927467636)
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand) : ltmy = New DataTable
@@ -63,7 +63,7 @@ Partial Module ReportBuilder
         ltmp = ltmy : DataTools.dul(ltmp, Argomento1)
 
         ltmy = ltmp
-        DataTools.duu(StringTable.bst(-1928041723))
+        DataTools.DropTable(StringTable.bst(-1928041723))
 
         DataTools.CurrentCommand = StringTable.bst(-1927467666)
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand) : prom = New DataTable
@@ -109,7 +109,7 @@ Partial Module ReportBuilder
             Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Next col
 
-        DataTools.duu(StringTable.bst(-1928041648))
+        DataTools.DropTable(StringTable.bst(-1928041648))
         prm = 0
         ' prm ends as 1 only when fan returns True and the scalar read below is nonzero. Either
         ' condition failing selects the other command.
@@ -133,7 +133,7 @@ Partial Module ReportBuilder
         DataTools.CurrentCommand = StringTable.bst(-1927474818)
         Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(StringTable.bst(-1928041618))
+        DataTools.DropTable(StringTable.bst(-1928041618))
 
         DataTools.CurrentCommand = StringTable.bst(-1927474901) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -143,7 +143,7 @@ Partial Module ReportBuilder
 
         DataTools.CurrentCommand = StringTable.bst(-1927473629) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(StringTable.bst(-1927849265))
+        DataTools.DropTable(StringTable.bst(-1927849265))
 
         DataTools.CurrentCommand = StringTable.bst(-1927473170) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -158,20 +158,20 @@ Partial Module ReportBuilder
             My.Forms.ProgressForm.Close()
 
             MsgBox(StringTable.bst(-1927473318) & Str(DataTools.ScalarResult) & StringTable.bst(-1927473284))
-            DataTools.duu(StringTable.bst(-1927843725))
-            DataTools.duu(StringTable.bst(-1927841864))
-            DataTools.duu(StringTable.bst(-1927842126))
-            DataTools.duu(StringTable.bst(-1927842190))
-            DataTools.duu(StringTable.bst(-1927842413))
+            DataTools.DropTable(StringTable.bst(-1927843725))
+            DataTools.DropTable(StringTable.bst(-1927841864))
+            DataTools.DropTable(StringTable.bst(-1927842126))
+            DataTools.DropTable(StringTable.bst(-1927842190))
+            DataTools.DropTable(StringTable.bst(-1927842413))
 
-            DataTools.duu(StringTable.bst(-1928041538))
-            DataTools.duu(StringTable.bst(-1927849265))
+            DataTools.DropTable(StringTable.bst(-1928041538))
+            DataTools.DropTable(StringTable.bst(-1927849265))
 
-            DataTools.duu(StringTable.bst(-1928041648))
-            DataTools.duu(StringTable.bst(-1928041618))
+            DataTools.DropTable(StringTable.bst(-1928041648))
+            DataTools.DropTable(StringTable.bst(-1928041618))
 
-            DataTools.duu(StringTable.bst(-1927845743))
-            DataTools.duu(StringTable.bst(-1928041723))
+            DataTools.DropTable(StringTable.bst(-1927845743))
+            DataTools.DropTable(StringTable.bst(-1928041723))
             DataTools.dqm = 0
             DataTools.ErrorCode = 134
             Exit Sub
@@ -194,9 +194,9 @@ Partial Module ReportBuilder
         ltmp8 = DataTools.fao(DataTools.CurrentCommand)
         ltmzrowsc = ltmp8.Rows.Count
 
-        DataTools.duu(StringTable.bst(-1928041538))
-        DataTools.duu(StringTable.bst(-1928041648))
-        DataTools.duu(StringTable.bst(-1927845743))
+        DataTools.DropTable(StringTable.bst(-1928041538))
+        DataTools.DropTable(StringTable.bst(-1928041648))
+        DataTools.DropTable(StringTable.bst(-1927845743))
 
         DataTools.CurrentCommand = StringTable.bst(-1927473779)
         ltmpb9 = DataTools.fao(DataTools.CurrentCommand)
@@ -282,7 +282,7 @@ Partial Module ReportBuilder
 
         DataTools.CurrentCommand = StringTable.bst(-1927472779)
 
-        DataTools.duu(StringTable.bst(-1927850723))
+        DataTools.DropTable(StringTable.bst(-1927850723))
 
         DataTools.CurrentCommand = StringTable.bst(-1927472857) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -294,8 +294,8 @@ Partial Module ReportBuilder
 
         ' TEMPORARY PATCH TO LIMIT THE PROCESSING TO A NUMBER OF RECORDS TOO LARGE
         If ltmyrowsc <= 10000 Then DataTools.Completed = True Else DataTools.Completed = False
-        DataTools.duu(StringTable.bst(-1928041618))
-        DataTools.duu(StringTable.bst(-1928041723))
+        DataTools.DropTable(StringTable.bst(-1928041618))
+        DataTools.DropTable(StringTable.bst(-1928041723))
     End Sub
 
 End Module

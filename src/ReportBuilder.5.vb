@@ -58,7 +58,7 @@ Partial Module ReportBuilder
                 Ntot = Ntot + FreqLem(i + 1)
             Next i
 
-            DataTools.duu(StringTable.bst(-1927375870))
+            DataTools.DropTable(StringTable.bst(-1927375870))
 
             Try
                 DataTools.CurrentCommand = StringTable.bst(-1927375841)
@@ -128,16 +128,16 @@ Partial Module ReportBuilder
                 If NumeroRighe > 2000000 Then
                     Risposta = CShort(MsgBox(StringTable.bst(-1927375516) & Str(NumeroRighe) & StringTable.bst(-1927375595) & DataTools.Messages(920), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, StringTable.bst(-1927846943)))
                     If Risposta <> MsgBoxResult.Yes Then
-                        DataTools.duu(StringTable.bst(-1927809511))
-                        DataTools.duu(StringTable.bst(-1927809053))
-                        DataTools.duu(StringTable.bst(-1927869278))
-                        DataTools.duu(StringTable.bst(-1927375870))
+                        DataTools.DropTable(StringTable.bst(-1927809511))
+                        DataTools.DropTable(StringTable.bst(-1927809053))
+                        DataTools.DropTable(StringTable.bst(-1927869278))
+                        DataTools.DropTable(StringTable.bst(-1927375870))
                         DataTools.ErrorCode = 999
                         Exit Sub
                     End If
                 End If
 
-                DataTools.duu(StringTable.bst(-1927808409))
+                DataTools.DropTable(StringTable.bst(-1927808409))
                 DataTools.CurrentCommand = StringTable.bst(-1927374126)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -153,7 +153,7 @@ Partial Module ReportBuilder
                 Exit Sub
             End Try
 
-            DataTools.duu(StringTable.bst(-1927869384))
+            DataTools.DropTable(StringTable.bst(-1927869384))
 
             ReDim Matrice_Chi2_Multipla(CInt(NumLemmi), CInt(NumLemmi))
             For I3 = 2 To NumLemmi
@@ -190,7 +190,7 @@ Partial Module ReportBuilder
                 Next J3
             Next I3
 
-            DataTools.duu(StringTable.bst(-1927374227))
+            DataTools.DropTable(StringTable.bst(-1927374227))
 
             Valore_calcolato2 = CSng(NumLemmi * (NumLemmi - 1) / 2)
             InizioRiga = 0
@@ -220,7 +220,7 @@ Partial Module ReportBuilder
             DataTools.dss = False
             Analysis.dyu(krt1, wrt1, Sel_int2, MVET)
 
-            DataTools.duu(StringTable.bst(-1928116571))
+            DataTools.DropTable(StringTable.bst(-1928116571))
             DataTools.CurrentCommand = StringTable.bst(-1927374221)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -228,8 +228,8 @@ Partial Module ReportBuilder
             DataTools.ScalarResult = 0
             DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
             If DataTools.ScalarResult < 3 Then
-                DataTools.duu(StringTable.bst(-1927809371))
-                DataTools.duu(StringTable.bst(-1928116571))
+                DataTools.DropTable(StringTable.bst(-1927809371))
+                DataTools.DropTable(StringTable.bst(-1928116571))
                 MsgBox(DataTools.Messages(262) & StringTable.bst(-1927373939), MsgBoxStyle.Exclamation, StringTable.bst(-1927846943))
                 DataTools.ErrorCode = 999
                 Exit Sub
@@ -253,15 +253,15 @@ Partial Module ReportBuilder
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
-        DataTools.duu(StringTable.bst(-1927809415))
-        DataTools.duu(StringTable.bst(-1927809437))
-        DataTools.duu(StringTable.bst(-1927374779))
-        DataTools.duu(StringTable.bst(-1927374762))
-        DataTools.duu(StringTable.bst(-1927374745))
-        DataTools.duu(StringTable.bst(-1927809477))
-        DataTools.duu(StringTable.bst(-1927809415))
-        DataTools.duu(StringTable.bst(-1927374734))
-        DataTools.duu(StringTable.bst(-1927374846))
+        DataTools.DropTable(StringTable.bst(-1927809415))
+        DataTools.DropTable(StringTable.bst(-1927809437))
+        DataTools.DropTable(StringTable.bst(-1927374779))
+        DataTools.DropTable(StringTable.bst(-1927374762))
+        DataTools.DropTable(StringTable.bst(-1927374745))
+        DataTools.DropTable(StringTable.bst(-1927809477))
+        DataTools.DropTable(StringTable.bst(-1927809415))
+        DataTools.DropTable(StringTable.bst(-1927374734))
+        DataTools.DropTable(StringTable.bst(-1927374846))
 
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
             DataTools.CurrentCommand = StringTable.bst(-1927374830)
@@ -278,8 +278,8 @@ Partial Module ReportBuilder
         DataTools.CurrentCommand = StringTable.bst(-1927373251)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(StringTable.bst(-1927374734))
-        DataTools.duu(StringTable.bst(-1927374846))
+        DataTools.DropTable(StringTable.bst(-1927374734))
+        DataTools.DropTable(StringTable.bst(-1927374846))
 
         DataTools.CurrentCommand = StringTable.bst(-1927372935)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -299,17 +299,17 @@ Partial Module ReportBuilder
         End If
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(StringTable.bst(-1927374779))
-        DataTools.duu(StringTable.bst(-1927374762))
-        DataTools.duu(StringTable.bst(-1927374745))
-        DataTools.duu(StringTable.bst(-1927374779))
+        DataTools.DropTable(StringTable.bst(-1927374779))
+        DataTools.DropTable(StringTable.bst(-1927374762))
+        DataTools.DropTable(StringTable.bst(-1927374745))
+        DataTools.DropTable(StringTable.bst(-1927374779))
 
         DataTools.CurrentCommand = StringTable.bst(-1927380575)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927809477))
+        DataTools.DropTable(StringTable.bst(-1927809477))
         DataTools.CurrentCommand = StringTable.bst(-1927379261)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927374779))
+        DataTools.DropTable(StringTable.bst(-1927374779))
 
         EsisteB = 0
         If DataTools.fan(StringTable.bst(-1927809451)) Then
@@ -328,7 +328,7 @@ Partial Module ReportBuilder
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
-        DataTools.duu(StringTable.bst(-1927379739))
+        DataTools.DropTable(StringTable.bst(-1927379739))
         DataTools.CurrentCommand = StringTable.bst(-1927379735)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -409,7 +409,7 @@ Partial Module ReportBuilder
             Exit Sub
         End Try
 
-        DataTools.duu(StringTable.bst(-1927379739))
+        DataTools.DropTable(StringTable.bst(-1927379739))
         DataTools.drm = 0
     End Sub
     '
@@ -447,7 +447,7 @@ Partial Module ReportBuilder
             dtDati = DataTools.fao(DataTools.CurrentCommand)
             UltimaRiga = dtDati.Rows.Count - 1
 
-            DataTools.duu(StringTable.bst(-1927377947))
+            DataTools.DropTable(StringTable.bst(-1927377947))
             DataTools.CurrentCommand = StringTable.bst(-1927377932)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -485,17 +485,17 @@ Partial Module ReportBuilder
             DataTools.ExportTableToFile(dtChi2, StringTable.bst(-1927377947))
         Catch ex As Exception
             MessageBox.Show(ex.Message)
-            DataTools.duu(StringTable.bst(-1927809511))
-            DataTools.duu(StringTable.bst(-1927809053))
-            DataTools.duu(StringTable.bst(-1927869278))
-            DataTools.duu(StringTable.bst(-1927375870))
+            DataTools.DropTable(StringTable.bst(-1927809511))
+            DataTools.DropTable(StringTable.bst(-1927809053))
+            DataTools.DropTable(StringTable.bst(-1927869278))
+            DataTools.DropTable(StringTable.bst(-1927375870))
             DataTools.ErrorCode = 999
             Exit Sub
         End Try
 
         DataTools.CurrentCommand = StringTable.bst(-1927378004)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927377947))
+        DataTools.DropTable(StringTable.bst(-1927377947))
     End Sub
     '
 End Module

@@ -21,8 +21,8 @@ Module ReportBuilder
         Dim Found As Short
         Dim TotDoc As Integer
 
-        DataTools.duu(StringTable.bst(-1927869278))
-        DataTools.duu(StringTable.bst(-1927957825))
+        DataTools.DropTable(StringTable.bst(-1927869278))
+        DataTools.DropTable(StringTable.bst(-1927957825))
         ' Found is 1 only when fan returns True. In that case BuildWeightTable is skipped.
         If DataTools.fan(StringTable.bst(-1927911672)) Then
             Found = 1
@@ -55,7 +55,7 @@ Module ReportBuilder
             BuildWeightTable()
             DataTools.CurrentCommand = StringTable.bst(-1927832554) & Perc & StringTable.bst(-1927378490)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927362931))
+            DataTools.DropTable(StringTable.bst(-1927362931))
         Else
             If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927377161) & Perc & StringTable.bst(-1927377278)
@@ -78,14 +78,14 @@ Module ReportBuilder
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         If DataTools.ErrorCode <> 999 Then
-            DataTools.duu(StringTable.bst(-1927869278))
+            DataTools.DropTable(StringTable.bst(-1927869278))
             If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927377866)
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927377567)
             End If
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927957825))
+            DataTools.DropTable(StringTable.bst(-1927957825))
         End If
 
     End Sub
@@ -144,7 +144,7 @@ Module ReportBuilder
             Weight(CInt(DocTable.Rows(i)(1))) = Weight(CInt(DocTable.Rows(i)(1))) + DocTable.Rows(i)(2) * Math.Log(TotDoc / freq(CInt(DocTable.Rows(i)(1))))
         Next i
 
-        DataTools.duu(StringTable.bst(-1927362931))
+        DataTools.DropTable(StringTable.bst(-1927362931))
         DataTools.CurrentCommand = StringTable.bst(-1927362880)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -205,19 +205,19 @@ Module ReportBuilder
         Dim m, n, i As Integer
         Dim TripleRow As DataRow
 
-        DataTools.duu(StringTable.bst(-1927810744))
+        DataTools.DropTable(StringTable.bst(-1927810744))
 
         ' The preparation up to the numbering check runs only when SelectedCriterion is not 1.
         If DataTools.SelectedCriterion <> 1 Then
             DataTools.CurrentCommand = StringTable.bst(-1927450621)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927809831))
+            DataTools.DropTable(StringTable.bst(-1927809831))
             DataTools.CurrentCommand = StringTable.bst(-1928103215)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927809207))
+            DataTools.DropTable(StringTable.bst(-1927809207))
             DataTools.CurrentCommand = StringTable.bst(-1927826451)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927810684))
+            DataTools.DropTable(StringTable.bst(-1927810684))
 
             TableName = StringTable.bst(-1927809207)
             ColumnName = StringTable.bst(-1928194861)
@@ -239,14 +239,14 @@ Module ReportBuilder
                 BuildGroupTable()
             Else
                 If DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
-                    DataTools.duu(StringTable.bst(-1927869218))
+                    DataTools.DropTable(StringTable.bst(-1927869218))
                     DataTools.CurrentCommand = StringTable.bst(-1927997798) & DataTools.LanguageCodes(2) & StringTable.bst(-1927997875) & DataTools.LanguageCodes(2) & StringTable.bst(-1927450125) & DataTools.LanguageCodes(3) & StringTable.bst(-1927843274)
                 Else
-                    DataTools.duu(StringTable.bst(-1927869218))
+                    DataTools.DropTable(StringTable.bst(-1927869218))
                     DataTools.CurrentCommand = StringTable.bst(-1927337189) & Trim(DataTools.LanguageCodes(3)) & StringTable.bst(-1927843274)
                 End If
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.duu(StringTable.bst(-1927809207))
+                DataTools.DropTable(StringTable.bst(-1927809207))
 
                 If DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
                     DataTools.CurrentCommand = StringTable.bst(-1927450240)
@@ -276,13 +276,13 @@ Module ReportBuilder
             ' 881 comes only from the Catch in BuildGroupTable. In that case this call exports
             ' no pair, triple or numbering file.
             If DataTools.ErrorCode = 881 Then
-                DataTools.duu(StringTable.bst(-1927869218))
-                DataTools.duu(StringTable.bst(-1927810946))
-                DataTools.duu(StringTable.bst(-1927869289))
-                DataTools.duu(StringTable.bst(-1927809207))
+                DataTools.DropTable(StringTable.bst(-1927869218))
+                DataTools.DropTable(StringTable.bst(-1927810946))
+                DataTools.DropTable(StringTable.bst(-1927869289))
+                DataTools.DropTable(StringTable.bst(-1927809207))
                 DataTools.CurrentCommand = StringTable.bst(-1927826451)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.duu(StringTable.bst(-1927810744))
+                DataTools.DropTable(StringTable.bst(-1927810744))
                 Progress.Dispose()
                 Exit Sub
             End If
@@ -296,14 +296,14 @@ Module ReportBuilder
             DataTools.CurrentCommand = StringTable.bst(-1927449460)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-            DataTools.duu(StringTable.bst(-1927449213))
+            DataTools.DropTable(StringTable.bst(-1927449213))
             DataTools.CurrentCommand = StringTable.bst(-1927449200)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927809207))
+            DataTools.DropTable(StringTable.bst(-1927809207))
             DataTools.CurrentCommand = StringTable.bst(-1927449338)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927449213))
-            DataTools.duu(StringTable.bst(-1928074346))
+            DataTools.DropTable(StringTable.bst(-1927449213))
+            DataTools.DropTable(StringTable.bst(-1928074346))
 
             DataTools.CurrentCommand = StringTable.bst(-1927941384)
             DataTools.ScalarResult = 0
@@ -338,7 +338,7 @@ Module ReportBuilder
             ' that row is below 30.
             FirstValue = CInt(InfoTable.Rows(0)(1))
             If FirstValue < 30 Then
-                DataTools.duu(StringTable.bst(-1927865460))
+                DataTools.DropTable(StringTable.bst(-1927865460))
                 DataTools.CurrentCommand = StringTable.bst(-1927448473)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 Counter = 0
@@ -393,7 +393,7 @@ Module ReportBuilder
         ReportExporter.BuildPairwiseReport(Codes, Labels)
 
         DataTools.CurrentCommand = StringTable.bst(-1927448201)
-        DataTools.duu(StringTable.bst(-1927811031))
+        DataTools.DropTable(StringTable.bst(-1927811031))
         DataTools.CurrentCommand = StringTable.bst(-1927446803)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -444,10 +444,10 @@ Module ReportBuilder
         Dim SourceTable As DataTable
         Dim ItemRow, BreakRow As DataRow
 
-        DataTools.duu(StringTable.bst(-1927869289))
+        DataTools.DropTable(StringTable.bst(-1927869289))
         DataTools.CurrentCommand = StringTable.bst(-1927447005)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927342948))
+        DataTools.DropTable(StringTable.bst(-1927342948))
         DataTools.CurrentCommand = StringTable.bst(-1927342932)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         My.Forms.ProgressForm.Close()
@@ -473,19 +473,19 @@ Module ReportBuilder
                 ElseIf DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
                     DataTools.CurrentCommand = StringTable.bst(-1927340034)
                 Else
-                    DataTools.duu(StringTable.bst(-1927337627))
+                    DataTools.DropTable(StringTable.bst(-1927337627))
                     DataTools.CurrentCommand = StringTable.bst(-1927446621)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1927447339)
                 End If
             Else
-                DataTools.duu(StringTable.bst(-1927352434))
+                DataTools.DropTable(StringTable.bst(-1927352434))
                 DataTools.CurrentCommand = StringTable.bst(-1927447495)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.duu(StringTable.bst(-1927447225))
+                DataTools.DropTable(StringTable.bst(-1927447225))
                 DataTools.CurrentCommand = StringTable.bst(-1927447216)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.duu(StringTable.bst(-1927454127))
+                DataTools.DropTable(StringTable.bst(-1927454127))
                 DataTools.CurrentCommand = StringTable.bst(-1927454091)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927454154)
@@ -502,7 +502,7 @@ Module ReportBuilder
             ' Column 0 of the selected query holds the item and column 1 the grouping value. Rows
             ' must arrive in group order for the breaks to fall correctly.
             SourceTable = DataTools.fao(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927337627))
+            DataTools.DropTable(StringTable.bst(-1927337627))
             NumRows = SourceTable.Rows.Count
             GroupTable.Columns.Add(StringTable.bst(-1927866458))
             GroupTable.Columns.Add(StringTable.bst(-1927453009))
@@ -540,15 +540,15 @@ Module ReportBuilder
             Exit Sub
         End Try
 
-        DataTools.duu(StringTable.bst(-1927810946))
+        DataTools.DropTable(StringTable.bst(-1927810946))
         DataTools.CurrentCommand = StringTable.bst(-1927452995)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.doi = StringTable.bst(-1927810946)
         DataTools.ExportTableToFile(GroupTable, DataTools.doi)
-        DataTools.duu(StringTable.bst(-1927342948))
-        DataTools.duu(StringTable.bst(-1927454127))
-        DataTools.duu(StringTable.bst(-1927352434))
-        DataTools.duu(StringTable.bst(-1927447225))
+        DataTools.DropTable(StringTable.bst(-1927342948))
+        DataTools.DropTable(StringTable.bst(-1927454127))
+        DataTools.DropTable(StringTable.bst(-1927352434))
+        DataTools.DropTable(StringTable.bst(-1927447225))
 
     End Sub
 

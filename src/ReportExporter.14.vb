@@ -38,7 +38,7 @@ Partial Module ReportExporter
         Dim fileName As String
 
         If e Then
-            DataTools.duu(StringTable.bst(-1927306749))
+            DataTools.DropTable(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1927306728)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927306280)
@@ -69,7 +69,7 @@ Partial Module ReportExporter
             Next
             lastField = StringTable.bst(-1927834497) & Trim(Str(lastColumnIndex))
 
-            DataTools.duu(StringTable.bst(-1927306749))
+            DataTools.DropTable(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1928314439) & fieldList & StringTable.bst(-1927306356) & lastField & StringTable.bst(-1927871041) & savedSetting & StringTable.bst(-1927306423)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -85,7 +85,7 @@ Partial Module ReportExporter
             ' here.
             lastColumnIndex = expandedTable.Columns.Count - 3
 
-            DataTools.duu(StringTable.bst(-1927307068))
+            DataTools.DropTable(StringTable.bst(-1927307068))
             DataTools.CurrentCommand = StringTable.bst(-1927307052)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -127,7 +127,7 @@ Partial Module ReportExporter
             groupCount = 0
             DataTools.dup(DataTools.CurrentCommand, groupCount)
 
-            DataTools.duu(StringTable.bst(-1927307003))
+            DataTools.DropTable(StringTable.bst(-1927307003))
             DataTools.CurrentCommand = StringTable.bst(-1927306991)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -148,7 +148,7 @@ Partial Module ReportExporter
             groupFileName = StringTable.bst(-1927307003)
             DataTools.dul(groupTable, groupFileName)
 
-            DataTools.duu(StringTable.bst(-1927808317))
+            DataTools.DropTable(StringTable.bst(-1927808317))
             DataTools.CurrentCommand = StringTable.bst(-1927305308)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927305430) & Trim(Str(lastColumnIndex)) & StringTable.bst(-1927306000)
@@ -156,17 +156,17 @@ Partial Module ReportExporter
             DataTools.CurrentCommand = StringTable.bst(-1927306145) & Trim(Str(lastColumnIndex - 1)) & StringTable.bst(-1927306000)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-            DataTools.duu(StringTable.bst(-1927306749))
+            DataTools.DropTable(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1927306203)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927808317))
+            DataTools.DropTable(StringTable.bst(-1927808317))
             DataTools.CurrentCommand = StringTable.bst(-1927305746)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927306749))
+            DataTools.DropTable(StringTable.bst(-1927306749))
             DataTools.CurrentCommand = StringTable.bst(-1927306203)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927808317))
-            DataTools.duu(StringTable.bst(-1927307003))
+            DataTools.DropTable(StringTable.bst(-1927808317))
+            DataTools.DropTable(StringTable.bst(-1927307003))
 
             DataTools.CurrentCommand = StringTable.bst(-1927306400)
             DataTools.ScalarResult = 0
@@ -205,10 +205,10 @@ Partial Module ReportExporter
         nodesTable = DataTools.fao(DataTools.CurrentCommand)
         nodeCount = nodesTable.Rows.Count
 
-        DataTools.duu(StringTable.bst(-1927304442))
+        DataTools.DropTable(StringTable.bst(-1927304442))
         DataTools.CurrentCommand = StringTable.bst(-1927304438)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927305188))
+        DataTools.DropTable(StringTable.bst(-1927305188))
         DataTools.CurrentCommand = StringTable.bst(-1927305184)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927304877)
@@ -341,9 +341,9 @@ Partial Module ReportExporter
                 MessageBox.Show(ex.Message)
             End Try
 
-            DataTools.duu(StringTable.bst(-1927304442))
-            DataTools.duu(StringTable.bst(-1927305188))
-            DataTools.duu(StringTable.bst(-1927306749))
+            DataTools.DropTable(StringTable.bst(-1927304442))
+            DataTools.DropTable(StringTable.bst(-1927305188))
+            DataTools.DropTable(StringTable.bst(-1927306749))
         End If
     End Sub
 

@@ -32,15 +32,15 @@ Partial Module ReportExporter
         Dim listFile As String
         Dim listRow As DataRow
 
-        DataTools.duu(StringTable.bst(-1927809511))
+        DataTools.DropTable(StringTable.bst(-1927809511))
 
         If DataTools.LanguageCodes(1) = StringTable.bst(-1927871167) Then
             If sourceName <> StringTable.bst(-1927843111) Then
-                DataTools.duu(StringTable.bst(-1927869218))
+                DataTools.DropTable(StringTable.bst(-1927869218))
                 DataTools.CurrentCommand = StringTable.bst(-1927997798) & sourceName & StringTable.bst(-1928237086) & sourceName & StringTable.bst(-1928002387) & fieldName & StringTable.bst(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
-                DataTools.duu(StringTable.bst(-1927869218))
+                DataTools.DropTable(StringTable.bst(-1927869218))
                 DataTools.CurrentCommand = StringTable.bst(-1927337189) & Trim(DataTools.LanguageCodes(3)) & StringTable.bst(-1927843274)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
@@ -50,7 +50,7 @@ Partial Module ReportExporter
             DataTools.CurrentCommand = StringTable.bst(-1927337800) & groupName & StringTable.bst(-1927337478) & groupName & StringTable.bst(-1927337564)
         Else
             If DataTools.LanguageCodes(2) = StringTable.bst(-1927843111) Then
-                DataTools.duu(StringTable.bst(-1927337627))
+                DataTools.DropTable(StringTable.bst(-1927337627))
                 DataTools.CurrentCommand = StringTable.bst(-1927337601)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927336288) & groupName & StringTable.bst(-1927335999)
@@ -60,11 +60,11 @@ Partial Module ReportExporter
         End If
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.duu(StringTable.bst(-1927337627))
-        DataTools.duu(StringTable.bst(-1928243278))
+        DataTools.DropTable(StringTable.bst(-1927337627))
+        DataTools.DropTable(StringTable.bst(-1928243278))
         DataTools.CurrentCommand = StringTable.bst(-1927336550)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927809053))
+        DataTools.DropTable(StringTable.bst(-1927809053))
         DataTools.CurrentCommand = StringTable.bst(-1928243422)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -101,7 +101,7 @@ Partial Module ReportExporter
         groupFile = StringTable.bst(-1927809053)
         DataTools.ExportTableToFile(groupTable, groupFile)
 
-        DataTools.duu(StringTable.bst(-1928243278))
+        DataTools.DropTable(StringTable.bst(-1928243278))
         DataTools.CurrentCommand = StringTable.bst(-1927343164)
         DataTools.ScalarResult = 0
         DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
@@ -158,7 +158,7 @@ Partial Module ReportExporter
             Next
         Next
 
-        DataTools.duu(StringTable.bst(-1927344061))
+        DataTools.DropTable(StringTable.bst(-1927344061))
         DataTools.CurrentCommand = StringTable.bst(-1927344046)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         ReDim itemFrequencies(CInt(itemCount))
@@ -169,7 +169,7 @@ Partial Module ReportExporter
             itemFrequencies(r + 1) = CInt(frequencyRows.Rows(r)(1))
         Next
 
-        DataTools.duu(StringTable.bst(-1927344061))
+        DataTools.DropTable(StringTable.bst(-1927344061))
         DataTools.CurrentCommand = StringTable.bst(-1927343751)
         labelRows = DataTools.fao(DataTools.CurrentCommand)
         For r As Integer = 0 To labelRows.Rows.Count - 1
@@ -177,7 +177,7 @@ Partial Module ReportExporter
         Next
 
         If outputMode = StringTable.bst(-1927984834) Then
-            DataTools.duu(StringTable.bst(-1927809415))
+            DataTools.DropTable(StringTable.bst(-1927809415))
             DataTools.CurrentCommand = StringTable.bst(-1927342401)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             frequencyTable = New DataTable
@@ -221,7 +221,7 @@ Partial Module ReportExporter
                 MessageBox.Show(ex.Message)
             End Try
         Else
-            DataTools.duu(StringTable.bst(-1927869384))
+            DataTools.DropTable(StringTable.bst(-1927869384))
             DataTools.CurrentCommand = StringTable.bst(-1927342129)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             listTable = New DataTable
@@ -289,9 +289,9 @@ Partial Module ReportExporter
         Dim occurrences, frequencyTable As DataTable
         Dim newRow As DataRow
 
-        DataTools.duu(StringTable.bst(-1927810975))
+        DataTools.DropTable(StringTable.bst(-1927810975))
         If DataTools.AnalysisMode <> 3 Then
-            DataTools.duu(StringTable.bst(-1927869289))
+            DataTools.DropTable(StringTable.bst(-1927869289))
             If DataTools.LanguageCodes(1) = "" Then
                 DataTools.CurrentCommand = StringTable.bst(-1927342162)
             Else
@@ -300,7 +300,7 @@ Partial Module ReportExporter
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
-        DataTools.duu(StringTable.bst(-1927342948))
+        DataTools.DropTable(StringTable.bst(-1927342948))
         DataTools.CurrentCommand = StringTable.bst(-1927342932)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         hasOption = 0
@@ -367,8 +367,8 @@ Partial Module ReportExporter
             Next
         Next
 
-        DataTools.duu(StringTable.bst(-1927810514))
-        DataTools.duu(StringTable.bst(-1927810946))
+        DataTools.DropTable(StringTable.bst(-1927810514))
+        DataTools.DropTable(StringTable.bst(-1927810946))
         DataTools.CurrentCommand = StringTable.bst(-1927341290)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         pairTable = New DataTable
@@ -392,7 +392,7 @@ Partial Module ReportExporter
         DataTools.doi = StringTable.bst(-1927810946)
         DataTools.ExportTableToFile(pairTable, DataTools.doi)
 
-        DataTools.duu(StringTable.bst(-1927810744))
+        DataTools.DropTable(StringTable.bst(-1927810744))
         If DataTools.fax(StringTable.bst(-1927869289), StringTable.bst(-1928194861)) Then
             DataTools.CurrentCommand = StringTable.bst(-1927341861)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -420,17 +420,17 @@ Partial Module ReportExporter
             frequencyTable.Rows(i - 1)(1) = itemFrequencies(i)
         Next
 
-        DataTools.duu(StringTable.bst(-1927810744))
+        DataTools.DropTable(StringTable.bst(-1927810744))
         DataTools.CurrentCommand = StringTable.bst(-1927342019)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.doi = StringTable.bst(-1927810744)
         DataTools.ExportTableToFile(frequencyTable, DataTools.doi)
 
-        DataTools.duu(StringTable.bst(-1927869289))
+        DataTools.DropTable(StringTable.bst(-1927869289))
         DataTools.CurrentCommand = StringTable.bst(-1927341647)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927810744))
-        DataTools.duu(StringTable.bst(-1927342948))
+        DataTools.DropTable(StringTable.bst(-1927810744))
+        DataTools.DropTable(StringTable.bst(-1927342948))
     End Sub
 
 End Module

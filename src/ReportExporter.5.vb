@@ -76,8 +76,8 @@ Partial Module ReportExporter
         Dim totalstring2 As String
         Dim dtNames2, dtNamesF2, dtSim As DataTable
 
-        DataTools.duu(StringTable.bst(-1927869289))
-        DataTools.duu(StringTable.bst(-1927869201))
+        DataTools.DropTable(StringTable.bst(-1927869289))
+        DataTools.DropTable(StringTable.bst(-1927869201))
 
         If e <> StringTable.bst(-1927912075) Then
             DataTools.CurrentCommand = StringTable.bst(-1927288607)
@@ -151,7 +151,7 @@ Partial Module ReportExporter
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If
 
-            DataTools.duu(StringTable.bst(-1927288456))
+            DataTools.DropTable(StringTable.bst(-1927288456))
             DataTools.CurrentCommand = StringTable.bst(-1927288565)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             clusters = New String(kod) {}
@@ -166,7 +166,7 @@ Partial Module ReportExporter
         resultTable = New DataTable
 
         For k = 1 To kod
-            DataTools.duu(StringTable.bst(-1927342948))
+            DataTools.DropTable(StringTable.bst(-1927342948))
 
             If e <> StringTable.bst(-1927912075) Then
                 vcol = clusters(k)
@@ -197,8 +197,8 @@ Partial Module ReportExporter
             ' never saved and no report is written.
             If nWords < 1 Then
                 MsgBox(StringTable.bst(-1927287459))
-                DataTools.duu(StringTable.bst(-1927869289))
-                DataTools.duu(StringTable.bst(-1927342948))
+                DataTools.DropTable(StringTable.bst(-1927869289))
+                DataTools.DropTable(StringTable.bst(-1927342948))
                 My.Forms.ProgressForm.Close()
                 Exit Sub
             End If
@@ -262,12 +262,12 @@ Partial Module ReportExporter
                 Case StringTable.bst(-1927912075)
                     currentCluster = clusters(k)
                     If found = 1 Then
-                        DataTools.duu(StringTable.bst(-1927294278))
+                        DataTools.DropTable(StringTable.bst(-1927294278))
                         DataTools.CurrentCommand = StringTable.bst(-1927294377)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927294136) & currentCluster & StringTable.bst(-1927294817)
                     Else
-                        DataTools.duu(StringTable.bst(-1927294278))
+                        DataTools.DropTable(StringTable.bst(-1927294278))
                         DataTools.CurrentCommand = StringTable.bst(-1927294377)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.bst(-1927294136) & currentCluster & StringTable.bst(-1927294817)
@@ -293,7 +293,7 @@ Partial Module ReportExporter
             End Select
 
             occTable = DataTools.fao(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1927294278))
+            DataTools.DropTable(StringTable.bst(-1927294278))
             rowCount = occTable.Rows.Count
             ' With no rows the arrays are empty and no pairs are counted.
             wordKeys = New Int64(rowCount - 1) {}
@@ -344,7 +344,7 @@ Partial Module ReportExporter
             ' resultTable is shared by all clusters and saved only after the loop, so its columns
             ' must be added once. A second Add of the same column name throws.
             If Not DataTools.fan(StringTable.bst(-1927869201)) Then
-                DataTools.duu(StringTable.bst(-1927869201))
+                DataTools.DropTable(StringTable.bst(-1927869201))
                 DataTools.CurrentCommand = StringTable.bst(-1927292351)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 resultTable.Columns.Add(StringTable.bst(-1927291930))
@@ -380,12 +380,12 @@ Partial Module ReportExporter
 
         resultTableName = StringTable.bst(-1927869201)
         DataTools.dul(resultTable, resultTableName)
-        DataTools.duu(StringTable.bst(-1927288456))
-        DataTools.duu(StringTable.bst(-1927869256))
+        DataTools.DropTable(StringTable.bst(-1927288456))
+        DataTools.DropTable(StringTable.bst(-1927869256))
         DataTools.CurrentCommand = StringTable.bst(-1927291988)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.duu(StringTable.bst(-1927869289))
-        DataTools.duu(StringTable.bst(-1927342948))
+        DataTools.DropTable(StringTable.bst(-1927869289))
+        DataTools.DropTable(StringTable.bst(-1927342948))
 
         reportName = StringTable.bst(-1927292710)
         defaultName = reportName & StringTable.bst(-1927913316)

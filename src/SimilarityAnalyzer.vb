@@ -150,8 +150,8 @@ Module SimilarityAnalyzer
                 Next
             Next
         End If
-        duu("HMatVoci")
-        duu("HSimVoci")
+        DropTable("HMatVoci")
+        DropTable("HSimVoci")
         If OptionValues(16) = 1 Then
             Try
                 CurrentCommand = "Truncate Table HSimVoci"
@@ -272,7 +272,7 @@ Module SimilarityAnalyzer
             Next
         End If
 
-        duu(StringTable.bst(-1927809320))
+        DropTable(StringTable.bst(-1927809320))
         '......frequenze delle parole di colonna
         Dim Freq_col(Nc) As Single
         For i = 1 To Nc - 1
@@ -392,7 +392,7 @@ Module SimilarityAnalyzer
                 Coord(i, 2) = Coord(i, 2) - Media2
             Next
         Next
-        duu(StringTable.bst(-1927809295))
+        DropTable(StringTable.bst(-1927809295))
         CurrentCommand = StringTable.bst(-1927335745)
         ExecuteCommand(CurrentCommand)
         Tabella = New DataTable

@@ -176,7 +176,7 @@ Module SomTrainer
             riga = Right(StringTable.bst(-1927843541) & iromer(ir), Math.Max(3, Len(iromer(ir)))) : Print(2, riga) : PrintLine(2, StringTable.bst(-1927846139))
         Next
         PrintLine(2, StringTable.bst(-1927846139)) : FileClose(2)
-        DataTools.duu(StringTable.bst(-1927861486))
+        DataTools.DropTable(StringTable.bst(-1927861486))
         DataTools.CurrentCommand = StringTable.bst(-1927331449) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
         Dim dt As New DataTable
         dt.Columns.Add(StringTable.bst(-1927866458))

@@ -276,7 +276,7 @@ Public Class ModulesTests
     <Fact>
     Public Sub DroppingAMissingTableIsNoError()
         Ui.FreshDatabase()
-        DataTools.duu("never_made")
+        DataTools.DropTable("never_made")
         Assert.False(DataTools.TableExists("never_made"))
     End Sub
 
@@ -318,7 +318,7 @@ Public Class ModulesTests
         DataTools.SaveTable(work, StringTable.bst(-1927810695))
 
         ' As ReportBuilder.11 calls it: the query is built into FilterText, then read with fao.
-        DataTools.duu(DataTools.FilterText, Nothing)
+        DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
         Dim cross As DataTable = DataTools.fao(DataTools.FilterText)
 
         Assert.Equal({"word", "A", "B"}, cross.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray())

@@ -69,7 +69,7 @@ Partial Public Class FormTabTables
             ' The second argument True opens the file for appending, so choosing an existing file
             ' adds the report after its current content instead of replacing it.
             Using writer As New System.IO.StreamWriter(su.FileName, True)
-                DataTools.duu(StringTable.bst(-1927998975))
+                DataTools.DropTable(StringTable.bst(-1927998975))
                 DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 docTable = New DataTable
@@ -120,7 +120,7 @@ Partial Public Class FormTabTables
                 ' leave ErrorCode at 45.
                 If DataTools.ErrorCode <> 45 Then
 
-                    DataTools.duu(StringTable.bst(-1927926511))
+                    DataTools.DropTable(StringTable.bst(-1927926511))
                     DataTools.CurrentCommand = StringTable.bst(-1928027647)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -150,7 +150,7 @@ Partial Public Class FormTabTables
                     ' A second table from a different query is built only when filledCount is
                     ' below dpb. It is exported under the same name as the first.
                     If filledCount < DataTools.dpb Then
-                        DataTools.duu(StringTable.bst(-1927926511))
+                        DataTools.DropTable(StringTable.bst(-1927926511))
 
                         DataTools.CurrentCommand = StringTable.bst(-1928027647)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -445,7 +445,7 @@ Partial Public Class FormTabTables
 
                     ' Issued after the listing, with the same name used at the start of the
                     ' export.
-                    DataTools.duu(StringTable.bst(-1927998975))
+                    DataTools.DropTable(StringTable.bst(-1927998975))
 
                 End If
 
@@ -490,7 +490,7 @@ Partial Public Class FormTabTables
             chosenFile = su.FileName : DataTools.duq(chosenFile)
 
             Using writer As New System.IO.StreamWriter(su.FileName, True)
-                DataTools.duu(StringTable.bst(-1927998975))
+                DataTools.DropTable(StringTable.bst(-1927998975))
                 DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 docTable = New DataTable
@@ -527,11 +527,11 @@ Partial Public Class FormTabTables
                 tableName = StringTable.bst(-1927998975) : DataTools.ExportTableToFile(docTable, tableName)
 
 
-                ' In this branch a further duu call follows the export whenever ErrorCode is not
+                ' In this branch a further DropTable call follows the export whenever ErrorCode is not
                 ' 45.
                 If DataTools.ErrorCode <> 45 Then
 
-                    DataTools.duu(StringTable.bst(-1928055731))
+                    DataTools.DropTable(StringTable.bst(-1928055731))
 
                 End If
 
@@ -541,7 +541,7 @@ Partial Public Class FormTabTables
                 DataTools.CurrentCommand = StringTable.bst(-1928027449) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 If DataTools.ErrorCode <> 45 Then
 
-                    DataTools.duu(StringTable.bst(-1928055731))
+                    DataTools.DropTable(StringTable.bst(-1928055731))
 
                     DataTools.CurrentCommand = StringTable.bst(-1928024782)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -564,7 +564,7 @@ Partial Public Class FormTabTables
 
                     DataTools.CurrentCommand = StringTable.bst(-1928031602) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult) : filledCount = CInt(DataTools.ScalarResult)
                     If filledCount < DataTools.dpb Then
-                        DataTools.duu(StringTable.bst(-1928055731))
+                        DataTools.DropTable(StringTable.bst(-1928055731))
 
                         DataTools.CurrentCommand = StringTable.bst(-1928024782)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)

@@ -257,10 +257,10 @@ Partial Friend NotInheritable Class MainForm7
 
         If (flag = 1) Then
 
-            DataTools.duu(StringTable.bst(-1927809595))
-            DataTools.duu(StringTable.bst(-1928204751))
-            DataTools.duu(StringTable.bst(-1928204345))
-            DataTools.duu(StringTable.bst(-1928204329))
+            DataTools.DropTable(StringTable.bst(-1927809595))
+            DataTools.DropTable(StringTable.bst(-1928204751))
+            DataTools.DropTable(StringTable.bst(-1928204345))
+            DataTools.DropTable(StringTable.bst(-1928204329))
             DataTools.CurrentCommand = StringTable.bst(-1928204315)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928204520)
@@ -271,9 +271,9 @@ Partial Friend NotInheritable Class MainForm7
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1928204808)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.duu(StringTable.bst(-1928204751))
-            DataTools.duu(StringTable.bst(-1928204345))
-            DataTools.duu(StringTable.bst(-1928204329))
+            DataTools.DropTable(StringTable.bst(-1928204751))
+            DataTools.DropTable(StringTable.bst(-1928204345))
+            DataTools.DropTable(StringTable.bst(-1928204329))
 
             DataTools.CurrentCommand = StringTable.bst(-1928168075)
             DataTools.ScalarResult = 0
@@ -282,8 +282,8 @@ Partial Friend NotInheritable Class MainForm7
             If (DataTools.ScalarResult < 20) Then
 
                 Me.ShowMessageForCode(3)
-                DataTools.duu(StringTable.bst(-1927810027))
-                DataTools.duu(StringTable.bst(-1927809595))
+                DataTools.DropTable(StringTable.bst(-1927810027))
+                DataTools.DropTable(StringTable.bst(-1927809595))
                 Exit Sub
 
             End If
@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class MainForm7
 
         Try
 
-            DataTools.duu(StringTable.bst(-1927810695))
+            DataTools.DropTable(StringTable.bst(-1927810695))
 
             DataTools.CurrentCommand = StringTable.bst(-1928212241)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -559,7 +559,7 @@ Partial Friend NotInheritable Class MainForm7
 
                 _rowIndex = 0
                 MsgBox(DataTools.Messages(640))
-                DataTools.duu(StringTable.bst(-1927810695))
+                DataTools.DropTable(StringTable.bst(-1927810695))
                 Exit Sub
 
             End If
@@ -599,9 +599,9 @@ Partial Friend NotInheritable Class MainForm7
         chartForm = New GalleFen.FormTabCharts
         chartForm.ShowDialog()
         DataTools.dpi = 0
-        DataTools.duu(StringTable.bst(-1927810695))
-        DataTools.duu(StringTable.bst(-1927865448))
-        DataTools.duu(StringTable.bst(-1927850665))
+        DataTools.DropTable(StringTable.bst(-1927810695))
+        DataTools.DropTable(StringTable.bst(-1927865448))
+        DataTools.DropTable(StringTable.bst(-1927850665))
         DataTools.dor = True
 
     End Sub
