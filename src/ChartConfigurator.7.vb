@@ -18,7 +18,7 @@ Partial Module ChartConfigurator
       Else
          DataTools.CurrentCommand = StringTable.bst(-1927428589)
       End If
-      Dim labelTable = DataTools.fao(DataTools.CurrentCommand)
+      Dim labelTable = DataTools.GetDataTable(DataTools.CurrentCommand)
       Dim startIndex = 1
       Dim labelCount = labelTable.Rows.Count
       ' The label arrays are 1-based while table rows are 0-based, so the array needs more slots
@@ -32,7 +32,7 @@ Partial Module ChartConfigurator
       Else
          DataTools.CurrentCommand = StringTable.bst(-1927428187)
       End If
-      Dim itemTable = DataTools.fao(DataTools.CurrentCommand)
+      Dim itemTable = DataTools.GetDataTable(DataTools.CurrentCommand)
       itemCount = itemTable.Rows.Count
       Dim rowCount = itemCount
       For i = startIndex To rowCount

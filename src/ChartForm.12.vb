@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.LanguageCodes(11) = String.Empty
         Else
             DataTools.CurrentCommand = StringTable.bst(-1928009457) & DataTools.LanguageCodes(11) & StringTable.bst(-1928007985) & DataTools.LanguageCodes(11) & StringTable.bst(-1928007951)
-            Q = DataTools.fao(DataTools.CurrentCommand)
+            Q = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             For _currentIndex = 1 To onc
                 ' Q needs at least onc rows because rows are read by 0-based index.
@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class ChartForm
             Me.ComboBox03.Text = StringTable.bst(-1927844832)
 
             DataTools.CurrentCommand = StringTable.bst(-1928020057) & DataTools.LanguageCodes(11) & StringTable.bst(-1928020143) & DataTools.LanguageCodes(11) & StringTable.bst(-1928020789)
-            Q2 = DataTools.fao(DataTools.CurrentCommand)
+            Q2 = DataTools.GetDataTable(DataTools.CurrentCommand)
             onw = Q2.Rows.Count
             ' Slots 1 to 20 are used and slot 0 is not, so both arrays need an upper bound of at
             ' least 20.

@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class ChartForm
             For groupNo = 1 To DataTools.dpb
                 groupText = Trim(Str(groupNo))
                 DataTools.CurrentCommand = StringTable.bst(-1928048793) + groupText + StringTable.bst(-1928048872) + groupText + StringTable.bst(-1928049469) + groupText + StringTable.bst(-1928049659) + groupText + StringTable.bst(-1927906397)
-                sourceTable = DataTools.fao(DataTools.CurrentCommand)
+                sourceTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 For _currentIndex = 0 To sourceTable.Rows.Count - 1
                     statsRow = statsTable.NewRow()
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class ChartForm
             segmentCount = CInt(DataTools.ScalarResult)
 
             DataTools.CurrentCommand = StringTable.bst(-1928027846) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026396) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026472) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026532) & Trim(Str(DataTools.dpb)) & ""
-            groupTable = DataTools.fao(DataTools.CurrentCommand)
+            groupTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' groupRowCount, not dpb, sets how many size lines are written.
             groupRowCount = groupTable.Rows.Count
 
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         If hasTable = 1 Then
                             DataTools.CurrentCommand = StringTable.bst(-1928021504)
-                            headerTable = DataTools.fao(DataTools.CurrentCommand)
+                            headerTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                             firstCaption = headerTable.Columns(0).Caption
                             If _currentIndex < 10 Then
                                 indexSuffix = StringTable.bst(-1927862557) & Format(Trim(Str(_currentIndex)), "")
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class ChartForm
                             Else
                                 DataTools.CurrentCommand = StringTable.bst(-1928025375) + indexSuffix + StringTable.bst(-1927842978)
                             End If
-                            partitionTable = DataTools.fao(DataTools.CurrentCommand)
+                            partitionTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                             lastRow = partitionTable.Rows.Count - 1
                             ' This takes the second column of the last row, so the query must
                             ' return at least one row. When the table checked above is absent,
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class ChartForm
                                     indexSuffix = Format(Trim(Str(_currentIndex)), "")
                                 End If
                                 DataTools.CurrentCommand = StringTable.bst(-1928025185) + indexSuffix + StringTable.bst(-1928025297)
-                                specificTable = DataTools.fao(DataTools.CurrentCommand)
+                                specificTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                 rowCount = specificTable.Rows.Count
 
                                 ' Columns 2 to 5 of each row are written one cell per line, and
@@ -414,7 +414,7 @@ Partial Friend NotInheritable Class ChartForm
                                     indexSuffix = Format(Trim(Str(_currentIndex)), "")
                                 End If
                                 DataTools.CurrentCommand = StringTable.bst(-1928025902) + indexSuffix + StringTable.bst(-1928025611) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928025763) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928056242) + Trim(Str(_currentIndex)) + StringTable.bst(-1928025733)
-                                termTable = DataTools.fao(DataTools.CurrentCommand)
+                                termTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                 termRowCount = termTable.Rows.Count
 
                                 writer.WriteLine(StringTable.bst(-1927915890))
@@ -484,14 +484,14 @@ Partial Friend NotInheritable Class ChartForm
                             ' passages are written for the group.
                             If chiValue >= 3.84 Then
                                 DataTools.CurrentCommand = StringTable.bst(-1928024198) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928024846) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928056242) & Trim(Str(_currentIndex)) & StringTable.bst(-1928024964)
-                                segmentTable = DataTools.fao(DataTools.CurrentCommand)
+                                segmentTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                                 ' Each row is read by position: column 0 is a score, 1 a term id,
                                 ' 2 a segment reference and 3 the segment text.
                                 For segmentNo = 0 To segmentTable.Rows.Count - 1
                                     termId = segmentTable.Rows(segmentNo)(1)
                                     DataTools.CurrentCommand = StringTable.bst(-1927911544) & termId & ""
-                                    lemmaTable = DataTools.fao(DataTools.CurrentCommand)
+                                    lemmaTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                     termCount = lemmaTable.Rows.Count
 
                                     ' When lemma data is present, the list starts with the term id
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class ChartForm
                                     ' The group code for the word lookup follows the same under-10
                                     ' prefix rule as indexSuffix.
                                     DataTools.CurrentCommand = StringTable.bst(-1928025041) & groupCode & StringTable.bst(-1928024827) & segmentId & StringTable.bst(-1927885138)
-                                    occurrenceTable = DataTools.fao(DataTools.CurrentCommand)
+                                    occurrenceTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                     occurrenceTotal = occurrenceTable.Rows.Count
 
                                     For occurrenceNo = 1 To occurrenceTotal
@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class ChartForm
                     For groupNo = 1 To DataTools.dpb
                         groupText = Trim(Str(groupNo))
                         DataTools.CurrentCommand = StringTable.bst(-1928048793) + groupText + StringTable.bst(-1928048872) + groupText + StringTable.bst(-1928049469) + groupText + StringTable.bst(-1928049659) + groupText + StringTable.bst(-1927906397)
-                        legacySourceTable = DataTools.fao(DataTools.CurrentCommand)
+                        legacySourceTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         For _currentIndex = 0 To legacySourceTable.Rows.Count - 1
                             legacyStatsRow = legacyStatsTable.NewRow()
@@ -763,7 +763,7 @@ Partial Friend NotInheritable Class ChartForm
                     segmentCount = CInt(DataTools.ScalarResult)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928050114) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031349) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031312) & Trim(Str(DataTools.dpb)) & ""
-                    legacyGroupTable = DataTools.fao(DataTools.CurrentCommand)
+                    legacyGroupTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     groupRowCount = legacyGroupTable.Rows.Count
 
                     ' The header is written only after all tables are built and counted.
@@ -822,7 +822,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         If hasTable = 1 Then
                             DataTools.CurrentCommand = StringTable.bst(-1928031271)
-                            legacyHeaderTable = DataTools.fao(DataTools.CurrentCommand)
+                            legacyHeaderTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                             firstCaption = legacyHeaderTable.Columns(0).Caption
                             If _currentIndex < 10 Then
                                 indexSuffix = StringTable.bst(-1927862557) & Format(Trim(Str(_currentIndex)), "")
@@ -834,7 +834,7 @@ Partial Friend NotInheritable Class ChartForm
                             Else
                                 DataTools.CurrentCommand = StringTable.bst(-1928031849) + indexSuffix + StringTable.bst(-1928031881)
                             End If
-                            legacyPartitionTable = DataTools.fao(DataTools.CurrentCommand)
+                            legacyPartitionTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                             legacyLastRow = legacyPartitionTable.Rows.Count - 1
                             lastValue = legacyPartitionTable.Rows(CInt(legacyLastRow))(1)
                         End If
@@ -852,7 +852,7 @@ Partial Friend NotInheritable Class ChartForm
                             indexSuffix = Format(Trim(Str(_currentIndex)), "")
                         End If
                         DataTools.CurrentCommand = StringTable.bst(-1928025185) + indexSuffix + StringTable.bst(-1928025297)
-                        legacySpecificTable = DataTools.fao(DataTools.CurrentCommand)
+                        legacySpecificTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         rowCount = legacySpecificTable.Rows.Count
 
                         For rowNo = 1 To rowCount
@@ -876,7 +876,7 @@ Partial Friend NotInheritable Class ChartForm
                             indexSuffix = Format(Trim(Str(_currentIndex)), "")
                         End If
                         DataTools.CurrentCommand = StringTable.bst(-1928031969) + indexSuffix + StringTable.bst(-1928030657) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928030303) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928056242) + Trim(Str(_currentIndex)) + StringTable.bst(-1928025733)
-                        legacyTermTable = DataTools.fao(DataTools.CurrentCommand)
+                        legacyTermTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         termRowCount = legacyTermTable.Rows.Count
 
                         legacyWriter.WriteLine(StringTable.bst(-1927915890))

@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 x5 = 0
                 DataTools.CurrentCommand = StringTable.bst(-1928009457) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007985) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007951)
-                s2 = DataTools.fao(DataTools.CurrentCommand)
+                s2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For x5 = 0 To s2.Rows.Count - 1 : If Trim(s2.Rows(x5).Item(1)) = Trim(ComboBox03.Text) Then Exit For
                 Next
 
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class ChartForm
                 DataTools.duo(DataTools.CurrentCommand, b)
                 ItemCount = b
                 DataTools.CurrentCommand = StringTable.bst(-1928027846) + LTrim(Str(DataTools.dpb)) + StringTable.bst(-1928026396) + LTrim(Str(DataTools.dpb)) + StringTable.bst(-1928026489) + LTrim(Str(DataTools.dpb)) + StringTable.bst(-1928026472) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026532) + Trim(Str(DataTools.dpb)) + ""
-                s = DataTools.fao(DataTools.CurrentCommand)
+                s = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 _currentIndex = 1 : For kk = 1 To s.Rows.Count
 
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 x5 = 0
                 DataTools.CurrentCommand = StringTable.bst(-1928009457) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007985) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007951)
-                an = DataTools.fao(DataTools.CurrentCommand)
+                an = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For x5 = 0 To an.Rows.Count - 1 : If Trim(an.Rows(x5).Item(1)) = Trim(ComboBox03.Text) Then Exit For
                 Next
 
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 b = 0 : DataTools.dup(DataTools.CurrentCommand, b)
                 DataTools.CurrentCommand = StringTable.bst(-1928027846) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026396) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026489) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928035601) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Replace(Trim(ComboBox03.Text), "'", "''") + StringTable.bst(-1928035751) + Trim(Str(DataTools.dpb)) + ""
-                s2 = DataTools.fao(DataTools.CurrentCommand)
+                s2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For _currentIndex = 1 To DataTools.dpb
                     PesgoViewer.PeData.Z(0, _currentIndex - 1) = 0
                 Next
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class ChartForm
         If t2 = 1 Then
 
             DataTools.CurrentCommand = StringTable.bst(-1928035506)
-            ff = DataTools.fao(DataTools.CurrentCommand)
+            ff = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             _currentIndex = 1 : For kk = 1 To ff.Rows.Count
                 RowLabels(_currentIndex) = ff.Rows(_currentIndex - 1).Item(1)

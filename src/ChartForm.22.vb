@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class ChartForm
             '  c=1 : D.B. aperto
             If c = 1 Then
                 DataTools.CurrentCommand = StringTable.bst(-1928021504)
-                Dim sp101t As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim sp101t As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 Dim ColName1 As String = sp101t.Columns(0).Caption
 
                 '  distinguo tra peep e chunk
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021504)
-                    Dim sp100 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim sp100 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     '
                     Dim ColName1, ColName2 As String
                     ' Columns are read by position, so the table must have at least two columns.
@@ -368,14 +368,14 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.DropTable(xu)
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928021504)
-                    Dim xt01 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim xt01 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     '
                     '  Da size xt01 (pre-sp102) riga(i, 1), name document
                     '
                     Dim r1 As Integer = xt01.Rows.Count
                     '
                     DataTools.CurrentCommand = StringTable.bst(-1928116534)
-                    Dim sp102t As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim sp102t As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     '
                     '  Rinomina colonne di sp102
                     '
@@ -484,7 +484,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.DropTable(xu)
 
             DataTools.CurrentCommand = StringTable.bst(-1928116670)
-            Dim dt1 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim dt1 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' The two commands run only when the table has exactly 7 columns. Any other count
             ' leaves it as it is.
             If dt1.Columns.Count = 7 Then  '  eliminare campo
@@ -550,7 +550,7 @@ Partial Friend NotInheritable Class ChartForm
             If c = 1 Then
 
                 DataTools.CurrentCommand = StringTable.bst(-1928031271)
-                Dim sp200t As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim sp200t As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 Dim ColName1 As String = sp200t.Columns(0).Caption
 
@@ -663,7 +663,7 @@ Partial Friend NotInheritable Class ChartForm
                         DataTools.DropTable(xu)
 
                         DataTools.CurrentCommand = StringTable.bst(-1928116670)
-                        Dim dt0 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                        Dim dt0 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         ' Same 7-column check as the final clear.
                         If dt0.Columns.Count = 7 Then
                             '
@@ -823,7 +823,7 @@ Partial Friend NotInheritable Class ChartForm
                         '   ricerca titolo capitolo, digitato con progressivo
                         '
                         DataTools.CurrentCommand = StringTable.bst(-1928034117)
-                        Dim sp101t As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                        Dim sp101t As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         ' nome del capitolo
                         Dim name101 As Object = sp101t.Columns(1).ColumnName
@@ -984,7 +984,7 @@ Partial Friend NotInheritable Class ChartForm
                         '   ricerca titolo capitolo, digitato con progressivo
 
                         DataTools.CurrentCommand = StringTable.bst(-1928034117)
-                        Dim sp201 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                        Dim sp201 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         ' nome del capitolo
                         Dim name201 As Object = sp201.Columns(2).ColumnName
@@ -1092,7 +1092,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.DropTable(xu)
 
             DataTools.CurrentCommand = StringTable.bst(-1928116670)
-            Dim dt1 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim dt1 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             If dt1.Columns.Count = 7 Then  '  eliminare campo
                 '

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class ChartForm2
                             & "WHERE ID_NR >= " & Val(Trim(AxisCombo.Text)).ToString(CultureInfo.InvariantCulture) _
                             & " AND ID_NR <= " & Val(Trim(SeriesCombo.Text)).ToString(CultureInfo.InvariantCulture) _
                             & ""
-        Dim dtb As DataTable = DataTools.fao(DataTools.CurrentCommand)
+        Dim dtb As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         Dim contextsNr As Integer = dtb.Rows.Count
         ' Both arrays hold contextsNr + 1 slots. Slot 0 is never filled, and zero-based table row
         ' r goes to slot r + 1, so every reader below adds 1 to a zero-based point index.

@@ -465,9 +465,6 @@ Partial Module DataTools
     End Sub
 
     ' QDT: a query's rows as a DataTable (body: GetDataTable)
-    Public Function fao(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
-    End Function
     Public Function GetTable(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function

@@ -600,7 +600,7 @@ Partial Module DatabaseSetup
                 Try
 
                     DataTools.CurrentCommand = DataTools.Messages(2580) & l1 & DataTools.Messages(2581) & l2 & DataTools.Messages(2582)
-                    Dim tab_text_1 As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim tab_text_1 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
 
                     Dim f1 As Long = 0

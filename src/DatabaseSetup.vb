@@ -46,7 +46,7 @@ Partial Module DatabaseSetup
         If tableExists Then
             '
             DataTools.doc = StringTable.bst(-1927383994)
-            table = DataTools.fao(DataTools.doc)
+            table = DataTools.GetDataTable(DataTools.doc)
             DataTools.duk.Clear()
             '
             For r As Integer = 0 To table.Rows.Count - 1

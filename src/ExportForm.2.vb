@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class ExportForm
             Call ReportExporter.RebuildTreeTables(cellule_ban)
 
             DataTools.CurrentCommand = StringTable.bst(-1928081870)
-            Dim io_table As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim io_table As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             Dim num_items As Integer = io_table.Rows.Count
             ' The arrays are sized num_items + 1 so that 1-based indices up to num_items fit.
             Dim vet_label(num_items) As String
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class ExportForm
             Next
 
             DataTools.CurrentCommand = StringTable.bst(-1928081428)
-            Dim co_table As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim co_table As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             For _itemCount = 0 To co_table.Rows.Count - 1
                 ' Columns 2 and 3 go straight in as row and column indices, so each must lie
                 ' between 0 and num_items or the assignment throws.
@@ -180,14 +180,14 @@ Partial Friend NotInheritable Class ExportForm
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928089411)
-                    Dim sheet_long As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim sheet_long As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     For _itemCount = 0 To CInt(num - 1)
                         vt_z1(_itemCount) = CStr(sheet_long.Rows(_itemCount)(0))
                     Next
 
                     DataTools.CurrentCommand = StringTable.bst(-1928089476)
-                    Dim sheet_long_pos As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim sheet_long_pos As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     Dim last_row As Long = sheet_long_pos.Rows.Count - 1
 
                     For _itemCount = 0 To CInt(last_row)
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class ExportForm
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928081027)
-                    Dim dv_cogency As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim dv_cogency As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     For _itemCount = 0 To CInt(num - 1)
                         vt_z1(_itemCount) = CStr(dv_cogency.Rows(_itemCount)(0))
@@ -214,14 +214,14 @@ Partial Friend NotInheritable Class ExportForm
                     ' as one wide row per item.
                     If DataTools.doz(17) = 12 Then
                         DataTools.CurrentCommand = StringTable.bst(-1928081094)
-                        Dim dv_cogency_pos As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                        Dim dv_cogency_pos As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         For _itemCount = 0 To dv_cogency_pos.Rows.Count - 1
                             matrice(CInt(dv_cogency_pos.Rows(_itemCount)(0)), CInt(dv_cogency_pos.Rows(_itemCount)(1))) = CLng(dv_cogency_pos.Rows(_itemCount)(2))
                         Next
                     Else
                         DataTools.CurrentCommand = StringTable.bst(-1927825647)
-                        Dim wide_table As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                        Dim wide_table As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         ' Wide-table row r goes to matrix row r+1, and column 0 is skipped. For
                         ' example, row 0, column 3 lands in matrice(1, 3). The table may have at

@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class MainForm6
         Else
             DataTools.CurrentCommand = StringTable.bst(-1928243768)
         End If
-        v_TabellaOrigine = DataTools.fao(DataTools.CurrentCommand)
+        v_TabellaOrigine = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         v_DistinctN = 0
         v_trovato = False
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class MainForm6
         ReDim p_Dato(CInt(p_Ingressi), CInt(p_Ingressi))
 
         DataTools.CurrentCommand = StringTable.bst(-1928242198)
-        v_TabellaCoppie = DataTools.fao(DataTools.CurrentCommand)
+        v_TabellaCoppie = DataTools.GetDataTable(DataTools.CurrentCommand)
         v_passo = 2000
         v_ultimo = v_TabellaCoppie.Rows.Count - 1
 
@@ -201,7 +201,7 @@ Partial Friend NotInheritable Class MainForm6
 
         v_vuoto = String.Empty
         DataTools.BuildSelectQuery(DataTools.FilterText, v_vuoto)
-        v_TabellaOrigine = DataTools.fao(DataTools.FilterText)
+        v_TabellaOrigine = DataTools.GetDataTable(DataTools.FilterText)
 
         For _rowIndex = 0 To v_TabellaOrigine.Rows.Count - 1
             ' Column 0 is skipped, so only columns from 1 on have DBNull replaced by 0.
@@ -324,8 +324,8 @@ Partial Friend NotInheritable Class MainForm6
         ' The second dialog below is shown whether or not this one was cancelled.
         If v_dialogoA.ShowDialog() = DialogResult.OK And v_dialogoA.FileName <> String.Empty Then
             DataTools.CurrentCommand = StringTable.bst(-1928243190)
-            v_tabellaA = DataTools.fao(DataTools.CurrentCommand)
-            ' Only the writing is inside Try. An exception from fao above is not caught here.
+            v_tabellaA = DataTools.GetDataTable(DataTools.CurrentCommand)
+            ' Only the writing is inside Try. An exception from GetDataTable above is not caught here.
             Try
                 v_fileA = v_dialogoA.FileName
                 DataTools.duq(v_fileA)
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class MainForm6
         v_dialogoB.InitialDirectory = DataTools.InitialDirectory
         If v_dialogoB.ShowDialog() = DialogResult.OK And v_dialogoB.FileName <> String.Empty Then
             DataTools.CurrentCommand = StringTable.bst(-1928242942)
-            v_tabellaB = DataTools.fao(DataTools.CurrentCommand)
+            v_tabellaB = DataTools.GetDataTable(DataTools.CurrentCommand)
             Try
                 v_fileB = v_dialogoB.FileName
                 DataTools.duq(v_fileB)

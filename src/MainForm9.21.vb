@@ -66,7 +66,7 @@ Partial Class MainForm9
                 End If
 
 
-                Dim sourceTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim sourceTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 For _rowIndex = 0 To sourceTable.Rows.Count - 1
                     Dim newRow As DataRow = exportTable.NewRow
@@ -91,7 +91,7 @@ Partial Class MainForm9
 
                 If equivalenceFlag = 1 Then
                     DataTools.CurrentCommand = "select * from word_word_dw_equ_apl"
-                    Dim equivalenceRows As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim equivalenceRows As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     If equivalenceRows.Rows.Count >= 1 Then
 
@@ -139,7 +139,7 @@ Partial Class MainForm9
                         codeTable.Columns.Add("")
                         codeTable.Columns.Add("")
                         DataTools.CurrentCommand = ""
-                        Dim codeRows As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                        Dim codeRows As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         For _rowIndex = 0 To codeRows.Rows.Count - 1
                             Dim codeRow As DataRow = codeTable.NewRow
@@ -193,7 +193,7 @@ Partial Class MainForm9
             Else
                 DataTools.CurrentCommand = "select id,word,w_c1,w_c2,prc from word_word_hgr_lev_1 order by w_c1"
             End If
-            Dim wordTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim wordTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             wordCount = wordTable.Rows.Count
             If wordCount > 300 Then
                 ReDim word_age_word1(wordCount)
@@ -307,7 +307,7 @@ Partial Class MainForm9
                     Dim sij(n, n) As Long
 
 
-                    Dim distanceRows As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim distanceRows As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     For _rowIndex = 0 To distanceRows.Rows.Count - 1
                         ' The first and last columns of each distance row are skipped, as is the
@@ -320,7 +320,7 @@ Partial Class MainForm9
                     Next
 
                     DataTools.CurrentCommand = "select * from word_age_rip_dat_gro_cla_"
-                    Dim groupRows As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim groupRows As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
 
                     For _rowIndex = 0 To groupRows.Rows.Count - 1
@@ -468,7 +468,7 @@ Partial Class MainForm9
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_bp_plo a"
             End If
 
-            Dim colorRows As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim colorRows As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             ' Colour rows pair with words by position: row i - 1 colours word i. The table must
             ' therefore list words in the w_c1 order, and have no more rows than there are words.
@@ -626,7 +626,7 @@ Partial Class MainForm9
                 DataTools.CurrentCommand = "select * from word_cor_ana_dat_for_plo where dim < " & dimLimit & ""
 
 
-                Dim pairRows As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim pairRows As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
 
                 ' Markers start right after the word annotations, which occupy 0 to wordCount - 1.

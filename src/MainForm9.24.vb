@@ -185,9 +185,9 @@ Partial Friend NotInheritable Class MainForm9
         ' Single quotes are doubled so a category name can sit inside the quoted literal this
         ' command closes with "'".
         DataTools.CurrentCommand = StringTable.bst(-1927912520) & Replace(vKeyLEFT_UCase, "'", "''") & "' "
-        vT1_Left = DataTools.fao(DataTools.CurrentCommand)
+        vT1_Left = DataTools.GetDataTable(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927912520) & Replace(vKeyRIGHT_UCase, "'", "''") & "' "
-        vT1_Right = DataTools.fao(DataTools.CurrentCommand)
+        vT1_Right = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         vCR_left = vT1_Left.Rows.Count
         vCR_right = vT1_Right.Rows.Count
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class MainForm9
             vQuery = vQuery & StringTable.bst(-1927913175)
 
             DataTools.CurrentCommand = StringTable.bst(-1927911870)
-            vT_Files_list = DataTools.fao(DataTools.CurrentCommand)
+            vT_Files_list = DataTools.GetDataTable(DataTools.CurrentCommand)
             vC = vT_Files_list.Rows.Count
             vTitolino = String.Empty
 
@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class MainForm9
                 vCo = vFiles_Contents
                 vOne_Recno_In_File = CInt(vT_Files_list.Rows(_columnIndex)(StringTable.bst(-1927911545)))
                 DataTools.CurrentCommand = StringTable.bst(-1927911544) & vOne_Recno_In_File & ""
-                vT_Links = DataTools.fao(DataTools.CurrentCommand)
+                vT_Links = DataTools.GetDataTable(DataTools.CurrentCommand)
                 ' The For bound was read once on entry, so reusing vC here does not change how
                 ' many segments are visited.
                 vC = vT_Links.Rows.Count

@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.CurrentCommand = StringTable.bst(-1927924324)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927924424)
-            tabsTable = DataTools.fao(DataTools.CurrentCommand)
+            tabsTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             rowCount = CInt(CStr(tabsTable.Rows.Count))
 
             listTable = New DataTable
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class MainForm9
 
         emptyText = ""
         DataTools.BuildSelectQuery(DataTools.FilterText, emptyText)
-        resultTable = DataTools.fao(DataTools.FilterText)
+        resultTable = DataTools.GetDataTable(DataTools.FilterText)
         keyName = StringTable.bst(-1927810695)
         DataTools.DropTable(keyName)
 
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class MainForm9
                 If choice = 6 Then
                     proceed = 1
                     DataTools.CurrentCommand = StringTable.bst(-1927849390)
-                    checkTable = DataTools.fao(DataTools.CurrentCommand)
+                    checkTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     hasColumn = 0
                     For _rowIndex = 0 To checkTable.Columns.Count - 1
                         If checkTable.Columns(_rowIndex).ColumnName.ToString = StringTable.bst(-1927843272) Then
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 ' Ordering by Id keeps the file lines in table order.
                 DataTools.CurrentCommand = "SELECT * FROM Tabs ORDER BY Tabs.Id"
-                dc = DataTools.fao(DataTools.CurrentCommand)
+                dc = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 prova = dc.Rows.Count
                 If prova > 0 Then
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class MainForm9
 
         If j = 1 Then
             DataTools.CurrentCommand = "SELECT * FROM Tabs"
-            dc = DataTools.fao(DataTools.CurrentCommand)
+            dc = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' This reads the last Tabs row and so requires Tabs to hold at least one row. Its
             ' "#Exit#" value is the marker that ResetSelection passes to Exit_Dot_Sub, and it
             ' selects which question is asked.

@@ -33,7 +33,7 @@ Partial Module ReportBuilder
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
-        Dim sourceTable As DataTable = DataTools.fao(DataTools.FilterText)
+        Dim sourceTable As DataTable = DataTools.GetDataTable(DataTools.FilterText)
 
         DataTools.DropTable(StringTable.bst(-1927810695))
 
@@ -73,7 +73,7 @@ Partial Module ReportBuilder
         DataTools.dul(resultTable, StringTable.bst(-1927977691))
 
         DataTools.CurrentCommand = StringTable.bst(-1928264523)
-        Dim elementTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+        Dim elementTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         Dim elementRows As Integer = elementTable.Rows.Count
         Dim elementColumns As Integer = elementTable.Columns.Count
 
@@ -115,7 +115,7 @@ Partial Module ReportBuilder
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927470366)
-            Dim sizeTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim sizeTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             For rowIndex As Integer = 0 To sizeTable.Rows.Count - 1
                 ' Sizes are stored by row position, so the query must return one row per class, in
                 ' class order starting at 1.
@@ -127,9 +127,9 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927470417)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
-                Dim filteredTable As DataTable = DataTools.fao(DataTools.FilterText)
+                Dim filteredTable As DataTable = DataTools.GetDataTable(DataTools.FilterText)
                 DataTools.CurrentCommand = StringTable.bst(-1927849390)
-                Dim layoutTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim layoutTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 Dim layoutColumns As Integer = layoutTable.Columns.Count
                 DataTools.dul(filteredTable, StringTable.bst(-1927977691))
                 DataTools.dul(StringTable.bst(-1927977691), DataTools.dpb)
@@ -144,7 +144,7 @@ Partial Module ReportBuilder
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.CurrentCommand = StringTable.bst(-1928264523)
-            Dim totalsTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim totalsTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             Dim rowSum As Integer
             For rowIndex As Integer = 0 To totalsTable.Rows.Count - 1
                 rowSum = 0
@@ -161,7 +161,7 @@ Partial Module ReportBuilder
             DataTools.dul(totalsTable, StringTable.bst(-1927977691))
 
             DataTools.CurrentCommand = StringTable.bst(-1927470976)
-            Dim membership As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim membership As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             Dim variableCount As Integer = DataTools.drb
 
             For classIndex As Integer = 1 To DataTools.dpb
@@ -188,7 +188,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927471024)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927337259)
-                Dim centroidSource As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim centroidSource As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 Dim centroidTable As New DataTable()
                 centroidTable.Columns.Add(StringTable.bst(-1927842226))
@@ -217,7 +217,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927471074)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927470626)
-                Dim contributionSource As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim contributionSource As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 Dim contributionTable As New DataTable()
                 contributionTable.Columns.Add(StringTable.bst(-1927842226))
@@ -264,7 +264,7 @@ Partial Module ReportBuilder
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1927470823)
             End If
-            Dim frequencyTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim frequencyTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             Dim frequencyRows As Integer = frequencyTable.Rows.Count
             For rowIndex As Integer = 0 To frequencyRows - 1
                 ' Frequencies are stored by position: row i is class i + 1. More rows than classes
@@ -286,7 +286,7 @@ Partial Module ReportBuilder
                     If DataTools.dqm = 2 Then DataTools.CurrentCommand = StringTable.bst(-1927979948)
                     If DataTools.dqm = 4 Then DataTools.CurrentCommand = StringTable.bst(-1927979948)
                 End If
-                Dim classTotalTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim classTotalTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For rowIndex As Integer = 0 To classTotalTable.Rows.Count - 1
                     ' Totals are stored by class number, and each row's total is added to
                     ' totalCount, so a class missing from the query adds nothing.
@@ -302,7 +302,7 @@ Partial Module ReportBuilder
             ' drb, and row order gives the class.
             If DataTools.drp Then
                 DataTools.CurrentCommand = StringTable.bst(-1927469070)
-                Dim storedCentroids As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim storedCentroids As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For rowIndex As Integer = 0 To storedCentroids.Rows.Count - 1
                     For columnIndex As Integer = 2 To DataTools.drb + 1
                         centroids(rowIndex + 1, columnIndex - 1) = CSng(storedCentroids.Rows(rowIndex)(columnIndex))
@@ -344,7 +344,7 @@ Partial Module ReportBuilder
 
             Dim withinByClass(CInt(classCountText)) As Single
             DataTools.CurrentCommand = StringTable.bst(-1927470976)
-            Dim elementClasses As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim elementClasses As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             Dim elementCount As Integer = elementClasses.Rows.Count
             ' There is one slot per element, plus an unused slot 0.
             Dim distances(elementCount) As Single
@@ -383,7 +383,7 @@ Partial Module ReportBuilder
             If DataTools.dqw = 0 Or DataTools.drp Then
                 ReDim confusion(DataTools.dpb, DataTools.dpb)
                 DataTools.CurrentCommand = StringTable.bst(-1927469204)
-                Dim confusionTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim confusionTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 Dim confusionRows As Integer = confusionTable.Rows.Count
                 For rowIndex As Integer = 0 To confusionRows - 1
                     ' Column 0 is the row class, column 1 the column class and column 2 the count.
@@ -535,7 +535,7 @@ Partial Module ReportBuilder
                 ' dtn also suppresses the cross table below.
                 If DataTools.dtn Then
                     DataTools.CurrentCommand = StringTable.bst(-1927468940)
-                    Dim totalTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim totalTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     totalCount = CInt(totalTable.Rows(0)(0))
                 End If
 
@@ -570,7 +570,7 @@ Partial Module ReportBuilder
                 If crossTableFlag = 1 And crossTableCount > 1 And Not DataTools.dtn Then
                     writer.WriteLine(StringTable.bst(-1927468586))
                     DataTools.CurrentCommand = StringTable.bst(-1927468636)
-                    Dim crossTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                    Dim crossTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     writer.WriteLine(StringTable.bst(-1927915890))
                     writer.WriteLine(StringTable.bst(-1927887058))
                     writer.WriteLine(StringTable.bst(-1927468753))
@@ -679,7 +679,7 @@ Partial Module ReportBuilder
                 writer.WriteLine(StringTable.bst(-1927914015))
 
                 DataTools.CurrentCommand = StringTable.bst(-1927467149)
-                Dim itemTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+                Dim itemTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 writer.WriteLine(StringTable.bst(-1927467229))
                 writer.WriteLine(StringTable.bst(-1927914015))
@@ -713,7 +713,7 @@ Partial Module ReportBuilder
 
         If DataTools.dtn Then
             DataTools.CurrentCommand = StringTable.bst(-1927467957)
-            Dim exportTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim exportTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' dpi is set to 812 only for this one call and then reset to 0, not to its earlier
             ' value.
             DataTools.dpi = 812

@@ -22,7 +22,7 @@ Partial Module ReportBuilder
         DataTools.DropTable(StringTable.bst(-1927850594))
 
         DataTools.CurrentCommand = StringTable.bst(-1927849390)
-        ltmpb1 = DataTools.fao(DataTools.CurrentCommand)
+        ltmpb1 = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         Dim ltmucb1 As Long = ltmpb1.Columns.Count
         Dim ltmxrowsc As Long = ltmpb1.Rows.Count
@@ -80,7 +80,7 @@ Partial Module ReportBuilder
             & Arg & StringTable.bst(-1927474619) _
             & Arg & StringTable.bst(-1927474606)
 
-            ltmp4 = DataTools.fao(DataTools.CurrentCommand)
+            ltmp4 = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             ltmxcol = ltmp4.Rows.Count
             ' ROWS
@@ -138,7 +138,7 @@ Partial Module ReportBuilder
         DataTools.CurrentCommand = StringTable.bst(-1927474901) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927473506)
-        ltmp2 = DataTools.fao(DataTools.CurrentCommand)
+        ltmp2 = DataTools.GetDataTable(DataTools.CurrentCommand)
         ltmucb1 = ltmp2.Rows.Count
 
         DataTools.CurrentCommand = StringTable.bst(-1927473629) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -191,7 +191,7 @@ Partial Module ReportBuilder
         Next row
 
         DataTools.CurrentCommand = StringTable.bst(-1927474062)
-        ltmp8 = DataTools.fao(DataTools.CurrentCommand)
+        ltmp8 = DataTools.GetDataTable(DataTools.CurrentCommand)
         ltmzrowsc = ltmp8.Rows.Count
 
         DataTools.DropTable(StringTable.bst(-1928041538))
@@ -199,7 +199,7 @@ Partial Module ReportBuilder
         DataTools.DropTable(StringTable.bst(-1927845743))
 
         DataTools.CurrentCommand = StringTable.bst(-1927473779)
-        ltmpb9 = DataTools.fao(DataTools.CurrentCommand)
+        ltmpb9 = DataTools.GetDataTable(DataTools.CurrentCommand)
         ltmyrowsc = ltmpb9.Rows.Count
         ltmyrows1 = ltmpb9.Columns.Count - 2
 
@@ -222,7 +222,7 @@ Partial Module ReportBuilder
 
         ' CODES
         DataTools.CurrentCommand = StringTable.bst(-1927473733)
-        ltmpb10 = DataTools.fao(DataTools.CurrentCommand)
+        ltmpb10 = DataTools.GetDataTable(DataTools.CurrentCommand)
         For yv As Int64 = 1 To ltmyrowsc
             ' ltmpb10 must have at least ltmyrowsc rows, or the index throws. Both columns go
             ' through the same format before they are joined.
@@ -232,12 +232,12 @@ Partial Module ReportBuilder
         ReDim t1sampled(100)
 
         DataTools.CurrentCommand = StringTable.bst(-1927472415)
-        ltmp16 = DataTools.fao(DataTools.CurrentCommand)
+        ltmp16 = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' The value is taken from the last row. An empty result makes the index -1 and throws.
         ltmxlast1 = ltmp16.Rows.Count - 1
         From_value_x_col = ltmp16.Rows(ltmxlast1)(0)
         DataTools.CurrentCommand = StringTable.bst(-1927472456)
-        ltmp17 = DataTools.fao(DataTools.CurrentCommand)
+        ltmp17 = DataTools.GetDataTable(DataTools.CurrentCommand)
         ltmylast4 = ltmp17.Rows.Count - 1
 
         To_value_x_col = ltmp17.Rows(ltmylast4)(0)
@@ -246,7 +246,7 @@ Partial Module ReportBuilder
         ReDim t1sampled(To_value_x_col)
 
         DataTools.CurrentCommand = StringTable.bst(-1927449594)
-        ltmp18 = DataTools.fao(DataTools.CurrentCommand)
+        ltmp18 = DataTools.GetDataTable(DataTools.CurrentCommand)
         For i8 As Int64 = 1 To To_value_x_col
             t1sampled(i8) = ltmp18.Rows(i8 - 1)(0)
         Next i8
@@ -259,7 +259,7 @@ Partial Module ReportBuilder
         DataTools.CurrentCommand = StringTable.bst(-1927472383) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927473007)
-        ltmp11 = DataTools.fao(DataTools.CurrentCommand)
+        ltmp11 = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         ' A Single holds whole counts exactly only up to 16,777,216. The loop below also uses a
         ' Single index.

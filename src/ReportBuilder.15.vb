@@ -14,7 +14,7 @@ Partial Module ReportBuilder
         Else
             DataTools.CurrentCommand = StringTable.bst(-1927424897)
         End If
-        myRecord = DataTools.fao(DataTools.CurrentCommand)
+        myRecord = DataTools.GetDataTable(DataTools.CurrentCommand)
         Try
             Dim pathout As String = StringTable.bst(-1927424590)
 

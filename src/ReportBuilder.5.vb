@@ -47,7 +47,7 @@ Partial Module ReportBuilder
 
         If Esiste = 0 Then
             DataTools.CurrentCommand = StringTable.bst(-1927375698)
-            dtLemmi = DataTools.fao(DataTools.CurrentCommand)
+            dtLemmi = DataTools.GetDataTable(DataTools.CurrentCommand)
             ReDim FreqLem(dtLemmi.Rows.Count)
             ReDim Lemmi(dtLemmi.Rows.Count)
             NumLemmi = dtLemmi.Rows.Count
@@ -244,7 +244,7 @@ Partial Module ReportBuilder
         End If
 
         DataTools.CurrentCommand = StringTable.bst(-1927875342)
-        dtRisultati = DataTools.fao(DataTools.CurrentCommand)
+        dtRisultati = DataTools.GetDataTable(DataTools.CurrentCommand)
         NumLemmi = dtRisultati.Rows.Count
         If dtRisultati.Columns.Count <= 5 Then
             DataTools.CurrentCommand = StringTable.bst(-1927374635)
@@ -340,7 +340,7 @@ Partial Module ReportBuilder
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1927379852)
-        dtParole = DataTools.fao(DataTools.CurrentCommand)
+        dtParole = DataTools.GetDataTable(DataTools.CurrentCommand)
         NumParole = dtParole.Rows.Count
         ReDim Parole(NumParole)
         For i = 0 To dtParole.Rows.Count - 1
@@ -355,7 +355,7 @@ Partial Module ReportBuilder
 
         ' matrice delle co-occorrenze
         DataTools.CurrentCommand = StringTable.bst(-1927379912)
-        dtOccorrenze = DataTools.fao(DataTools.CurrentCommand)
+        dtOccorrenze = DataTools.GetDataTable(DataTools.CurrentCommand)
         ReDim matrice(NumParole, NumParole)
         Finestra = 2000
         UltimaRiga = dtOccorrenze.Rows.Count - 1
@@ -444,7 +444,7 @@ Partial Module ReportBuilder
 
         Try
             DataTools.CurrentCommand = StringTable.bst(-1927378411)
-            dtDati = DataTools.fao(DataTools.CurrentCommand)
+            dtDati = DataTools.GetDataTable(DataTools.CurrentCommand)
             UltimaRiga = dtDati.Rows.Count - 1
 
             DataTools.DropTable(StringTable.bst(-1927377947))

@@ -113,7 +113,7 @@ Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927449702)
             End If
         End If
-        DocTable = DataTools.fao(DataTools.CurrentCommand)
+        DocTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' Each row needs an integer id in column 1 and a numeric amount in column 2.
         NumRows = DocTable.Rows.Count
 
@@ -333,7 +333,7 @@ Module ReportBuilder
 
         If Found = 1 Then
             DataTools.CurrentCommand = StringTable.bst(-1927448446)
-            InfoTable = DataTools.fao(DataTools.CurrentCommand)
+            InfoTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' InfoTable must hold at least one row. The numbering below runs only when column 1 of
             ' that row is below 30.
             FirstValue = CInt(InfoTable.Rows(0)(1))
@@ -343,7 +343,7 @@ Module ReportBuilder
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 Counter = 0
                 DataTools.CurrentCommand = StringTable.bst(-1927448538)
-                SourceTable = DataTools.fao(DataTools.CurrentCommand)
+                SourceTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 GroupTable = New DataTable
                 GroupTable.Columns.Add(StringTable.bst(-1927866458))
                 GroupTable.Columns.Add(StringTable.bst(-1927448080))
@@ -372,7 +372,7 @@ Module ReportBuilder
         ' point.
         NumItems = CInt(DataTools.doe)
         DataTools.CurrentCommand = StringTable.bst(-1927448188)
-        CodeTable = DataTools.fao(DataTools.CurrentCommand)
+        CodeTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' Slot 0 stays unused and codes fill from index 1. CodeTable must not have more rows than
         ' NumItems, or the store at m + 1 goes out of range.
         Codes = New Integer(NumItems) {}
@@ -381,7 +381,7 @@ Module ReportBuilder
         Next m
 
         DataTools.CurrentCommand = StringTable.bst(-1927448145)
-        LabelTable = DataTools.fao(DataTools.CurrentCommand)
+        LabelTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         NumLabels = LabelTable.Rows.Count
         ' ReDim without Preserve drops the earlier two-element array. Slot 0 stays Nothing and
         ' labels start at index 1, the same layout as Codes.
@@ -403,7 +403,7 @@ Module ReportBuilder
         TripleTable.Columns.Add(StringTable.bst(-1927446942), System.Type.GetType(StringTable.bst(-1927862110)))
         Span = 3
         DataTools.CurrentCommand = StringTable.bst(-1927446921)
-        SeqTable = DataTools.fao(DataTools.CurrentCommand)
+        SeqTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         Try
             ' Count - Span is the last start index that still has two rows after it. With fewer
@@ -501,7 +501,7 @@ Module ReportBuilder
 
             ' Column 0 of the selected query holds the item and column 1 the grouping value. Rows
             ' must arrive in group order for the breaks to fall correctly.
-            SourceTable = DataTools.fao(DataTools.CurrentCommand)
+            SourceTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             DataTools.DropTable(StringTable.bst(-1927337627))
             NumRows = SourceTable.Rows.Count
             GroupTable.Columns.Add(StringTable.bst(-1927866458))

@@ -42,7 +42,7 @@ Partial Module ReportExporter
             DataTools.CurrentCommand = StringTable.bst(-1927306728)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927306280)
-            firstTable = DataTools.fao(DataTools.CurrentCommand)
+            firstTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' Three columns are excluded from the field count, so a table with 10 columns gives
             ' lastColumnIndex = 7.
             lastColumnIndex = firstTable.Columns.Count - 3
@@ -53,7 +53,7 @@ Partial Module ReportExporter
             DataTools.ScalarResult = 0
         Else
             DataTools.CurrentCommand = StringTable.bst(-1927306280)
-            sourceTable = DataTools.fao(DataTools.CurrentCommand)
+            sourceTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             lastColumnIndex = sourceTable.Columns.Count - 3
 
             ' Build the list of fields
@@ -80,7 +80,7 @@ Partial Module ReportExporter
             DataTools.ScalarResult = 0
 
             DataTools.CurrentCommand = StringTable.bst(-1927306486)
-            expandedTable = DataTools.fao(DataTools.CurrentCommand)
+            expandedTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' lastColumnIndex is recomputed because the command run above changes the table read
             ' here.
             lastColumnIndex = expandedTable.Columns.Count - 3
@@ -97,7 +97,7 @@ Partial Module ReportExporter
             For i = lastColumnIndex To 0 Step -1
                 fieldName = StringTable.bst(-1927834497) & Trim(Str(i))
                 DataTools.CurrentCommand = StringTable.bst(-1928314439) & fieldName & StringTable.bst(-1927307200) & fieldName & StringTable.bst(-1927307153) & fieldName & StringTable.bst(-1927846139)
-                valuesTable = DataTools.fao(DataTools.CurrentCommand)
+                valuesTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For j = 0 To valuesTable.Rows.Count - 1
                     newRow = valueTable.NewRow()
                     newRow(StringTable.bst(-1927935771)) = fieldName
@@ -138,7 +138,7 @@ Partial Module ReportExporter
             For i = 0 To groupCount
                 groupIndex = i
                 DataTools.CurrentCommand = StringTable.bst(-1927304207) & Trim(Str(lastColumnIndex)) & StringTable.bst(-1927305586) & Trim(Str(lastColumnIndex)) & StringTable.bst(-1927305694) & Trim(Str(lastColumnIndex)) & StringTable.bst(-1927871041) & groupIndex & StringTable.bst(-1927305256) & Trim(Str(lastColumnIndex)) & StringTable.bst(-1927305343)
-                membersTable = DataTools.fao(DataTools.CurrentCommand)
+                membersTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For k = 0 To membersTable.Rows.Count - 1
                     groupRow = groupTable.NewRow()
                     groupRow(StringTable.bst(-1927305527)) = membersTable.Rows(k)(0)
@@ -187,7 +187,7 @@ Partial Module ReportExporter
         edgesTable = New DataTable()
 
         DataTools.CurrentCommand = StringTable.bst(-1927306486)
-        columnsTable = DataTools.fao(DataTools.CurrentCommand)
+        columnsTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' CShort throws if the column count does not fit in a Short.
         columnCount = CShort(columnsTable.Columns.Count)
 
@@ -202,7 +202,7 @@ Partial Module ReportExporter
 
         ' Nodes
         DataTools.CurrentCommand = StringTable.bst(-1927304267) & lastColumn & StringTable.bst(-1927304374)
-        nodesTable = DataTools.fao(DataTools.CurrentCommand)
+        nodesTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         nodeCount = nodesTable.Rows.Count
 
         DataTools.DropTable(StringTable.bst(-1927304442))
@@ -222,7 +222,7 @@ Partial Module ReportExporter
 
         ' Edges
         DataTools.CurrentCommand = StringTable.bst(-1927303217)
-        edgesTable = DataTools.fao(DataTools.CurrentCommand)
+        edgesTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         edgeCount = edgesTable.Rows.Count
 
         ' Build the page

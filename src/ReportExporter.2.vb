@@ -73,7 +73,7 @@ Partial Module ReportExporter
         groupTable.Columns.Add(StringTable.bst(-1928243993))
         groupTable.Columns.Add(StringTable.bst(-1927841710))
         DataTools.CurrentCommand = StringTable.bst(-1927343373)
-        sourceRows = DataTools.fao(DataTools.CurrentCommand)
+        sourceRows = DataTools.GetDataTable(DataTools.CurrentCommand)
         groupNumber = 0
         sameGroup = False
         For r As Integer = 0 To sourceRows.Rows.Count - 1
@@ -109,7 +109,7 @@ Partial Module ReportExporter
         ReDim pairMatrix(CInt(itemCount), CInt(itemCount))
 
         DataTools.CurrentCommand = StringTable.bst(-1927343246)
-        occurrences = DataTools.fao(DataTools.CurrentCommand)
+        occurrences = DataTools.GetDataTable(DataTools.CurrentCommand)
         rowCount = occurrences.Rows.Count
         If DataTools.doz(49) > 0 Then
             windowSize = CShort(DataTools.doz(49))
@@ -164,14 +164,14 @@ Partial Module ReportExporter
         ReDim itemFrequencies(CInt(itemCount))
         ReDim itemLabels(CInt(itemCount))
         DataTools.CurrentCommand = StringTable.bst(-1927343709)
-        frequencyRows = DataTools.fao(DataTools.CurrentCommand)
+        frequencyRows = DataTools.GetDataTable(DataTools.CurrentCommand)
         For r As Integer = 0 To frequencyRows.Rows.Count - 1
             itemFrequencies(r + 1) = CInt(frequencyRows.Rows(r)(1))
         Next
 
         DataTools.DropTable(StringTable.bst(-1927344061))
         DataTools.CurrentCommand = StringTable.bst(-1927343751)
-        labelRows = DataTools.fao(DataTools.CurrentCommand)
+        labelRows = DataTools.GetDataTable(DataTools.CurrentCommand)
         For r As Integer = 0 To labelRows.Rows.Count - 1
             itemLabels(r + 1) = CStr(labelRows.Rows(r)(0))
         Next
@@ -324,7 +324,7 @@ Partial Module ReportExporter
                 DataTools.CurrentCommand = StringTable.bst(-1927341533)
             End If
         End If
-        occurrences = DataTools.fao(DataTools.CurrentCommand)
+        occurrences = DataTools.GetDataTable(DataTools.CurrentCommand)
         rowCount = occurrences.Rows.Count
         ReDim itemIds(rowCount - 1)
         ReDim groupIds(rowCount - 1)

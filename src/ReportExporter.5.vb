@@ -121,7 +121,7 @@ Partial Module ReportExporter
             Else
                 If e = StringTable.bst(-1928117526) Then
                     DataTools.CurrentCommand = StringTable.bst(-1928009873)
-                    dtCtx = DataTools.fao(DataTools.CurrentCommand)
+                    dtCtx = DataTools.GetDataTable(DataTools.CurrentCommand)
                     For k = 1 To kod
                         ' The query must return at least kod rows; each name is taken from the
                         ' second column.
@@ -129,7 +129,7 @@ Partial Module ReportExporter
                     Next
                 Else
                     DataTools.CurrentCommand = StringTable.bst(-1928010549)
-                    dtCtxF = DataTools.fao(DataTools.CurrentCommand)
+                    dtCtxF = DataTools.GetDataTable(DataTools.CurrentCommand)
                     For k = 1 To kod
                         clusters(k) = CStr(dtCtxF.Rows(k - 1)(1))
                     Next
@@ -157,7 +157,7 @@ Partial Module ReportExporter
             clusters = New String(kod) {}
 
             DataTools.CurrentCommand = StringTable.bst(-1927287117)
-            dtThes = DataTools.fao(DataTools.CurrentCommand)
+            dtThes = DataTools.GetDataTable(DataTools.CurrentCommand)
             For k = 1 To kod
                 clusters(k) = CStr(dtThes.Rows(k - 1)(0))
             Next
@@ -173,7 +173,7 @@ Partial Module ReportExporter
                 DataTools.CurrentCommand = StringTable.bst(-1927287239)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.bst(-1927286886) & Trim(Str(k)) & StringTable.bst(-1927286933) & Trim(Str(k)) & StringTable.bst(-1927287572)
-                contextWords = DataTools.fao(DataTools.CurrentCommand)
+                contextWords = DataTools.GetDataTable(DataTools.CurrentCommand)
                 ' Inserting a column at ordinal 0 shifts every returned column one place right, so
                 ' column 2 below is the query's second column. It is overwritten with a 1-based
                 ' sequence number.
@@ -191,7 +191,7 @@ Partial Module ReportExporter
             End If
 
             DataTools.CurrentCommand = StringTable.bst(-1927287407)
-            vocTable = DataTools.fao(DataTools.CurrentCommand)
+            vocTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             nWords = vocTable.Rows.Count
             ' An empty vocabulary ends the whole export. Pairs gathered for earlier clusters are
             ' never saved and no report is written.
@@ -233,7 +233,7 @@ Partial Module ReportExporter
             DataTools.dul(wordsCopy, vocTableName)
 
             DataTools.CurrentCommand = StringTable.bst(-1927287519)
-            freqTable = DataTools.fao(DataTools.CurrentCommand)
+            freqTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' nWords is reset from the frequency query, but wordNames and wordFreq were sized from
             ' the vocabulary count, so this query must not return more rows than the vocabulary.
             ' Frequency sits in column 4 for the cluster modes and column 3 for the thesaurus
@@ -292,7 +292,7 @@ Partial Module ReportExporter
                     Exit Sub
             End Select
 
-            occTable = DataTools.fao(DataTools.CurrentCommand)
+            occTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             DataTools.DropTable(StringTable.bst(-1927294278))
             rowCount = occTable.Rows.Count
             ' With no rows the arrays are empty and no pairs are counted.
@@ -422,7 +422,7 @@ Partial Module ReportExporter
                     sw.WriteLine(StringTable.bst(-1927913175))
                     sw.WriteLine(StringTable.bst(-1927913175))
                     DataTools.CurrentCommand = StringTable.bst(-1927292883) & CStr(kod) & StringTable.bst(-1927816488)
-                    dtExtra = DataTools.fao(DataTools.CurrentCommand)
+                    dtExtra = DataTools.GetDataTable(DataTools.CurrentCommand)
                     nRows = dtExtra.Rows.Count
                     sw.WriteLine(StringTable.bst(-1927915890))
                     sw.WriteLine(StringTable.bst(-1927887058))
@@ -459,7 +459,7 @@ Partial Module ReportExporter
                 sw.WriteLine(StringTable.bst(-1927914015))
 
                 DataTools.CurrentCommand = StringTable.bst(-1927291756)
-                dtClusters = DataTools.fao(DataTools.CurrentCommand)
+                dtClusters = DataTools.GetDataTable(DataTools.CurrentCommand)
                 nRows = dtClusters.Rows.Count
                 ' After the earlier For k loop finishes, k equals kod + 1, so k - 1 here is kod.
                 If nRows <> k - 1 Then
@@ -486,7 +486,7 @@ Partial Module ReportExporter
                 sw.WriteLine(StringTable.bst(-1927914015))
 
                 DataTools.CurrentCommand = StringTable.bst(-1927291521)
-                dtTotal = DataTools.fao(DataTools.CurrentCommand)
+                dtTotal = DataTools.GetDataTable(DataTools.CurrentCommand)
                 nTotal = dtTotal.Rows.Count
                 ' The highlight threshold is twice the value in the last row of this query. An
                 ' empty result makes the row index -1 and throws. Example: 0.15 gives a threshold
@@ -503,7 +503,7 @@ Partial Module ReportExporter
                 For k = 1 To kod
                     vcol = clusters(k)
                     DataTools.CurrentCommand = StringTable.bst(-1927298448) & UCase(vcol) & StringTable.bst(-1927298164)
-                    dtInfo = DataTools.fao(DataTools.CurrentCommand)
+                    dtInfo = DataTools.GetDataTable(DataTools.CurrentCommand)
                     If dtInfo.Rows.Count > 0 Then
                         ' Late-bound call resolved by name at run time, so a wrong name fails only
                         ' when this line runs.
@@ -522,7 +522,7 @@ Partial Module ReportExporter
                 For k = 1 To kod
                     vcol = clusters(k)
                     DataTools.CurrentCommand = StringTable.bst(-1927298303) & UCase(vcol) & StringTable.bst(-1927298915)
-                    dtInfo2 = DataTools.fao(DataTools.CurrentCommand)
+                    dtInfo2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                     If dtInfo2.Rows.Count > 0 Then
                         sw.WriteLine(UCase(clusters(k)) & (StringTable.bst(-1928008793) + dtInfo2.Rows(0)(1) + StringTable.bst(-1927843113) + dtInfo2.Rows(0)(2) + StringTable.bst(-1927915370) + Str(Format(dtInfo2.Rows(0)(3), StringTable.bst(-1927840687))) + StringTable.bst(-1927292586)))
                     End If
@@ -557,13 +557,13 @@ Partial Module ReportExporter
                     Else
                         If e = StringTable.bst(-1928117526) Then
                             DataTools.CurrentCommand = StringTable.bst(-1928009873)
-                            dtNames2 = DataTools.fao(DataTools.CurrentCommand)
+                            dtNames2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                             For k = 1 To kod
                                 clusters(k) = CStr(dtNames2.Rows(k - 1)(1))
                             Next
                         Else
                             DataTools.CurrentCommand = StringTable.bst(-1928010549)
-                            dtNamesF2 = DataTools.fao(DataTools.CurrentCommand)
+                            dtNamesF2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                             For k = 1 To kod
                                 clusters(k) = CStr(dtNamesF2.Rows(k - 1)(1))
                             Next
@@ -574,7 +574,7 @@ Partial Module ReportExporter
                     ' two rows no distance is computed and every cell becomes 1.
                     maxDist = -99999.0F
                     DataTools.CurrentCommand = StringTable.bst(-1927299005)
-                    dtCoords = DataTools.fao(DataTools.CurrentCommand)
+                    dtCoords = DataTools.GetDataTable(DataTools.CurrentCommand)
                     rowCount = dtCoords.Rows.Count
                     nItems = rowCount
                     ' At most ten coordinate columns are used, starting at column 2; columns 0 and
@@ -617,7 +617,7 @@ Partial Module ReportExporter
                     Next
                 Else
                     DataTools.CurrentCommand = StringTable.bst(-1927299012)
-                    dtSim = DataTools.fao(DataTools.CurrentCommand)
+                    dtSim = DataTools.GetDataTable(DataTools.CurrentCommand)
                     rowCount = dtSim.Rows.Count
                     ' nItems is one more than the row count so the loop visits every row. Columns
                     ' 0 and 1 hold item numbers used as indices and must lie in 0..kod. A pair of

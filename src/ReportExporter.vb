@@ -13,7 +13,7 @@ Partial Module ReportExporter
 
         DataTools.CurrentCommand = StringTable.bst(-1927337259)
 
-        casesTable = DataTools.fao(DataTools.CurrentCommand)
+        casesTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         Dim stat1 As Double = Convert.ToDouble(casesTable.Compute(StringTable.bst(-1927337339), String.Empty))
         Dim stat2 As Double = Convert.ToDouble(casesTable.Compute(StringTable.bst(-1927337321), String.Empty))
         Dim stat3 As Double = Convert.ToDouble(casesTable.Compute(StringTable.bst(-1927337311), String.Empty))
@@ -121,7 +121,7 @@ Partial Module ReportExporter
         Try
             Dim table As DataTable
             DataTools.CurrentCommand = StringTable.bst(-1927337115)
-            table = DataTools.fao(DataTools.CurrentCommand)
+            table = DataTools.GetDataTable(DataTools.CurrentCommand)
             If table.Rows.Count < count Then count = table.Rows.Count
             For i = 0 To count - 1
                 DataTools.dqv(i + 1) = table.Rows(i).Item(2).ToString

@@ -33,7 +33,7 @@ Module SimilarityAnalyzer
         '......matrice delle co-occorrenze
         CurrentCommand = StringTable.bst(-1927825647)
         Dim myData1 As DataTable
-        myData1 = fao(CurrentCommand)
+        myData1 = GetDataTable(CurrentCommand)
         Nc = myData1.Rows.Count
         Nr = Nc
         nt = Nc
@@ -68,7 +68,7 @@ Module SimilarityAnalyzer
             CurrentCommand = StringTable.bst(-1927335328)
         End If
         ''....totale vocaboli
-        myDatas1 = fao(CurrentCommand)
+        myDatas1 = GetDataTable(CurrentCommand)
         For i = 0 To Nc - 1
             ' FM(i) is paired with FC(i) by row position. This query must therefore return the
             ' words in the same order as the co-occurrence matrix.
@@ -249,7 +249,7 @@ Module SimilarityAnalyzer
             CurrentCommand = "Select * from FreqGruppiVoci1"
             Dim myDatax1 As DataTable
             Dim myDatax As DataTable
-            myDatax1 = fao(CurrentCommand)
+            myDatax1 = GetDataTable(CurrentCommand)
             myDatax = New DataTable
             myDatax.Columns.Add(StringTable.bst(-1927863541))
             myDatax.Columns.Add(StringTable.bst(-1927863521))

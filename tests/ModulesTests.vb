@@ -286,7 +286,7 @@ Public Class ModulesTests
         DataTools.CurrentCommand = StringTable.GetString(-1927411684)
         Dim thrown As Exception = Record.Exception(Sub() DataTools.ExecuteSql(DataTools.CurrentCommand))
         Assert.Equal("System.Data.SqlClient.SqlException", thrown.GetType().FullName)
-        Dim queryThrown As Exception = Record.Exception(Sub() DataTools.fao(DataTools.CurrentCommand))
+        Dim queryThrown As Exception = Record.Exception(Sub() DataTools.GetDataTable(DataTools.CurrentCommand))
         Assert.Equal("System.Data.SqlClient.SqlException", queryThrown.GetType().FullName)
     End Sub
 
@@ -317,9 +317,9 @@ Public Class ModulesTests
         work.Rows.Add("dog", "B", 5)
         DataTools.SaveTable(work, StringTable.bst(-1927810695))
 
-        ' As ReportBuilder.11 calls it: the query is built into FilterText, then read with fao.
+        ' As ReportBuilder.11 calls it: the query is built into FilterText, then read with GetDataTable.
         DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
-        Dim cross As DataTable = DataTools.fao(DataTools.FilterText)
+        Dim cross As DataTable = DataTools.GetDataTable(DataTools.FilterText)
 
         Assert.Equal({"word", "A", "B"}, cross.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray())
         Assert.Equal(2, cross.Rows.Count)

@@ -86,7 +86,7 @@ Partial Public Class FormTabTables
 
                     docNumber = Trim(Str(docIndex))
                     DataTools.CurrentCommand = StringTable.bst(-1928048793) & docNumber & StringTable.bst(-1928048872) & docNumber & StringTable.bst(-1928049469) & docNumber & StringTable.bst(-1928049659) & docNumber & StringTable.bst(-1927906397)
-                    termsTable = DataTools.fao(DataTools.CurrentCommand)
+                    termsTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     For _rowIndex = 0 To termsTable.Rows.Count - 1
 
@@ -191,7 +191,7 @@ Partial Public Class FormTabTables
 
 
                 DataTools.CurrentCommand = StringTable.bst(-1928027846) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026396) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026472) & Trim(Str(DataTools.dpb)) & ""
-                totalsTable = DataTools.fao(DataTools.CurrentCommand) : rowTotal = totalsTable.Rows.Count
+                totalsTable = DataTools.GetDataTable(DataTools.CurrentCommand) : rowTotal = totalsTable.Rows.Count
 
                 DataTools.CurrentCommand = StringTable.bst(-1928037924) : lookupValue = 0 : DataTools.duo(DataTools.CurrentCommand, lookupValue)
 
@@ -211,7 +211,7 @@ Partial Public Class FormTabTables
                     If tableExists = 1 Then
 
                         DataTools.CurrentCommand = StringTable.bst(-1928021504)
-                        headerTable = DataTools.fao(DataTools.CurrentCommand)
+                        headerTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         firstCaption = headerTable.Columns(0).Caption
 
@@ -220,7 +220,7 @@ Partial Public Class FormTabTables
                         ' carries the same caption given to infoTable's first column, so the
                         ' variant follows the layout actually saved.
                         If firstCaption = StringTable.bst(-1927842226) Then DataTools.CurrentCommand = StringTable.bst(-1928026781) & docCode & StringTable.bst(-1928025404) Else DataTools.CurrentCommand = StringTable.bst(-1928025375) & docCode & StringTable.bst(-1927842978)
-                        labelTable = DataTools.fao(DataTools.CurrentCommand)
+                        labelTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         ' The label comes from column 1 of the last row. An empty result makes
                         ' lastIndex -1, and Rows(-1) throws. When tableExists is 0, lastLabel
                         ' keeps whatever it held before, which is Nothing on the first pass.
@@ -252,7 +252,7 @@ Partial Public Class FormTabTables
                         If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                         DataTools.CurrentCommand = StringTable.bst(-1928025185) & docCode & StringTable.bst(-1928025297)
 
-                        termTable = DataTools.fao(DataTools.CurrentCommand)
+                        termTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         termRows = termTable.Rows.Count
 
                         For j = 1 To termRows
@@ -282,7 +282,7 @@ Partial Public Class FormTabTables
                         If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                         DataTools.CurrentCommand = StringTable.bst(-1928025902) & docCode & StringTable.bst(-1928025611) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928025763) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928056242) & Trim(Str(_rowIndex)) & StringTable.bst(-1928025733)
 
-                        detailTable = DataTools.fao(DataTools.CurrentCommand)
+                        detailTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         detailRows = detailTable.Rows.Count
 
                         writer.WriteLine(StringTable.bst(-1927915890))
@@ -343,7 +343,7 @@ Partial Public Class FormTabTables
 
                             DataTools.CurrentCommand = StringTable.bst(-1928024198) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928024846) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928056242) & Trim(Str(_rowIndex)) & StringTable.bst(-1928024964)
 
-                            chunkTable = DataTools.fao(DataTools.CurrentCommand)
+                            chunkTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                             For chunkIdx = 0 To chunkTable.Rows.Count - 1
 
@@ -351,7 +351,7 @@ Partial Public Class FormTabTables
 
                                 DataTools.CurrentCommand = StringTable.bst(-1927911544) & chunkId & ""
 
-                                wordsTable = DataTools.fao(DataTools.CurrentCommand)
+                                wordsTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                 chunkRows = wordsTable.Rows.Count
                                 ' With saveChunks set, the text starts with the chunk id;
                                 ' otherwise it holds only the joined words.
@@ -383,7 +383,7 @@ Partial Public Class FormTabTables
                                 If _rowIndex < 10 Then docPrefix = StringTable.bst(-1927862557) & Trim(Str(_rowIndex)) Else docPrefix = Trim(Str(_rowIndex))
                                 DataTools.CurrentCommand = StringTable.bst(-1928025041) & docPrefix & StringTable.bst(-1928024827) & chunkKey & StringTable.bst(-1927885138)
 
-                                keyTable = DataTools.fao(DataTools.CurrentCommand)
+                                keyTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                 wordCount = keyTable.Rows.Count
                                 For wordIdx = 1 To wordCount
 
@@ -506,7 +506,7 @@ Partial Public Class FormTabTables
 
                     docNumber = Trim(Str(docIndex))
                     DataTools.CurrentCommand = StringTable.bst(-1928048793) & docNumber & StringTable.bst(-1928048872) & docNumber & StringTable.bst(-1928049469) & docNumber & StringTable.bst(-1928049659) & docNumber & StringTable.bst(-1927906397)
-                    termsTable = DataTools.fao(DataTools.CurrentCommand)
+                    termsTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                     For _rowIndex = 0 To termsTable.Rows.Count - 1
 
@@ -602,7 +602,7 @@ Partial Public Class FormTabTables
                 totalCount = CInt(DataTools.ScalarResult)
 
                 DataTools.CurrentCommand = StringTable.bst(-1928050114) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031349) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031312) & Trim(Str(DataTools.dpb)) & ""
-                totalsTable = DataTools.fao(DataTools.CurrentCommand) : rowTotal = totalsTable.Rows.Count
+                totalsTable = DataTools.GetDataTable(DataTools.CurrentCommand) : rowTotal = totalsTable.Rows.Count
 
                 writer.WriteLine(StringTable.bst(-1927913312))
                 writer.WriteLine(StringTable.bst(-1928031376))
@@ -633,13 +633,13 @@ Partial Public Class FormTabTables
                     If tableExists = 1 Then
 
                         DataTools.CurrentCommand = StringTable.bst(-1928031271)
-                        headerTable = DataTools.fao(DataTools.CurrentCommand)
+                        headerTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                         firstCaption = headerTable.Columns(0).Caption
 
                         If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                         If firstCaption = StringTable.bst(-1927842226) Then DataTools.CurrentCommand = StringTable.bst(-1928032247) & docCode & StringTable.bst(-1928031768) Else DataTools.CurrentCommand = StringTable.bst(-1928031849) & docCode & StringTable.bst(-1928031881)
-                        labelTable = DataTools.fao(DataTools.CurrentCommand)
+                        labelTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         lastIndex = labelTable.Rows.Count - 1 : lastLabel = labelTable.Rows(lastIndex).Item(1)
 
                     End If
@@ -659,7 +659,7 @@ Partial Public Class FormTabTables
                     If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                     DataTools.CurrentCommand = StringTable.bst(-1928025185) & docCode & StringTable.bst(-1928025297)
 
-                    termTable = DataTools.fao(DataTools.CurrentCommand)
+                    termTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     termRows = termTable.Rows.Count
 
                     For j = 1 To termRows
@@ -680,7 +680,7 @@ Partial Public Class FormTabTables
                     If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                     DataTools.CurrentCommand = StringTable.bst(-1928031969) & docCode & StringTable.bst(-1928030657) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928030303) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928056242) & Trim(Str(_rowIndex)) & StringTable.bst(-1928025733)
 
-                    detailTable = DataTools.fao(DataTools.CurrentCommand)
+                    detailTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                     detailRows = detailTable.Rows.Count
 
                     writer.WriteLine(StringTable.bst(-1927915890))

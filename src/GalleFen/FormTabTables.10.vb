@@ -30,17 +30,17 @@ Partial Public Class FormTabTables
                 DataTools.CurrentCommand = StringTable.bst(-1928259057) & DataTools.LanguageCodes(2) & StringTable.bst(-1928258783) _
                     & DataTools.LanguageCodes(3) & StringTable.bst(-1928258764)
                 Dim Tab3 As DataTable
-                Tab3 = DataTools.fao(DataTools.CurrentCommand)
+                Tab3 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 DataGridView4.DataSource = Tab3
             Else
                 DataTools.CurrentCommand = StringTable.bst(-1928259500)
                 Dim Tab4 As DataTable
-                Tab4 = DataTools.fao(DataTools.CurrentCommand)
+                Tab4 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 DataGridView4.DataSource = Tab4
 
                 DataTools.CurrentCommand = StringTable.bst(-1928259523)
                 Dim TabVa As DataTable
-                TabVa = DataTools.fao(DataTools.CurrentCommand)
+                TabVa = DataTools.GetDataTable(DataTools.CurrentCommand)
                 DataGridView5.DataSource = TabVa
             End If
             ' LayoutOffsets must already be filled before this runs, because both widths are taken
@@ -77,7 +77,7 @@ Partial Public Class FormTabTables
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.LanguageCodes(3) & StringTable.bst(-1928259235) _
                         & DataTools.LanguageCodes(3) & StringTable.bst(-1928259318) & DataTools.LanguageCodes(3) _
                         & StringTable.bst(-1928257979) & DataTools.LanguageCodes(3) & StringTable.bst(-1928257950)
-                    TabVar = DataTools.fao(DataTools.CurrentCommand)
+                    TabVar = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ' Each table goes through FillProbabilityColumn before it is bound, so the
                     ' grid builds its columns from the finished table.
                     ReportExporter.FillProbabilityColumn(TabVar)
@@ -85,20 +85,20 @@ Partial Public Class FormTabTables
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.LanguageCodes(3) & StringTable.bst(-1928259235) _
                         & DataTools.LanguageCodes(3) & StringTable.bst(-1928259318) & DataTools.LanguageCodes(3) _
                         & StringTable.bst(-1928258030) & DataTools.LanguageCodes(3) & StringTable.bst(-1928257992)
-                    TabVal = DataTools.fao(DataTools.CurrentCommand)
+                    TabVal = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVal)
                     DataGridView3.DataSource = TabVal
                 Else
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.LanguageCodes(3) & StringTable.bst(-1928257553) _
                         & DataTools.LanguageCodes(3) & StringTable.bst(-1928257635) & DataTools.LanguageCodes(3) _
                         & StringTable.bst(-1928258359) & DataTools.LanguageCodes(3) & StringTable.bst(-1928258314)
-                    TabVar = DataTools.fao(DataTools.CurrentCommand)
+                    TabVar = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVar)
                     DataGridView2.DataSource = TabVar
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.LanguageCodes(3) & StringTable.bst(-1928257553) _
                         & DataTools.LanguageCodes(3) & StringTable.bst(-1928257635) & DataTools.LanguageCodes(3) _
                         & StringTable.bst(-1928258393) & DataTools.LanguageCodes(3) & StringTable.bst(-1928258484)
-                    TabVal = DataTools.fao(DataTools.CurrentCommand)
+                    TabVal = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVal)
                     DataGridView3.DataSource = TabVal
 
@@ -114,28 +114,28 @@ Partial Public Class FormTabTables
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.FileExtensions(1) & StringTable.bst(-1928259235) _
                         & DataTools.FileExtensions(1) & StringTable.bst(-1928259318) & DataTools.FileExtensions(1) _
                         & StringTable.bst(-1928257979) & DataTools.FileExtensions(1) & StringTable.bst(-1928258435)
-                    TabVar = DataTools.fao(DataTools.CurrentCommand)
+                    TabVar = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVar)
                     DataGridView2.DataSource = TabVar
 
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.FileExtensions(2) & StringTable.bst(-1928259235) _
                         & DataTools.FileExtensions(2) & StringTable.bst(-1928259318) & DataTools.FileExtensions(2) _
                         & StringTable.bst(-1928257979) & DataTools.FileExtensions(2) & StringTable.bst(-1928257950)
-                    TabVal = DataTools.fao(DataTools.CurrentCommand)
+                    TabVal = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVal)
                     DataGridView3.DataSource = TabVal
                 Else
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.FileExtensions(1) & StringTable.bst(-1928257553) _
                         & DataTools.FileExtensions(1) & StringTable.bst(-1928257635) & DataTools.FileExtensions(1) _
                         & StringTable.bst(-1928258514) & DataTools.FileExtensions(1) & StringTable.bst(-1928258314)
-                    TabVar = DataTools.fao(DataTools.CurrentCommand)
+                    TabVar = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVar)
                     DataGridView2.DataSource = TabVar
 
                     DataTools.CurrentCommand = StringTable.bst(-1928259168) & DataTools.FileExtensions(2) & StringTable.bst(-1928257553) _
                         & DataTools.FileExtensions(2) & StringTable.bst(-1928257635) & DataTools.FileExtensions(2) _
                         & StringTable.bst(-1928258092) & DataTools.FileExtensions(2) & StringTable.bst(-1928258314)
-                    TabVal = DataTools.fao(DataTools.CurrentCommand)
+                    TabVal = DataTools.GetDataTable(DataTools.CurrentCommand)
                     ReportExporter.FillProbabilityColumn(TabVal)
                     DataGridView3.DataSource = TabVal
                 End If
@@ -213,7 +213,7 @@ Partial Public Class FormTabTables
 
             DataTools.CurrentCommand = StringTable.bst(-1928264523)
             Dim dtp1 As DataTable
-            dtp1 = DataTools.fao(DataTools.CurrentCommand)
+            dtp1 = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             ' RSel has slots 0 to 500, so a result with more than 501 rows raises an index error
             ' here.
@@ -231,7 +231,7 @@ Partial Public Class FormTabTables
                 SelValue = Val(Combo1.Text)
                 DataTools.CurrentCommand = StringTable.bst(-1928264595) & SelValue & StringTable.bst(-1928264256)
                 Dim Tab4 As DataTable
-                Tab4 = DataTools.fao(DataTools.CurrentCommand)
+                Tab4 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 ' Item(2) below refers to this added column only if the query returns exactly two
                 ' columns.
                 Tab4.Columns.Add(StringTable.bst(-1928247409))
@@ -265,7 +265,7 @@ Partial Public Class FormTabTables
                 DataGridView3.Visible = True
                 DataTools.CurrentCommand = StringTable.bst(-1928264206)
                 Dim Tab5 As DataTable
-                Tab5 = DataTools.fao(DataTools.CurrentCommand)
+                Tab5 = DataTools.GetDataTable(DataTools.CurrentCommand)
 
                 DataGridView2.DataSource = Tab5
                 DataGridView2.Visible = False
@@ -303,7 +303,7 @@ Partial Public Class FormTabTables
             DataTools.CurrentCommand = StringTable.bst(-1928264405) & Replace(Cb, "'", "''") & StringTable.bst(-1928262930) _
                  & CInt(BinId) & StringTable.bst(-1928263158)
             Dim Tab3 As DataTable
-            Tab3 = DataTools.fao(DataTools.CurrentCommand)
+            Tab3 = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' SetOrdinal(4) requires the query to return at least four columns. The new column
             ' then becomes index 4, which the loop fills.
             Tab3.Columns.Add(StringTable.bst(-1928247409)).SetOrdinal(4)
@@ -371,7 +371,7 @@ Partial Public Class FormTabTables
             If DataTools.dqm = 2 Then DataTools.CurrentCommand = StringTable.bst(-1928159327)
             If DataTools.dqm = 4 Then DataTools.CurrentCommand = StringTable.bst(-1928160123)
         End If
-        Tab1 = DataTools.fao(DataTools.CurrentCommand)
+        Tab1 = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' Tab1 must have at least dpb rows. WeiT is an Integer, so each Val result is rounded as
         ' it is added.
         For _rowIndex = 1 To DataTools.dpb

@@ -18,7 +18,7 @@ Namespace GalleFen
                     DataTools.CurrentCommand = StringTable.bst(-1928247770)
                 End If
                 ' Tabella principale
-                CTab = DataTools.fao(DataTools.CurrentCommand)
+                CTab = DataTools.GetDataTable(DataTools.CurrentCommand)
                 If Not DataTools.dpc = 2 Then
                     DC = New DataColumn
                     DC.ColumnName = StringTable.bst(-1928247409)
@@ -55,7 +55,7 @@ Namespace GalleFen
                 ' Each group label appears twice in the command text, in the order group 1, group
                 ' 2, group 1, group 2.
                 DataTools.CurrentCommand = String.Concat(colarray)
-                CTab2 = DataTools.fao(DataTools.CurrentCommand)
+                CTab2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 DC = New DataColumn
                 DC.ColumnName = StringTable.bst(-1928247409)
                 CTab2.Columns.Add(DC)

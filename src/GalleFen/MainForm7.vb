@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class MainForm7
             _modeCode = 1
 
             DataTools.CurrentCommand = StringTable.bst(-1927999312)
-            table = DataTools.fao(DataTools.CurrentCommand)
+            table = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             For index = 0 To table.Rows.Count - 1
 
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class MainForm7
             _lastSlot = _lastSlot + 1
 
             DataTools.CurrentCommand = StringTable.bst(-1928204997)
-            Dim sourceTable As DataTable = DataTools.fao(DataTools.CurrentCommand)
+            Dim sourceTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
             _itemNames(_lastSlot) = String.Empty
             For counter = 0 To sourceTable.Rows.Count - 1
