@@ -216,9 +216,9 @@ Partial Friend NotInheritable Class AnalysisForm
     ''' azzera variabili usate nella sessione
     '''''''''''''''''''''''''''''
     Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Completed is cleared only when fan returns True for this key; otherwise it keeps its
+        ' Completed is cleared only when TableExists returns True for this key; otherwise it keeps its
         ' value.
-        If DataTools.fan(StringTable.bst(-1927809994)) Then
+        If DataTools.TableExists(StringTable.bst(-1927809994)) Then
             DataTools.Completed = False
         End If
         ' FormClosing runs before FormClosed, so these progress flags are reset before the session

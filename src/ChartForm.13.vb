@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' hasLemmas is fixed here, before either branch, and is read only when building the term
         ' list for passages.
-        If DataTools.fan(tableName) Then
+        If DataTools.TableExists(tableName) Then
             hasLemmas = 1
         End If
 
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         hasScores = 0
                         tableName = StringTable.bst(-1927840474)
-                        If DataTools.fan(tableName) Then
+                        If DataTools.TableExists(tableName) Then
                             hasScores = 1
                         End If
 
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         hasTable = 0
                         ' The table check and the header query run again for every group.
-                        If DataTools.fan(Paths(1)) Then
+                        If DataTools.TableExists(Paths(1)) Then
                             hasTable = 1
                         End If
 
@@ -791,7 +791,7 @@ Partial Friend NotInheritable Class ChartForm
 
                     hasTable = 0
                     tableName = StringTable.bst(-1927840474)
-                    If DataTools.fan(tableName) Then
+                    If DataTools.TableExists(tableName) Then
                         hasTable = 1
                     End If
 
@@ -816,7 +816,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' The table check is repeated for each group.
                         hasTable = 0
                         tableName = StringTable.bst(-1928055731)
-                        If DataTools.fan(tableName) Then
+                        If DataTools.TableExists(tableName) Then
                             hasTable = 1
                         End If
 

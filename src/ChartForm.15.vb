@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim t2 As Short = 0
 
-        If DataTools.fan(Paths(1)) = True Then t2 = 1
+        If DataTools.TableExists(Paths(1)) = True Then t2 = 1
 
         If t2 = 1 Then
 

@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class ChartForm
             Dim c As Short = 0
             ' c ends as 1 only when Paths(1) exists and the probe below counts at most one entry.
             ' c = 0 covers both "nothing there" and "more than one entry".
-            If DataTools.fan(Paths(1)) Then c = 1
+            If DataTools.TableExists(Paths(1)) Then c = 1
 
             '  c=1 : D.B. aperto
             If c = 1 Then
@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class ChartForm
             ' ****************************************************************
             Dim d As Short = 0
             ' Paths(1) is tested again here, after the clears above, instead of reusing c.
-            If DataTools.fan(Paths(1)) Then d = 1
+            If DataTools.TableExists(Paths(1)) Then d = 1
 
             '  d=0 : non esiste il catalogo
             If d = 0 Then   '  creo il catalogo
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class ChartForm
                         Dim d5 As Short = 0
                         '
                         xu = StringTable.bst(-1927926454)
-                        If DataTools.fan(xu) Then d5 = 1
+                        If DataTools.TableExists(xu) Then d5 = 1
                         '
                         If d5 <> 1 Then
                             '
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class ChartForm
                         Dim d1 As Short = 0
                         '
                         xu = StringTable.bst(-1927926454)
-                        If DataTools.fan(xu) Then d1 = 1
+                        If DataTools.TableExists(xu) Then d1 = 1
                         '
                         If d1 = 0 Then
                             '
@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class ChartForm
             ' The double-input path checks this table instead of Paths(1). The meaning of c is the
             ' same as above.
             xu = StringTable.bst(-1928055731)
-            If DataTools.fan(xu) Then c = 1
+            If DataTools.TableExists(xu) Then c = 1
 
             '  c=1 : D.B. già aperto
             If c = 1 Then
@@ -763,7 +763,7 @@ Partial Friend NotInheritable Class ChartForm
                     '1)  verifica del Document Title
                     '
                     Dim tableName, columnName As String
-                    ' d becomes 1 when the pair checked by fax is found. g stays 1 unless the user
+                    ' d becomes 1 when the pair checked by ColumnExists is found. g stays 1 unless the user
                     ' declines the prompt, and g = 0 skips the whole insertion.
                     Dim d As Short = 0
                     Dim g As Short = 1
@@ -771,7 +771,7 @@ Partial Friend NotInheritable Class ChartForm
                     tableName = StringTable.bst(-1927930228)
                     columnName = StringTable.bst(-1927843272)
                     '
-                    If DataTools.fax(tableName, columnName) Then d = 1
+                    If DataTools.ColumnExists(tableName, columnName) Then d = 1
                     '
                     If d = 1 Then
                         ' verifica del nome capitolo
@@ -833,7 +833,7 @@ Partial Friend NotInheritable Class ChartForm
                         xu = StringTable.bst(-1928055731)
                         ' The existence test chooses between two commands. The one used when the
                         ' table is found needs a second command after it.
-                        If DataTools.fan(xu) Then v = 1
+                        If DataTools.TableExists(xu) Then v = 1
                         '
                         If v = 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1928117189) + name101 + StringTable.bst(-1928116843)
@@ -881,7 +881,7 @@ Partial Friend NotInheritable Class ChartForm
                         xu = StringTable.bst(-1927872107)
                         ' The table is created only when the name is absent, so repeated loads do
                         ' not create it twice.
-                        If DataTools.fan(xu) Then b = 1
+                        If DataTools.TableExists(xu) Then b = 1
                         '
                         If b = 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1927930081)
@@ -932,7 +932,7 @@ Partial Friend NotInheritable Class ChartForm
                     tableName = StringTable.bst(-1927930228)
                     columnName = StringTable.bst(-1927843272)
                     Dim columnFound As Integer = 0
-                    If DataTools.fax(tableName, columnName) Then columnFound = 1
+                    If DataTools.ColumnExists(tableName, columnName) Then columnFound = 1
 
                     If columnFound = 1 Then
                         '

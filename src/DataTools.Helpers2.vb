@@ -555,9 +555,6 @@ Partial Module DataTools
     End Function
 
     ' EXIST: the table exists (body: TableExists)
-    Public Function fan(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
     Public Function FileExists(ByRef tableName As String) As Boolean
         Return TableExists(tableName)
     End Function
@@ -623,9 +620,6 @@ Partial Module DataTools
     End Function
 
     ' EXIST2: the table has the column (body: ColumnExists)
-    Public Function fax(ByVal tableName As String, ByVal columnName As String) As Boolean
-        Return ColumnExists(tableName, columnName)
-    End Function
     Public Function FieldExists(ByVal tableName As String, ByVal columnName As String) As Boolean
         Return ColumnExists(tableName, columnName)
     End Function

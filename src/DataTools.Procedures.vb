@@ -14,7 +14,7 @@ Imports System.IO
 ' the name each caller gives it; they reach one body. Where a routine hands work to a helper
 ' family, it calls the family's body or original name: ExecuteCommand (run a statement), DropTable
 ' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu), dup
-' (scalar into a ByRef variable), fan (table exists), fax (two-name test), dul (store a
+' (scalar into a ByRef variable), TableExists, ColumnExists (two-name test), dul (store a
 ' DataTable as a table), duq (delete a file if present), duv (text clean-up), dun (prepare a
 ' chart).
 Partial Module DataTools
@@ -207,10 +207,10 @@ Partial Module DataTools
 
     ''' <summary>
     ''' A table used as a flag or option exists (the names passed here are tested with TableExists
-    ''' and fan elsewhere).
+    ''' elsewhere).
     ''' </summary>
     Public Function Esiste_Tabella(ByVal tableName As String) As Boolean
-        Return fan(tableName)
+        Return TableExists(tableName)
     End Function
 
     ''' <summary>
@@ -218,45 +218,45 @@ Partial Module DataTools
     ''' Files table there are none.
     ''' </summary>
     Public Function FindRecords(ByVal condition As String) As Boolean
-        If Not fan("Files") Then Return False
+        If Not TableExists("Files") Then Return False
         Dim count As Object = 0
         ExecuteScalar("SELECT COUNT(*) FROM Files WHERE " & condition, count)
         Return CLng(count) > 0
     End Function
 
     Public Function HasLabelTable(ByVal tableName As String) As Boolean
-        Return fan(tableName)
+        Return TableExists(tableName)
     End Function
 
     Public Function WorksheetExists(ByVal tableName As String) As Boolean
-        Return fan(tableName)
+        Return TableExists(tableName)
     End Function
 
     Public Function IsTestModule(ByVal tableName As String) As Boolean
-        Return fan(tableName)
+        Return TableExists(tableName)
     End Function
 
     Public Function QueryHasRows(ByVal tableName As String) As Boolean
-        Return fan(tableName)
+        Return TableExists(tableName)
     End Function
 
     Public Function IsOptionEnabled(ByVal optionName As String) As Boolean
-        Return fan(optionName)
+        Return TableExists(optionName)
     End Function
 
     Public Function IsEnabled(ByVal optionName As String) As Boolean
-        Return fan(optionName)
+        Return TableExists(optionName)
     End Function
 
     Public Function Get_Cell_Words(ByVal optionName As String) As Boolean
-        Return fan(optionName)
+        Return TableExists(optionName)
     End Function
 
     ''' <summary>
     ''' The two-name test that DatabaseSetup.5 calls CheckFile at the same step.
     ''' </summary>
     Public Function ContainsText(ByVal first As String, ByVal second As String) As Boolean
-        Return fax(first, second)
+        Return ColumnExists(first, second)
     End Function
 
     ''' <summary>

@@ -58,7 +58,7 @@ Partial Module DataTools
         End Try
     End Sub
     ''' <summary>
-    ''' mode ends at 1 only when fan finds the name and fax confirms the expected value. In every
+    ''' mode ends at 1 only when TableExists finds the name and ColumnExists confirms the expected value. In every
     ''' other case it ends at 0.
     ''' </summary>
     Public Sub ResolveStartupMode(ByRef mode As Short)
@@ -68,15 +68,15 @@ Partial Module DataTools
         If Not UseLegacyConfig Then
             mode = 0
             checkName = StringTable.bst(-1927926511)
-            If fan(checkName) = True Then mode = 1
+            If TableExists(checkName) = True Then mode = 1
             If mode = 1 Then
                 expectedValue = StringTable.bst(-1927840578)
                 sourceName = StringTable.bst(-1927926511)
                 currentValue = String.Empty
-                If fax(sourceName, expectedValue) = True Then
+                If ColumnExists(sourceName, expectedValue) = True Then
                     currentValue = StringTable.bst(-1927840578)
                 End If
-                ' currentValue is either the expected string or empty, so this only tests the fax
+                ' currentValue is either the expected string or empty, so this only tests the ColumnExists
                 ' result. On a mismatch, DropTable is applied to the checked name and mode falls back to
                 ' 0.
                 If currentValue = StringTable.bst(-1927840578) Then
@@ -89,12 +89,12 @@ Partial Module DataTools
         Else
             mode = 0
             checkName = StringTable.bst(-1928055731)
-            If fan(checkName) = True Then mode = 1
+            If TableExists(checkName) = True Then mode = 1
             If mode = 1 Then
                 legacyExpected = StringTable.bst(-1927840578)
                 legacySourceName = StringTable.bst(-1928055731)
                 legacyValue = String.Empty
-                If fax(legacySourceName, legacyExpected) = True Then
+                If ColumnExists(legacySourceName, legacyExpected) = True Then
                     legacyValue = StringTable.bst(-1927840578)
                 End If
                 If legacyValue = StringTable.bst(-1927840578) Then

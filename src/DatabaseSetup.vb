@@ -42,7 +42,7 @@ Partial Module DatabaseSetup
         Dim tableName As String = StringTable.bst(-1927383889)
         ' The list is rebuilt only when the table exists. Otherwise duk keeps its current
         ' contents.
-        Dim tableExists As Boolean = DataTools.fan(tableName)
+        Dim tableExists As Boolean = DataTools.TableExists(tableName)
         If tableExists Then
             '
             DataTools.doc = StringTable.bst(-1927383994)

@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class ExportForm
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     syntax = StringTable.bst(-1927869289)
-                    If DataTools.fan(syntax) Then
+                    If DataTools.TableExists(syntax) Then
                         DataTools.CurrentCommand = StringTable.bst(-1928088854)
                     Else
                         DataTools.CurrentCommand = StringTable.bst(-1928088694)
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class ExportForm
 
         Dim syntax As String = StringTable.bst(-1927850051)
         ' When this check fails the count is forced to 0, so the below-minimum message is shown.
-        If DataTools.fan(syntax) Then
+        If DataTools.TableExists(syntax) Then
             DataTools.CurrentCommand = StringTable.bst(-1928082126)
             DataTools.ScalarResult = 0
             DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)

@@ -28,7 +28,7 @@ Partial Class MainForm9
         End If
 
         Dim existingTable As Byte = 0
-        If DataTools.fan("doc_cod_dw_equ") = True Then
+        If DataTools.TableExists("doc_cod_dw_equ") = True Then
             existingTable = 1
         End If
 
@@ -47,7 +47,7 @@ Partial Class MainForm9
 
             DataTools.DropTable("word_word_tp_dat_")
             Dim equivalenceFlag As Byte = 0
-            If DataTools.fan("doc_cod_dw_equ") = True Then
+            If DataTools.TableExists("doc_cod_dw_equ") = True Then
                 equivalenceFlag = 1
             End If
             ' The flag is checked again after the DropTable call rather than reusing the result from the
@@ -85,7 +85,7 @@ Partial Class MainForm9
 
 
                 equivalenceFlag = 0
-                If DataTools.fan("doc_cod_dw_equ") = True Then
+                If DataTools.TableExists("doc_cod_dw_equ") = True Then
                     equivalenceFlag = 1
                 End If
 
@@ -118,7 +118,7 @@ Partial Class MainForm9
             End If
         Else
             Dim equivalenceFlag As Byte = 0
-            If DataTools.fan("doc_cod_dw_equ") = True Then
+            If DataTools.TableExists("doc_cod_dw_equ") = True Then
                 equivalenceFlag = 1
             End If
 
@@ -128,7 +128,7 @@ Partial Class MainForm9
                 DataTools.CurrentCommand = "drop table word_rip_dat_for_import_A"
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-                If DataTools.fan("") Then
+                If DataTools.TableExists("") Then
                     DataTools.DropTable("")
                     DataTools.CurrentCommand = ""
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -456,12 +456,12 @@ Partial Class MainForm9
 
         Dim tableExists As Boolean = False
 
-        If DataTools.fan("") Then
+        If DataTools.TableExists("") Then
             tableExists = True
         End If
 
         If useClusterColors = True And tableExists = True And Not DataTools.LanguageCodes(7) = "2-1" Then
-            If Not DataTools.fan("doc_cod_dw_equ") Then
+            If Not DataTools.TableExists("doc_cod_dw_equ") Then
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_cor_ana a"
             Else
                 DataTools.DropTable("")
@@ -619,7 +619,7 @@ Partial Class MainForm9
 
         If DataTools.dsx = True And DataTools.drl = 1 Then
 
-            If DataTools.fan("") Then
+            If DataTools.TableExists("") Then
 
                 Dim dimLimit As Integer = wordCount
                 ' Only dimension rows with dim below the word count are drawn as markers.
@@ -811,7 +811,7 @@ Partial Class MainForm9
             Dim fifthMenuText As Object = menuPart1 & "" & menuPart2 & "" & menuPart3 & "" & menuPart4
             ScatterChart.PeUserInterface.Menu.CustomMenuText(4) = CStr(fifthMenuText)
 
-            If Not DataTools.fan("") Then
+            If Not DataTools.TableExists("") Then
                 ScatterChart.PeUserInterface.Menu.CustomMenu(3, 0) = CType(1, CustomMenu)
                 ScatterChart.PeUserInterface.Menu.CustomMenu(3, 1) = CType(1, CustomMenu)
             End If

@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class MainForm9
                 If vLinksCount > 1 Then
                     vDescription = StringTable.bst(-1927911577)
                     vErrorMessage = StringTable.bst(-1927911672)
-                    If DataTools.fan(vErrorMessage) Then
+                    If DataTools.TableExists(vErrorMessage) Then
                         vDescription = vDescription & StringTable.bst(-1927911652) & VB.Trim(Format(vOne_Recno_In_File, StringTable.bst(-1927911621))) & StringTable.bst(-1927912248)
                     End If
                     For vI = 0 To vC - 1

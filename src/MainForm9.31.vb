@@ -39,9 +39,9 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.DropTable(keyName)
         keyName = StringTable.bst(-1927918066)
 
-        ' The numbered list is rebuilt only when fan reports that keyName is absent. Otherwise the
+        ' The numbered list is rebuilt only when TableExists reports that keyName is absent. Otherwise the
         ' existing list is kept.
-        If Not DataTools.fan(keyName) Then
+        If Not DataTools.TableExists(keyName) Then
             DataTools.CurrentCommand = StringTable.bst(-1927924324)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927924424)
@@ -97,11 +97,11 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.CurrentCommand = StringTable.bst(-1927933616)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        ' When fan finds the list, one statement replaces the whole alternative build in the Else
+        ' When TableExists finds the list, one statement replaces the whole alternative build in the Else
         ' branch.
         hasList = 0
         keyName = StringTable.bst(-1927869368)
-        If DataTools.fan(keyName) Then
+        If DataTools.TableExists(keyName) Then
             hasList = 1
         End If
 
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class MainForm9
 
                         found = 0
                         keyName = StringTable.bst(-1927872107)
-                        If DataTools.fan(keyName) Then
+                        If DataTools.TableExists(keyName) Then
                             found = 1
                         End If
                         If found = 0 Then
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class MainForm9
         j = 0
         TypRecKeys = "#WFileList#"
         ' An existing list means a rebuild would replace it, so the user is asked first.
-        HoDati = DataTools.fan(TypRecKeys)
+        HoDati = DataTools.TableExists(TypRecKeys)
         If HoDati = True Then
             j = 1
         End If

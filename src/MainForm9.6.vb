@@ -78,9 +78,9 @@ Partial Class MainForm9
         MeasureBox.Items.Add(UCase(_labels(9)))
 
         give = 0
-        If fan(ChrW(34) & ChrW(34)) Then give = 1
+        If TableExists(ChrW(34) & ChrW(34)) Then give = 1
         Dim lang As Integer = MeasureBox.Items.Count
-        ' The five extra analysis types are added only when SelectedCriterion is 0 and fan returned True.
+        ' The five extra analysis types are added only when SelectedCriterion is 0 and TableExists returned True.
         ' Otherwise the list keeps its three base entries.
         If SelectedCriterion = 0 And give = 1 Then
             If MeasureBox.Items.Count < 5 Then

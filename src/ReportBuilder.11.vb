@@ -559,7 +559,7 @@ Partial Module ReportBuilder
                 writer.WriteLine(StringTable.bst(-1927914015))
 
                 Dim crossTableFlag As Short = 0
-                If DataTools.fan(StringTable.bst(-1927977691)) Then crossTableFlag = 1
+                If DataTools.TableExists(StringTable.bst(-1927977691)) Then crossTableFlag = 1
 
                 DataTools.CurrentCommand = StringTable.bst(-1928047794)
                 DataTools.ScalarResult = 0

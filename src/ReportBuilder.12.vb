@@ -111,9 +111,9 @@ Partial Module ReportBuilder
 
         DataTools.DropTable(StringTable.bst(-1928041648))
         prm = 0
-        ' prm ends as 1 only when fan returns True and the scalar read below is nonzero. Either
+        ' prm ends as 1 only when TableExists returns True and the scalar read below is nonzero. Either
         ' condition failing selects the other command.
-        If DataTools.fan(StringTable.bst(-1927845828)) Then prm = 1
+        If DataTools.TableExists(StringTable.bst(-1927845828)) Then prm = 1
 
         DataTools.CurrentCommand = StringTable.bst(-1927474312)
         DataTools.ScalarResult = 0 : DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)

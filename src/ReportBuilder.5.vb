@@ -41,7 +41,7 @@ Partial Module ReportBuilder
         Dim i, j As Int32
         Dim colonna As DataColumn
 
-        If DataTools.fan(StringTable.bst(-1927809348)) Then
+        If DataTools.TableExists(StringTable.bst(-1927809348)) Then
             Esiste = 1
         End If
 
@@ -312,13 +312,13 @@ Partial Module ReportBuilder
         DataTools.DropTable(StringTable.bst(-1927374779))
 
         EsisteB = 0
-        If DataTools.fan(StringTable.bst(-1927809451)) Then
+        If DataTools.TableExists(StringTable.bst(-1927809451)) Then
             EsisteB = 1
         End If
         If EsisteB = 1 Then
             nomeTabella = StringTable.bst(-1927809451)
             nomeCampo = StringTable.bst(-1927379327)
-            If Not DataTools.fax(nomeTabella, nomeCampo) Then
+            If Not DataTools.ColumnExists(nomeTabella, nomeCampo) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927379306)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             End If

@@ -23,8 +23,8 @@ Module ReportBuilder
 
         DataTools.DropTable(StringTable.bst(-1927869278))
         DataTools.DropTable(StringTable.bst(-1927957825))
-        ' Found is 1 only when fan returns True. In that case BuildWeightTable is skipped.
-        If DataTools.fan(StringTable.bst(-1927911672)) Then
+        ' Found is 1 only when TableExists returns True. In that case BuildWeightTable is skipped.
+        If DataTools.TableExists(StringTable.bst(-1927911672)) Then
             Found = 1
         End If
 
@@ -221,12 +221,12 @@ Module ReportBuilder
 
             TableName = StringTable.bst(-1927809207)
             ColumnName = StringTable.bst(-1928194861)
-            If DataTools.fax(TableName, ColumnName) Then
+            If DataTools.ColumnExists(TableName, ColumnName) Then
                 HasColumn = 1
             Else
                 HasColumn = 0
             End If
-            ' These two commands run only when fax finds no such column, so later runs do not
+            ' These two commands run only when ColumnExists finds no such column, so later runs do not
             ' repeat them.
             If HasColumn = 0 Then
                 DataTools.CurrentCommand = StringTable.bst(-1928046195)
@@ -259,7 +259,7 @@ Module ReportBuilder
 
                 TableName = StringTable.bst(-1927809207)
                 ColumnName = StringTable.bst(-1928194861)
-                If DataTools.fax(TableName, ColumnName) Then
+                If DataTools.ColumnExists(TableName, ColumnName) Then
                     HasColumn = 1
                 Else
                     HasColumn = 0
@@ -327,7 +327,7 @@ Module ReportBuilder
         End If
 
         Found = 0
-        If DataTools.fan(StringTable.bst(-1927911672)) Then
+        If DataTools.TableExists(StringTable.bst(-1927911672)) Then
             Found = 1
         End If
 
@@ -459,15 +459,15 @@ Module ReportBuilder
         NumItems = CInt(DataTools.doe)
         Level = 2
         Flag = 0
-        If DataTools.fan(StringTable.bst(-1927911672)) Then
+        If DataTools.TableExists(StringTable.bst(-1927911672)) Then
             Flag = 1
         End If
 
         GroupTable = New DataTable
         Try
-            ' The result of fan picks one of two query paths. Within each path, an empty
+            ' The result of TableExists picks one of two query paths. Within each path, an empty
             ' LanguageCodes(1) selects a separate query.
-            If DataTools.fan(StringTable.bst(-1927446625)) Then
+            If DataTools.TableExists(StringTable.bst(-1927446625)) Then
                 If DataTools.LanguageCodes(1) = String.Empty Then
                     DataTools.CurrentCommand = StringTable.bst(-1927340380)
                 ElseIf DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then

@@ -311,7 +311,7 @@ Partial Module ReportExporter
         ReDim pairCounts(itemCount, itemCount)
         windowSize = 2000
         ReDim itemFrequencies(itemCount)
-        If DataTools.fan(StringTable.bst(-1927911672)) Then
+        If DataTools.TableExists(StringTable.bst(-1927911672)) Then
             hasOption = 1
         End If
 
@@ -393,7 +393,7 @@ Partial Module ReportExporter
         DataTools.ExportTableToFile(pairTable, DataTools.doi)
 
         DataTools.DropTable(StringTable.bst(-1927810744))
-        If DataTools.fax(StringTable.bst(-1927869289), StringTable.bst(-1928194861)) Then
+        If DataTools.ColumnExists(StringTable.bst(-1927869289), StringTable.bst(-1928194861)) Then
             DataTools.CurrentCommand = StringTable.bst(-1927341861)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If

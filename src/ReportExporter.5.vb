@@ -96,12 +96,12 @@ Partial Module ReportExporter
 
             If e = StringTable.bst(-1928117526) Then
                 found = 0
-                If DataTools.fan(StringTable.bst(-1927926511)) Then
+                If DataTools.TableExists(StringTable.bst(-1927926511)) Then
                     found = 1
                 End If
             Else
                 found = 0
-                If DataTools.fan(StringTable.bst(-1928055731)) Then
+                If DataTools.TableExists(StringTable.bst(-1928055731)) Then
                     found = 1
                 End If
             End If
@@ -143,7 +143,7 @@ Partial Module ReportExporter
             ' kod is Int16, so a count above 32767 overflows at CShort.
             kod = CShort(DataTools.ScalarResult)
             found = 0
-            If DataTools.fan(StringTable.bst(-1927869413)) Then
+            If DataTools.TableExists(StringTable.bst(-1927869413)) Then
                 found = 1
             End If
             If found = 1 Then
@@ -254,7 +254,7 @@ Partial Module ReportExporter
             ' 7,7,7,9 give pairs (row0,row1), (row0,row2) and (row1,row2), and none for row 3.
             maxSpan = 2000
             found = 0
-            If DataTools.fan(StringTable.bst(-1927911672)) Then
+            If DataTools.TableExists(StringTable.bst(-1927911672)) Then
                 found = 1
             End If
 
@@ -343,7 +343,7 @@ Partial Module ReportExporter
 
             ' resultTable is shared by all clusters and saved only after the loop, so its columns
             ' must be added once. A second Add of the same column name throws.
-            If Not DataTools.fan(StringTable.bst(-1927869201)) Then
+            If Not DataTools.TableExists(StringTable.bst(-1927869201)) Then
                 DataTools.DropTable(StringTable.bst(-1927869201))
                 DataTools.CurrentCommand = StringTable.bst(-1927292351)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -414,7 +414,7 @@ Partial Module ReportExporter
                 sw.WriteLine(StringTable.bst(-1927913175))
 
                 found = 0
-                If DataTools.fan(StringTable.bst(-1927840302)) Then
+                If DataTools.TableExists(StringTable.bst(-1927840302)) Then
                     found = 1
                 End If
                 If found = 1 Then
@@ -535,12 +535,12 @@ Partial Module ReportExporter
                 If e <> StringTable.bst(-1927912075) Then
                     If e = StringTable.bst(-1928117526) Then
                         found = 0
-                        If DataTools.fan(StringTable.bst(-1927926511)) Then
+                        If DataTools.TableExists(StringTable.bst(-1927926511)) Then
                             found = 1
                         End If
                     Else
                         found = 0
-                        If DataTools.fan(StringTable.bst(-1928055731)) Then
+                        If DataTools.TableExists(StringTable.bst(-1928055731)) Then
                             found = 1
                         End If
                     End If

@@ -33,7 +33,7 @@ Partial Public Class FormTabTables
         saveChunks = 0
         ' saveChunks only decides whether each chunk line in the dpx = 5 listing starts with the
         ' chunk id.
-        If DataTools.fan(StringTable.bst(-1927911672)) = True Then saveChunks = 1
+        If DataTools.TableExists(StringTable.bst(-1927911672)) = True Then saveChunks = 1
 
 
         ' Both branches build the same term tables. Only this one checks the chi-square threshold
@@ -205,7 +205,7 @@ Partial Public Class FormTabTables
                     DataTools.CurrentCommand = StringTable.bst(-1928026737) & docNo & StringTable.bst(-1927816488) : DataTools.ScalarResult = 0 : DataTools.dun(DataTools.CurrentCommand, DataTools.ScalarResult) : chiValue = DataTools.ScalarResult : tableExists = 0
 
 
-                    If DataTools.fan(StringTable.bst(-1927926511)) = True Then tableExists = 1
+                    If DataTools.TableExists(StringTable.bst(-1927926511)) = True Then tableExists = 1
 
 
                     If tableExists = 1 Then
@@ -617,7 +617,7 @@ Partial Public Class FormTabTables
 
 
                 tableExists = 0
-                If DataTools.fan(StringTable.bst(-1927840474)) = True Then tableExists = 1
+                If DataTools.TableExists(StringTable.bst(-1927840474)) = True Then tableExists = 1
 
                 ' Runs once for the selected document. Unlike the other branch, both tables are
                 ' written without a chi-square check.
@@ -627,7 +627,7 @@ Partial Public Class FormTabTables
 
                     tableExists = 0
 
-                    If DataTools.fan(StringTable.bst(-1928055731)) = True Then tableExists = 1
+                    If DataTools.TableExists(StringTable.bst(-1928055731)) = True Then tableExists = 1
 
 
                     If tableExists = 1 Then

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class MainForm7
 
             showCheckBoxes = False
             flag = 0
-            If DataTools.fan(StringTable.bst(-1927809595)) Then flag = 1
+            If DataTools.TableExists(StringTable.bst(-1927809595)) Then flag = 1
             If (Not (flag = 1)) Then Exit Sub
 
             DataTools.CurrentCommand = StringTable.bst(-1928205923)
@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class MainForm7
 
             showCheckBoxes = True
             flag = 0
-            If DataTools.fan(StringTable.bst(-1927809994)) Then flag = 1
+            If DataTools.TableExists(StringTable.bst(-1927809994)) Then flag = 1
             If (Not (flag = 1)) Then Exit Sub
 
             DataTools.CurrentCommand = StringTable.bst(-1928204655) & CodeComboBox.Text & StringTable.bst(-1928204693)
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class MainForm7
             '' ----------------
 
             flag = 0
-            If DataTools.fan(StringTable.bst(-1927809994)) Then flag = 1
+            If DataTools.TableExists(StringTable.bst(-1927809994)) Then flag = 1
             If (flag = 1) Then RefreshModeState()
 
             DataTools.dor = True
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class MainForm7
         '' ---------------------------------------------------------------------------------
 
         Dim flag As Short = 0
-        If DataTools.fan(StringTable.bst(-1927810027)) Then flag = 1
+        If DataTools.TableExists(StringTable.bst(-1927810027)) Then flag = 1
 
         If (flag = 1) Then
 
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class MainForm7
         DataTools.dps = True
 
         Dim addFlag As Integer = 0
-        If DataTools.fan(StringTable.bst(-1927809637)) Then addFlag = 1
+        If DataTools.TableExists(StringTable.bst(-1927809637)) Then addFlag = 1
 
         If (addFlag = 1) Then
 
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class MainForm7
             Next
 
             Dim flag As Short = 0
-            If DataTools.fan(StringTable.bst(-1927809994)) Then flag = 1
+            If DataTools.TableExists(StringTable.bst(-1927809994)) Then flag = 1
             If (flag = 0) Then
 
                 DataTools.CurrentCommand = StringTable.bst(-1927881388)
