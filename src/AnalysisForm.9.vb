@@ -147,7 +147,7 @@ Partial Friend NotInheritable Class AnalysisForm
                 dum(grid, csvType)
             Case Messages(1734)            ' (txt) esporta in txt
                 textType = GetString(-1927943838)
-                dul(grid, textType)
+                SaveGrid(grid, textType)
         End Select
     End Sub
 
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class AnalysisForm
                 Call dum(grid, csvType)
             Case Messages(1734)                      ' "Esporta in txt"
                 textType = GetString(-1927943838)
-                Call dul(grid, textType)
+                Call SaveGrid(grid, textType)
         End Select
 
     End Sub

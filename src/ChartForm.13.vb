@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class ChartForm
             Next
 
             statsTableName = StringTable.bst(-1927998975)
-            DataTools.dul(statsTable, statsTableName)
+            DataTools.SaveTable(statsTable, statsTableName)
 
             ' Error code 45 skips this step and, below, the whole label and partition block.
             If DataTools.ErrorCode <> 45 Then
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class ChartForm
                     Next
 
                     labelTableName = StringTable.bst(-1927926511)
-                    DataTools.dul(labelTable, labelTableName)
+                    DataTools.SaveTable(labelTable, labelTableName)
 
                     DataTools.CurrentCommand = StringTable.bst(-1927931219)
                     DataTools.ScalarResult = 0
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class ChartForm
                         Next
 
                         extraLabelTableName = StringTable.bst(-1927926511)
-                        DataTools.dul(extraLabelTable, extraLabelTableName)
+                        DataTools.SaveTable(extraLabelTable, extraLabelTableName)
                     End If
 
                     DataTools.CurrentCommand = StringTable.bst(-1928028044)
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class ChartForm
                             ' The group count is built into the command text.
                             DataTools.CurrentCommand = StringTable.bst(-1928026904) & DataTools.dpb & StringTable.bst(-1927816488)
                             DataTools.dog = 0
-                            DataTools.dul(DataTools.CurrentCommand, DataTools.dog)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.dog)
                             writer.WriteLine(Replace(Format(DataTools.dog, StringTable.bst(-1927840687)), StringTable.bst(-1927843413), StringTable.bst(-1927843405)))
                             writer.WriteLine(StringTable.bst(-1927914015))
                         End If
@@ -476,10 +476,10 @@ Partial Friend NotInheritable Class ChartForm
                             currentNo = _currentIndex
                             DataTools.CurrentCommand = StringTable.bst(-1928024248) & currentNo & StringTable.bst(-1927847559)
                             DataTools.dog = 0
-                            DataTools.dul(DataTools.CurrentCommand, DataTools.dog)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.dog)
                             chiValue = DataTools.dog
 
-                            ' This tests a value read through dul into dog, not the dun value
+                            ' This tests a value read through ExecuteScalar into dog, not the dun value
                             ' tested in the earlier loop. The same 3.84 cut-off decides whether
                             ' passages are written for the group.
                             If chiValue >= 3.84 Then
@@ -662,7 +662,7 @@ Partial Friend NotInheritable Class ChartForm
                     Next
 
                     legacyStatsTableName = StringTable.bst(-1927998975)
-                    DataTools.dul(legacyStatsTable, legacyStatsTableName)
+                    DataTools.SaveTable(legacyStatsTable, legacyStatsTableName)
 
                     ' This branch clears a fixed table name rather than Paths(1).
                     If DataTools.ErrorCode <> 45 Then
@@ -703,7 +703,7 @@ Partial Friend NotInheritable Class ChartForm
                         Next
 
                         legacyLabelTableName = StringTable.bst(-1928055731)
-                        DataTools.dul(legacyLabelTable, legacyLabelTableName)
+                        DataTools.SaveTable(legacyLabelTable, legacyLabelTableName)
 
                         DataTools.CurrentCommand = StringTable.bst(-1928031602)
                         DataTools.ScalarResult = 0
@@ -738,7 +738,7 @@ Partial Friend NotInheritable Class ChartForm
                             legacyExtraTableName = StringTable.bst(-1928055731)
                             ' legacyLabelTableName holds the same string as legacyExtraTableName
                             ' at this point.
-                            DataTools.dul(legacyExtraTable, legacyLabelTableName)
+                            DataTools.SaveTable(legacyExtraTable, legacyLabelTableName)
                         End If
 
                         DataTools.CurrentCommand = StringTable.bst(-1928031568)
@@ -800,7 +800,7 @@ Partial Friend NotInheritable Class ChartForm
                         legacyWriter.WriteLine(StringTable.bst(-1928032020))
                         DataTools.CurrentCommand = StringTable.bst(-1928026904) & DataTools.dpb & StringTable.bst(-1927816488)
                         DataTools.dog = 0
-                        DataTools.dul(DataTools.CurrentCommand, DataTools.dog)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.dog)
                         legacyWriter.WriteLine(Replace(Format(DataTools.dog, StringTable.bst(-1927840687)), StringTable.bst(-1927843413), StringTable.bst(-1927843405)))
                     End If
 

@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class ChartForm
                 DataTools.doi = StringTable.bst(-1927926511)
 
                 ' Writes the in-memory csv table to the database under the name held in doi.
-                DataTools.dul(csv, DataTools.doi)
+                DataTools.SaveTable(csv, DataTools.doi)
 
             End If    '  esiste già il file  sp100 per i titoli dei documenti
 
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class ChartForm
                     '
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     '
-                    DataTools.dul(sp102t, StringTable.bst(-1927926415))  ' S T A M P A    T A B E L L A  sp102
+                    DataTools.SaveTable(sp102t, StringTable.bst(-1927926415))  ' S T A M P A    T A B E L L A  sp102
                     '
                     Exit Select
 

@@ -185,9 +185,6 @@ Partial Module DataTools
     Public Sub elencastop(ByRef tableName As String)
         DropTable(tableName)
     End Sub
-    Public Sub dul(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
 
     ' SCAL: a query's first value into the caller's variable (body: ExecuteScalar)
     Public Sub duo(ByRef sql As String, ByRef result As Object)
@@ -203,9 +200,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub dun(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub dul(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ExecuteCommand(ByRef sql As String, ByRef result As Object)
@@ -634,9 +628,6 @@ Partial Module DataTools
     End Function
 
     ' SAVE: a DataTable stored as a database table (body: SaveTable)
-    Public Sub dul(ByVal table As DataTable, ByRef tableName As String)
-        SaveTable(table, tableName)
-    End Sub
     Public Sub WriteTable(ByVal table As DataTable, ByRef tableName As String)
         SaveTable(table, tableName)
     End Sub
@@ -694,9 +685,6 @@ Partial Module DataTools
         SaveGrid(grid, fileName)
     End Sub
     Public Sub dum(ByVal grid As DataGridView, ByRef fileName As String)
-        SaveGrid(grid, fileName)
-    End Sub
-    Public Sub dul(ByVal grid As DataGridView, ByRef fileName As String)
         SaveGrid(grid, fileName)
     End Sub
 

@@ -14,7 +14,7 @@ Imports System.IO
 ' the name each caller gives it; they reach one body. Where a routine hands work to a helper
 ' family, it calls the family's body or original name: ExecuteCommand (run a statement), DropTable
 ' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu), dup
-' (scalar into a ByRef variable), TableExists, ColumnExists (two-name test), dul (store a
+' (scalar into a ByRef variable), TableExists, ColumnExists (two-name test), SaveTable (store a
 ' DataTable as a table), duq (delete a file if present), duv (text clean-up), dun (prepare a
 ' chart).
 Partial Module DataTools
@@ -305,19 +305,19 @@ Partial Module DataTools
     ''' Stores a DataTable as the named table.
     ''' </summary>
     Public Sub AppendRows(ByRef table As Object, ByVal tableName As String)
-        dul(CType(table, DataTable), tableName)
+        SaveTable(CType(table, DataTable), tableName)
     End Sub
 
     Public Sub ImportTable(ByVal table As DataTable, ByVal tableName As String)
-        dul(table, tableName)
+        SaveTable(table, tableName)
     End Sub
 
     Public Sub DisplayTable(ByVal table As DataTable, ByVal tableName As String)
-        dul(table, tableName)
+        SaveTable(table, tableName)
     End Sub
 
     Public Sub ShowResultTable(ByVal table As DataTable, ByVal tableName As String)
-        dul(table, tableName)
+        SaveTable(table, tableName)
     End Sub
 
     ''' <summary>
@@ -507,7 +507,7 @@ Partial Module DataTools
             Next
             table.Rows.Add(row)
         Next
-        dul(table, grid.Name)
+        SaveTable(table, grid.Name)
     End Sub
 
     Public Sub ImportGridPhrases(ByVal grid As DataGridView)

@@ -483,7 +483,7 @@ Partial Module DatabaseSetup
         ' The table goes through an Object variable and is read back, so whatever table the call
         ' leaves in obj_temp replaces bv.
         obj_temp = bv
-        DataTools.dul(obj_temp, str2)
+        DataTools.SaveTable(obj_temp, str2)
         bv = obj_temp
 
         bv.Dispose()
@@ -496,7 +496,7 @@ Partial Module DatabaseSetup
 
         str1 = DataTools.Messages(1917)
         obj_temp = id
-        DataTools.dul(obj_temp, str1)
+        DataTools.SaveTable(obj_temp, str1)
         id = obj_temp
 
         ' The writer appends, so existing content at this path is kept ahead of the new rows.
@@ -698,7 +698,7 @@ Partial Module DatabaseSetup
 
                         str1 = DataTools.Messages(169)
                         obj_temp = tvt
-                        DataTools.dul(obj_temp, str1)
+                        DataTools.SaveTable(obj_temp, str1)
                         tvt = obj_temp
 
                         tvt.Rows.Clear()
@@ -713,7 +713,7 @@ Partial Module DatabaseSetup
                 ' multiple of 100000.
                 str1 = DataTools.Messages(169)
                 obj_temp = tvt
-                DataTools.dul(obj_temp, str1)
+                DataTools.SaveTable(obj_temp, str1)
                 tvt = obj_temp
 
                 tvt.Dispose()
@@ -737,7 +737,7 @@ Partial Module DatabaseSetup
                 Call BuildReport()
                 DataTools.CurrentCommand = DataTools.Messages(2584)
                 DataTools.doe = 0
-                DataTools.dul(DataTools.CurrentCommand, DataTools.doe)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.doe)
                 If DataTools.doe > 1 Then
                     Dim xy As String
                     xy = DataTools.LanguageCodes(20)

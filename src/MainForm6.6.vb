@@ -103,9 +103,9 @@ Partial Friend NotInheritable Class MainForm6
             End If
         Next
 
-        ' The numbered table is passed to dul under the same name given to DropTable before it was
+        ' The numbered table is passed to SaveTable under the same name given to DropTable before it was
         ' built.
-        DataTools.dul(v_TabellaDestino, StringTable.bst(-1927809053))
+        DataTools.SaveTable(v_TabellaDestino, StringTable.bst(-1927809053))
         DataTools.DropTable(StringTable.bst(-1928243278))
 
         If p_ColonnaB = StringTable.bst(-1928238228) Or p_ColonnaB = StringTable.bst(-1928238212) Then
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class MainForm6
             Case DataTools.Messages(1735)
                 DataTools.dum(v_datagrid, v_formato)
             Case DataTools.Messages(1734)
-                DataTools.dul(v_datagrid, StringTable.bst(-1927943838))
+                DataTools.SaveGrid(v_datagrid, StringTable.bst(-1927943838))
         End Select
 
     End Sub
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class MainForm6
                 Case DataTools.Messages(1735)
                     DataTools.dum(v_datagrid, v_formato)
                 Case DataTools.Messages(1734)
-                    DataTools.dul(v_datagrid, StringTable.bst(-1927943838))
+                    DataTools.SaveGrid(v_datagrid, StringTable.bst(-1927943838))
             End Select
         End If
 

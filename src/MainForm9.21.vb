@@ -81,7 +81,7 @@ Partial Class MainForm9
                 Next
                 DataTools.CurrentCommand = "drop table word_age_rip_dat_ti_tab_"
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.dul(exportTable, "word_word_tp_dat_")
+                DataTools.SaveTable(exportTable, "word_word_tp_dat_")
 
 
                 equivalenceFlag = 0
@@ -147,7 +147,7 @@ Partial Class MainForm9
                             codeRow("") = _rowIndex + 1
                             codeTable.Rows.Add(codeRow)
                         Next
-                        DataTools.dul(codeTable, "")
+                        DataTools.SaveTable(codeTable, "")
 
                         DataTools.CurrentCommand = ""
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -447,7 +447,7 @@ Partial Class MainForm9
                     colorRow("") = blues(_rowIndex)
                     colorTable.Rows.Add(colorRow)
                 Next
-                DataTools.dul(colorTable, "drop table word_hie_dis_cla_for_bp_plo")
+                DataTools.SaveTable(colorTable, "drop table word_hie_dis_cla_for_bp_plo")
             End If
         End If
         'usa graphics 

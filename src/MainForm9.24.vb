@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.CurrentCommand = StringTable.bst(-1927911489)
                 ' Reset to zero before each call so each segment starts from the same value.
                 DataTools.doe = 0
-                DataTools.dul(DataTools.CurrentCommand, DataTools.doe)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.doe)
                 vLinksCount = CInt(DataTools.doe)
                 vDescription = String.Empty
                 ' The link list is added only when the count is above 1. With 0 or 1 links the

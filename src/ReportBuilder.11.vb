@@ -70,7 +70,7 @@ Partial Module ReportBuilder
             resultTable.Rows.Add(newRow)
         Next
 
-        DataTools.dul(resultTable, StringTable.bst(-1927977691))
+        DataTools.SaveTable(resultTable, StringTable.bst(-1927977691))
 
         DataTools.CurrentCommand = StringTable.bst(-1928264523)
         Dim elementTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
@@ -131,7 +131,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927849390)
                 Dim layoutTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 Dim layoutColumns As Integer = layoutTable.Columns.Count
-                DataTools.dul(filteredTable, StringTable.bst(-1927977691))
+                DataTools.SaveTable(filteredTable, StringTable.bst(-1927977691))
                 DataTools.dul(StringTable.bst(-1927977691), DataTools.dpb)
                 DataTools.dsg = StringTable.bst(-1927470239)
             End If
@@ -158,7 +158,7 @@ Partial Module ReportBuilder
 
             DataTools.CurrentCommand = StringTable.bst(-1927470876)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.dul(totalsTable, StringTable.bst(-1927977691))
+            DataTools.SaveTable(totalsTable, StringTable.bst(-1927977691))
 
             DataTools.CurrentCommand = StringTable.bst(-1927470976)
             Dim membership As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
@@ -212,7 +212,7 @@ Partial Module ReportBuilder
                     centroidTable.Rows.Add(centroidRow)
                 Next
 
-                DataTools.dul(centroidTable, StringTable.bst(-1927842126))
+                DataTools.SaveTable(centroidTable, StringTable.bst(-1927842126))
 
                 DataTools.CurrentCommand = StringTable.bst(-1927471074)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -252,7 +252,7 @@ Partial Module ReportBuilder
                     contributionTable.Rows.Add(contributionRow)
                 Next
 
-                DataTools.dul(contributionTable, StringTable.bst(-1927842190))
+                DataTools.SaveTable(contributionTable, StringTable.bst(-1927842190))
             End If
 
             ' classCountText must be numeric here, since CInt raises InvalidCastException on other
@@ -700,7 +700,7 @@ Partial Module ReportBuilder
                     distanceTable.Rows.Add(distanceRow)
                 Next
 
-                DataTools.dul(distanceTable, StringTable.bst(-1927976295))
+                DataTools.SaveTable(distanceTable, StringTable.bst(-1927976295))
 
                 writer.WriteLine(StringTable.bst(-1927917955))
                 writer.WriteLine(StringTable.bst(-1927916393))

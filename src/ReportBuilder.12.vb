@@ -60,7 +60,7 @@ Partial Module ReportBuilder
         Next row
 
         Argomento1 = StringTable.bst(-1928041538)
-        ltmp = ltmy : DataTools.dul(ltmp, Argomento1)
+        ltmp = ltmy : DataTools.SaveTable(ltmp, Argomento1)
 
         ltmy = ltmp
         DataTools.DropTable(StringTable.bst(-1928041723))
@@ -97,7 +97,7 @@ Partial Module ReportBuilder
         Next col
 
         Argomento1 = StringTable.bst(-1928041723)
-        ltmp = prom : DataTools.dul(ltmp, Argomento1)
+        ltmp = prom : DataTools.SaveTable(ltmp, Argomento1)
 
         prom = ltmp
 

@@ -270,7 +270,7 @@ Module ReportBuilder
                     DataTools.CurrentCommand = StringTable.bst(-1928046150)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 End If
-                DataTools.dul(StringTable.bst(-1927809207))
+                DataTools.DropTable(StringTable.bst(-1927809207))
                 BuildGroupTable()
             End If
             ' 881 comes only from the Catch in BuildGroupTable. In that case this call exports
@@ -367,8 +367,8 @@ Module ReportBuilder
 
         DataTools.CurrentCommand = StringTable.bst(-1927297169)
         DataTools.doe = 0
-        DataTools.dul(DataTools.CurrentCommand, DataTools.doe)
-        ' NumItems is reassigned here from dul. The value read earlier is not used after this
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.doe)
+        ' NumItems is reassigned here from ExecuteScalar. The value read earlier is not used after this
         ' point.
         NumItems = CInt(DataTools.doe)
         DataTools.CurrentCommand = StringTable.bst(-1927448188)
@@ -455,7 +455,7 @@ Module ReportBuilder
         Flag = 0
         DataTools.CurrentCommand = StringTable.bst(-1927866208)
         DataTools.doe = 0
-        DataTools.dul(DataTools.CurrentCommand, DataTools.doe)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.doe)
         NumItems = CInt(DataTools.doe)
         Level = 2
         Flag = 0

@@ -109,9 +109,9 @@ Partial Module ReportExporter
                 Next
             Next
             valueFileName = StringTable.bst(-1927307068)
-            DataTools.dul(valueTable, valueFileName)
+            DataTools.SaveTable(valueTable, valueFileName)
 
-            ' The field columns are dropped only after valueTable has been saved by dul. Reversing
+            ' The field columns are dropped only after valueTable has been saved by SaveTable. Reversing
             ' these two steps would lose the per-field values.
             For i = lastColumnIndex To 0 Step -1
                 dropField = StringTable.bst(-1927834497) & Trim(Str(i))
@@ -146,7 +146,7 @@ Partial Module ReportExporter
                 Next
             Next
             groupFileName = StringTable.bst(-1927307003)
-            DataTools.dul(groupTable, groupFileName)
+            DataTools.SaveTable(groupTable, groupFileName)
 
             DataTools.DropTable(StringTable.bst(-1927808317))
             DataTools.CurrentCommand = StringTable.bst(-1927305308)

@@ -306,7 +306,7 @@ Partial Module ReportExporter
         hasOption = 0
         DataTools.CurrentCommand = StringTable.bst(-1927866208)
         DataTools.doe = 0
-        DataTools.dul(DataTools.CurrentCommand, DataTools.doe)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.doe)
         itemCount = CInt(DataTools.doe)
         ReDim pairCounts(itemCount, itemCount)
         windowSize = 2000

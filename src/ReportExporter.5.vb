@@ -183,7 +183,7 @@ Partial Module ReportExporter
                     contextWords.Rows(i)(2) = i + 1
                 Next
                 ctxTableName = StringTable.bst(-1927342948)
-                DataTools.dul(contextWords, ctxTableName)
+                DataTools.SaveTable(contextWords, ctxTableName)
             Else
                 vcol = clusters(k)
                 DataTools.CurrentCommand = StringTable.bst(-1927287665) & UCase(vcol) & StringTable.bst(-1927287328)
@@ -230,7 +230,7 @@ Partial Module ReportExporter
             DataTools.CurrentCommand = StringTable.bst(-1927287539)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             vocTableName = StringTable.bst(-1927342948)
-            DataTools.dul(wordsCopy, vocTableName)
+            DataTools.SaveTable(wordsCopy, vocTableName)
 
             DataTools.CurrentCommand = StringTable.bst(-1927287519)
             freqTable = DataTools.GetDataTable(DataTools.CurrentCommand)
@@ -379,7 +379,7 @@ Partial Module ReportExporter
         Next k
 
         resultTableName = StringTable.bst(-1927869201)
-        DataTools.dul(resultTable, resultTableName)
+        DataTools.SaveTable(resultTable, resultTableName)
         DataTools.DropTable(StringTable.bst(-1927288456))
         DataTools.DropTable(StringTable.bst(-1927869256))
         DataTools.CurrentCommand = StringTable.bst(-1927291988)

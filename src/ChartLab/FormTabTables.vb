@@ -336,7 +336,7 @@ Partial Public Class FormTabTables
                         writer.WriteLine(StringTable.bst(-1927914015))
 
                         docNo = _rowIndex
-                        DataTools.CurrentCommand = StringTable.bst(-1928024248) & docNo & StringTable.bst(-1927847559) : DataTools.dog = 0 : DataTools.dul(DataTools.CurrentCommand, DataTools.dog) : chiValue = DataTools.dog
+                        DataTools.CurrentCommand = StringTable.bst(-1928024248) & docNo & StringTable.bst(-1927847559) : DataTools.dog = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.dog) : chiValue = DataTools.dog
 
                         ' Documents below the threshold get a heading but no chunks.
                         If chiValue >= 3.84 Then

@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class MainForm7
                 itemIndex = itemIndex + 1
             Next item
 
-            DataTools.dul(CObj(resultTable), StringTable.bst(-1927809994))
+            DataTools.SaveTable(CObj(resultTable), StringTable.bst(-1927809994))
 
             NewCodeTextBox.Text = String.Empty
 
@@ -585,7 +585,7 @@ Partial Friend NotInheritable Class MainForm7
 
             Next
 
-            DataTools.dul(CObj(resultTable), StringTable.bst(-1927810695))
+            DataTools.SaveTable(CObj(resultTable), StringTable.bst(-1927810695))
 
         Catch ex As Exception
 
