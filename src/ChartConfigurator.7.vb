@@ -63,7 +63,7 @@ Partial Module ChartConfigurator
 
       Dim reportPath = DataTools.dpp & StringTable.bst(-1928115786)
       Dim pathCopy = reportPath
-      DataTools.duq(pathCopy)
+      DataTools.DeleteFileIfExists(pathCopy)
       ' The report is opened in append mode, so anything already in the file stays ahead of this
       ' output.
       Using writer As New StreamWriter(reportPath, True)

@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class ChartForm
                 My.Forms.ProgressForm.Close()
             Else
                 fileNameCopy = saveDialog.FileName
-                DataTools.duq(fileNameCopy)
+                DataTools.DeleteFileIfExists(fileNameCopy)
 
                 ' The file is opened in append mode. Choosing an existing file adds this report
                 ' after its current content instead of replacing it.
@@ -619,7 +619,7 @@ Partial Friend NotInheritable Class ChartForm
                 My.Forms.ProgressForm.Close()
             Else
                 legacyFileNameCopy = legacyDialog.FileName
-                DataTools.duq(legacyFileNameCopy)
+                DataTools.DeleteFileIfExists(legacyFileNameCopy)
 
                 ' The statistics and label tables are rebuilt inside the Using block, after the
                 ' file is already open for append.

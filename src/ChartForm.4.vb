@@ -129,7 +129,7 @@ Partial Class ChartForm
                 Dim fileName As String
                 fileName = matrixDialog.FileName
 
-                DataTools.duq(fileName)
+                DataTools.DeleteFileIfExists(fileName)
 
                 ' True opens the file in append mode, so text is added to the end of any existing
                 ' file at that path.
@@ -197,7 +197,7 @@ Partial Class ChartForm
                 Dim fileName As String
                 fileName = exportDialog.FileName
 
-                DataTools.duq(fileName)
+                DataTools.DeleteFileIfExists(fileName)
 
                 Using writer As StreamWriter = New StreamWriter(exportDialog.FileName, True)
                     Dim output As String

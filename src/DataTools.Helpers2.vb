@@ -701,7 +701,9 @@ Partial Module DataTools
         Return WriteDataTableToFile(fileName, table, separator, errorMessage)
     End Function
 
-    ' FILE: delete the file when it is there (body: DeleteFileIfExists)
+    ' FILE: delete the file when it is there (body: DeleteFileIfExists). duq stays for the licence
+    ' and start-up checks of DataTools.vb and DataTools.2.vb and for the LicenseKey file line of
+    ' SimilarityAnalyzer.vb.
     Public Sub duq(ByRef filePath As String)
         DeleteFileIfExists(filePath)
     End Sub

@@ -15,7 +15,7 @@ Imports System.IO
 ' family, it calls the family's body or original name: ExecuteCommand (run a statement), DropTable
 ' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu), dup
 ' (scalar into a ByRef variable), TableExists, ColumnExists (two-name test), SaveTable (store a
-' DataTable as a table), duq (delete a file if present), duv (text clean-up), dun (prepare a
+' DataTable as a table), DeleteFileIfExists, duv (text clean-up), dun (prepare a
 ' chart).
 Partial Module DataTools
 
@@ -324,23 +324,23 @@ Partial Module DataTools
     ''' Deletes the file before the caller writes it again in append mode.
     ''' </summary>
     Public Sub Kill_file(ByVal fileName As String)
-        duq(fileName)
+        DeleteFileIfExists(fileName)
     End Sub
 
     Public Sub PrepareFile(ByVal fileName As String)
-        duq(fileName)
+        DeleteFileIfExists(fileName)
     End Sub
 
     Public Sub DeleteExistingFile(ByVal fileName As String)
-        duq(fileName)
+        DeleteFileIfExists(fileName)
     End Sub
 
     Public Sub Save_Path_Archiviation(ByVal fileName As String)
-        duq(fileName)
+        DeleteFileIfExists(fileName)
     End Sub
 
     Public Sub SaveLastPath(ByVal fileName As String)
-        duq(fileName)
+        DeleteFileIfExists(fileName)
     End Sub
 
     ''' <summary>

@@ -215,7 +215,7 @@ Partial Module DataTools
         backupPath = filepath & StringTable.bst(-1928319203)
         Try
             Dim pathToDelete As String = backupPath
-            duq(backupPath)
+            DeleteFileIfExists(backupPath)
             If File.Exists(sourcePath) Then
                 ' File.Copy without the overwrite flag throws if the backup already exists, which
                 ' is why the backup path is handled first.
@@ -232,7 +232,7 @@ Partial Module DataTools
 
             ' Save the text to the original file as UTF-8
             pathToDelete = sourcePath
-            duq(pathToDelete)
+            DeleteFileIfExists(pathToDelete)
             ' Encoding.UTF8 writes a byte order mark, so IsUnicodeFile returns True for the
             ' rewritten file.
             File.WriteAllText(filepath, content, System.Text.Encoding.UTF8)

@@ -589,9 +589,9 @@ Partial Module DatabaseSetup
             Else : dp = DataTools.Messages(2576)
             End If
 
-            ' The writer below appends, so anything left at this path after duq would precede this
+            ' The writer below appends, so anything left at this path after DeleteFileIfExists would precede this
             ' batch's lines.
-            Call DataTools.duq(DataTools.dpp & DataTools.Messages(2577))
+            Call DataTools.DeleteFileIfExists(DataTools.dpp & DataTools.Messages(2577))
 
             Using writer As StreamWriter = New StreamWriter(DataTools.dpp & DataTools.Messages(2577), True, System.Text.Encoding.UTF8)
 
@@ -726,7 +726,7 @@ Partial Module DatabaseSetup
 
         Next p1
 
-        Call DataTools.duq(DataTools.dpp & DataTools.Messages(2577))
+        Call DataTools.DeleteFileIfExists(DataTools.dpp & DataTools.Messages(2577))
 
         ' The report is offered only when OptionValues(1) is at most 30000 and OptionValues(7) is 1.
         If DataTools.OptionValues(1) <= 30000 And DataTools.OptionValues(7) = 1 Then
@@ -763,9 +763,9 @@ Partial Module DatabaseSetup
         DataTools.ErrorCode = 0
 
         ' Every early exit sets 991, calls dur and returns before reaching these calls.
-        Call DataTools.duq(DataTools.dpp & "Corpus_Tokenized.txt")
+        Call DataTools.DeleteFileIfExists(DataTools.dpp & "Corpus_Tokenized.txt")
 
-        Call DataTools.duq(DataTools.dpp & DataTools.dwf)
+        Call DataTools.DeleteFileIfExists(DataTools.dpp & DataTools.dwf)
 
         DataTools.duo(DataTools.LicenseKey)
 

@@ -316,7 +316,7 @@ Partial Module DatabaseSetup
             If useWordTable Then wordAdapter.Fill(wordTable)
             '
             outputFile = DataTools.dpp & StringTable.bst(-1928178042)
-            DataTools.duq(outputFile)
+            DataTools.DeleteFileIfExists(outputFile)
             '
             ' MAIN REPLACEMENT
             '
@@ -413,7 +413,7 @@ Partial Module DatabaseSetup
                     partFiles(partIndex) = DataTools.dpp & StringTable.bst(-1927381863) & Format(partIndex, StringTable.bst(-1927896601))
                     '
                     partOutputFile = DataTools.dpp & StringTable.bst(-1927381863) & Format(partIndex, StringTable.bst(-1927896601))
-                    DataTools.duq(partOutputFile)
+                    DataTools.DeleteFileIfExists(partOutputFile)
                     IO.File.WriteAllText(DataTools.dpp & StringTable.bst(-1927381863) & Format(partIndex, StringTable.bst(-1927896601)), content)
                     '
                 Next
@@ -434,7 +434,7 @@ Partial Module DatabaseSetup
             If sizeClass = StringTable.bst(-1927383631) Then
                 '
                 finalFile = DataTools.dpp & StringTable.bst(-1928178042)
-                DataTools.duq(finalFile)
+                DataTools.DeleteFileIfExists(finalFile)
                 '
                 IO.File.WriteAllText(DataTools.dpp & StringTable.bst(-1928178042), content)
                 '

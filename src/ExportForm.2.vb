@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class ExportForm
         saveFileDialog_041.InitialDirectory = DataTools.InitialDirectory
         If saveFileDialog_041.ShowDialog() = DialogResult.OK Then
             Dim or_ As String = saveFileDialog_041.FileName
-            DataTools.duq(or_)
+            DataTools.DeleteFileIfExists(or_)
             Using aFileStrm As New IO.StreamWriter(saveFileDialog_041.FileName)
                 aFileStrm.Write(by)
                 aFileStrm.Close()
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class ExportForm
             Dim s_line As String = Nothing
             Try
                 Dim saveAs_ As String = KwicSave_.FileName
-                DataTools.duq(saveAs_)
+                DataTools.DeleteFileIfExists(saveAs_)
                 ' The file opens in append mode, so choosing an existing file adds the matrix
                 ' after its current content.
                 Using ktau As New StreamWriter(KwicSave_.FileName, True, System.Text.Encoding.UTF8)
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class ExportForm
                 Dim s_line As String = Nothing
                 Try
                     Dim saveAs_ As String = KwicSave_.FileName
-                    DataTools.duq(saveAs_)
+                    DataTools.DeleteFileIfExists(saveAs_)
                     Using ktau As New StreamWriter(KwicSave_.FileName, True, System.Text.Encoding.UTF8)
                         s_line = String.Empty
                         s_line = StringTable.bst(-1927825843)

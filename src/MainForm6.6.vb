@@ -328,8 +328,8 @@ Partial Friend NotInheritable Class MainForm6
             ' Only the writing is inside Try. An exception from GetDataTable above is not caught here.
             Try
                 v_fileA = v_dialogoA.FileName
-                DataTools.duq(v_fileA)
-                ' Append mode keeps whatever the file holds after duq, and the header follows it.
+                DataTools.DeleteFileIfExists(v_fileA)
+                ' Append mode keeps whatever the file holds after DeleteFileIfExists, and the header follows it.
                 Using v_scrivi As New StreamWriter(v_dialogoA.FileName, True, Encoding.UTF8)
                     v_scrivi.WriteLine(StringTable.bst(-1928057103))
                     For _rowIndex = 0 To v_tabellaA.Rows.Count - 1
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class MainForm6
             v_tabellaB = DataTools.GetDataTable(DataTools.CurrentCommand)
             Try
                 v_fileB = v_dialogoB.FileName
-                DataTools.duq(v_fileB)
+                DataTools.DeleteFileIfExists(v_fileB)
                 Using v_scrivi As New StreamWriter(v_dialogoB.FileName, True, Encoding.UTF8)
                     v_scrivi.WriteLine(StringTable.bst(-1928057053))
                     For _rowIndex = 0 To v_tabellaB.Rows.Count - 1

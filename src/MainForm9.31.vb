@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
         outE = SaveFileDialog.FileName
-        DataTools.duq(outE)
+        DataTools.DeleteFileIfExists(outE)
         Try
 
             ' The second argument True opens the file for appending. Choosing an existing file

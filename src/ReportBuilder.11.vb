@@ -438,7 +438,7 @@ Partial Module ReportBuilder
             End If
 
             Dim checkedPath As String = reportPath
-            DataTools.duq(checkedPath)
+            DataTools.DeleteFileIfExists(checkedPath)
 
             ' The file is opened in append mode, so it is created when missing and each run adds a
             ' new report after earlier ones. StreamWriter does not create folders, so the folder

@@ -18,7 +18,7 @@ Partial Module ReportBuilder
         Try
             Dim pathout As String = StringTable.bst(-1927424590)
 
-            DataTools.duq(pathout)
+            DataTools.DeleteFileIfExists(pathout)
             Dim testo As String = String.Empty
             Dim pre As Long = 1
             ' True appends, so earlier file content is kept.

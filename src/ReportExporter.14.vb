@@ -325,7 +325,7 @@ Partial Module ReportExporter
         Else
             Try
                 fileName = saveDialog.FileName
-                DataTools.duq(fileName)
+                DataTools.DeleteFileIfExists(fileName)
                 ' The writer opens in append mode, so if the file exists at this point the page is
                 ' added after its current content.
                 Using writer As New IO.StreamWriter(saveDialog.FileName, True)

@@ -400,7 +400,7 @@ Partial Module ReportExporter
         If sfd.ShowDialog() <> DialogResult.OK Or sfd.FileName = "" Then
         Else
             chosenFile = sfd.FileName
-            DataTools.duq(chosenFile)
+            DataTools.DeleteFileIfExists(chosenFile)
             ' The writer appends, so an existing file keeps its contents and the report is added
             ' at its end.
             Using sw As New StreamWriter(sfd.FileName, True)

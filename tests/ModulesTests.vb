@@ -332,9 +332,9 @@ Public Class ModulesTests
     Public Sub TheFileHelperDeletesAFileAndPassesOverAMissingOne()
         Dim file As String = Path.Combine(Path.GetTempPath(), "appmod-" & Guid.NewGuid().ToString("N") & ".txt")
         IO.File.WriteAllText(file, "old")
-        DataTools.duq(file)
+        DataTools.DeleteFileIfExists(file)
         Assert.False(IO.File.Exists(file))
-        DataTools.duq(file)
+        DataTools.DeleteFileIfExists(file)
     End Sub
 
     <Fact>

@@ -64,7 +64,7 @@ Partial Public Class FormTabTables
             ' any file is opened.
             If su.ShowDialog <> Windows.Forms.DialogResult.OK Or su.FileName = String.Empty Then My.Forms.ProgressForm.Close() : Exit Sub
 
-            chosenFile = su.FileName : DataTools.duq(chosenFile)
+            chosenFile = su.FileName : DataTools.DeleteFileIfExists(chosenFile)
 
             ' The second argument True opens the file for appending, so choosing an existing file
             ' adds the report after its current content instead of replacing it.
@@ -487,7 +487,7 @@ Partial Public Class FormTabTables
             su.FileName = defaultName : su.Filter = StringTable.bst(-1927912291) : su.Title = StringTable.bst(-1927912268) : su.InitialDirectory = DataTools.InitialDirectory
             If su.ShowDialog <> Windows.Forms.DialogResult.OK Or su.FileName = String.Empty Then My.Forms.ProgressForm.Close() : Exit Sub
 
-            chosenFile = su.FileName : DataTools.duq(chosenFile)
+            chosenFile = su.FileName : DataTools.DeleteFileIfExists(chosenFile)
 
             Using writer As New System.IO.StreamWriter(su.FileName, True)
                 DataTools.DropTable(StringTable.bst(-1927998975))
