@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Dim textType As String
         Select Case clickedText
             Case Messages(1735)            ' (csv) esporta in Excel
-                dum(grid, csvType)
+                SaveGrid(grid, csvType)
             Case Messages(1734)            ' (txt) esporta in txt
                 textType = GetString(-1927943838)
                 SaveGrid(grid, textType)
@@ -449,7 +449,7 @@ Partial Friend NotInheritable Class AnalysisForm
                 If _isBusy = True Then
                     csvType = GetString(-1927942937)
                 End If
-                Call dum(grid, csvType)
+                Call SaveGrid(grid, csvType)
             Case Messages(1734)                      ' "Esporta in txt"
                 textType = GetString(-1927943838)
                 Call SaveGrid(grid, textType)

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class ChartForm
 
         DataTools.CurrentCommand = StringTable.bst(-1928021596) & DataTools.LanguageCodes(11) & StringTable.bst(-1928007985) & DataTools.LanguageCodes(11) & ""
         DataTools.ScalarResult = 0
-        DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         onc = CInt(DataTools.ScalarResult)
         ' Only 20 group slots exist, so a larger count is refused.
         If onc > 20 Then

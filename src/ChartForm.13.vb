@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' Reset before each call so that, if the call leaves it untouched, the row
                         ' gets an empty label rather than the previous group's.
                         labelValue = ""
-                        DataTools.dus(DataTools.CurrentCommand, labelValue)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, labelValue)
                         labelRow(StringTable.bst(-1928027181)) = labelValue
                         labelTable.Rows.Add(labelRow)
                     Next
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class ChartForm
 
                     DataTools.CurrentCommand = StringTable.bst(-1927931219)
                     DataTools.ScalarResult = 0
-                    DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     groupCount = CInt(DataTools.ScalarResult)
 
                     ' If fewer rows are counted than there are groups, the label table is built a
@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class ChartForm
                             extraLabelRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & indexSuffix
                             DataTools.CurrentCommand = StringTable.bst(-1928027961) + indexSuffix + StringTable.bst(-1927866227)
                             extraLabelValue = ""
-                            DataTools.dus(DataTools.CurrentCommand, extraLabelValue)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, extraLabelValue)
                             extraLabelRow(StringTable.bst(-1928027181)) = extraLabelValue
                             extraLabelTable.Rows.Add(extraLabelRow)
                         Next
@@ -216,13 +216,13 @@ Partial Friend NotInheritable Class ChartForm
 
                     DataTools.CurrentCommand = StringTable.bst(-1928028044)
                     DataTools.ScalarResult = 0
-                    DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     partitionCount = CInt(DataTools.ScalarResult)
 
                     If partitionCount > 0 Then
                         DataTools.CurrentCommand = StringTable.bst(-1928021504)
                         DataTools.ScalarResult = 0
-                        DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         partitionRows = CInt(DataTools.ScalarResult)
                         hasPartition = 1
                     End If
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class ChartForm
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.bst(-1927937294)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             segmentCount = CInt(DataTools.ScalarResult)
 
             DataTools.CurrentCommand = StringTable.bst(-1928027846) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026396) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026472) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026532) & Trim(Str(DataTools.dpb)) & ""
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class ChartForm
 
             DataTools.CurrentCommand = StringTable.bst(-1928037924)
             totalUnits = 0
-            DataTools.duo(DataTools.CurrentCommand, totalUnits)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, totalUnits)
 
             ' The default file name combines the license key and the group count.
             baseName = licenseCopy & StringTable.bst(-1928026503) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1927914352)
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class ChartForm
                         currentNo = _currentIndex
                         DataTools.CurrentCommand = StringTable.bst(-1928026737) & currentNo & StringTable.bst(-1927816488)
                         DataTools.ScalarResult = 0
-                        DataTools.dun(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         chiValue = DataTools.ScalarResult
 
                         hasTable = 0
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class ChartForm
                             DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.dog)
                             chiValue = DataTools.dog
 
-                            ' This tests a value read through ExecuteScalar into dog, not the dun value
+                            ' This tests a value read through ExecuteScalar into dog, not the ScalarResult value
                             ' tested in the earlier loop. The same 3.84 cut-off decides whether
                             ' passages are written for the group.
                             If chiValue >= 3.84 Then
@@ -697,7 +697,7 @@ Partial Friend NotInheritable Class ChartForm
                             legacyLabelRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & indexSuffix
                             DataTools.CurrentCommand = StringTable.bst(-1928027154) + indexSuffix + StringTable.bst(-1927843274)
                             legacyLabelValue = ""
-                            DataTools.dus(DataTools.CurrentCommand, legacyLabelValue)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, legacyLabelValue)
                             legacyLabelRow(StringTable.bst(-1928027181)) = legacyLabelValue
                             legacyLabelTable.Rows.Add(legacyLabelRow)
                         Next
@@ -707,7 +707,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         DataTools.CurrentCommand = StringTable.bst(-1928031602)
                         DataTools.ScalarResult = 0
-                        DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         groupCount = CInt(DataTools.ScalarResult)
 
                         If groupCount < DataTools.dpb Then
@@ -730,7 +730,7 @@ Partial Friend NotInheritable Class ChartForm
                                 legacyExtraRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & indexSuffix
                                 DataTools.CurrentCommand = StringTable.bst(-1928027961) + indexSuffix + StringTable.bst(-1927843274)
                                 legacyExtraValue = ""
-                                DataTools.dus(DataTools.CurrentCommand, legacyExtraValue)
+                                DataTools.ExecuteScalar(DataTools.CurrentCommand, legacyExtraValue)
                                 legacyExtraRow(StringTable.bst(-1928027181)) = legacyExtraValue
                                 legacyExtraTable.Rows.Add(legacyExtraRow)
                             Next
@@ -743,13 +743,13 @@ Partial Friend NotInheritable Class ChartForm
 
                         DataTools.CurrentCommand = StringTable.bst(-1928031568)
                         DataTools.ScalarResult = 0
-                        DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         partitionCount = CInt(DataTools.ScalarResult)
 
                         If partitionCount > 0 Then
                             DataTools.CurrentCommand = StringTable.bst(-1928031271)
                             DataTools.ScalarResult = 0
-                            DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                             partitionRows = CInt(DataTools.ScalarResult)
                             hasPartition = 1
                         End If
@@ -759,7 +759,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.bst(-1928050629)
                     DataTools.ScalarResult = 0
-                    DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     segmentCount = CInt(DataTools.ScalarResult)
 
                     DataTools.CurrentCommand = StringTable.bst(-1928050114) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031349) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031312) & Trim(Str(DataTools.dpb)) & ""

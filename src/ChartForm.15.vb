@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class ChartForm
                 PesgoViewer.PeString.MainTitle = StringTable.bst(-1928028688)
                 DataTools.CurrentCommand = StringTable.bst(-1927937294)
                 b = 0
-                DataTools.duo(DataTools.CurrentCommand, b)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, b)
                 ItemCount = b
                 DataTools.CurrentCommand = StringTable.bst(-1928027846) + LTrim(Str(DataTools.dpb)) + StringTable.bst(-1928026396) + LTrim(Str(DataTools.dpb)) + StringTable.bst(-1928026489) + LTrim(Str(DataTools.dpb)) + StringTable.bst(-1928026472) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026532) + Trim(Str(DataTools.dpb)) + ""
                 s = DataTools.GetDataTable(DataTools.CurrentCommand)
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 DataTools.CurrentCommand = StringTable.bst(-1928028792) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Replace(Trim(ComboBox03.Text), "'", "''") + StringTable.bst(-1928028886)
 
-                b = 0 : DataTools.dup(DataTools.CurrentCommand, b)
+                b = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, b)
                 DataTools.CurrentCommand = StringTable.bst(-1928027846) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026396) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928026489) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928035601) + DataTools.LanguageCodes(11) + StringTable.bst(-1928007022) + Replace(Trim(ComboBox03.Text), "'", "''") + StringTable.bst(-1928035751) + Trim(Str(DataTools.dpb)) + ""
                 s2 = DataTools.GetDataTable(DataTools.CurrentCommand)
                 For _currentIndex = 1 To DataTools.dpb
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class ChartForm
             GroupCount = 0
             DataTools.CurrentCommand = StringTable.bst(-1928035839) + Trim(Str(DataTools.dpb)) + StringTable.bst(-1928035388)
             ItemCount = 0
-            DataTools.dup(DataTools.CurrentCommand, ItemCount)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, ItemCount)
         End If
 
 

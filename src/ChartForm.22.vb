@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class ChartForm
                 '
                 DataTools.ProbeSize = 0
                 '
-                DataTools.dup(DataTools.CurrentCommand, DataTools.ProbeSize)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ProbeSize)
                 Dim r1 As Integer = DataTools.ProbeSize
 
                 ' More than one entry is treated like an empty workspace, so the full choice
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class ChartForm
                 '
                 DataTools.ProbeSize = 0
 
-                DataTools.dup(DataTools.CurrentCommand, DataTools.ProbeSize)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ProbeSize)
 
                 Dim r1 As Integer = DataTools.ProbeSize
 
@@ -873,7 +873,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930046)
                         DataTools.ProbeSize = 0
-                        DataTools.dup(DataTools.CurrentCommand, DataTools.ProbeSize)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ProbeSize)
                         ' This count is embedded in the numbering command below.
                         Dim r1 As Integer = DataTools.ProbeSize
                         '
@@ -1023,7 +1023,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930046)
                         DataTools.ProbeSize = 0
-                        DataTools.dup(DataTools.CurrentCommand, DataTools.ProbeSize)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ProbeSize)
                         Dim r1 As Integer = DataTools.ProbeSize
 
                         '   attribuzione del progressivo

@@ -78,9 +78,9 @@ Partial Class ChartForm
 
             DataTools.doc = corpusHeader
             DataTools.doe = 0
-            DataTools.dup(DataTools.doc, DataTools.doe)
+            DataTools.ExecuteScalar(DataTools.doc, DataTools.doe)
 
-            ' The bigram loop ends at ItemCount, so this is whatever doe holds after dup. doe is
+            ' The bigram loop ends at ItemCount, so this is whatever doe holds after ExecuteScalar. doe is
             ' zeroed first so an earlier value is not carried over.
             ItemCount = DataTools.doe   'model size-----------max number of words----------------
             startPosition = 1 'from this position

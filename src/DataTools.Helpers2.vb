@@ -186,20 +186,9 @@ Partial Module DataTools
         DropTable(tableName)
     End Sub
 
-    ' SCAL: a query's first value into the caller's variable (body: ExecuteScalar)
-    Public Sub duo(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
+    ' SCAL: a query's first value into the caller's variable (body: ExecuteScalar). dup stays for
+    ' the trial-size check of DataTools.2.vb (DetectFileFormat, under HasFatalError).
     Public Sub dup(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub dus(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub dum(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub dun(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ExecuteCommand(ByRef sql As String, ByRef result As Object)
@@ -278,9 +267,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ReadIniNumber(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub iDic(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub SQL_row_count(ByRef sql As String, ByRef result As Object)
@@ -449,9 +435,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub SelectTotal(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub fkOpen(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub read_param(ByRef sql As String, ByRef result As Object)
@@ -684,9 +667,6 @@ Partial Module DataTools
     Public Sub ExportTableData(ByVal grid As DataGridView, ByRef fileName As String)
         SaveGrid(grid, fileName)
     End Sub
-    Public Sub dum(ByVal grid As DataGridView, ByRef fileName As String)
-        SaveGrid(grid, fileName)
-    End Sub
 
     ' GRID2 without the header line (CopiaDati; CopiaDatiConIntestazioni, 'with headings', keeps it)
     Public Sub CopiaDati(ByVal grid As DataGridView, ByRef fileName As String)
@@ -890,9 +870,6 @@ Partial Module DataTools
         PrepareChart(chart)
     End Sub
     Public Sub ResetColors(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
-    Public Sub dun(ByVal chart As Object)
         PrepareChart(chart)
     End Sub
 

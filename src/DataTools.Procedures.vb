@@ -13,10 +13,10 @@ Imports System.IO
 ' families (those live in DataTools.Helpers.vb). Several names here are the same routine under
 ' the name each caller gives it; they reach one body. Where a routine hands work to a helper
 ' family, it calls the family's body or original name: ExecuteCommand (run a statement), DropTable
-' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu), dup
-' (scalar into a ByRef variable), TableExists, ColumnExists (two-name test), SaveTable (store a
-' DataTable as a table), DeleteFileIfExists, duv (text clean-up), dun (prepare a
-' chart).
+' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu),
+' ExecuteScalar (scalar into a ByRef variable), TableExists, ColumnExists (two-name test),
+' SaveTable (store a DataTable as a table), DeleteFileIfExists, duv (text clean-up),
+' PrepareChart (prepare a chart).
 Partial Module DataTools
 
     ' ------------------------------------------------------------------ language and start-up
@@ -290,15 +290,15 @@ Partial Module DataTools
     ''' A scalar query into result: the query text is set by the caller just before.
     ''' </summary>
     Public Sub RunCountQuery(ByVal query As String, ByRef result As Long)
-        dup(query, result)
+        ExecuteScalar(query, result)
     End Sub
 
     Public Sub ReadCorpusCount(ByVal query As String, ByRef result As Long)
-        dup(query, result)
+        ExecuteScalar(query, result)
     End Sub
 
     Public Sub ReadItemCount(ByVal query As String, ByRef result As Long)
-        dup(query, result)
+        ExecuteScalar(query, result)
     End Sub
 
     ''' <summary>
@@ -358,7 +358,7 @@ Partial Module DataTools
     ''' Prepares the chart handed in (CHART1); the caller reads the control back afterwards.
     ''' </summary>
     Public Sub Apri_Pagina_Web_Sub22(ByRef chart As Object)
-        dun(chart)
+        PrepareChart(chart)
     End Sub
 
     ' ------------------------------------------------------------------ the import run (MainForm8.8, DatabaseSetup)
@@ -560,10 +560,10 @@ Partial Module DataTools
     ''' </summary>
     Public Sub CountTexts(ByRef unitCount As Integer, ByRef wordCount As Integer)
         Dim count As Long = 0
-        dup(StringTable.GetString(-1927941384), count)
+        ExecuteScalar(StringTable.GetString(-1927941384), count)
         unitCount = CInt(count)
         count = 0
-        dup(StringTable.GetString(-1928044226), count)
+        ExecuteScalar(StringTable.GetString(-1928044226), count)
         wordCount = CInt(count)
     End Sub
 

@@ -68,8 +68,8 @@ Partial Module DatabaseSetup
         '
         DataTools.doc = StringTable.bst(-1927931307)
         DataTools.ProbeSize = 0
-        DataTools.duo(DataTools.doc, DataTools.ProbeSize)
-        ' The export runs only when the count reported by duo matches the number of selected
+        DataTools.ExecuteScalar(DataTools.doc, DataTools.ProbeSize)
+        ' The export runs only when the count reported by ExecuteScalar matches the number of selected
         ' units. If it does not match, nothing is written and duk is kept.
         If DataTools.ProbeSize = itemCount Then
             '

@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class ExportForm
                 DataTools.CurrentCommand = StringTable.bst(-1928081944)
             End If
             DataTools.ScalarResult = 0
-            DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
             Dim r_id As Long = DataTools.ScalarResult
 
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class ExportForm
 
             DataTools.CurrentCommand = StringTable.bst(-1928082126)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             Dim num As Long = DataTools.ScalarResult
             ' The labels are 0-based, while the matrix below uses 1-based indices up to num.
             Dim vt_z1(CInt(num)) As String
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class ExportForm
         If DataTools.TableExists(syntax) Then
             DataTools.CurrentCommand = StringTable.bst(-1928082126)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         Else
             DataTools.ScalarResult = 0
         End If

@@ -113,10 +113,10 @@ Partial Friend NotInheritable Class MainForm6
         Else
             DataTools.CurrentCommand = StringTable.bst(-1928242513)
         End If
-        ' Reset before dup, so that if no value is set the matrix size is 0 instead of a stale
+        ' Reset before ExecuteScalar, so that if no value is set the matrix size is 0 instead of a stale
         ' result.
         DataTools.ScalarResult = 0
-        DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         ' CInt below throws OverflowException if the count exceeds Integer.MaxValue.
         p_Ingressi = DataTools.ScalarResult
         ' ReDim makes bounds 0..p_Ingressi. The numbering starts at 1, so row and column 0 stay at
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class MainForm6
                 GetDataGridView1().Refresh()
                 GetDataGridView1().Show()
             Case DataTools.Messages(1735)
-                DataTools.dum(v_datagrid, v_formato)
+                DataTools.SaveGrid(v_datagrid, v_formato)
             Case DataTools.Messages(1734)
                 DataTools.SaveGrid(v_datagrid, StringTable.bst(-1927943838))
         End Select
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class MainForm6
             v_formato = StringTable.bst(-1927943858)
             Select Case v_voce
                 Case DataTools.Messages(1735)
-                    DataTools.dum(v_datagrid, v_formato)
+                    DataTools.SaveGrid(v_datagrid, v_formato)
                 Case DataTools.Messages(1734)
                     DataTools.SaveGrid(v_datagrid, StringTable.bst(-1927943838))
             End Select

@@ -168,7 +168,7 @@ Partial Class MainForm9
         If DataTools.drl = 1 Then PeX.PeString.MainTitle = DataTools.Messages(769) Else PeX.PeString.MainTitle = DataTools.Messages(771) + KW + DataTools.Messages(770) + Trim(cbxTabMin.Text) + DataTools.Messages(768) + Trim(cbxTabMax.Text) + DataTools.Messages(509)
 
         Dim Filename As String = DataTools.LanguageCodes(19) : DataTools.CurrentCommand = DataTools.Messages(774) & Filename & DataTools.Messages(799) : DataTools.ScalarResult = 0
-        DataTools.fkOpen(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         PeX.PeString.SubTitle = DataTools.Messages(511) & DataTools.LanguageCodes(19) & DataTools.Messages(512)
         If DataTools.ScalarResult > 100 Then PeX.PeString.SubTitle = DataTools.Messages(511) & DataTools.LanguageCodes(19) & DataTools.Messages(483)
         DataTools.ScalarResult = 0

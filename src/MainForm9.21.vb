@@ -253,7 +253,7 @@ Partial Class MainForm9
         ScatterChart.PeFunction.ReinitializeResetImage()
         ScatterChart.PeFunction.Reset()
         ScatterChart.PeUserInterface.Dialog.Modal = False
-        DataTools.dun(ScatterChart)
+        DataTools.PrepareChart(ScatterChart)
 
         ChartConfigurator.ConfigureGraph(ScatterChart, labels, word_age_word1, word_age_word2, prc, PointCount, chartMode, _statusText)
 
@@ -285,7 +285,7 @@ Partial Class MainForm9
 
                 DataTools.CurrentCommand = "select * from word_hie_dis_cla_for_cor_ana"
                 DataTools.ScalarResult = 0
-                DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
                 Dim clusterCount As Integer = CInt(DataTools.ScalarResult)
                 ' With fewer than 20 clusters, the matrix work is skipped and words keep quadrant

@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class MainForm9
 
         DataTools.CurrentCommand = StringTable.bst(-1927924507)
         DataTools.ScalarResult = 0
-        DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         count = CInt(DataTools.ScalarResult)
         ' A count below 3 from the scalar query repeats part of the build before continuing.
         If count < 3 Then
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.LanguageCodes(11) = StringTable.bst(-1927931233)
         DataTools.CurrentCommand = StringTable.bst(-1927931219)
         DataTools.ScalarResult = 0
-        DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         count = CInt(DataTools.ScalarResult)
         ' A count of 5 or more sets ErrorCode to 45 but does not stop the remaining steps.
         If count >= 5 Then
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927872092) Then
             DataTools.CurrentCommand = StringTable.bst(-1927931307)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             totalCount = CInt(DataTools.ScalarResult)
             inRange = 0
             ' Both bounds are inclusive. A total of 20 or 30000 qualifies, and 19 or 30001 skips
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class MainForm9
 
                         DataTools.CurrentCommand = StringTable.bst(-1927930046)
                         DataTools.ScalarResult = 0
-                        DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         scalarValue = CInt(DataTools.ScalarResult)
 
                         found = 0

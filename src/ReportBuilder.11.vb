@@ -563,7 +563,7 @@ Partial Module ReportBuilder
 
                 DataTools.CurrentCommand = StringTable.bst(-1928047794)
                 DataTools.ScalarResult = 0
-                DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 Dim crossTableCount As Integer = CInt(DataTools.ScalarResult)
 
                 ' And does not short-circuit, so all three parts are evaluated every time.

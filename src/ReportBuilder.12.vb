@@ -116,7 +116,7 @@ Partial Module ReportBuilder
         If DataTools.TableExists(StringTable.bst(-1927845828)) Then prm = 1
 
         DataTools.CurrentCommand = StringTable.bst(-1927474312)
-        DataTools.ScalarResult = 0 : DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
         If DataTools.ScalarResult = 0 Then
             prm = 0
@@ -148,7 +148,7 @@ Partial Module ReportBuilder
         DataTools.CurrentCommand = StringTable.bst(-1927473170) : Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
         DataTools.CurrentCommand = StringTable.bst(-1928060076)
-        DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
         ' The cap of 150000 is checked before any arrays are filled. Above it, the form is closed,
         ' the count is shown, ErrorCode is set to 134 and the Sub exits, so Analyzer.ep never

@@ -123,7 +123,7 @@ Partial Module ReportBuilder
 
                 NumeroRighe = 0
                 DataTools.CurrentCommand = StringTable.bst(-1927375438)
-                DataTools.duo(DataTools.CurrentCommand, NumeroRighe)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, NumeroRighe)
 
                 If NumeroRighe > 2000000 Then
                     Risposta = CShort(MsgBox(StringTable.bst(-1927375516) & Str(NumeroRighe) & StringTable.bst(-1927375595) & DataTools.Messages(920), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, StringTable.bst(-1927846943)))
@@ -226,7 +226,7 @@ Partial Module ReportBuilder
 
             DataTools.CurrentCommand = StringTable.bst(-1927373856)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             If DataTools.ScalarResult < 3 Then
                 DataTools.DropTable(StringTable.bst(-1927809371))
                 DataTools.DropTable(StringTable.bst(-1928116571))
@@ -429,7 +429,7 @@ Partial Module ReportBuilder
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
             DataTools.CurrentCommand = StringTable.bst(-1928185854)
             DataTools.ScalarResult = 0
-            DataTools.dum(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             Ntot = DataTools.ScalarResult
         Else
             If DataTools.LanguageCodes(2) <> StringTable.bst(-1927843111) Then
@@ -438,7 +438,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1927378189)
             End If
             DataTools.ScalarResult = 0
-            DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             Ntot = DataTools.ScalarResult
         End If
 

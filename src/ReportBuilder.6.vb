@@ -30,7 +30,7 @@ Module ReportBuilder
 
         DataTools.CurrentCommand = StringTable.bst(-1927931307)
         DataTools.ScalarResult = 0
-        DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         TotDoc = CInt(DataTools.ScalarResult)
 
         If DataTools.LanguageCodes(1) <> StringTable.bst(-1927871167) Then
@@ -49,7 +49,7 @@ Module ReportBuilder
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
 
-        ' The weight table is built only when Found is 0 and the count from duo exceeds 10.
+        ' The weight table is built only when Found is 0 and the count from ExecuteScalar exceeds 10.
         ' Otherwise the command built from Perc runs instead.
         If Found = 0 And TotDoc > 10 Then
             BuildWeightTable()
@@ -119,7 +119,7 @@ Module ReportBuilder
 
         DataTools.CurrentCommand = StringTable.bst(-1927450556)
         DataTools.ScalarResult = 0
-        DataTools.dum(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         MaxId = CInt(DataTools.ScalarResult)
         ' Sized MaxId + 1 so that ids 0..MaxId index the array directly. An id in column 1 below 0
         ' or above MaxId throws IndexOutOfRangeException.
@@ -133,7 +133,7 @@ Module ReportBuilder
 
         DataTools.CurrentCommand = StringTable.bst(-1927931307)
         DataTools.ScalarResult = 0
-        DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         TotDoc = CInt(DataTools.ScalarResult)
         Weight = New Double(MaxId) {}
 
@@ -289,7 +289,7 @@ Module ReportBuilder
 
             DataTools.CurrentCommand = StringTable.bst(-1927941384)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             TotRows = CInt(DataTools.ScalarResult)
             DataTools.CurrentCommand = StringTable.bst(-1927448805)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -307,7 +307,7 @@ Module ReportBuilder
 
             DataTools.CurrentCommand = StringTable.bst(-1927941384)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             NumItems = CInt(DataTools.ScalarResult)
             ' NumItems is read after the commands above and spliced into the next command as text.
             DataTools.CurrentCommand = StringTable.bst(-1927448061) & CStr(NumItems) & StringTable.bst(-1927447616)
@@ -316,7 +316,7 @@ Module ReportBuilder
             If DataTools.LanguageCodes(1) = StringTable.bst(-1927868844) Then
                 DataTools.CurrentCommand = StringTable.bst(-1927941384)
                 DataTools.ScalarResult = 0
-                DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 DataTools.CurrentCommand = StringTable.bst(-1927447562) & CStr(DataTools.ScalarResult) & StringTable.bst(-1927447641)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.ScalarResult = 0

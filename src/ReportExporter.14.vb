@@ -48,7 +48,7 @@ Partial Module ReportExporter
             lastColumnIndex = firstTable.Columns.Count - 3
             DataTools.CurrentCommand = StringTable.bst(-1927865562)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             rowCount = CInt(DataTools.ScalarResult)
             DataTools.ScalarResult = 0
         Else
@@ -75,7 +75,7 @@ Partial Module ReportExporter
 
             DataTools.CurrentCommand = StringTable.bst(-1927306400)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             rowCount = CInt(DataTools.ScalarResult)
             DataTools.ScalarResult = 0
 
@@ -125,7 +125,7 @@ Partial Module ReportExporter
             keyField = StringTable.bst(-1927834497) & Trim(Str(lastColumnIndex))
             DataTools.CurrentCommand = StringTable.bst(-1928314439) & keyField & StringTable.bst(-1927306920) & keyField & StringTable.bst(-1927892378) & Trim(Str(lastColumnIndex)) & ""
             groupCount = 0
-            DataTools.dup(DataTools.CurrentCommand, groupCount)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, groupCount)
 
             DataTools.DropTable(StringTable.bst(-1927307003))
             DataTools.CurrentCommand = StringTable.bst(-1927306991)
@@ -170,7 +170,7 @@ Partial Module ReportExporter
 
             DataTools.CurrentCommand = StringTable.bst(-1927306400)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             ' One is added to the count returned after grouping, so a result of 42 gives rowCount
             ' = 43. lastColumnIndex drops to 1, because the grouped tables replace the expanded
             ' field columns.

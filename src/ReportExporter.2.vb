@@ -104,7 +104,7 @@ Partial Module ReportExporter
         DataTools.DropTable(StringTable.bst(-1928243278))
         DataTools.CurrentCommand = StringTable.bst(-1927343164)
         DataTools.ScalarResult = 0
-        DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         itemCount = DataTools.ScalarResult
         ReDim pairMatrix(CInt(itemCount), CInt(itemCount))
 

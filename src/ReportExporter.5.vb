@@ -139,7 +139,7 @@ Partial Module ReportExporter
         Else
             DataTools.CurrentCommand = StringTable.bst(-1927865532)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             ' kod is Int16, so a count above 32767 overflows at CShort.
             kod = CShort(DataTools.ScalarResult)
             found = 0

@@ -175,7 +175,7 @@ Friend NotInheritable Class SelectionDialog
 
                 DataTools.CurrentCommand = "SELECT count() AS NumeroRecord From " & DataTools.ETA_Hyperlinks & " Where Col2 = 'Serial' "
                 DataTools.ScalarResult = 0
-                DataTools.iDic(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 DataTools.PrepareMessage(DataTools.Messages(1489))
                 DataTools.PrepareMessage(DataTools.Messages(855))
 
@@ -194,7 +194,7 @@ Friend NotInheritable Class SelectionDialog
                 Dim IsNumD As Integer = 0
 
                 DataTools.CurrentCommand = "SELECT count() AS NumeroRecord From " & DataTools.ETA_Hyperlinks & " Where Col2 = 'StopWord' "
-                DataTools.iDic(DataTools.CurrentCommand, IsNumD)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, IsNumD)
 
                 Select Case DataTools.LanguageIndex
                     Case 1
@@ -213,7 +213,7 @@ Friend NotInheritable Class SelectionDialog
 
                 DataTools.CurrentCommand = "SELECT count() AS NumeroRecord From " & DataTools.ETA_Hyperlinks & " Where Col2 = 'Serial' "
                 DataTools.ScalarResult = 0
-                DataTools.iDic(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 DataTools.PrepareMessage(DataTools.Messages(1489))
                 DataTools.PrepareMessage(DataTools.Messages(855))
 

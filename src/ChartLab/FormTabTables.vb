@@ -137,7 +137,7 @@ Partial Public Class FormTabTables
                         infoRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & docCode
                         ' infoValue is cleared before each call so no earlier document's value can
                         ' carry into this row.
-                        DataTools.CurrentCommand = StringTable.bst(-1928027154) & docCode & StringTable.bst(-1927843274) : infoValue = "" : DataTools.dus(DataTools.CurrentCommand, infoValue)
+                        DataTools.CurrentCommand = StringTable.bst(-1928027154) & docCode & StringTable.bst(-1927843274) : infoValue = "" : DataTools.ExecuteScalar(DataTools.CurrentCommand, infoValue)
                         infoRow(StringTable.bst(-1928027181)) = infoValue
                         infoTable.Rows.Add(infoRow)
 
@@ -146,7 +146,7 @@ Partial Public Class FormTabTables
                     infoName = StringTable.bst(-1927926511) : DataTools.ExportTableToFile(infoTable, infoName)
 
 
-                    DataTools.CurrentCommand = StringTable.bst(-1927931219) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult) : filledCount = CInt(DataTools.ScalarResult)
+                    DataTools.CurrentCommand = StringTable.bst(-1927931219) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : filledCount = CInt(DataTools.ScalarResult)
                     ' A second table from a different query is built only when filledCount is
                     ' below dpb. It is exported under the same name as the first.
                     If filledCount < DataTools.dpb Then
@@ -162,7 +162,7 @@ Partial Public Class FormTabTables
                             varRow = varTable.NewRow
                             If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                             varRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & docCode
-                            DataTools.CurrentCommand = StringTable.bst(-1928027961) & docCode & StringTable.bst(-1927843274) : varValue = "" : DataTools.dus(DataTools.CurrentCommand, varValue)
+                            DataTools.CurrentCommand = StringTable.bst(-1928027961) & docCode & StringTable.bst(-1927843274) : varValue = "" : DataTools.ExecuteScalar(DataTools.CurrentCommand, varValue)
                             varRow(StringTable.bst(-1928027181)) = varValue
                             varTable.Rows.Add(varRow)
 
@@ -172,12 +172,12 @@ Partial Public Class FormTabTables
                     End If
 
                     DataTools.CurrentCommand = StringTable.bst(-1928028044)
-                    DataTools.ScalarResult = 0 : DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult) : infoRows = CInt(DataTools.ScalarResult)
+                    DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : infoRows = CInt(DataTools.ScalarResult)
                     ' infoCount and hasExtraInfo change only when infoRows is positive; otherwise
                     ' they keep their earlier values.
                     If infoRows > 0 Then
                         DataTools.CurrentCommand = StringTable.bst(-1928021504)
-                        DataTools.ScalarResult = 0 : DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult) : infoCount = CInt(DataTools.ScalarResult) : hasExtraInfo = 1
+                        DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : infoCount = CInt(DataTools.ScalarResult) : hasExtraInfo = 1
                     End If
 
                 End If
@@ -186,14 +186,14 @@ Partial Public Class FormTabTables
 
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-                DataTools.CurrentCommand = StringTable.bst(-1927937294) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.CurrentCommand = StringTable.bst(-1927937294) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 totalCount = CInt(DataTools.ScalarResult)
 
 
                 DataTools.CurrentCommand = StringTable.bst(-1928027846) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026396) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026472) & Trim(Str(DataTools.dpb)) & ""
                 totalsTable = DataTools.GetDataTable(DataTools.CurrentCommand) : rowTotal = totalsTable.Rows.Count
 
-                DataTools.CurrentCommand = StringTable.bst(-1928037924) : lookupValue = 0 : DataTools.duo(DataTools.CurrentCommand, lookupValue)
+                DataTools.CurrentCommand = StringTable.bst(-1928037924) : lookupValue = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, lookupValue)
 
 
                 For _rowIndex = selectedDoc To selectedDoc
@@ -202,7 +202,7 @@ Partial Public Class FormTabTables
                     docNo = _rowIndex
                     ' tableExists is reset for each document, so the label lookup depends only on
                     ' this pass's check.
-                    DataTools.CurrentCommand = StringTable.bst(-1928026737) & docNo & StringTable.bst(-1927816488) : DataTools.ScalarResult = 0 : DataTools.dun(DataTools.CurrentCommand, DataTools.ScalarResult) : chiValue = DataTools.ScalarResult : tableExists = 0
+                    DataTools.CurrentCommand = StringTable.bst(-1928026737) & docNo & StringTable.bst(-1927816488) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : chiValue = DataTools.ScalarResult : tableExists = 0
 
 
                     If DataTools.TableExists(StringTable.bst(-1927926511)) = True Then tableExists = 1
@@ -553,7 +553,7 @@ Partial Public Class FormTabTables
                         infoRow = infoTable.NewRow
                         If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                         infoRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & docCode
-                        DataTools.CurrentCommand = StringTable.bst(-1928027154) & docCode & StringTable.bst(-1927843274) : infoValue = "" : DataTools.dus(DataTools.CurrentCommand, infoValue)
+                        DataTools.CurrentCommand = StringTable.bst(-1928027154) & docCode & StringTable.bst(-1927843274) : infoValue = "" : DataTools.ExecuteScalar(DataTools.CurrentCommand, infoValue)
                         infoRow(StringTable.bst(-1928027181)) = infoValue
                         infoTable.Rows.Add(infoRow)
 
@@ -562,7 +562,7 @@ Partial Public Class FormTabTables
                     infoName = StringTable.bst(-1928055731) : DataTools.ExportTableToFile(infoTable, infoName)
 
 
-                    DataTools.CurrentCommand = StringTable.bst(-1928031602) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult) : filledCount = CInt(DataTools.ScalarResult)
+                    DataTools.CurrentCommand = StringTable.bst(-1928031602) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : filledCount = CInt(DataTools.ScalarResult)
                     If filledCount < DataTools.dpb Then
                         DataTools.DropTable(StringTable.bst(-1928055731))
 
@@ -576,7 +576,7 @@ Partial Public Class FormTabTables
                             varRow = varTable.NewRow
                             If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                             varRow(StringTable.bst(-1927842226)) = StringTable.bst(-1927923032) & docCode
-                            DataTools.CurrentCommand = StringTable.bst(-1928027961) & docCode & StringTable.bst(-1927843274) : varValue = "" : DataTools.dus(DataTools.CurrentCommand, varValue)
+                            DataTools.CurrentCommand = StringTable.bst(-1928027961) & docCode & StringTable.bst(-1927843274) : varValue = "" : DataTools.ExecuteScalar(DataTools.CurrentCommand, varValue)
                             varRow(StringTable.bst(-1928027181)) = varValue
                             varTable.Rows.Add(varRow)
 
@@ -586,10 +586,10 @@ Partial Public Class FormTabTables
                     End If
 
                     DataTools.CurrentCommand = StringTable.bst(-1928031568)
-                    DataTools.ScalarResult = 0 : DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult) : infoRows = CInt(DataTools.ScalarResult)
+                    DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : infoRows = CInt(DataTools.ScalarResult)
                     If infoRows > 0 Then
                         DataTools.CurrentCommand = StringTable.bst(-1928031271)
-                        DataTools.ScalarResult = 0 : DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult) : infoCount = CInt(DataTools.ScalarResult) : hasExtraInfo = 1
+                        DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult) : infoCount = CInt(DataTools.ScalarResult) : hasExtraInfo = 1
                     End If
 
                 End If
@@ -598,7 +598,7 @@ Partial Public Class FormTabTables
 
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-                DataTools.CurrentCommand = StringTable.bst(-1928050629) : DataTools.ScalarResult = 0 : DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.CurrentCommand = StringTable.bst(-1928050629) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 totalCount = CInt(DataTools.ScalarResult)
 
                 DataTools.CurrentCommand = StringTable.bst(-1928050114) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031349) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928026489) & Trim(Str(DataTools.dpb)) & StringTable.bst(-1928031312) & Trim(Str(DataTools.dpb)) & ""

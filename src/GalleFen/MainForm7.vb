@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class MainForm7
 
             DataTools.CurrentCommand = StringTable.bst(-1928205923)
             DataTools.ScalarResult = 0
-            DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
             If (DataTools.ScalarResult < 5) Then
                 Me.ShowMessageForCode(5)
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class MainForm7
 
             DataTools.CurrentCommand = StringTable.bst(-1928168075)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
             If (DataTools.ScalarResult < 20) Then
 
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class MainForm7
 
             DataTools.CurrentCommand = StringTable.bst(-1928205033)
             DataTools.ScalarResult = 0
-            DataTools.duo(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             Dim count As Short = DataTools.ScalarResult
 
             '' ----------------------------------------------------
@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class MainForm7
 
             DataTools.CurrentCommand = StringTable.bst(-1928205508)
             DataTools.ScalarResult = 0
-            DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
             If (DataTools.ScalarResult = DataTools.dot) Then
 
@@ -496,7 +496,7 @@ Partial Friend NotInheritable Class MainForm7
 
             DataTools.CurrentCommand = StringTable.bst(-1928211609)
             DataTools.ScalarResult = 0
-            DataTools.dup(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             Dim count As Short = DataTools.ScalarResult
 
             Dim suffix As String = Nothing
