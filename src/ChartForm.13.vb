@@ -561,7 +561,7 @@ Partial Friend NotInheritable Class ChartForm
                                     ' next segment's queries run.
                                     lemmaTable.Dispose()
                                     occurrenceTable.Dispose()
-                                    DataTools.duv(segmentText)
+                                    DataTools.CleanText(segmentText)
 
                                     writer.WriteLine(StringTable.bst(-1927920802))
                                     writer.WriteLine(segmentText)

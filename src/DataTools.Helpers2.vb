@@ -239,9 +239,6 @@ Partial Module DataTools
     Public Sub ReadCorpusNumber(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
-    Public Sub FnSQL1(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
     Public Sub SaveTable(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
@@ -285,9 +282,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub CountQueryRows(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub DocsNo(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ExecCommand(ByRef sql As String, ByRef result As Object)
@@ -345,9 +339,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub GetLongValue(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub GetMemoSelCr(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub GetRecordCount(ByRef sql As String, ByRef result As Object)
@@ -478,16 +469,10 @@ Partial Module DataTools
     Public Function Read_Dataset(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
-    Public Function FfnTable_4(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
-    End Function
     Public Function SQL_sel(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
     Public Function Apri_Tabella(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
-    End Function
-    Public Function DSUN(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
     Public Function Get_Base(ByRef sql As String) As DataTable
@@ -510,9 +495,6 @@ Partial Module DataTools
         Return GetDataTable(sql)
     End Function
     Public Function ReadTblGen(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
-    End Function
-    Public Function TblDb(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
     Public Function dat_elab_GiveDataTable(ByRef sql As String) As DataTable
@@ -629,9 +611,6 @@ Partial Module DataTools
     Public Sub ExportObjectToFile(ByVal table As DataTable, ByRef tableName As String)
         SaveTable(table, tableName)
     End Sub
-    Public Sub UCdelim(ByVal table As DataTable, ByRef tableName As String)
-        SaveTable(table, tableName)
-    End Sub
     Public Sub UploadTable(ByVal table As DataTable, ByRef tableName As String)
         SaveTable(table, tableName)
     End Sub
@@ -715,9 +694,6 @@ Partial Module DataTools
         DeleteFileIfExists(filePath)
     End Sub
     Public Sub DeleteFileSafe(ByRef filePath As String)
-        DeleteFileIfExists(filePath)
-    End Sub
-    Public Sub FnPlusExtension_1(ByRef filePath As String)
         DeleteFileIfExists(filePath)
     End Sub
     Public Sub PrepareExportFile(ByRef filePath As String)
@@ -873,7 +849,8 @@ Partial Module DataTools
         PrepareChart(chart)
     End Sub
 
-    ' TEXT1: a text tidied in place before it is written out (body: CleanText)
+    ' TEXT1: a text tidied in place before it is written out (body: CleanText). duv stays for
+    ' ReadDemoFlag(String) (DataTools.Procedures.vb), which keeps the name demo-mode code calls.
     Public Sub duv(ByRef text As String)
         CleanText(text)
     End Sub

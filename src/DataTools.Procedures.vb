@@ -15,7 +15,8 @@ Imports System.IO
 ' family, it calls the family's body or original name: ExecuteCommand (run a statement), DropTable
 ' (drop a table; CheckRegistrationValue, a start-up registration name, keeps duu),
 ' ExecuteScalar (scalar into a ByRef variable), TableExists, ColumnExists (two-name test),
-' SaveTable (store a DataTable as a table), DeleteFileIfExists, duv (text clean-up),
+' SaveTable (store a DataTable as a table), DeleteFileIfExists, CleanText (text clean-up;
+' ReadDemoFlag, a demo-mode name, keeps duv),
 ' PrepareChart (prepare a chart).
 Partial Module DataTools
 
@@ -347,7 +348,7 @@ Partial Module DataTools
     ''' The text clean-up applied in place (TEXT1).
     ''' </summary>
     Public Sub PrepareMessage(ByRef text As String)
-        duv(text)
+        CleanText(text)
     End Sub
 
     Public Sub ReadDemoFlag(ByRef text As String)

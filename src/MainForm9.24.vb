@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 Next vR
 
-                DataTools.duv(vFiles_Contents)
+                DataTools.CleanText(vFiles_Contents)
                 vCo = vFiles_Contents
                 vOne_Recno_In_File = CInt(vT_Files_list.Rows(_columnIndex)(StringTable.bst(-1927911545)))
                 DataTools.CurrentCommand = StringTable.bst(-1927911544) & vOne_Recno_In_File & ""

@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class MainForm9
         Else
             DataTools.CurrentCommand = StringTable.GetString(-1927909834)
             DataTools.SelRow1 = 0
-            DataTools.GetMemoSelCr(DataTools.CurrentCommand, DataTools.SelRow1)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.SelRow1)
             I = CInt(DataTools.SelRow1)
 
             ' Both branches set Somme(1) and Options(16) before the answer is checked, so they

@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     ''' <summary>
-    ''' Numbers the rows of the outer table from 1, passes that list to UCdelim, then binds the
+    ''' Numbers the rows of the outer table from 1, passes that list to SaveTable, then binds the
     ''' cross-tabulation with zeros in place of nulls.
     ''' </summary>
     Private Sub ShowCrossTabGrid()
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class MainForm9
 
         Dim nameColumns As String = StringTable.GetString(-1927921332)
 
-        DataTools.UCdelim(matrice_tab_analysis_Table, nameColumns)
+        DataTools.SaveTable(matrice_tab_analysis_Table, nameColumns)
 
         ' LanguageCodes(2) is put into the command twice, so it must be set before this method
         ' runs.

@@ -20,7 +20,7 @@ Friend NotInheritable Class SelectionDialog
             ComboInput.Width = 100
 
             DataTools.CurrentCommand = "Select Analysis_ID, Analysis_description from Analyses order by Analysis_description"
-            Dim SQLDataset As DataTable = DataTools.DSUN(DataTools.CurrentCommand)
+            Dim SQLDataset As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             For K = 0 To SQLDataset.Rows.Count - 1
                 ' Only column 0, Analysis_ID, is listed, in description order, and the chosen ID
                 ' is what ends up in LanguageCodes(19).
@@ -35,7 +35,7 @@ Friend NotInheritable Class SelectionDialog
             ComboInput.Width = 110
 
             DataTools.CurrentCommand = "Select shorttitle from Books order by shorttitle"
-            Dim SQLDataset As DataTable = DataTools.DSUN(DataTools.CurrentCommand)
+            Dim SQLDataset As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
             ' max keeps the number of books for the label in the 544 case, e.g. 12 books give "1
             ' choice for each of the   12 Serial numbers".
             max = SQLDataset.Rows.Count

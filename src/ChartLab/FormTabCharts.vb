@@ -47,14 +47,14 @@ Partial Public Class FormTabCharts
         Next
         GetPegoControl().PeString.SubsetLabels(0) = String.Empty
         DataTools.CurrentCommand = StringTable.GetText(-1928161862)
-        totcols = DataTools.TblDb(DataTools.CurrentCommand)
+        totcols = DataTools.GetDataTable(DataTools.CurrentCommand)
         lastRow = totcols.Rows.Count - 1
         ' The sum of the first two columns of the last row becomes the fixed top of the Y axis.
         totpunti = totcols.Rows(lastRow).Item(0) + totcols.Rows(lastRow).Item(1)
         totcols.Dispose()
         DataTools.CurrentCommand = StringTable.GetText(-1928162024)
         DataTools.ScalarResult = 0
-        DataTools.DocsNo(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         ' vecspace is both the number of pairs and the highest bracket level. Arrays sized by it
         ' leave index 0 unused.
         vecspace = CInt(DataTools.ScalarResult)
@@ -96,7 +96,7 @@ Partial Public Class FormTabCharts
         Cursor.Current = Cursors.Default
         ReDim codes(vecspace, 2)
         DataTools.CurrentCommand = StringTable.GetText(-1928160544)
-        nomiRighe = DataTools.TblDb(DataTools.CurrentCommand)
+        nomiRighe = DataTools.GetDataTable(DataTools.CurrentCommand)
         rowCount = nomiRighe.Rows.Count
         rowIndex = nomiRighe.Rows.Count - 1
         ' Rows are read from last to first. rowCount must not exceed vecspace, or codes runs out

@@ -426,7 +426,7 @@ Partial Public Class FormTabTables
 
                                 ' The word and key tables are disposed per chunk. chunkTable is
                                 ' disposed once its loop ends.
-                                wordsTable.Dispose() : keyTable.Dispose() : DataTools.duv(contextText)
+                                wordsTable.Dispose() : keyTable.Dispose() : DataTools.CleanText(contextText)
 
                                 writer.WriteLine(StringTable.bst(-1927920802))
                                 writer.WriteLine(contextText)

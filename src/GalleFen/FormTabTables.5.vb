@@ -59,16 +59,16 @@ Partial Public Class FormTabTables
             _fileStem = UCase(strL1) & StringTable.GetString(-1927842872) & UCase(strL2)
             '---------------------------------------------------
             DataTools.CurrentCommand = StringTable.GetString(-1927912520) & DataTools.LanguageCodes(4) & StringTable.GetString(-1927913253)
-            ' FnSQL1 returns the row count in ScalarResult, and the same command is then loaded as
+            ' ExecuteScalar returns the row count in ScalarResult, and the same command is then loaded as
             ' a table. That count bounds the highlight loop over dft0 below.
-            DataTools.ScalarResult = 0 : DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             nTable = DataTools.ScalarResult
-            dft0 = DataTools.FfnTable_4(DataTools.CurrentCommand)
+            dft0 = DataTools.GetDataTable(DataTools.CurrentCommand)
             '--------------------------
             DataTools.CurrentCommand = StringTable.GetString(-1927912520) & strL2 & StringTable.GetString(-1927913253)
-            DataTools.ScalarResult = 0 : DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             nTable2 = DataTools.ScalarResult
-            dft1 = DataTools.FfnTable_4(DataTools.CurrentCommand)
+            dft1 = DataTools.GetDataTable(DataTools.CurrentCommand)
             '---------------------------------------------------
             _defaultFileName = _fileStem & StringTable.GetString(-1927913316)
             '---------------------------------------------------
@@ -85,7 +85,7 @@ Partial Public Class FormTabTables
                     ' The writer below opens the file with append set to True, so an existing file
                     ' keeps its old content and this report is added after it.
                     Dim MyFile As String = .FileName
-                    DataTools.FnPlusExtension_1(MyFile)
+                    DataTools.DeleteFileIfExists(MyFile)
                     '-------------------------------------------------------------
                     Using sw As StreamWriter = New StreamWriter(.FileName, True)
                         '---------------------------------------------------
@@ -115,9 +115,9 @@ Partial Public Class FormTabTables
                             DataTools.CurrentCommand = StringTable.GetString(-1928246878) & strL1 & StringTable.GetString(-1928246911) _
                                 & strL2 & StringTable.GetString(-1927843274)
                         End If
-                        DataTools.ScalarResult = 0 : DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         nRows = DataTools.ScalarResult
-                        Dim dfx As DataTable = DataTools.FfnTable_4(DataTools.CurrentCommand)
+                        Dim dfx As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                         '---------------------------------------------------
                         aBigramField = String.Empty
                         ' The upper bound is evaluated once, when the loop starts. Reassigning
@@ -153,11 +153,11 @@ Partial Public Class FormTabTables
                             ' The count from this query becomes the new nRows. It is used for the
                             ' variable lines below, not for the outer loop.
                             DataTools.CurrentCommand = StringTable.GetString(-1928245664) & strTitle & StringTable.GetString(-1927837004)
-                            DataTools.ScalarResult = 0 : DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
+                            DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                             nRows = DataTools.ScalarResult
-                            Dim dfx_1 As DataTable = DataTools.FfnTable_4(DataTools.CurrentCommand)
+                            Dim dfx_1 As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.GetString(-1928245744)
-                            DataTools.FnSQL1(DataTools.CurrentCommand, DataTools.ScalarResult)
+                            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                             nT2 = DataTools.ScalarResult
 
                             '------------------------------------------------
