@@ -17,12 +17,6 @@ Partial Module DataTools
     Public Sub RunCommand(ByRef sql As String)
         ExecuteCommand(sql)
     End Sub
-    Public Sub OpenDB(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
-    Public Sub WriteLine(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
     Public Sub Execute(ByRef sql As String)
         ExecuteCommand(sql)
     End Sub
@@ -30,9 +24,6 @@ Partial Module DataTools
         ExecuteCommand(sql)
     End Sub
     Public Sub ExecuteQuery(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
-    Public Sub UNIQUE(ByRef sql As String)
         ExecuteCommand(sql)
     End Sub
     Public Sub execute_cmd(ByRef sql As String)
@@ -65,19 +56,7 @@ Partial Module DataTools
     Public Sub ApplyCommand(ByRef sql As String)
         ExecuteCommand(sql)
     End Sub
-    Public Sub CreateBatch(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
     Public Sub OpenInOutFile(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
-    Public Sub SelectTable(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
-    Public Sub SetCurrentColumn(ByRef sql As String)
-        ExecuteCommand(sql)
-    End Sub
-    Public Sub ShowMessage(ByRef sql As String)
         ExecuteCommand(sql)
     End Sub
     Public Sub elabora(ByRef sql As String)

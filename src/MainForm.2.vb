@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class MainForm
                     DataTools.WhereClause = StringTable.GetString(-1927831951) & UCase(DataTools.LicenseKey) & StringTable.GetString(-1927843113) & DataTools.LanguageCodes(3) & StringTable.GetString(-1927977140) & Trim(Str(DataTools.VariableNumber))
                 End If
                 Dim CGroup As String = StringTable.GetString(-1927808295)
-                Call DataTools.UNIQUE(CGroup)
+                Call DataTools.ExecuteCommand(CGroup)
                 DataTools.CurrentCommand = StringTable.GetString(-1927977204)
                 Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 Dim temd As New DataTable
@@ -392,54 +392,54 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
     ''' <summary>
-    ''' The UNIQUE cleanup and the zeroing of counts run before the unsaved-data prompt, so they
+    ''' The cleanup statements and the zeroing of counts run before the unsaved-data prompt, so they
     ''' happen whatever the answer. e.Cancel is never set, so the close goes ahead either way; only
     ''' "No" clears HasUnsavedData.
     ''' </summary>
     Private Sub ResetSettingsOnClose(ByVal sender As Object, _
                                      ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim myCommand As String = StringTable.GetString(-1927977620)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927977603)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927977719)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927977691)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927977667)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976254)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927861486)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927840474)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927850512)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927850622)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927850594)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976230)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976193)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976310)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976295)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927856573)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927809320)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976272)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976382)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927809477)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
         myCommand = StringTable.GetString(-1927976355)
-        Call DataTools.UNIQUE(myCommand)
+        Call DataTools.ExecuteCommand(myCommand)
 
         DataTools.SectionMode = 0
         DataTools.RunMode = 0

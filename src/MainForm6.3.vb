@@ -297,7 +297,7 @@ salta:
         If tb.Columns.Count <= 4 Then ln_base = 1
         If test_forma_minuscola = 0 And Not ln_base = 1 Then
             DataTools.CurrentCommand = StringTable.GetString(-1928036657)
-            DataTools.ShowMessage(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
         If Not Rec_count = 1 Then
             If DataTools.SourceMode = 4 Then

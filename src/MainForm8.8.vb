@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 If DataTools.OneStepMode Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928047557)
-                    DataTools.CreateBatch(DataTools.CurrentCommand)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 End If
 
                 ProgressGauge.Value = 100

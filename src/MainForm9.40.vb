@@ -102,7 +102,7 @@ Partial Friend Class MainForm9
             DataTools.SetCurrentVariable(ps0)
 
             DataTools.CurrentCommand = StringTable.GetString(-1927890517)
-            DataTools.SetCurrentColumn(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Dim dt_Numbers As New DataTable
             ' Columns added without a type are String, so ids and counts are stored as text.
             dt_Numbers.Columns.Add(StringTable.GetString(-1927820605))

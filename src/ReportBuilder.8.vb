@@ -68,11 +68,11 @@ Partial Module ReportBuilder
                 f0 = MsgBox(DataTools.Messages(1133) + StringTable.GetString(-1927843940) + DataTools.Messages(1187), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                 If f0 = vbYes Then
                     DataTools.CurrentCommand = StringTable.GetString(-1927458406)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1927458471)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1927930976)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.TableName = StringTable.GetString(-1927845743)
                     If DataTools.TableExists(DataTools.TableName) Then f = 1
                     If f = 1 Then
@@ -192,9 +192,9 @@ Partial Module ReportBuilder
                         C1 = StringTable.GetString(-1927809549)
                         Call DataTools.DropTable(C1)
                         DataTools.CurrentCommand = StringTable.GetString(-1927458528)
-                        Call DataTools.OpenDB(DataTools.CurrentCommand)
+                        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.GetString(-1928013182)
-                        Call DataTools.OpenDB(DataTools.CurrentCommand)
+                        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.StepCode = 8
                         ' FormatCode goes back to 99 so the next run performs the import again.
@@ -204,7 +204,7 @@ Partial Module ReportBuilder
                         C1 = StringTable.GetString(-1928055731)
                         Call DataTools.DropTable(C1)
                         DataTools.CurrentCommand = StringTable.GetString(-1927456783)
-                        Call DataTools.OpenDB(DataTools.CurrentCommand)
+                        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         DataTools.CurrentCommand = StringTable.GetString(-1928031602)
                         DataTools.ScalarResult = 0
@@ -234,7 +234,7 @@ Partial Module ReportBuilder
                             Next
 
                             DataTools.CurrentCommand = StringTable.GetString(-1927456966)
-                            Call DataTools.OpenDB(DataTools.CurrentCommand)
+                            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             JJ = StringTable.GetString(-1928055731)
                             ' The table goes in through the Object variable ob and is read back
                             ' from ob after the call.
@@ -244,9 +244,9 @@ Partial Module ReportBuilder
                             C1 = StringTable.GetString(-1927809637)
                             Call DataTools.DropTable(C1)
                             DataTools.CurrentCommand = StringTable.GetString(-1927457564)
-                            Call DataTools.OpenDB(DataTools.CurrentCommand)
+                            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.GetString(-1927457690)
-                            Call DataTools.OpenDB(DataTools.CurrentCommand)
+                            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.GetString(-1927887272)
                             S2 = StringTable.GetString(-1927888247)
                             Call DataTools.SaveDataBase(DataTools.CurrentCommand, S2)
@@ -256,7 +256,7 @@ Partial Module ReportBuilder
                             ' Str adds a leading space to positive numbers, so it is trimmed
                             ' before the level is spliced into the command.
                             DataTools.CurrentCommand = StringTable.GetString(-1927457776) + Trim(Str(DataTools.StoredLevel)) + StringTable.GetString(-1927457377)
-                            Call DataTools.OpenDB(DataTools.CurrentCommand)
+                            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                         DataTools.CurrentCommand = StringTable.GetString(-1928031602)
                         DataTools.ScalarResult = 0
@@ -268,7 +268,7 @@ Partial Module ReportBuilder
                             ' This builds the command the same way as above, using the level that
                             ' was just re-read.
                             DataTools.CurrentCommand = StringTable.GetString(-1928012875) + Trim(Str(DataTools.StoredLevel)) + StringTable.GetString(-1928012931)
-                            Call DataTools.OpenDB(DataTools.CurrentCommand)
+                            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                         C1 = StringTable.GetString(-1927809957)
                         Call DataTools.DropTable(C1)
@@ -409,7 +409,7 @@ Partial Module ReportBuilder
                         C1 = StringTable.GetString(-1927845743)
                         If DataTools.TableExists(C1) = True Then
                             DataTools.CurrentCommand = StringTable.GetString(-1927456116)
-                            Call DataTools.OpenDB(DataTools.CurrentCommand)
+                            Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         End If
                     Else
                         DataTools.ErrorCode = 3
@@ -495,7 +495,7 @@ Partial Module ReportBuilder
                 ' Otherwise the table is created with a single row recording either the chosen
                 ' grouping columns or no grouping with empty values.
                 DataTools.CurrentCommand = StringTable.GetString(-1927933898)
-                Call DataTools.OpenDB(DataTools.CurrentCommand)
+                Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 TB = New DataTable
                 TB.Columns.Add(StringTable.GetString(-1927285419))
                 TB.Columns.Add(StringTable.GetString(-1927997897))
@@ -568,10 +568,10 @@ Partial Module ReportBuilder
                     ' SelectedNumber is used only to build this command and is reset to 0
                     ' afterwards.
                     DataTools.CurrentCommand = StringTable.GetString(-1927456562) + Trim(Str(DataTools.SelectedNumber)) + StringTable.GetString(-1927456586)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.GetString(-1927456678)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.GetString(-1928021792)
                     DataTools.SelectedNumber = 0
@@ -616,7 +616,7 @@ Partial Module ReportBuilder
                         T3.Rows(i).Item(StringTable.GetString(-1927888247)) = i + 1
                     Next
                     DataTools.CurrentCommand = StringTable.GetString(-1927456341)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     C6 = StringTable.GetString(-1927809637)
                     ob = T3
@@ -669,15 +669,15 @@ Partial Module ReportBuilder
                 Call DataTools.DropTable(C1)
 
                 DataTools.CurrentCommand = StringTable.GetString(-1927456425)
-                Call DataTools.OpenDB(DataTools.CurrentCommand)
+                Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 C1 = StringTable.GetString(-1927455213)
                 Call DataTools.DropTable(C1)
 
                 DataTools.CurrentCommand = StringTable.GetString(-1927455179)
-                Call DataTools.OpenDB(DataTools.CurrentCommand)
+                Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1927454922)
-                Call DataTools.OpenDB(DataTools.CurrentCommand)
+                Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 ' The same table is dropped once before the two commands and once after them.
                 C1 = StringTable.GetString(-1927455213)
@@ -767,7 +767,7 @@ Partial Module ReportBuilder
                     ' The chosen column names are concatenated into the command text unchanged.
                     ' LanguageCodes(2) appears three times and LanguageCodes(3) once.
                     DataTools.CurrentCommand = StringTable.GetString(-1927997798) & DataTools.LanguageCodes(2) & StringTable.GetString(-1927455736) & DataTools.LanguageCodes(2) & StringTable.GetString(-1928043316) & DataTools.LanguageCodes(2) & StringTable.GetString(-1928002387) & DataTools.LanguageCodes(3) & StringTable.GetString(-1927843274)
-                    Call DataTools.OpenDB(DataTools.CurrentCommand)
+                    Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 End If
 
                 DataTools.CurrentCommand = StringTable.GetString(-1927455322)
@@ -807,13 +807,13 @@ Partial Module ReportBuilder
                     ' drops.
                     If fa = 1 Then
                         DataTools.CurrentCommand = StringTable.GetString(-1928011777)
-                        Call DataTools.OpenDB(DataTools.CurrentCommand)
+                        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.GetString(-1928012024)
-                        Call DataTools.OpenDB(DataTools.CurrentCommand)
+                        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         C1 = StringTable.GetString(-1927849265)
                         Call DataTools.DropTable(C1)
                         DataTools.CurrentCommand = StringTable.GetString(-1928012588)
-                        Call DataTools.OpenDB(DataTools.CurrentCommand)
+                        Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     End If
                     C1 = StringTable.GetString(-1927845828)
                     Call DataTools.DropTable(C1)

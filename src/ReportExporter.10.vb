@@ -249,7 +249,7 @@ Partial Module ReportExporter
         WindowName = StringTable.GetString(-1927850665)
         DataTools.RefreshTable(WindowName)
         DataTools.CurrentCommand = StringTable.GetString(-1927300572)
-        DataTools.SelectTable(DataTools.CurrentCommand)
+        DataTools.ExecuteCommand(DataTools.CurrentCommand)
         ResultTable = New DataTable
         ResultTable.Columns.Add(StringTable.GetString(-1927853932))
         ResultTable.Columns.Add(StringTable.GetString(-1927864981))
@@ -275,7 +275,7 @@ Partial Module ReportExporter
             WindowName = StringTable.GetString(-1927866340)
             DataTools.RefreshTable(WindowName)
             DataTools.CurrentCommand = StringTable.GetString(-1927300198)
-            DataTools.SelectTable(DataTools.CurrentCommand)
+            DataTools.ExecuteCommand(DataTools.CurrentCommand)
             WindowName = StringTable.GetString(-1927850665)
             DataTools.RefreshTable(WindowName)
         End If
