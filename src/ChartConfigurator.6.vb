@@ -56,7 +56,7 @@ Partial Module ChartConfigurator
                     ' This runs one lookup query per sequence row, so cost grows with rowCount.
                     DataTools.CurrentCommand = StringTable.GetString(-1928022826) & CStr(code) & StringTable.GetString(-1928022852)
                     labelText = Nothing
-                    DataTools.ExecuteCommand(DataTools.CurrentCommand, labelText)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, labelText)
                     sequenceLabels(i) = labelText
                 Else
                     sequenceLabels(i) = StringTable.GetString(-1927923032) & Trim(sequenceTable.Rows(i - 1)(2))

@@ -170,9 +170,6 @@ Partial Module DataTools
     Public Sub dup(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
-    Public Sub ExecuteCommand(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
     Public Sub QueryCount(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
@@ -198,9 +195,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub RunScalarQuery(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub ReadConfigNumber(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ReadCount(ByRef sql As String, ByRef result As Object)
@@ -242,9 +236,6 @@ Partial Module DataTools
     Public Sub GetScalarCount(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
-    Public Sub ReadIniNumber(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
     Public Sub SQL_row_count(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
@@ -261,9 +252,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub CountQueryRows(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub ExecCommand(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub GetSize(ByRef sql As String, ByRef result As Object)
@@ -284,13 +272,7 @@ Partial Module DataTools
     Public Sub Carica_Dt_N(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
-    Public Sub CountFileLines(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
     Public Sub CountGroups(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub DefinedSymbols(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ExecuteCountQuery(ByRef sql As String, ByRef result As Object)
@@ -306,9 +288,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub ExecuteTotal(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub ExecuteUpdate(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub GetFieldLength(ByRef sql As String, ByRef result As Object)
@@ -330,9 +309,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub GetVariableValue(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub LoadSetting(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub QueryFrequency(ByRef sql As String, ByRef result As Object)
@@ -396,9 +372,6 @@ Partial Module DataTools
         ExecuteScalar(sql, result)
     End Sub
     Public Sub SQL_last_count_row(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
-    Public Sub SaveDataBase(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
     Public Sub SelectCount(ByRef sql As String, ByRef result As Object)

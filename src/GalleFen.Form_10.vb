@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class ChartForm
                 If Not DataTools.UseLegacyConfig Then
                     DataTools.CurrentCommand = StringTable.GetString(-1927941384)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     wordCount = CInt(DataTools.ScalarResult)
                 Else
                     DataTools.CurrentCommand = StringTable.GetString(-1928047794)
@@ -371,7 +371,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         DataTools.CurrentCommand = StringTable.GetString(-1928060076)
                         DataTools.ScalarResult = 0
-                        DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         unitCount = CInt(DataTools.ScalarResult)
                         ' A unit count outside 50 to 300000 ends the load. The progress window is
                         ' closed, ErrorCode is set to 69 and the form closes itself.
@@ -419,10 +419,10 @@ Partial Friend NotInheritable Class ChartForm
                         Dim sameCount As Boolean = False
                         DataTools.CurrentCommand = StringTable.GetString(-1928060779)
                         DataTools.ScalarResult = 0
-                        DataTools.ReadIniNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         DataTools.CurrentCommand = StringTable.GetString(-1928060779)
                         Dim storedCount As Integer = 0
-                        DataTools.ReadIniNumber(DataTools.CurrentCommand, storedCount)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, storedCount)
                         If DataTools.ScalarResult = storedCount Then
                             sameCount = True
                         End If
@@ -620,7 +620,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' Checks the number of charts
                     DataTools.CurrentCommand = StringTable.GetString(-1928058742)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     ' The chart count must lie between 20 and 30000, otherwise the load stops with
                     ' the same ErrorCode 69 as the unit-count check.
                     If DataTools.ScalarResult < 20 Or DataTools.ScalarResult > 30000 Then
@@ -772,7 +772,7 @@ Partial Friend NotInheritable Class ChartForm
                     DataTools.RelocateFile(StringTable.GetString(-1928058228))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058742)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     ' On the legacy path the unit count used for the inverse frequency comes from
                     ' this config value, replacing the corpus value read earlier.
                     unitCount = CInt(DataTools.ScalarResult)
@@ -943,7 +943,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 DataTools.CurrentCommand = StringTable.GetString(-1928057472)
                 DataTools.ScalarResult = 0
-                DataTools.ReadIniNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 ' Str puts a leading space before a non-negative number, and Trim removes it. A
                 ' stored 7 therefore yields the prefix followed directly by "7".
                 analysisId = StringTable.GetString(-1927840311) & Trim(Str(DataTools.ScalarResult))
@@ -1028,7 +1028,7 @@ Partial Friend NotInheritable Class ChartForm
                     ClassificationComboBox.Text = DataTools.Messages(266)
                     DataTools.CurrentCommand = StringTable.GetString(-1928037924)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     rowTotal = CInt(DataTools.ScalarResult)
                     ' Option 308 is offered only up to 3000 rows, and only when the first language
                     ' code differs from the compared value.
@@ -1082,12 +1082,12 @@ Partial Friend NotInheritable Class ChartForm
                     Else
                         DataTools.CurrentCommand = StringTable.GetString(-1928037924)
                         DataTools.ScalarResult = 0
-                        DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                         totalCount = CInt(DataTools.ScalarResult)
                     End If
                     DataTools.CurrentCommand = StringTable.GetString(-1928057485)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     Dim selectedCount As Integer = CInt(DataTools.ScalarResult)
 
                     ' The progress window is closed before the summary box appears.
@@ -1145,11 +1145,11 @@ Partial Friend NotInheritable Class ChartForm
 
                     DataTools.CurrentCommand = StringTable.GetString(-1927931307)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     Dim totalCount As Integer = CInt(DataTools.ScalarResult)
                     DataTools.CurrentCommand = StringTable.GetString(-1928057485)
                     DataTools.ScalarResult = 0
-                    DataTools.ReadConfigNumber(DataTools.CurrentCommand, DataTools.ScalarResult)
+                    DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                     Dim selectedCount As Integer = CInt(DataTools.ScalarResult)
                     Dim clusterNumber As Short = DataTools.ClusterIndex
 

@@ -426,7 +426,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.CurrentCommand = StringTable.GetString(-1927921268)
         ' Reset before the call so a value left from an earlier query cannot pass the check below.
         DataTools.ScalarResult = 0
-        DataTools.DefinedSymbols(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         If DataTools.ScalarResult = 0 Then
             MsgBox(StringTable.GetString(-1927921226))
             Exit Sub

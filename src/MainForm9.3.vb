@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class MainForm9
         If DataTools.Options(35) = 15 Then
             DataTools.CurrentCommand = StringTable.GetString(-1927866616)
             DataTools.ScalarResult = 0
-            DataTools.LoadSetting(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             ' CInt rounds to the nearest integer and throws OverflowException if the value is too
             ' large. GrandTotal is N in every expected count below.
             GrandTotal = CInt(DataTools.ScalarResult)
@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class MainForm9
         '2 - gets the models table 
         DataTools.CurrentCommand = StringTable.GetString(-1927867011)
         DataTools.ScalarResult = 0
-        DataTools.LoadSetting(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         SampleCount = CInt(DataTools.ScalarResult)
 
         DataTools.CurrentCommand = StringTable.GetString(-1927867097)

@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class MainForm5
         itemsGrid.AllowDrop = False
         DataTools.CurrentCommand = StringTable.GetString(-1928185554)
         DataTools.ScalarResult = 0
-        DataTools.ExecuteUpdate(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
         itemsGrid.Font = New Font(StringTable.GetString(-1927844875), 8.0F, FontStyle.Bold)
         ' Control states are updated while ControlsReady is still false; the flag is set only
         ' afterwards.

@@ -249,7 +249,7 @@ Partial Module ReportBuilder
                             Call DataTools.ExecuteCommand(DataTools.CurrentCommand)
                             DataTools.CurrentCommand = StringTable.GetString(-1927887272)
                             S2 = StringTable.GetString(-1927888247)
-                            Call DataTools.SaveDataBase(DataTools.CurrentCommand, S2)
+                            Call DataTools.ExecuteScalar(DataTools.CurrentCommand, S2)
                         End If
                         DataTools.TableName = StringTable.GetString(-1928054418)
                         If DataTools.TableExists(DataTools.TableName) = False Then

@@ -50,7 +50,7 @@ Partial Module ReportExporter
             ' determinacion del numero de registros que hay que procesar
             '
             DataTools.ScalarResult = 0
-            DataTools.CountFileLines(DataTools.CurrentCommand, DataTools.ScalarResult)
+            DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
             numero_registros = DataTools.ScalarResult
 
             ' Fewer than 50 records stops the run. numero_registros is an Object, so this

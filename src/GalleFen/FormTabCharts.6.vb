@@ -31,7 +31,7 @@ Partial Public Class FormTabCharts
 
         DataTools.CurrentCommand = StringTable.GetString(-1928100788) & selvar & StringTable.GetString(-1927843274)
         DataTools.ScalarResult = 0
-        DataTools.ExecCommand(DataTools.CurrentCommand, DataTools.ScalarResult)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
         ' pie_rc divides every share. At zero the Single divisions give Infinity or NaN instead of
         ' raising an error.
