@@ -240,7 +240,7 @@ Partial Class AnalysisForm
             ' bkt is a 0/1 flag read once and used by both passes.
             Dim bkt As Short
             bkt = 0
-            If DataTools.IsOptionSet(StringTable.GetString(-1927911672)) Then
+            If DataTools.TableExists(StringTable.GetString(-1927911672)) Then
                 bkt = 1
             End If
             ' The same macro runs before and after the group query at 227.

@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class ChartForm
         Leggimi.Visible = False
         Testata.Visible = False
 
-        If DataTools.FileExists(StringTable.GetString(-1927911672)) Then ContatoreIniziale = 1
+        If DataTools.TableExists(StringTable.GetString(-1927911672)) Then ContatoreIniziale = 1
 
         ComboBox05.Enabled = True
         Leggimi.Visible = False
@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class ChartForm
         ReDim ArrayX(300), ArrayY(300), Etichette(300), ArrayZ(300)
         '
         Contatore = 0
-        If DataTools.FileExists(StringTable.GetString(-1927850512)) Then Contatore = 1
+        If DataTools.TableExists(StringTable.GetString(-1927850512)) Then Contatore = 1
 
         DataTools.CurrentCommand = StringTable.GetString(-1928035568)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -115,7 +115,7 @@ Partial Friend NotInheritable Class ChartForm
         If NumeroRighe > 300 Then ReDim ArrayX(NumeroRighe), ArrayY(NumeroRighe), Etichette(NumeroRighe), ArrayZ(NumeroRighe)
         '
         FlagUci = 0
-        If DataTools.FileExists(Paths(1)) Then FlagUci = 1
+        If DataTools.TableExists(Paths(1)) Then FlagUci = 1
         If FlagUci = 1 Then
             If Not DataTools.UseLegacyConfig Then
                 DataTools.CurrentCommand = StringTable.GetString(-1928035506)
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class ChartForm
             Etichette(_currentIndex + 1) = CStr(tBanane.Rows(_currentIndex).Item(StringTable.GetString(-1928035073)))
             '
             If FlagUci = 1 And Strings.Left(CStr(tBanane.Rows(_currentIndex).Item(StringTable.GetString(-1928035073))), 3) = StringTable.GetString(-1927841584) Then
-                If DataTools.FileExists(StringTable.GetString(-1927850512)) Then
+                If DataTools.TableExists(StringTable.GetString(-1927850512)) Then
                     ' The last two characters of the label pick the row of TabellaLocale, so a
                     ' label ending in 07 takes row 6. Only two digits are read, so at most 99
                     ' units map this way.
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class ChartForm
         '
         tot1 = _currentIndex
         FlagUci = 0
-        If DataTools.FileExists(Paths(1)) Then FlagUci = 1
+        If DataTools.TableExists(Paths(1)) Then FlagUci = 1
         L1 = 0
         '
         If FlagUci <> 1 Then
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class ChartForm
             Next
         Else
             Contatore = 0
-            If DataTools.FileExists(StringTable.GetString(-1927850512)) Then Contatore = 1
+            If DataTools.TableExists(StringTable.GetString(-1927850512)) Then Contatore = 1
             '
             If Not DataTools.UseLegacyConfig Then
                 If Contatore = 1 Then

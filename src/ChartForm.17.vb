@@ -48,13 +48,13 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.ClearTable(StringTable.GetString(-1927850665))
 
         Dim id1 As Short = 0
-        If DataTools.ItemExists(StringTable.GetString(-1927850051)) Then id1 = 1
+        If DataTools.TableExists(StringTable.GetString(-1927850051)) Then id1 = 1
         ' This table is cleared here and refilled by the export in the branch for message 1248.
         DataTools.ClearTable(StringTable.GetString(-1927850656))
 
         'raggruppato 
         Dim qtG As Short = 0
-        If DataTools.ItemExists(StringTable.GetString(-1927850622)) Then qtG = 1
+        If DataTools.TableExists(StringTable.GetString(-1927850622)) Then qtG = 1
 
         ' The two segment numbers are spliced into the command text. They are safe to splice only
         ' because both passed the integer range checks above.
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' qtG is reused here and now records whether Paths(1) exists.
         qtG = 0
-        If DataTools.ItemExists(Paths(1)) Then qtG = 1
+        If DataTools.TableExists(Paths(1)) Then qtG = 1
         DataTools.ResolveStartupMode(qtG)
 
         Dim bu(300) As Double

@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
 
         aus8 = 0
-        If (DataTools.FileExists(Paths(1))) = True Then aus8 = 1
+        If (DataTools.TableExists(Paths(1))) = True Then aus8 = 1
 
         Me.PegoViewer.Visible = False
         Me.Pe3doViewer.Visible = False

@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class ChartForm
             If K3_CheckBox_TRANSP.Checked = True Then
 
                 Dim tableName As String = StringTable.bst(-1928048966)
-                If DataTools.csql_DataTable_InCorso(tableName) = True Then
+                If DataTools.TableExists(tableName) = True Then
 
                     DataTools.CurrentCommand = StringTable.bst(-1928121353)
                     Dim e_Dt As DataTable = DataTools.csql_DataTable(DataTools.CurrentCommand)
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             Dim isType As Short = 0
-            If (DataTools.csql_DataTable_InCorso(Paths(1)) = True) Then isType = 1
+            If (DataTools.TableExists(Paths(1)) = True) Then isType = 1
             If isType = 1 Then
 
                 If DataTools.UseLegacyConfig = False Then

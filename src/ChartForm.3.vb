@@ -232,7 +232,7 @@ Partial Class ChartForm
                 End If
                 chartFlag = 0
                 ' The command below runs only when this flag is set.
-                If DataTools.ReadFlag(StringTable.GetString(-1927872107)) Then chartFlag = 1
+                If DataTools.TableExists(StringTable.GetString(-1927872107)) Then chartFlag = 1
                 If chartFlag = 1 Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928054494)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -331,7 +331,7 @@ Partial Class ChartForm
                     useActive = 0
                     ' This flag chooses between rebuilding the tables and reusing stored classes
                     ' and labels.
-                    If DataTools.ReadFlag(Paths(1)) Then useActive = 1
+                    If DataTools.TableExists(Paths(1)) Then useActive = 1
 
                     labelCount = 0
 
@@ -462,7 +462,7 @@ Partial Class ChartForm
                     Else
 
                         hasActive = 0
-                        If DataTools.ReadFlag(StringTable.GetString(-1927926454)) Then hasActive = 1
+                        If DataTools.TableExists(StringTable.GetString(-1927926454)) Then hasActive = 1
 
                         ' When this flag is set, saved options are restored and the window is
                         ' shown straight away. The return skips every table, figure and summary
@@ -543,7 +543,7 @@ Partial Class ChartForm
                             ComboBox01.Items.RemoveAt(0)
                         Next
                         hasActive = 0
-                        If DataTools.ReadFlag(StringTable.GetString(-1927872107)) Then hasActive = 1
+                        If DataTools.TableExists(StringTable.GetString(-1927872107)) Then hasActive = 1
                         UpdateButtonState()
                         If hasActive = 1 Then
                             DataTools.CurrentCommand = StringTable.GetString(-1927977658)
@@ -562,7 +562,7 @@ Partial Class ChartForm
                             ComboBox01.Items.Clear() : ComboBox01.Items.Add(Mid(DataTools.Messages(720), 4, Len(DataTools.Messages(720)))) : ComboBox01.Text = Mid(DataTools.Messages(720), 4, Len(DataTools.Messages(720)))
                         End If
                         hasActive = 0
-                        If DataTools.ReadFlag(StringTable.GetString(-1927872107)) Then hasActive = 1
+                        If DataTools.TableExists(StringTable.GetString(-1927872107)) Then hasActive = 1
                         UpdateButtonState()
 
                         ClassificationComboBox.Items.Clear() : ClassificationComboBox.Items.Add(DataTools.Messages(266))
@@ -870,7 +870,7 @@ Partial Class ChartForm
                     ComboBox01.Items.RemoveAt(0)
                 Next
                 hasActive = 0
-                If DataTools.ReadFlag(StringTable.GetString(-1927872107)) Then hasActive = 1
+                If DataTools.TableExists(StringTable.GetString(-1927872107)) Then hasActive = 1
                 UpdateButtonState()
                 If hasActive = 1 Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928057413)

@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class ChartForm
 
         flag = 0
         command = StringTable.GetString(-1927849265)
-        If DataTools.CheckCondition(command) Then
+        If DataTools.TableExists(command) Then
             flag = 1
         End If
         ' The setup commands run only when the condition above is false.
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class ChartForm
             flag = 0
             flag = 0
             command = StringTable.GetString(-1927840667)
-            If DataTools.CheckCondition(command) Then
+            If DataTools.TableExists(command) Then
                 flag = 1
             End If
             Cursor.Current = Cursors.WaitCursor
@@ -255,7 +255,7 @@ Partial Friend NotInheritable Class ChartForm
 
         If Not DataTools.UseLegacyConfig Then
             command = StringTable.GetString(-1927926511)
-            If DataTools.CheckCondition(command) Then
+            If DataTools.TableExists(command) Then
                 DataTools.CurrentCommand = StringTable.GetString(-1928011337)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928010032)

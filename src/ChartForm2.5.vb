@@ -50,14 +50,14 @@ Partial Friend NotInheritable Class ChartForm2
             DataTools.SetActiveMap(fls)
             _firstShortValue = 0 ' ascii
             fls = StringTable.GetString(-1927850051)
-            If DataTools.IsOptionChecked(fls) Then _firstShortValue = 1
+            If DataTools.TableExists(fls) Then _firstShortValue = 1
             fls = StringTable.GetString(-1927850656)
             DataTools.SetActiveMap(fls)
             ' modoc only chooses between the alternate queries of this concept-map path. The
             ' option read for it is the same one read again below as jw.
             Dim modoc As Short = 0
             fls = StringTable.GetString(-1927850622)
-            If DataTools.IsOptionChecked(fls) Then
+            If DataTools.TableExists(fls) Then
                 modoc = 1
             End If
             DataTools.CurrentCommand = StringTable.GetString(-1927847968) & Trim(AxisCombo.Text) & StringTable.GetString(-1927848132) & Trim(SeriesCombo.Text) & StringTable.GetString(-1927848739) 'conta righe tab Temi
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class ChartForm2
                 If Not (_firstShortValue = 1) Then  ' ascii
                     Dim jw As Short = 0
                     fls = StringTable.GetString(-1927850622)
-                    If DataTools.IsOptionChecked(fls) Then jw = 1
+                    If DataTools.TableExists(fls) Then jw = 1
                     If Not (jw = 1) Then
                         DataTools.CurrentCommand = StringTable.GetString(-1927848711) & Trim(AxisCombo.Text) & StringTable.GetString(-1927848892) & Trim(SeriesCombo.Text) & StringTable.GetString(-1927848867) & Trim(AxisCombo.Text) & StringTable.GetString(-1927848892) & Trim(SeriesCombo.Text) & ""
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class ChartForm2
                 If Not (_firstShortValue = 1) Then ' ascii
                     Dim jw As Short = 0
                     fls = StringTable.GetString(-1927850622)
-                    If DataTools.IsOptionChecked(fls) Then jw = 1
+                    If DataTools.TableExists(fls) Then jw = 1
                     If Not (jw = 1) Then
                         DataTools.CurrentCommand = StringTable.GetString(-1927855141) & Trim(AxisCombo.Text) & StringTable.GetString(-1927855199) & Trim(SeriesCombo.Text) & StringTable.GetString(-1927855291) & Trim(AxisCombo.Text) & StringTable.GetString(-1927855199) & Trim(SeriesCombo.Text) & ""
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -207,12 +207,12 @@ Partial Friend NotInheritable Class ChartForm2
             DataTools.SetActiveMap(fls)
             _firstShortValue = 0 ' ascii
             fls = StringTable.GetString(-1927850051)
-            If DataTools.IsOptionChecked(fls) Then _firstShortValue = 1
+            If DataTools.TableExists(fls) Then _firstShortValue = 1
             ' Outside the concept-map path jw is read once here. It applies to both the IsBusy
             ' branch and the other branch.
             Dim jw As Short = 0
             fls = StringTable.GetString(-1927850622)
-            If DataTools.IsOptionChecked(fls) Then jw = 1
+            If DataTools.TableExists(fls) Then jw = 1
 
             If DataTools.IsBusy Then
                 If Not (_firstShortValue = 1) Then

@@ -1,4 +1,4 @@
-' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue, ExecuteQuery and CheckQuery are procedures (DataTools.Helpers2.vb; QueryValue's 9 variable uses in ReportExporter.4 use ScalarResult, CheckQuery's 4 variable uses in ReportBuilder.7 use QueryText).
+' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue and ExecuteQuery are procedures (DataTools.Helpers2.vb; QueryValue's 9 variable uses in ReportExporter.4 use ScalarResult); CheckQuery's 4 variable uses in ReportBuilder.7 use QueryText, and its calls call TableExists.
 '
 ' The helpers the forms and modules call on DataTools under many names. Each kind of
 ' call has its one body here; every other name the callers use for it is a one-line member in

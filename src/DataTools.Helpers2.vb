@@ -466,77 +466,17 @@ Partial Module DataTools
     End Function
 
     ' EXIST: the table exists (body: TableExists)
-    Public Function FileExists(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function IsOptionChecked(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
     Public Function RegistrationValueExists(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function ReadFlag(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function FindFile(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function IsOptionSet(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function CheckCondition(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function CheckQuery(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function IsKeySource(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function FlagExists(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function CanOpen(ByRef tableName As String) As Boolean
         Return TableExists(tableName)
     End Function
     Public Function CheckTable(ByRef tableName As String) As Boolean
         Return TableExists(tableName)
     End Function
-    Public Function HasFeature(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function HeaderExistsFlag(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function IsCurrentChart(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function IsFeatureEnabled(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function TableHasColumn(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function ItemExists(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function csql_DataTable_InCorso(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
     Public Function lnumeric(ByRef tableName As String) As Boolean
-        Return TableExists(tableName)
-    End Function
-    Public Function FieldExists(ByRef tableName As String) As Boolean
         Return TableExists(tableName)
     End Function
 
     ' EXIST2: the table has the column (body: ColumnExists)
-    Public Function FieldExists(ByVal tableName As String, ByVal columnName As String) As Boolean
-        Return ColumnExists(tableName, columnName)
-    End Function
-    Public Function FileExists(ByVal tableName As String, ByVal columnName As String) As Boolean
-        Return ColumnExists(tableName, columnName)
-    End Function
     Public Function IsOptionValue(ByVal tableName As String, ByVal columnName As String) As Boolean
         Return ColumnExists(tableName, columnName)
     End Function

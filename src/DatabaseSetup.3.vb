@@ -234,7 +234,7 @@ Partial Module DatabaseSetup
                         DataTools.ExecuteSql(xst)
                 End Select
             Else
-                If DataTools.IsOptionSet(StringTable.GetString(-1928172544)) = False Then
+                If DataTools.TableExists(StringTable.GetString(-1928172544)) = False Then
 
                     Select Case DataTools.AnalysisType
                         Case 1
@@ -476,7 +476,7 @@ Partial Module DatabaseSetup
             ' large-input sequence from 310, with extra steps at 487 and a final statement that
             ' depends on the server.
             If DataTools.AnalysisType <> 6 Then
-                If DataTools.IsOptionSet(StringTable.GetString(-1927397785)) = False Then
+                If DataTools.TableExists(StringTable.GetString(-1927397785)) = False Then
                     If DataTools.IsNewServer = False Then
                         xst = StringTable.GetString(-1927397764)
                     Else
@@ -851,7 +851,7 @@ Partial Module DatabaseSetup
             ' When this option is present, stemming is finished server-side and FlSucc is set.
             ' That makes the block at 857 skip its work. Otherwise stems are computed here,
             ' uploaded, and applied by the statement at 844.
-            If DataTools.IsOptionSet(StringTable.GetString(-1927410396)) Then
+            If DataTools.TableExists(StringTable.GetString(-1927410396)) Then
                 DataTools.UseStemming = True
                 DataTools.StemmingDone = True
                 FlSucc = True

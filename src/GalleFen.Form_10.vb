@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class ChartForm
                 End If
 
                 Dim hasSubCorpus As Integer = 0
-                If DataTools.FindFile(StringTable.GetString(-1927872107)) Then
+                If DataTools.TableExists(StringTable.GetString(-1927872107)) Then
                     hasSubCorpus = 1
                 End If
                 UpdateButtonState()
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 If Not DataTools.UseLegacyConfig Then
                     Dim hasAssociations As Short = 0
-                    If DataTools.FindFile(Paths(1)) Then
+                    If DataTools.TableExists(Paths(1)) Then
                         hasAssociations = 1
                     End If
                     itemCount = 0
@@ -457,7 +457,7 @@ Partial Friend NotInheritable Class ChartForm
                         End Try
                     Else
                         fileFlag = 0
-                        If DataTools.FindFile(StringTable.GetString(-1927926454)) Then
+                        If DataTools.TableExists(StringTable.GetString(-1927926454)) Then
                             fileFlag = 1
                         End If
                         ' When this file exists, saved results are shown and the method returns
@@ -541,7 +541,7 @@ Partial Friend NotInheritable Class ChartForm
                             ComboBox01.Items.RemoveAt(0)
                         Next
                         fileFlag = 0
-                        If DataTools.FindFile(StringTable.GetString(-1927872107)) Then
+                        If DataTools.TableExists(StringTable.GetString(-1927872107)) Then
                             fileFlag = 1
                         End If
                         UpdateButtonState()
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class ChartForm
                         End If
 
                         fileFlag = 0
-                        If DataTools.FindFile(StringTable.GetString(-1927872107)) Then
+                        If DataTools.TableExists(StringTable.GetString(-1927872107)) Then
                             fileFlag = 1
                         End If
                         UpdateButtonState()
@@ -960,7 +960,7 @@ Partial Friend NotInheritable Class ChartForm
                     ComboBox01.Items.RemoveAt(0)
                 Next
                 fileFlag = 0
-                If DataTools.FindFile(StringTable.GetString(-1927872107)) Then
+                If DataTools.TableExists(StringTable.GetString(-1927872107)) Then
                     fileFlag = 1
                 End If
                 UpdateButtonState()

@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class MainForm
 
             freqFound = 0
 
-            If DataTools.FileExists(StringTable.GetText(-1927850512)) Then
+            If DataTools.TableExists(StringTable.GetText(-1927850512)) Then
                 freqFound = 1
             End If
 
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class MainForm
                 If DataTools.LanguageCodes(7) = StringTable.GetText(-1927975992) Then
 
                     foundone = 0
-                    If DataTools.FileExists(StringTable.GetText(-1927850594)) Then
+                    If DataTools.TableExists(StringTable.GetText(-1927850594)) Then
                         foundone = 1
                     End If
 
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class MainForm
                 Else
 
                     foundone = 0
-                    If DataTools.FileExists(StringTable.GetText(-1927850622)) Then
+                    If DataTools.TableExists(StringTable.GetText(-1927850622)) Then
                         foundone = 1
                     End If
 
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm
                 If DataTools.LanguageCodes(7) = StringTable.GetText(-1927975992) Then
 
                     foundone = 0
-                    If DataTools.FileExists(StringTable.GetText(-1927850594)) Then
+                    If DataTools.TableExists(StringTable.GetText(-1927850594)) Then
                         foundone = 1
                     End If
 
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class MainForm
                 Else
 
                     foundone = 0
-                    If DataTools.FileExists(StringTable.GetText(-1927850622)) Then
+                    If DataTools.TableExists(StringTable.GetText(-1927850622)) Then
                         foundone = 1
                     End If
 

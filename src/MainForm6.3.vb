@@ -292,7 +292,7 @@ salta:
         End If
         Dim test_forma_minuscola As Short = 0
         Dim stringa As String = StringTable.GetString(-1927845743)
-        If DataTools.TableHasColumn(stringa) = True Then test_forma_minuscola = 1
+        If DataTools.TableExists(stringa) = True Then test_forma_minuscola = 1
         Dim ln_base As Integer = tb.Columns.Count
         If tb.Columns.Count <= 4 Then ln_base = 1
         If test_forma_minuscola = 0 And Not ln_base = 1 Then
@@ -313,7 +313,7 @@ salta:
         End If
         Dim test_lemmi As Short = 0
         stringa = StringTable.GetString(-1927872107)
-        If DataTools.TableHasColumn(stringa) = True Then test_lemmi = 1
+        If DataTools.TableExists(stringa) = True Then test_lemmi = 1
         If test_lemmi = 1 Then
             DataTools.CurrentCommand = StringTable.GetString(-1927857335)
             DataTools.ScalarResult = 0

@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class MainForm7
         Dim qwe As String
 
         qwe = StringTable.GetString(-1927872107)
-        If DataTools.IsOptionSet(qwe) = True Then
+        If DataTools.TableExists(qwe) = True Then
             AnnoConsiderato = 1
         End If
         Dim dt_num As New DataTable
@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class MainForm7
             If AnnoConsiderato = 1 And DataTools.AnalysisMode <> 10 Then
                 AnnoConsiderato = 0
                 qwe = StringTable.GetString(-1927809614)
-                If DataTools.IsOptionSet(qwe) = True Then
+                If DataTools.TableExists(qwe) = True Then
                     AnnoConsiderato = 1
                 End If
                 If AnnoConsiderato = 1 Then

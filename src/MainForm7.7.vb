@@ -119,9 +119,9 @@ Partial Friend NotInheritable Class MainForm7
     Private Sub ExportReport()
         Dim NameFields As Integer = 0
         Dim NomeFile As String
-        If FieldExists(_dfp(853)) Then NameFields = 1
+        If TableExists(_dfp(853)) Then NameFields = 1
         Dim _CH2 As Short = 0
-        If FieldExists(_dfm(611)) Then _CH2 = 1
+        If TableExists(_dfm(611)) Then _CH2 = 1
         Dim N_Col As Integer
         If _CH2 = 1 Then
             CurrentCommand = "SELECT COUNT(WORD_ORIG) AS EE FROM WORDS"

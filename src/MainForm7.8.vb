@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class MainForm7
         If Me.ResultTextBox.Text = String.Empty Then Exit Sub
 
         Dim xTwordsSource As Integer = 0
-        If DataTools.IsKeySource(StringTable.GetString(-1927810027)) Then xTwordsSource = 1
+        If DataTools.TableExists(StringTable.GetString(-1927810027)) Then xTwordsSource = 1
 
         If xTwordsSource = 1 Then
 
@@ -208,10 +208,10 @@ Partial Friend NotInheritable Class MainForm7
         _currentText = Me.ResultTextBox.Text
 
         Dim xMinLen As Integer = 0
-        If DataTools.IsKeySource(StringTable.GetString(-1927911672)) Then xMinLen = 1
+        If DataTools.TableExists(StringTable.GetString(-1927911672)) Then xMinLen = 1
 
         Dim xTwords As Integer = 0
-        If DataTools.IsKeySource(StringTable.GetString(-1927809595)) Then xTwords = 1
+        If DataTools.TableExists(StringTable.GetString(-1927809595)) Then xTwords = 1
 
         If xTwords = 1 Then
 

@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class MainForm9
                     ExportSignificantPairs(variableCount, categoryCount)
                     tableName = StringTable.GetString(-1927810975)
                     fieldName = StringTable.GetString(-1927815461)
-                    If Not DataTools.FieldExists(tableName, fieldName) Then
+                    If Not DataTools.ColumnExists(tableName, fieldName) Then
                         DataTools.CurrentCommand = StringTable.GetString(-1927815620)
                         DataTools.ExecuteQuery(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.GetString(-1927815187)

@@ -82,12 +82,12 @@ Partial Friend NotInheritable Class MainForm9
         Dim table As System.Data.DataTable, itemCount As Integer
         Dim sumX, sumY As Single, xValues() As Double, yValues() As Double, sizes() As Double
         Dim query As String = StringTable.GetText(-1927809320)
-        If DataTools.CheckQuery(query) Then activeFlag = 1
+        If DataTools.TableExists(query) Then activeFlag = 1
         If Not activeFlag = 1 Then Exit Sub
         DataTools.ErrorCode = 68
         multiFlag = 0
         query = StringTable.GetText(-1927850051)
-        If DataTools.CheckQuery(query) Then multiFlag = 1
+        If DataTools.TableExists(query) Then multiFlag = 1
 
         ' Index 0 is unused and items go in slots 1 to 300. A result with more than 300 rows does
         ' not fit these arrays.
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class MainForm9
         Select Case (DataTools.DataMode)
             Case 1
                 found = 0 : query = StringTable.GetText(-1927809342)
-                If DataTools.CheckQuery(query) Then found = 1
+                If DataTools.TableExists(query) Then found = 1
                 ' The two preparatory commands run only when the check query finds nothing.
                 If found = 0 Then
                     DataTools.CurrentCommand = StringTable.GetText(-1927907647)
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class MainForm9
                 query = StringTable.GetText(-1927850665)
                 DataTools.ExecuteSql(query)
                 found = 0 : query = StringTable.GetText(-1927842126)
-                If DataTools.CheckQuery(query) Then found = 1
+                If DataTools.TableExists(query) Then found = 1
                 If found = 1 Then
                     parts(0) = StringTable.GetText(-1927907776)
                     ' The selections are trimmed, which drops the leading space that Str added to

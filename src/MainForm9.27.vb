@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class MainForm9
                 replica = 0
                 ' The flag decides whether the word list starts with the keyword itself or is
                 ' built from the co-occurring words alone.
-                If DataTools.HeaderExistsFlag(StringTable.GetString(-1927911672)) = True Then replica = 1
+                If DataTools.TableExists(StringTable.GetString(-1927911672)) = True Then replica = 1
 
                 If replica = 1 Then
                     Q_text = StringTable.GetString(-1927921024) + Trim(CStr(tableKeyword))
@@ -603,7 +603,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.LanguageCodes(12) = String.Empty
 
         ' Reset and Search stay off when the header is missing after the dialog closes.
-        If Not DataTools.HeaderExistsFlag(StringTable.GetString(-1927869323)) Then
+        If Not DataTools.TableExists(StringTable.GetString(-1927869323)) Then
             GetResetButton().Enabled = False
             GetSearchButton().Enabled = False
         End If

@@ -206,7 +206,7 @@ Friend NotInheritable Partial Class MainForm9
 
                 'EXPORT THE DATA COMPONENTS WITH EACH TOPIC RETURNEND BY THE PROFILING
                 Dim addrec As Int16 = 0, ownid As String = StringTable.GetString(-1927845743)
-                If DataTools.IsOptionChecked(ownid) Then
+                If DataTools.TableExists(ownid) Then
                     addrec = 1
                 End If
 
@@ -219,7 +219,7 @@ Friend NotInheritable Partial Class MainForm9
 
             '### DATA FOR TOPICS NETWORK - OR MODULARITY GROUPS -
             Dim exppajek As Int16 = 0, ownid_x As String = StringTable.GetString(-1927918066)
-            If DataTools.IsOptionChecked(ownid_x) Then
+            If DataTools.TableExists(ownid_x) Then
                 exppajek = 1
             End If
 

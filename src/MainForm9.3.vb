@@ -468,7 +468,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' This comes after the first Select so that gray replaces orange for _labels(9) when the
         ' feature is off.
-        If DataTools.IsFeatureEnabled(featureKey) = False Then
+        If DataTools.TableExists(featureKey) = False Then
             Select Case MeasureBox.Items(e.Index).ToString
                 Case UCase(_labels(9))
                     fontSize = 8 'font size

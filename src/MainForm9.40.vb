@@ -23,7 +23,7 @@ Partial Friend Class MainForm9
         Else
             If UCase(Me.GetPageBox().Text) = UCase(DataTools.Messages(499)) Then
                 Dim element As String = StringTable.GetString(-1927810220)
-                If DataTools.CanOpen(element) = False Then Exit Sub
+                If DataTools.TableExists(element) = False Then Exit Sub
                 ' The flag stays False while the modal dialog is open, so the check at the top
                 ' ignores repeat clicks until it closes.
                 DataTools.CommandsEnabled = False

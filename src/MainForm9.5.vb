@@ -356,7 +356,7 @@ Partial Friend Class MainForm9
         GetSortBox().Items.Add(StringTable.GetString(-1927865361))
         ' ExtraLabel is listed only when this feature is present. Its value comes from the
         ' LanguageIndex switch above.
-        If DataTools.HasFeature(StringTable.GetString(-1927872107)) Then
+        If DataTools.TableExists(StringTable.GetString(-1927872107)) Then
             GetSortBox().Items.Add(ExtraLabel)
         End If
         GetSortBox().Items.Add(DataTools.Messages(672) & StringTable.GetString(-1927865350) & DataTools.Messages(1427))
@@ -383,7 +383,7 @@ Partial Friend Class MainForm9
         GetSortBox().Items.Add(DataTools.Messages(315))
         GetSortBox().Items.Add(GetCloseButton().Text)
         GetSortBox().Items.Add(StringTable.GetString(-1927865361))
-        If DataTools.HasFeature(StringTable.GetString(-1927872107)) Then
+        If DataTools.TableExists(StringTable.GetString(-1927872107)) Then
             GetSortBox().Items.Add(ExtraLabel)
         End If
         GetSortBox().Items.Add(DataTools.Messages(672) & StringTable.GetString(-1927865350) & DataTools.Messages(1427))

@@ -434,7 +434,7 @@ Partial Module ReportExporter
                     ' The prompt appears only when an earlier result file exists. Answering Yes
                     ' (6) runs three commands and records the extension in LanguageCodes(11)
                     ' before the recalculation goes ahead.
-                    If DataTools.FileExists(fichero, extension) Then op_calculo_frecuencias_VC = 1
+                    If DataTools.ColumnExists(fichero, extension) Then op_calculo_frecuencias_VC = 1
 
                     If op_calculo_frecuencias_VC = 1 Then
 

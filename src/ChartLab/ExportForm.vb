@@ -36,7 +36,7 @@ Imports System.IO
             If Me.OptionRadio6.Checked = True Then FileType = 5 : Extension = StringTable.GetString(-1927904936)
 
             ForProgram = StringTable.GetString(-1927850051)
-            If DataTools.FlagExists(ForProgram) Then LProgram = 1
+            If DataTools.TableExists(ForProgram) Then LProgram = 1
 
             If LProgram = 1 Then
                 Crp = StringTable.GetString(-1928076464)
@@ -104,7 +104,7 @@ Imports System.IO
                         ' again below.
                         If DataTools.WorkMode = 5 Then
                             ForProgram = StringTable.GetString(-1927810602)
-                            If Not DataTools.FlagExists(ForProgram) Then
+                            If Not DataTools.TableExists(ForProgram) Then
                                 Dim DictionaryIsUpdateRequest As Boolean
                                 DictionaryIsUpdateRequest = True
                                 ReportExporter.RebuildTreeTables(DictionaryIsUpdateRequest)
@@ -264,7 +264,7 @@ Imports System.IO
                     Dim CanParRasch As Integer = TabParRaschiate.Rows.Count
 
                     ForProgram = StringTable.GetString(-1927936914)
-                    If Not DataTools.FlagExists(ForProgram) Then
+                    If Not DataTools.TableExists(ForProgram) Then
                         ReportExporter.BuildCooccurrenceTable()
                     End If
 

@@ -335,7 +335,7 @@ Partial Public Class FormTabCharts
         Dim Supra As String
         Dim chartKey As String = StringTable.GetString(-1927809784)
 
-        If DataTools.IsCurrentChart(chartKey) Then
+        If DataTools.TableExists(chartKey) Then
             id = 1
         End If
         ' Export runs only when ErrorCode is 888 and the current chart matches chartKey. ErrorCode
