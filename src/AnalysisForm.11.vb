@@ -23,12 +23,12 @@ Partial Class AnalysisForm
 
         Dim BodyOfMacro As String
 
-        DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
+        DataTools.DropTable(StringTable.GetString(-1927998975))
 
         Dim provenienza As String
 
         BodyOfMacro = StringTable.GetString(-1927862557)
-        DataTools.ExecuteMacro(StringTable.GetString(-1927942787))
+        DataTools.DropTable(StringTable.GetString(-1927942787))
         DataTools.CurrentCommand = StringTable.GetString(-1927942901)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -72,7 +72,7 @@ Partial Class AnalysisForm
         Dim formattedMacro As Object = Format(BodyOfMacro, StringTable.GetString(-1927934913))
         DataTools.CurrentCommand = StringTable.GetString(-1927950117) + formattedMacro + StringTable.GetString(-1927837004)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.ExecuteMacro(StringTable.GetString(-1927869308))
+        DataTools.DropTable(StringTable.GetString(-1927869308))
 
         If GetSelIndiciBox.Text = DataTools.Messages(1298) Then
             DataTools.CurrentCommand = StringTable.GetString(-1927950170) & DataTools.LanguageCodes(10) & StringTable.GetString(-1927950332)
@@ -93,15 +93,15 @@ Partial Class AnalysisForm
         ' macros with the same ids as 22, 27 and 67 and disables ExitButton.
         If DataTools.ScalarResult < 3 Then
             MsgBox(StringTable.GetString(-1927949910))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927942787))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927869308))
+            DataTools.DropTable(StringTable.GetString(-1927998975))
+            DataTools.DropTable(StringTable.GetString(-1927942787))
+            DataTools.DropTable(StringTable.GetString(-1927869308))
 
             ExitButton.Enabled = False
             Exit Sub
         End If
 
-        DataTools.ExecuteMacro(StringTable.GetString(-1927809590))
+        DataTools.DropTable(StringTable.GetString(-1927809590))
 
         If DataTools.LanguageCodes(1) <> StringTable.GetString(-1927997814) Then
             DataTools.CurrentCommand = StringTable.GetString(-1927949987)
@@ -113,7 +113,7 @@ Partial Class AnalysisForm
         End If
 
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-        DataTools.ExecuteMacro(StringTable.GetString(-1927998884))
+        DataTools.DropTable(StringTable.GetString(-1927998884))
 
         DataTools.CurrentCommand = StringTable.GetString(-1927949299)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -165,11 +165,11 @@ Partial Class AnalysisForm
         ' reset value of 0. Otherwise the square root is taken, for example 2.25 becomes 1.5, so
         ' the value put into the command at 164 is always at least 1.
         If relcont < 1 Then
-            DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927948249))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927948228))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927809590))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927998884))
+            DataTools.DropTable(StringTable.GetString(-1927998975))
+            DataTools.DropTable(StringTable.GetString(-1927948249))
+            DataTools.DropTable(StringTable.GetString(-1927948228))
+            DataTools.DropTable(StringTable.GetString(-1927809590))
+            DataTools.DropTable(StringTable.GetString(-1927998884))
             System.Windows.Forms.Cursor.Current = Cursors.Default
             MsgBox(StringTable.GetString(-1927947832))
             Exit Sub
@@ -185,7 +185,7 @@ Partial Class AnalysisForm
         DataTools.CurrentCommand = StringTable.GetString(-1927947960)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-        DataTools.ExecuteMacro(StringTable.GetString(-1927998872))
+        DataTools.DropTable(StringTable.GetString(-1927998872))
 
         DataTools.CurrentCommand = StringTable.GetString(-1927947977)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -243,23 +243,23 @@ Partial Class AnalysisForm
             If DataTools.TableExists(StringTable.GetString(-1927911672)) Then
                 bkt = 1
             End If
-            ' The same macro runs before and after the group query at 227.
-            DataTools.ExecuteMacro(StringTable.GetString(-1927946307))
+            ' The same table is dropped before and after the group query at 227.
+            DataTools.DropTable(StringTable.GetString(-1927946307))
             DataTools.CurrentCommand = StringTable.GetString(-1927946420) & Trim(GridComboBox.Text) & StringTable.GetString(-1928002387) & DataTools.LanguageCodes(10) & StringTable.GetString(-1927947098)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
             DataTools.CurrentCommand = StringTable.GetString(-1927947253)
             Dim dtm_Temp_2 As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
 
-            DataTools.ExecuteMacro(StringTable.GetString(-1927946307))
+            DataTools.DropTable(StringTable.GetString(-1927946307))
 
             ' This exit happens inside the Using block. The Using still closes the file, the
             ' header lines already written stay in it, and Process.Start at 565 is never reached.
             If dtm_Temp_2.Rows.Count < 1 Then
                 MsgBox(StringTable.GetString(-1927949910))
-                DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
-                DataTools.ExecuteMacro(StringTable.GetString(-1927942787))
-                DataTools.ExecuteMacro(StringTable.GetString(-1927869308))
+                DataTools.DropTable(StringTable.GetString(-1927998975))
+                DataTools.DropTable(StringTable.GetString(-1927942787))
+                DataTools.DropTable(StringTable.GetString(-1927869308))
                 ExitButton.Enabled = False
                 Exit Sub
             End If
@@ -353,10 +353,10 @@ Partial Class AnalysisForm
             Next _rowIndex
 
             ' These macros use the same ids as the relcont exit at 152 to 155.
-            DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927948249))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927948228))
-            DataTools.ExecuteMacro(StringTable.GetString(-1927809590))
+            DataTools.DropTable(StringTable.GetString(-1927998975))
+            DataTools.DropTable(StringTable.GetString(-1927948249))
+            DataTools.DropTable(StringTable.GetString(-1927948228))
+            DataTools.DropTable(StringTable.GetString(-1927809590))
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
@@ -374,11 +374,11 @@ Partial Class AnalysisForm
                 Else : DataTools.LanguageCodes(10) = DataTools.FileExtensions(1)
                 End If
 
-                DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
+                DataTools.DropTable(StringTable.GetString(-1927998975))
 
                 BodyOfMacro = StringTable.GetString(-1927862557)
 
-                DataTools.ExecuteMacro(StringTable.GetString(-1927942787))
+                DataTools.DropTable(StringTable.GetString(-1927942787))
                 DataTools.CurrentCommand = StringTable.GetString(-1927942901)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -415,7 +415,7 @@ Partial Class AnalysisForm
                 formattedMacro = Format(BodyOfMacro, StringTable.GetString(-1927934913))
                 DataTools.CurrentCommand = StringTable.GetString(-1927950117) + formattedMacro + StringTable.GetString(-1927837004)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                DataTools.ExecuteMacro(StringTable.GetString(-1927869308))
+                DataTools.DropTable(StringTable.GetString(-1927869308))
 
                 If GetSelIndiciBox.Text = DataTools.Messages(1298) Then
                     DataTools.CurrentCommand = StringTable.GetString(-1927950170) & DataTools.LanguageCodes(10) & StringTable.GetString(-1927950332)
@@ -435,7 +435,7 @@ Partial Class AnalysisForm
                 ' follow.
                 If DataTools.ScalarResult >= 1 Then
 
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927809590))
+                    DataTools.DropTable(StringTable.GetString(-1927809590))
 
                     If DataTools.LanguageCodes(1) <> StringTable.GetString(-1927997814) Then
                         DataTools.CurrentCommand = StringTable.GetString(-1927949987)
@@ -445,7 +445,7 @@ Partial Class AnalysisForm
                     End If
 
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927998884))
+                    DataTools.DropTable(StringTable.GetString(-1927998884))
 
                     DataTools.CurrentCommand = StringTable.GetString(-1927949299)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -493,11 +493,11 @@ Partial Class AnalysisForm
                     ' Exiting here keeps everything the first pass already wrote. The Using closes
                     ' the file, but the file is not opened.
                     If relcont < 1 Then
-                        DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
-                        DataTools.ExecuteMacro(StringTable.GetString(-1927948249))
-                        DataTools.ExecuteMacro(StringTable.GetString(-1927948228))
-                        DataTools.ExecuteMacro(StringTable.GetString(-1927809590))
-                        DataTools.ExecuteMacro(StringTable.GetString(-1927998884))
+                        DataTools.DropTable(StringTable.GetString(-1927998975))
+                        DataTools.DropTable(StringTable.GetString(-1927948249))
+                        DataTools.DropTable(StringTable.GetString(-1927948228))
+                        DataTools.DropTable(StringTable.GetString(-1927809590))
+                        DataTools.DropTable(StringTable.GetString(-1927998884))
                         System.Windows.Forms.Cursor.Current = Cursors.Default
                         MsgBox(StringTable.GetString(-1927947832))
                         Exit Sub
@@ -513,7 +513,7 @@ Partial Class AnalysisForm
                     DataTools.CurrentCommand = StringTable.GetString(-1927947960)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927998872))
+                    DataTools.DropTable(StringTable.GetString(-1927998872))
 
                     DataTools.CurrentCommand = StringTable.GetString(-1927947977)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -545,14 +545,14 @@ Partial Class AnalysisForm
 
                     ideog.WriteLine(StringTable.GetString(-1927913175))
 
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927946307))
+                    DataTools.DropTable(StringTable.GetString(-1927946307))
                     DataTools.CurrentCommand = StringTable.GetString(-1927946420) & Trim(GridComboBox.Text) & StringTable.GetString(-1928002387) & DataTools.LanguageCodes(10) & StringTable.GetString(-1927947098)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                     DataTools.CurrentCommand = StringTable.GetString(-1927947253)
                     dtm_Temp_2 = DataTools.QueryTable(DataTools.CurrentCommand)
 
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927946307))
+                    DataTools.DropTable(StringTable.GetString(-1927946307))
 
                     ' An empty group list in the second pass does not stop the export. It only
                     ' writes these two lines, and the loop below then does nothing.
@@ -618,10 +618,10 @@ Partial Class AnalysisForm
 
                     Next _rowIndex
 
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927998975))
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927948249))
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927948228))
-                    DataTools.ExecuteMacro(StringTable.GetString(-1927809590))
+                    DataTools.DropTable(StringTable.GetString(-1927998975))
+                    DataTools.DropTable(StringTable.GetString(-1927948249))
+                    DataTools.DropTable(StringTable.GetString(-1927948228))
+                    DataTools.DropTable(StringTable.GetString(-1927809590))
 
                 End If
 

@@ -116,13 +116,13 @@ Partial Friend NotInheritable Class AnalysisForm
         DataTools.LanguageCodes(11) = ThemeComboBox.Text
 
         Dim filePath As String = StringTable.GetString(-1927850512)
-        DataTools.ExecuteStatement(filePath)
+        DataTools.DropTable(filePath)
 
         filePath = StringTable.GetString(-1927850622)
-        DataTools.ExecuteStatement(filePath)
+        DataTools.DropTable(filePath)
 
         filePath = StringTable.GetString(-1927850594)
-        DataTools.ExecuteStatement(filePath)
+        DataTools.DropTable(filePath)
 
         ItemsListView.Items.Clear()
         ItemsListView.Columns.Clear()
@@ -162,7 +162,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Else
 
             filePath = StringTable.GetString(-1927869218)
-            DataTools.ExecuteStatement(filePath)
+            DataTools.DropTable(filePath)
 
             DataTools.CurrentCommand = StringTable.GetString(-1927997798) & DataTools.LanguageCodes(2) & StringTable.GetString(-1927997875) & DataTools.LanguageCodes(2) & StringTable.GetString(-1927850995) & DataTools.LanguageCodes(3) & StringTable.GetString(-1927843274)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)

@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class AnalysisForm
         ' rows read. An empty table gives 0.
         PointCount = _rowIndex - 1
 
-        DataTools.RunStatement(StringTable.GetString(-1927939557))
+        DataTools.DropTable(StringTable.GetString(-1927939557))
         If DataTools.UseLanguageTables Then
             DataTools.CurrentCommand = StringTable.GetString(-1927939532) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927939121) & DataTools.LanguageCodes(11) & StringTable.GetString(-1927861904)
         Else
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class AnalysisForm
             Next
         End If
 
-        DataTools.RunStatement(StringTable.GetString(-1927939557))
+        DataTools.DropTable(StringTable.GetString(-1927939557))
         ' The chart is reset before ConfigureGraph so that settings from an earlier plot do not
         ' carry into this one.
         SecondChartControl.PeFunction.Reinitialize()

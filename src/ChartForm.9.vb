@@ -42,13 +42,13 @@ Partial Friend Class ChartForm
         ' exported again.
         If Not DataTools.UseLegacyConfig Then
             statement = StringTable.GetString(-1928008033)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1928008013)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1928008106)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1928008087)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             DataTools.CurrentCommand = StringTable.GetString(-1928008178)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1928007713)
@@ -58,9 +58,9 @@ Partial Friend Class ChartForm
             DataTools.CurrentCommand = StringTable.GetString(-1928007821)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             statement = StringTable.GetString(-1927845828)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1927809994)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             DataTools.CurrentCommand = StringTable.GetString(-1928008497)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             ' existsFlag is 1 only when the checked table already exists. It is looked up from
@@ -69,11 +69,11 @@ Partial Friend Class ChartForm
             If DataTools.TableExists(Paths(1)) Then existsFlag = 1
         Else
             statement = StringTable.GetString(-1928008033)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1928008549)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1928008520)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             DataTools.CurrentCommand = StringTable.GetString(-1928008178)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1928008609)
@@ -81,9 +81,9 @@ Partial Friend Class ChartForm
             DataTools.CurrentCommand = StringTable.GetString(-1928008661)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             statement = StringTable.GetString(-1928054442)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             statement = StringTable.GetString(-1927809994)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             DataTools.CurrentCommand = StringTable.GetString(-1928008497)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             existsFlag = 0
@@ -240,7 +240,7 @@ jumpnext6:
         End If
 
         statement = StringTable.GetString(-1927809637)
-        DataTools.ExecuteStatement(statement)
+        DataTools.DropTable(statement)
         DataTools.CurrentCommand = StringTable.GetString(-1927881429)
         DataTools.ExecuteSql(DataTools.CurrentCommand)
 
@@ -280,9 +280,9 @@ jumpnext6:
         savedOption = 0
         '
         statement = StringTable.GetString(-1927809562)
-        DataTools.ExecuteStatement(statement)
+        DataTools.DropTable(statement)
         statement = StringTable.GetString(-1927809549)
-        DataTools.ExecuteStatement(statement)
+        DataTools.DropTable(statement)
         '
         If Not DataTools.UseLegacyConfig Then
             DataTools.CurrentCommand = StringTable.GetString(-1928015437)
@@ -290,7 +290,7 @@ jumpnext6:
             DataTools.CurrentCommand = StringTable.GetString(-1928014334)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             statement = StringTable.GetString(-1927840667)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             ' ListSize is written into the command text as a trimmed number with no leading space.
             DataTools.CurrentCommand = StringTable.GetString(-1928014028) & Trim(Str(DataTools.ListSize)) & StringTable.GetString(-1928014595)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
@@ -301,7 +301,7 @@ jumpnext6:
             DataTools.CurrentCommand = StringTable.GetString(-1928013182)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
             statement = StringTable.GetString(-1927840667)
-            DataTools.ExecuteStatement(statement)
+            DataTools.DropTable(statement)
             DataTools.CurrentCommand = StringTable.GetString(-1928012875) & Trim(Str(DataTools.ListSize)) & StringTable.GetString(-1928012931)
             DataTools.ExecuteSql(DataTools.CurrentCommand)
         End If
@@ -336,26 +336,26 @@ jumpnext6:
                 ExportButton_Click(Me, New System.EventArgs)
             Else
                 statement = StringTable.GetString(-1928013726)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928013819)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 DataTools.CurrentCommand = StringTable.GetString(-1928013805) & Trim(Str(DataTools.ListSize)) _
                     & StringTable.GetString(-1928013326) & Trim(Str(DataTools.ListSize)) & StringTable.GetString(-1928013549)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928013520)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 statement = StringTable.GetString(-1927926439)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1927810021)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 DataTools.CurrentCommand = StringTable.GetString(-1928012188)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928012239)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 statement = StringTable.GetString(-1928013726)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928013819)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 ' RunStartupChecks can set AnalysisMode to 99. That value sends the flow to the
                 ' cancel path in place of the report.
                 ReportExporter.RunStartupChecks()
@@ -370,11 +370,11 @@ jumpnext6:
                     DataTools.CurrentCommand = StringTable.GetString(-1928012588)
                     DataTools.ExecuteSql(DataTools.CurrentCommand)
                     statement = StringTable.GetString(-1927845828)
-                    DataTools.ExecuteStatement(statement)
+                    DataTools.DropTable(statement)
                     statement = StringTable.GetString(-1927926415)
-                    DataTools.ExecuteStatement(statement)
+                    DataTools.DropTable(statement)
                     statement = StringTable.GetString(-1927926439)
-                    DataTools.ExecuteStatement(statement)
+                    DataTools.DropTable(statement)
                     ' The export settings are cleared only after GenerateReport and its follow-up
                     ' commands have run.
                     DataTools.FormatCode = 0 : DataTools.FileExtensions(1) = "" : DataTools.ErrorCode = 0 : DataTools.AnalysisMode = 0
@@ -393,7 +393,7 @@ jumpnext6:
                     ClassificationComboBox.Items.Add(DataTools.Messages(672))
                     ClassificationComboBox.Items.Add(DataTools.Messages(1248))
                     statement = StringTable.GetString(-1928048966)
-                    DataTools.ExecuteStatement(statement)
+                    DataTools.DropTable(statement)
                     If Not DataTools.UseLegacyConfig Then
                         DataTools.CurrentCommand = StringTable.GetString(-1928037924)
                         DataTools.ScalarResult = 0
@@ -436,11 +436,11 @@ jumpnext6:
             ' GenerateReport.
             If answer = MsgBoxResult.No Then
                 statement = StringTable.GetString(-1927840667)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928054442)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928054418)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 DataTools.CurrentCommand = StringTable.GetString(-1928012684)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928012350)
@@ -448,26 +448,26 @@ jumpnext6:
                 DataTools.CurrentCommand = StringTable.GetString(-1928012389)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 statement = StringTable.GetString(-1927850710)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928008033)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928008549)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928008520)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 GenerateReport()
             Else
                 ' On Yes, GenerateReport runs before ViewCode and FormatCode are set for the
                 ' statements that follow.
                 GenerateReport()
                 statement = StringTable.GetString(-1927849265)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 DataTools.ViewCode = 8
                 DataTools.FormatCode = 99
                 statement = StringTable.GetString(-1927850723)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1927849265)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 DataTools.CurrentCommand = StringTable.GetString(-1928012422)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928012024)
@@ -475,11 +475,11 @@ jumpnext6:
                 DataTools.CurrentCommand = StringTable.GetString(-1928019305)
                 DataTools.ExecuteSql(DataTools.CurrentCommand)
                 statement = StringTable.GetString(-1928054442)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928054528)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 statement = StringTable.GetString(-1928054418)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 ' The same reset as the other configuration. This path also sets Progress to 987.
                 DataTools.FormatCode = 0 : DataTools.FileExtensions(1) = "" : DataTools.ErrorCode = 0 : DataTools.AnalysisMode = 0
                 DataTools.Options(13) = 3
@@ -492,7 +492,7 @@ jumpnext6:
                 ClassificationComboBox.Items.Add(DataTools.Messages(672))
                 ClassificationComboBox.Items.Add(DataTools.Messages(1248))
                 statement = StringTable.GetString(-1928048966)
-                DataTools.ExecuteStatement(statement)
+                DataTools.DropTable(statement)
                 If Not DataTools.UseLegacyConfig Then
                     DataTools.CurrentCommand = StringTable.GetString(-1928037924)
                     DataTools.ScalarResult = 0

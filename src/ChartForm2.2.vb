@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class ChartForm2
         If DataTools.blnPreProcessingExit = False Then Exit Sub
         If Me.SecondaryChart.Visible = True Or Me.Chart3D.Visible = True Then
             Dim buttonName As String = StringTable.GetString(-1927850051)
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
             BuildPlot()
 
         End If
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class ChartForm2
         If DataTools.blnPreProcessingExit = False Then Exit Sub
         If Me.SecondaryChart.Visible = True Or Me.Chart3D.Visible = True Then
             Dim buttonName As String = StringTable.GetString(-1927850051)
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
             BuildPlot()
 
         End If
@@ -253,13 +253,13 @@ Partial Friend NotInheritable Class ChartForm2
         End If
 
         buttonName = StringTable.GetString(-1927850512)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850622)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850594)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         Me.BothButton.Visible = True
         Me.SecondaryChart.Visible = False
@@ -451,80 +451,80 @@ Partial Friend NotInheritable Class ChartForm2
         My.Forms.ChartForm2.BottomPanel.Visible = False
 
         Dim buttonName As String = StringTable.GetString(-1927850686)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850665)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850656)
 
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850051)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850512)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850622)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850594)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927840208)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850638)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         buttonName = StringTable.GetString(-1927850739)
-        DataTools.ResetWorksheet(buttonName)
+        DataTools.DropTable(buttonName)
 
         If DataTools.blnAssociazioneDocumento = True Then
             buttonName = StringTable.GetString(-1927843725)
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
             buttonName = StringTable.GetString(-1927842126)
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927842190)
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927850723)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927850710)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927849265)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927849243)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927849225)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927849343)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927850739)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927849313)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             buttonName = StringTable.GetString(-1927849292)
 
-            DataTools.ResetWorksheet(buttonName)
+            DataTools.DropTable(buttonName)
 
             DataTools.blnAssociazioneDocumento = False
             DataTools.Index_Rank = 0

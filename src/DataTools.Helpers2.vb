@@ -71,21 +71,6 @@ Partial Module DataTools
     Public Sub ClearTable(ByRef tableName As String)
         DropTable(tableName)
     End Sub
-    Public Sub ExecuteStatement(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub RunStatement(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ExecuteMacro(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub SetStatus(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ResetWorksheet(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
     Public Sub ClearFlag(ByRef tableName As String)
         DropTable(tableName)
     End Sub
@@ -93,9 +78,6 @@ Partial Module DataTools
         DropTable(tableName)
     End Sub
     Public Sub AppendLog(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub WriteHeading(ByRef tableName As String)
         DropTable(tableName)
     End Sub
     Public Sub RelocateFile(ByRef tableName As String)

@@ -43,18 +43,18 @@ Partial Friend NotInheritable Class MainForm9
             DataTools.GetScalarCount(DataTools.CurrentCommand, DataTools.ScalarResult)
             total = CInt(DataTools.ScalarResult)
         End If
-        DataTools.ExecuteStatement(StringTable.GetString(-1927810220))
-        DataTools.ExecuteStatement(StringTable.GetString(-1927810437))
-        DataTools.ExecuteStatement(StringTable.GetString(-1927810450))
-        DataTools.ExecuteStatement(StringTable.GetString(-1927863234))
+        DataTools.DropTable(StringTable.GetString(-1927810220))
+        DataTools.DropTable(StringTable.GetString(-1927810437))
+        DataTools.DropTable(StringTable.GetString(-1927810450))
+        DataTools.DropTable(StringTable.GetString(-1927863234))
         If DataTools.LanguageCodes(4) <> String.Empty Then
             targetName = DataTools.LanguageCodes(4)
         Else
             targetName = e
             DataTools.LanguageCodes(4) = targetName
         End If
-        DataTools.ExecuteStatement(StringTable.GetString(-1927810220))
-        DataTools.ExecuteStatement(StringTable.GetString(-1927810437))
+        DataTools.DropTable(StringTable.GetString(-1927810220))
+        DataTools.DropTable(StringTable.GetString(-1927810437))
         targetName = Replace(targetName, "'", "''")
         DataTools.CurrentCommand = StringTable.GetString(-1927818026) & targetName & StringTable.GetString(-1927843274)
         DataTools.ExecuteQuery(DataTools.CurrentCommand)
@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class MainForm9
                 GetMeasureBox().Text = UCase(DataTools.Messages(328))
             End If
             If DataTools.AnalysisMode = 1 Then
-                DataTools.ExecuteStatement(StringTable.GetString(-1927808762))
+                DataTools.DropTable(StringTable.GetString(-1927808762))
                 DataTools.CurrentCommand = StringTable.GetString(-1927818233) & targetName & StringTable.GetString(-1927817931) & DataTools.Parameters(48) & StringTable.GetString(-1927816488)
                 DataTools.ExecuteQuery(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1927816479)
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class MainForm9
                 If categoryCount <> 15 Then
                     DataTools.ExecuteQuery(DataTools.CurrentCommand)
                 End If
-                DataTools.ExecuteStatement(StringTable.GetString(-1927808762))
+                DataTools.DropTable(StringTable.GetString(-1927808762))
             Else
                 DataTools.CurrentCommand = StringTable.GetString(-1927815513) & targetName & StringTable.GetString(-1927866227)
                 Try
@@ -151,12 +151,12 @@ Partial Friend NotInheritable Class MainForm9
                     End If
                     DataTools.CurrentCommand = StringTable.GetString(-1927815251) & targetName & StringTable.GetString(-1927866227)
                     DataTools.ExecuteQuery(DataTools.CurrentCommand)
-                    DataTools.ExecuteStatement(StringTable.GetString(-1927816106))
+                    DataTools.DropTable(StringTable.GetString(-1927816106))
                     DataTools.CurrentCommand = StringTable.GetString(-1927816092)
                     DataTools.ExecuteQuery(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1927815845)
                     DataTools.ExecuteQuery(DataTools.CurrentCommand)
-                    DataTools.ExecuteStatement(StringTable.GetString(-1927816106))
+                    DataTools.DropTable(StringTable.GetString(-1927816106))
                 Catch segmentError
                     MessageBox.Show(segmentError.Message)
                 End Try
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class MainForm9
                 GetDetailPanel().Visible = True
                 GetDetailLabel().Visible = True
                 command = StringTable.GetString(-1927822855)
-                DataTools.ExecuteStatement(command)
+                DataTools.DropTable(command)
                 SubmitEntry(DataTools.LanguageCodes(4))
             Case 3
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
@@ -268,9 +268,9 @@ Partial Friend NotInheritable Class MainForm9
                     DataTools.FilterFlag = False
                 End If
                 command = StringTable.GetString(-1927850051)
-                DataTools.ExecuteStatement(command)
+                DataTools.DropTable(command)
                 command = StringTable.GetString(-1927866218)
-                DataTools.ExecuteStatement(command)
+                DataTools.DropTable(command)
                 If Strings.Left(GetModeBox().Text, 3) = StringTable.GetString(-1927822965) Then
                     RenderChart()
                 Else

@@ -40,9 +40,9 @@ Partial Friend Class MainForm9
             ' path only runs on the first pass, when ProcessState is 0.
             If DataTools.IsTestModule(testNr) And DataTools.ProcessState = 0 Then
                 heading = StringTable.GetString(-1927865448)
-                DataTools.WriteHeading(heading)
+                DataTools.DropTable(heading)
                 heading = StringTable.GetString(-1927809799)
-                DataTools.WriteHeading(heading)
+                DataTools.DropTable(heading)
                 DataTools.CurrentCommand = StringTable.GetString(-1927885545)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1927892272)
@@ -54,10 +54,10 @@ Partial Friend Class MainForm9
                 If DataTools.ProcessState = 0 Then
                     HasPointLabels = True
                     heading = StringTable.GetString(-1927810695)
-                    DataTools.WriteHeading(heading)
+                    DataTools.DropTable(heading)
                     If DataTools.ResultCount <> 0 Then
                         heading = StringTable.GetString(-1927885232)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         DataTools.CurrentCommand = StringTable.GetString(-1927885212)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         DataTools.CurrentCommand = StringTable.GetString(-1927884902)
@@ -65,19 +65,19 @@ Partial Friend Class MainForm9
                         DataTools.CurrentCommand = StringTable.GetString(-1927884981)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         heading = StringTable.GetString(-1927885616)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         DataTools.CurrentCommand = StringTable.GetString(-1927885594)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         heading = StringTable.GetString(-1927885232)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                     Else
                         HasPointLabels = False
                         heading = StringTable.GetString(-1927810695)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         heading = StringTable.GetString(-1927885232)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         heading = StringTable.GetString(-1927892817)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         DataTools.CurrentCommand = StringTable.GetString(-1927892927)
 
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -90,11 +90,11 @@ Partial Friend Class MainForm9
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                         heading = StringTable.GetString(-1927892817)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         DataTools.CurrentCommand = StringTable.GetString(-1927884902)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         heading = StringTable.GetString(-1927885616)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
 
                         DataTools.CurrentCommand = StringTable.GetString(-1927834372) + Trim(CStr(nv)) + StringTable.GetString(-1927892335) + Trim(CStr(nv)) + StringTable.GetString(-1927892378) + Trim(CStr(nv)) + StringTable.GetString(-1927892353)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -107,10 +107,10 @@ Partial Friend Class MainForm9
                         DataTools.CurrentCommand = StringTable.GetString(-1927885594)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
                         heading = StringTable.GetString(-1927885232)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
 
                         heading = StringTable.GetString(-1927885616)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                     End If
 
                     Dim vs1 As String = Nothing
@@ -130,9 +130,9 @@ Partial Friend Class MainForm9
                     ' reduced value.
                     HasPointLabels = False
                     heading = StringTable.GetString(-1927810695)
-                    DataTools.WriteHeading(heading)
+                    DataTools.DropTable(heading)
                     heading = StringTable.GetString(-1927890955)
-                    DataTools.WriteHeading(heading)
+                    DataTools.DropTable(heading)
                     DataTools.CurrentCommand = StringTable.GetString(-1927891066) + CStr(DataTools.ProcessState) + StringTable.GetString(-1927891141)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.ScalarResult = 0
@@ -144,22 +144,22 @@ Partial Friend Class MainForm9
                     If DataTools.ScalarResult < 10 Then
                         MsgBox(StringTable.GetString(-1927891855))
                         heading = StringTable.GetString(-1927890955)
-                        DataTools.WriteHeading(heading)
+                        DataTools.DropTable(heading)
                         DataTools.ProcessState = 999
                         Exit Sub
                     End If
                     DataTools.CurrentCommand = StringTable.GetString(-1927891937) + CStr(DataTools.ProcessState) + StringTable.GetString(-1927891696)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     heading = StringTable.GetString(-1927890226)
-                    DataTools.WriteHeading(heading)
+                    DataTools.DropTable(heading)
                     DataTools.CurrentCommand = StringTable.GetString(-1927890216)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1927890358)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     heading = StringTable.GetString(-1927890226)
-                    DataTools.WriteHeading(heading)
+                    DataTools.DropTable(heading)
                     heading = StringTable.GetString(-1927890955)
-                    DataTools.WriteHeading(heading)
+                    DataTools.DropTable(heading)
                     Dim co As String = Nothing
                     DataTools.ApplyFilter(DataTools.FilterText, co)
                 End If
@@ -167,12 +167,12 @@ Partial Friend Class MainForm9
                 heading = StringTable.GetString(-1927890415)
                 ReportBuilder.ShowNotice(heading)
                 heading = StringTable.GetString(-1927809799)
-                DataTools.WriteHeading(heading)
+                DataTools.DropTable(heading)
                 DataTools.CurrentCommand = StringTable.GetString(-1927890395)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
                 heading = StringTable.GetString(-1927850665)
-                DataTools.WriteHeading(heading)
+                DataTools.DropTable(heading)
                 ' Resetting to 0 means the next call takes the first-pass branch again.
                 DataTools.ProcessState = 0
             End If
@@ -407,9 +407,9 @@ Partial Friend Class MainForm9
         ' Closing log lines are written only when point labels were enabled during the checks.
         If HasPointLabels Then
             heading = StringTable.GetString(-1927809765)
-            DataTools.WriteHeading(heading)
+            DataTools.DropTable(heading)
             heading = StringTable.GetString(-1927809737)
-            DataTools.WriteHeading(heading)
+            DataTools.DropTable(heading)
             DataTools.CurrentCommand = StringTable.GetString(-1927890831)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1927890889)

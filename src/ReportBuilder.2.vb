@@ -27,7 +27,7 @@ Partial Module ReportBuilder
         Dim DO_ As SaveFileDialog
         Dim sw As StreamWriter
 
-        DataTools.SetStatus(StringTable.bst(-1927861464))
+        DataTools.DropTable(StringTable.bst(-1927861464))
 
         ' The chosen output mode sets the command run here, the WEIGHT column type, and whether
         ' weights are rounded.
@@ -58,7 +58,7 @@ Partial Module ReportBuilder
                     idr = 1
                 End If
                 If idr = 0 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366161), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -75,7 +75,7 @@ Partial Module ReportBuilder
                 ' Column 0 holds the row label, so this allows up to 50 data columns. That matches
                 ' the 50 output rows built in table mode.
                 If (Null1.Columns.Count - 1) > 50 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366272), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -246,7 +246,7 @@ Partial Module ReportBuilder
                     iNum = 1
                 End If
                 If iNum = 0 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366161), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -254,7 +254,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.bst(-1928223659)
                 tNull = DataTools.QueryTable(DataTools.CurrentCommand)
                 If tNull.Columns.Count = 0 Or tNull.Rows.Count = 0 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366161), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -263,7 +263,7 @@ Partial Module ReportBuilder
                 p = tNull.Columns.Count
                 ' Here the limit counts every column, including the first, unlike case 1.
                 If p > 50 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366272), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -338,7 +338,7 @@ Partial Module ReportBuilder
                 ' Over 50 stops the export before anything is built, in line with the 50 output
                 ' rows used in table mode.
                 If DataTools.ScalarResult > 50 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927364779), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -363,7 +363,7 @@ Partial Module ReportBuilder
 
             Case 6
                 If Not DataTools.TableExists(StringTable.bst(-1927810695)) Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366161), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -372,7 +372,7 @@ Partial Module ReportBuilder
                 DataTools.ScalarResult = 0
                 DataTools.ReadColumnCount(DataTools.CurrentCommand, DataTools.ScalarResult)
                 If DataTools.ScalarResult > 50 Then
-                    DataTools.SetStatus(StringTable.bst(-1927861464))
+                    DataTools.DropTable(StringTable.bst(-1927861464))
                     MsgBox(StringTable.bst(-1927366272), MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -395,7 +395,7 @@ Partial Module ReportBuilder
         DataTools.ExportTableToFile(Temporaneo, Ris)
 
         If DataTools.TableOutputMode Then
-            DataTools.SetStatus(StringTable.bst(-1927849292))
+            DataTools.DropTable(StringTable.bst(-1927849292))
             DataTools.CurrentCommand = StringTable.bst(-1927861816)
             T7 = DataTools.QueryTable(DataTools.CurrentCommand)
             Re = StringTable.bst(-1927861869)
@@ -468,7 +468,7 @@ Partial Module ReportBuilder
 
             Qc = StringTable.bst(-1927849292)
             DataTools.ExportTableToFile(T8, Qc)
-            DataTools.SetStatus(StringTable.bst(-1927861464))
+            DataTools.DropTable(StringTable.bst(-1927861464))
         Else
             Kti = StringTable.bst(-1927913316)
             If Not DataTools.UseAlternateChart Then
@@ -487,7 +487,7 @@ Partial Module ReportBuilder
             ' reset and no page is written.
             If Not (DO_.ShowDialog() = DialogResult.OK) Or DO_.FileName = "" Then
                 Cursor.Current = Cursors.Default
-                DataTools.SetStatus(StringTable.bst(-1927861464))
+                DataTools.DropTable(StringTable.bst(-1927861464))
             Else
                 Cursor.Current = Cursors.WaitCursor
                 DataTools.ExportBuffer = ""
@@ -601,7 +601,7 @@ Partial Module ReportBuilder
                     MessageBox.Show(ex.Message)
                 End Try
 
-                DataTools.SetStatus(StringTable.bst(-1927861464))
+                DataTools.DropTable(StringTable.bst(-1927861464))
             End If
         End If
     End Sub

@@ -257,9 +257,9 @@ Partial Module ReportBuilder
 
         DataTools.RunStartupChecks()
         Dim sql As String = StringTable.GetString(-1927810988)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927865075)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
 
         If DataTools.SimilarityMode < 3 Then
             ReportExporter.BuildItemSimilarity()
@@ -278,19 +278,19 @@ Partial Module ReportBuilder
         recordCount = CInt(DataTools.CountResult)
 
         sql = StringTable.GetString(-1927847745)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         DataTools.CurrentCommand = StringTable.GetString(-1927372539) & DataTools.Parameters(48) & StringTable.GetString(-1927371073)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetString(-1927371218)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         sql = StringTable.GetString(-1927869289)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         DataTools.CurrentCommand = StringTable.GetString(-1927370784)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         sql = StringTable.GetString(-1927847745)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927810975)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         DataTools.CurrentCommand = StringTable.GetString(-1927370833)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -322,43 +322,43 @@ Partial Module ReportBuilder
         Dim hasTable As Short
         Dim tableName As String, secondCode As String, firstCode As String
         Dim sql As String = StringTable.GetString(-1927843725)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927842126)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927842190)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927810763)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927866218)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809342)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927842413)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809320)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809295)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809394)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927850665)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809371)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809348)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809451)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809437)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809415)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809511)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927809477)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
         sql = StringTable.GetString(-1927850051)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
 
         DataTools.ResultsReady = False
         DataTools.LanguageCodes(11) = StringTable.GetString(-1927839922)
@@ -366,7 +366,7 @@ Partial Module ReportBuilder
         status = CStr(0)
 
         sql = StringTable.GetString(-1927869278)
-        DataTools.RunStatement(sql)
+        DataTools.DropTable(sql)
 
         If DataTools.LanguageCodes(1) <> StringTable.GetString(-1927871167) Then
             DataTools.CurrentCommand = StringTable.GetString(-1927941384)
@@ -394,13 +394,13 @@ Partial Module ReportBuilder
             ' Option 16 equal to 2 skips this rebuild.
             If Not (DataTools.Options(16) = 2) Then
                 sql = StringTable.GetString(-1927809595)
-                DataTools.RunStatement(sql)
+                DataTools.DropTable(sql)
                 sql = StringTable.GetString(-1927957825)
-                DataTools.RunStatement(sql)
+                DataTools.DropTable(sql)
                 DataTools.CurrentCommand = StringTable.GetString(-1927371281)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 sql = StringTable.GetString(-1927869278)
-                DataTools.RunStatement(sql)
+                DataTools.DropTable(sql)
                 If DataTools.LanguageCodes(1) <> StringTable.GetString(-1927871167) Then
                     DataTools.CurrentCommand = StringTable.GetString(-1927371489)
                 Else
@@ -408,9 +408,9 @@ Partial Module ReportBuilder
                 End If
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 sql = StringTable.GetString(-1927957825)
-                DataTools.RunStatement(sql)
+                DataTools.DropTable(sql)
                 sql = StringTable.GetString(-1927809595)
-                DataTools.RunStatement(sql)
+                DataTools.DropTable(sql)
             End If
         End If
 
@@ -420,7 +420,7 @@ Partial Module ReportBuilder
 
         If hasTable = 1 And Not (DataTools.Options(16) = 1) And DataTools.LanguageCodes(1) = StringTable.GetString(-1927871167) Then
             sql = StringTable.GetString(-1927869278)
-            DataTools.RunStatement(sql)
+            DataTools.DropTable(sql)
             DataTools.CurrentCommand = StringTable.GetString(-1927371668)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
         End If
@@ -448,7 +448,7 @@ Partial Module ReportBuilder
             secondCode = DataTools.LanguageCodes(3)
             tableName = StringTable.GetString(-1927869278)
             sql = StringTable.GetString(-1927809053)
-            DataTools.RunStatement(sql)
+            DataTools.DropTable(sql)
             outputName = StringTable.GetString(-1927935771)
             ReportExporter.BuildPairMatrix(firstCode, secondCode, tableName, pairMatrix, pairCount, outputName)
             ' Cleared before building, so a flag left by an earlier run cannot skip the merge step
@@ -481,15 +481,15 @@ Partial Module ReportBuilder
         If Not (DataTools.AbortFlag = 1) Then
             MergeRowsByKey()
             sql = StringTable.GetString(-1927369808)
-            DataTools.RunStatement(sql)
+            DataTools.DropTable(sql)
             DataTools.CurrentCommand = StringTable.GetString(-1927369916)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             sql = StringTable.GetString(-1927809415)
-            DataTools.RunStatement(sql)
+            DataTools.DropTable(sql)
             DataTools.CurrentCommand = StringTable.GetString(-1927369924)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             sql = StringTable.GetString(-1927369808)
-            DataTools.RunStatement(sql)
+            DataTools.DropTable(sql)
         End If
 
         progress.Close()

@@ -11,7 +11,7 @@ Partial Module ReportBuilder
 
         'preliminari
 
-        DataTools.SetStatus(StringTable.GetString(-1927861464))
+        DataTools.DropTable(StringTable.GetString(-1927861464))
 
         DataTools.CurrentCommand = StringTable.GetString(-1927861446) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -30,7 +30,7 @@ Partial Module ReportBuilder
                 Dim qwerty As Short = 0
                 If DataTools.TableExists(StringTable.GetString(-1927998909)) Then qwerty = 1
                 If qwerty = 0 Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366161))
                     Exit Sub
                 End If
@@ -49,7 +49,7 @@ Partial Module ReportBuilder
                 Dim tbPP As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
                 ' Column 0 holds the word, so only the other columns count toward the limit of 50.
                 If tbPP.Columns.Count - 1 > 50 Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366272))
                     Exit Sub
                 End If
@@ -236,12 +236,12 @@ Partial Module ReportBuilder
                 If DataTools.TableExists(StringTable.GetString(-1927809994)) Then qwerty = 1
                 ' In a single-line If, every statement after Then belongs to it, so the status,
                 ' message and exit all run only when qwerty is 0.
-                If qwerty = 0 Then DataTools.SetStatus(StringTable.GetString(-1927861464)) : MsgBox(StringTable.GetString(-1927366161)) : Exit Sub
+                If qwerty = 0 Then DataTools.DropTable(StringTable.GetString(-1927861464)) : MsgBox(StringTable.GetString(-1927366161)) : Exit Sub
 
                 DataTools.CurrentCommand = StringTable.GetString(-1928223659)
                 tbl_aforismi = DataTools.QueryTable(DataTools.CurrentCommand)
                 If tbl_aforismi.Columns.Count = 0 Or tbl_aforismi.Rows.Count = 0 Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366161))
                     Exit Sub
                 End If
@@ -251,7 +251,7 @@ Partial Module ReportBuilder
                 ' Here all columns count toward the limit of 50, including the first. Case 1
                 ' leaves the first one out.
                 If columnTotal > 50 Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366272))
                     Exit Sub
                 End If
@@ -330,7 +330,7 @@ Partial Module ReportBuilder
                 DataTools.CurrentCommand = StringTable.GetString(-1927865532) : DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
                 ' More than 50 aborts before any rows are read.
                 If DataTools.ScalarResult > 50 Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927364779))
                     Exit Sub
                 End If
@@ -361,7 +361,7 @@ Partial Module ReportBuilder
             Case 6
 
                 If Not DataTools.TableExists(StringTable.GetString(-1927810695)) Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366161))
                     Exit Sub
                 End If
@@ -370,7 +370,7 @@ Partial Module ReportBuilder
                 DataTools.ScalarResult = 0
                 DataTools.ExecuteScalarQuery(DataTools.CurrentCommand, DataTools.ScalarResult)
                 If DataTools.ScalarResult > 50 Then
-                    DataTools.SetStatus(StringTable.GetString(-1927861464))
+                    DataTools.DropTable(StringTable.GetString(-1927861464))
                     MsgBox(StringTable.GetString(-1927366272))
                     Exit Sub
                 End If
@@ -417,7 +417,7 @@ Partial Module ReportBuilder
         ' anything is written.
         If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Or SaveFileDialog1.FileName = String.Empty Then
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
-            DataTools.SetStatus(StringTable.GetString(-1927861464))
+            DataTools.DropTable(StringTable.GetString(-1927861464))
             Exit Sub
         End If
         '----------------------------------definizioni frequenti----FINE
@@ -582,7 +582,7 @@ Partial Module ReportBuilder
             MessageBox.Show(ex.Message)
         End Try
 
-        DataTools.SetStatus(StringTable.GetString(-1927861464))
+        DataTools.DropTable(StringTable.GetString(-1927861464))
 
     End Sub
 
