@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class AnalysisForm
         If wordCount > 5 Then
             _inputText = ThemeComboBox.Text
             textLength = Len(_inputText)
-            DataTools.TryExecute(StringTable.GetString(-1928002145))
+            DataTools.DropTable(StringTable.GetString(-1928002145))
             If ThemeComboBox.Text <> StringTable.GetString(-1927843272) Then
                 ' Single quotes are doubled so the theme text can sit inside an SQL string
                 ' literal.
@@ -112,9 +112,9 @@ Partial Friend NotInheritable Class AnalysisForm
             End If
             DataTools.Execute(DataTools.CurrentCommand)
             If DataTools.LanguageCodes(1) = StringTable.GetString(-1927999265) Then
-                DataTools.TryExecute(StringTable.GetString(-1927999915))
+                DataTools.DropTable(StringTable.GetString(-1927999915))
 
-                DataTools.TryExecute(StringTable.GetString(-1927999891))
+                DataTools.DropTable(StringTable.GetString(-1927999891))
 
                 DataTools.CurrentCommand = StringTable.GetString(-1927999996) & DataTools.LanguageCodes(2) & StringTable.GetString(-1927999945) & DataTools.LanguageCodes(2) & StringTable.GetString(-1927999602) & DataTools.LanguageCodes(2) & StringTable.GetString(-1928002387) & DataTools.LanguageCodes(3) & StringTable.GetString(-1927843274)
 
@@ -131,8 +131,8 @@ Partial Friend NotInheritable Class AnalysisForm
 
             End If
 
-            DataTools.TryExecute(StringTable.GetString(-1928000028))
-            DataTools.TryExecute(StringTable.GetString(-1928000007))
+            DataTools.DropTable(StringTable.GetString(-1928000028))
+            DataTools.DropTable(StringTable.GetString(-1928000007))
             DataTools.CurrentCommand = StringTable.GetString(-1928000110)
             DataTools.Execute(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1928000157)
@@ -187,8 +187,8 @@ Partial Friend NotInheritable Class AnalysisForm
 
             ReDim weights(_eighthIntValue)
             ReportExporter.ComputeMarginals(_eighthIntValue, _seventhIntValue, weights, matrix, columnCount)
-            DataTools.TryExecute(StringTable.GetString(-1928000028))
-            DataTools.TryExecute(StringTable.GetString(-1928000007))
+            DataTools.DropTable(StringTable.GetString(-1928000028))
+            DataTools.DropTable(StringTable.GetString(-1928000007))
 
         End If
         ' ErrorCode 101 is set only by FilterUncheckedColumns before it calls back in; then the
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
         Dim dropCommand As String = StringTable.GetString(-1927810185)
 
-        DataTools.TryExecute(dropCommand)
+        DataTools.DropTable(dropCommand)
         DataTools.CurrentCommand = StringTable.GetString(-1927941746)
 
         DataTools.Execute(DataTools.CurrentCommand)
@@ -378,14 +378,14 @@ Partial Friend NotInheritable Class AnalysisForm
                 DataTools.SkipTest = True
                 savedFlag = 0
                 If DataTools.TableExists(StringTable.GetString(-1927850622)) Then savedFlag = 1
-                DataTools.TryExecute(StringTable.GetString(-1927850512))
+                DataTools.DropTable(StringTable.GetString(-1927850512))
                 If savedFlag = 1 And DataTools.SkipTest Then DataTools.CurrentCommand = StringTable.GetString(-1927857291) : DataTools.Execute(DataTools.CurrentCommand)
                 ValidateAndRun()
             Case DataTools.Messages(1247)
                 DataTools.SkipTest = False
                 savedFlag = 0
                 If DataTools.TableExists(StringTable.GetString(-1927850594)) Then savedFlag = 1
-                DataTools.TryExecute(StringTable.GetString(-1927850512))
+                DataTools.DropTable(StringTable.GetString(-1927850512))
                 If savedFlag = 1 And Not DataTools.SkipTest Then DataTools.CurrentCommand = StringTable.GetString(-1927857354) : DataTools.Execute(DataTools.CurrentCommand)
                 ValidateAndRun()
             Case DataTools.Messages(672)

@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class ChartForm
         Next
 
         ' Runs with the same name that is later used as the export target for TabOut.
-        DataTools.ExecuteScript(StringTable.GetString(-1927869323))
+        DataTools.DropTable(StringTable.GetString(-1927869323))
 
         Dim ky As Integer = DataTools.pnExecutionsCorpus
 
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class ChartForm
             ClassificationComboBox.Items.Add(DataTools.Messages(672))
             ClassificationComboBox.Items.Add(DataTools.Messages(1248))
 
-            DataTools.ExecuteScript(StringTable.GetString(-1928048966))
+            DataTools.DropTable(StringTable.GetString(-1928048966))
 
             If DataTools.UseLegacyConfig = False Then
                 Dim pnTotWordsDocs As Integer
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim TabRows As DataTable
         Dim ro As DataRow
 
-        DataTools.ExecuteScript(StringTable.GetString(-1927998975))
+        DataTools.DropTable(StringTable.GetString(-1927998975))
         DataTools.CurrentCommand = StringTable.GetString(-1928048702)
         DataTools.UtilQuery(DataTools.CurrentCommand)
 
@@ -468,12 +468,12 @@ Partial Friend NotInheritable Class ChartForm
         vTable = StringTable.GetString(-1927998975)
         DataTools.ExportTableToFile(TabSummary, vTable)
 
-        DataTools.ExecuteScript(StringTable.GetString(-1927850710))
+        DataTools.DropTable(StringTable.GetString(-1927850710))
 
         ' The first run uses a different fragment from later runs. Only later runs are followed by
         ' the extra query, so the order of iterations matters.
         For _currentIndex = 1 To DataTools.pnExecutionsCorpus
-            DataTools.ExecuteScript(StringTable.GetString(-1928049601))
+            DataTools.DropTable(StringTable.GetString(-1928049601))
 
             If _currentIndex = 1 Then
                 DataTools.CurrentCommand = StringTable.GetString(-1928049187) & Trim(Str(DataTools.pnExecutionsCorpus)) &
@@ -498,10 +498,10 @@ Partial Friend NotInheritable Class ChartForm
             End If
         Next
 
-        ' The same three scripts run before and after these four queries.
-        DataTools.ExecuteScript(StringTable.GetString(-1928056680))
-        DataTools.ExecuteScript(StringTable.GetString(-1928056650))
-        DataTools.ExecuteScript(StringTable.GetString(-1928056756))
+        ' The same three tables are dropped before and after these four queries.
+        DataTools.DropTable(StringTable.GetString(-1928056680))
+        DataTools.DropTable(StringTable.GetString(-1928056650))
+        DataTools.DropTable(StringTable.GetString(-1928056756))
 
         DataTools.CurrentCommand = StringTable.GetString(-1928056742)
         DataTools.UtilQuery(DataTools.CurrentCommand)
@@ -512,11 +512,11 @@ Partial Friend NotInheritable Class ChartForm
         DataTools.CurrentCommand = StringTable.GetString(-1928055263)
         DataTools.UtilQuery(DataTools.CurrentCommand)
 
-        DataTools.ExecuteScript(StringTable.GetString(-1928056680))
-        DataTools.ExecuteScript(StringTable.GetString(-1928056650))
-        DataTools.ExecuteScript(StringTable.GetString(-1928056756))
-        DataTools.ExecuteScript(StringTable.GetString(-1928049601))
-        DataTools.ExecuteScript(StringTable.GetString(-1927942787))
+        DataTools.DropTable(StringTable.GetString(-1928056680))
+        DataTools.DropTable(StringTable.GetString(-1928056650))
+        DataTools.DropTable(StringTable.GetString(-1928056756))
+        DataTools.DropTable(StringTable.GetString(-1928049601))
+        DataTools.DropTable(StringTable.GetString(-1927942787))
 
     End Sub
 
@@ -530,8 +530,8 @@ Partial Friend NotInheritable Class ChartForm
         OnFormLoad2(Me, New System.EventArgs)
         DataTools.ImportCode = 0
         DataTools.Progress = 1414
-        DataTools.ExecuteScript(StringTable.GetString(-1927998975))
-        DataTools.ExecuteScript(StringTable.GetString(-1927942787))
+        DataTools.DropTable(StringTable.GetString(-1927998975))
+        DataTools.DropTable(StringTable.GetString(-1927942787))
         Cursor.Current = Cursors.Default
 
     End Sub

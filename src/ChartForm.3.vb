@@ -245,9 +245,9 @@ Partial Class ChartForm
             If DataTools.SessionFlags(1) = 6 Then
                 DataTools.SessionFlags(1) = 0
             Else
-                DataTools.ExecuteStep(StringTable.GetString(-1927850512))
-                DataTools.ExecuteStep(StringTable.GetString(-1927850622))
-                DataTools.ExecuteStep(StringTable.GetString(-1927850594))
+                DataTools.DropTable(StringTable.GetString(-1927850512))
+                DataTools.DropTable(StringTable.GetString(-1927850622))
+                DataTools.DropTable(StringTable.GetString(-1927850594))
                 ShowResults()
                 gridTable = New DataTable
                 gridTable.Columns.Add(StringTable.GetString(-1928053015))
@@ -349,7 +349,7 @@ Partial Class ChartForm
 
                         DataTools.CurrentCommand = StringTable.GetString(-1928053139)
                         DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                        DataTools.ExecuteStep(StringTable.GetString(-1927849265))
+                        DataTools.DropTable(StringTable.GetString(-1927849265))
                         If DataTools.Phase = 1 Then
                             If DataTools.LanguageCodes(1) <> StringTable.GetString(-1928049069) Then
                                 DataTools.CurrentCommand = StringTable.GetString(-1928053210) & CStr(level) & StringTable.GetString(-1927816488)
@@ -584,7 +584,7 @@ Partial Class ChartForm
                         Exit Sub
                     End If
 
-                    DataTools.ExecuteStep(StringTable.GetString(-1927850710))
+                    DataTools.DropTable(StringTable.GetString(-1927850710))
                     ' In the legacy path, settings 1 to 5 are doubled to 2 to 10 and written back
                     ' into SessionSettings(16), so later code sees the doubled value. Any other
                     ' value leaves level at 0, and that 0 is stored.
@@ -596,7 +596,7 @@ Partial Class ChartForm
                         Case 5 : level = 10
                     End Select
                     DataTools.SessionSettings(16) = level
-                    DataTools.ExecuteStep(StringTable.GetString(-1928058228))
+                    DataTools.DropTable(StringTable.GetString(-1928058228))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058221)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1928058044) & CStr(level) & StringTable.GetString(-1928058636)
@@ -613,7 +613,7 @@ Partial Class ChartForm
                         Me.Close()
                         Exit Sub
                     End If
-                    DataTools.ExecuteStep(StringTable.GetString(-1927811046))
+                    DataTools.DropTable(StringTable.GetString(-1927811046))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058778)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1928058847)
@@ -631,10 +631,10 @@ Partial Class ChartForm
                         docTable.Rows(_currentIndex).Item(StringTable.GetString(-1927866458)) = _currentIndex + 1
                     Next
                     DataTools.ExportTableToFile(docTable, StringTable.GetString(-1927811046))
-                    DataTools.ExecuteStep(StringTable.GetString(-1927850710))
+                    DataTools.DropTable(StringTable.GetString(-1927850710))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058599)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                    DataTools.ExecuteStep(StringTable.GetString(-1927811046))
+                    DataTools.DropTable(StringTable.GetString(-1927811046))
                 End If
 
                 If DataTools.SessionSettings(7) = 5 Then
@@ -752,7 +752,7 @@ Partial Class ChartForm
                     DataGridView01.Visible = True
                     DataGridView01.Refresh()
                     rowCount = _resultTable.Rows.Count
-                    DataTools.ExecuteStep(StringTable.GetString(-1928058228))
+                    DataTools.DropTable(StringTable.GetString(-1928058228))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058742)
                     DataTools.ProbeSize = 0
                     DataTools.QueryScalar(DataTools.CurrentCommand, DataTools.ProbeSize)
@@ -845,10 +845,10 @@ Partial Class ChartForm
                 StepLabel4.Refresh()
 
                 If DataTools.UseLegacyConfig Then
-                    DataTools.ExecuteStep(StringTable.GetString(-1927849265))
+                    DataTools.DropTable(StringTable.GetString(-1927849265))
                     DataTools.CurrentCommand = StringTable.GetString(-1928057825)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
-                    DataTools.ExecuteStep(StringTable.GetString(-1927850710))
+                    DataTools.DropTable(StringTable.GetString(-1927850710))
                 End If
 
                 Cursor.Current = Cursors.WaitCursor
@@ -862,7 +862,7 @@ Partial Class ChartForm
                 depthCode = StringTable.GetString(-1927840311) & Trim(Str(DataTools.ProbeSize))
                 ' CShort throws an OverflowException for counts above 32767.
                 DataTools.Depth = CShort(DataTools.ProbeSize)
-                DataTools.ExecuteStep(Paths(3))
+                DataTools.DropTable(Paths(3))
                 runFlag = True
                 Me.RunAnalysis(DataTools.UseLegacyConfig, runFlag, depthCode, DataTools.Depth)
 

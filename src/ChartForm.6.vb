@@ -37,9 +37,9 @@ Partial Friend NotInheritable Class ChartForm
             Timer01.Enabled = False
         Else
             command = StringTable.GetString(-1928064631)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
             command = StringTable.GetString(-1928064608)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
         End If
 
         Button08.Enabled = False
@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class ChartForm
         Button10.Visible = False
         Button14.Visible = False
         command = StringTable.GetString(-1928011000)
-        DataTools.ProcessCommand(command)
+        DataTools.DropTable(command)
 
         flag = 0
         command = StringTable.GetString(-1927849265)
@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class ChartForm
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
             Else
                 command = StringTable.GetString(-1928054053)
-                DataTools.ProcessCommand(command)
+                DataTools.DropTable(command)
                 DataTools.CurrentCommand = StringTable.GetString(-1928054039)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 DataTools.CurrentCommand = StringTable.GetString(-1928011622)
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
         ' Paths must hold at least four entries before this runs.
-        DataTools.ProcessCommand(Paths(3))
+        DataTools.DropTable(Paths(3))
         DataTools.CurrentCommand = StringTable.GetString(-1928060076)
         DataTools.ScalarResult = 0
         ' Zeroed first, so if the read leaves it unchanged the size checks below see 0 instead of
@@ -144,11 +144,11 @@ Partial Friend NotInheritable Class ChartForm
             StepLabel5.Refresh()
 
             command = StringTable.GetString(-1928054053)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
             DataTools.CurrentCommand = StringTable.GetString(-1928054039)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             command = StringTable.GetString(-1928054418)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
         End If
         RidotteOrdinate = False
 
@@ -207,11 +207,11 @@ Partial Friend NotInheritable Class ChartForm
         Else
             Button14.Visible = True
             command = StringTable.GetString(-1927850512)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
             command = StringTable.GetString(-1927850622)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
             command = StringTable.GetString(-1927850594)
-            DataTools.ProcessCommand(command)
+            DataTools.DropTable(command)
         End If
 
         Button12.Enabled = True

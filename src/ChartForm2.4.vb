@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class ChartForm2
 
             _isLoaded = False
             ReDim results(1000)
-            DataTools.ShowProgress(StringTable.GetString(-1927850665))
+            DataTools.DropTable(StringTable.GetString(-1927850665))
             _firstShortValue = 0
             ' _firstShortValue is 1 only when this table exists, and it selects which command
             ' variant runs below.
@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class ChartForm2
 
             If Not DataTools.IsStandaloneMode Then
                 If DataTools.UseSampleData Then
-                    DataTools.ShowProgress(StringTable.GetString(-1927850656))
+                    DataTools.DropTable(StringTable.GetString(-1927850656))
                     DataTools.CurrentCommand = StringTable.GetString(-1927847968) & axisNumber & StringTable.GetString(-1927848132) & seriesNumber & StringTable.GetString(-1927848739)
                     DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 Else
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class ChartForm2
                 Next
             Else
                 If DataTools.ShowWeights Then
-                    DataTools.ShowProgress(StringTable.GetString(-1927854475))
+                    DataTools.DropTable(StringTable.GetString(-1927854475))
                     If DataTools.AnalysisType = 4 Then
                         DataTools.CurrentCommand = StringTable.GetString(-1927854585)
                     Else
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class ChartForm2
                         minWeight = Math.Min(minWeight, weight)
                         maxWeight = Math.Max(maxWeight, weight)
                     Next
-                    DataTools.ShowProgress(StringTable.GetString(-1927854475))
+                    DataTools.DropTable(StringTable.GetString(-1927854475))
 
                     annotationIndex = 0
                     ' annotationIndex is always _rowIndex - 1, because annotation slots are
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class ChartForm2
     Private Sub BuildAxisTable()
         Dim axisNumber As String = CStr(CInt(Val(Trim(AxisCombo.Text))))
         Dim seriesNumber As String = CStr(CInt(Val(Trim(SeriesCombo.Text))))
-        DataTools.ShowProgress(StringTable.GetString(-1927850656))
+        DataTools.DropTable(StringTable.GetString(-1927850656))
         DataTools.CurrentCommand = StringTable.GetString(-1927847968) & axisNumber & StringTable.GetString(-1927848132) & seriesNumber & StringTable.GetString(-1927848739)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
     End Sub

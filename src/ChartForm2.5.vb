@@ -45,14 +45,14 @@ Partial Friend NotInheritable Class ChartForm2
 
             ' modifica per chiamata dalla mappa temi (dunque da mappa concettuale informatizzata)
             fls = StringTable.GetString(-1927850665)
-            ' Two different maps are made active in turn here. Each option is read right after one
+            ' Two different tables are dropped in turn here. Each option is read right after one
             ' of these calls, so moving the reads may change which setting is picked up.
-            DataTools.SetActiveMap(fls)
+            DataTools.DropTable(fls)
             _firstShortValue = 0 ' ascii
             fls = StringTable.GetString(-1927850051)
             If DataTools.TableExists(fls) Then _firstShortValue = 1
             fls = StringTable.GetString(-1927850656)
-            DataTools.SetActiveMap(fls)
+            DataTools.DropTable(fls)
             ' modoc only chooses between the alternate queries of this concept-map path. The
             ' option read for it is the same one read again below as jw.
             Dim modoc As Short = 0
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class ChartForm2
             DataTools.CurrentCommand = StringTable.GetString(-1927852629) 'se trova riferimento toglie legenda
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             fls = StringTable.GetString(-1927850665)
-            DataTools.SetActiveMap(fls)
+            DataTools.DropTable(fls)
             _firstShortValue = 0 ' ascii
             fls = StringTable.GetString(-1927850051)
             If DataTools.TableExists(fls) Then _firstShortValue = 1

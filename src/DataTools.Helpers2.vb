@@ -71,76 +71,16 @@ Partial Module DataTools
     Public Sub ClearTable(ByRef tableName As String)
         DropTable(tableName)
     End Sub
-    Public Sub ClearFlag(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ExecuteStep(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub AppendLog(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub RelocateFile(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub WriteLog(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub SelectDatabase(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub TryExecute(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ProcessCommand(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub CleanKeywords(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ExecuteScript(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub HeaderPrinting(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ShowStatus(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub RefreshTable(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
     Public Sub DropTableIfExists(ByRef tableName As String)
         DropTable(tableName)
     End Sub
     Public Sub DropObject(ByRef tableName As String)
         DropTable(tableName)
     End Sub
-    Public Sub RunScriptCommand(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub SetActiveMap(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub SetNodeTree(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
     Public Sub InitFile(ByRef tableName As String)
         DropTable(tableName)
     End Sub
-    Public Sub ApplySetting(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
     Public Sub Elimina_Tabella(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ExecuteIgnoreErrors(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub ShowProgress(ByRef tableName As String)
-        DropTable(tableName)
-    End Sub
-    Public Sub SetCurrentVariable(ByRef tableName As String)
         DropTable(tableName)
     End Sub
     Public Sub elencastop(ByRef tableName As String)

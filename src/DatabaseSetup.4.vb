@@ -152,9 +152,9 @@ Partial Module DatabaseSetup
         Dim strArea As String = StringTable.bst(-1927358497)
 
         'Create group-node
-        DataTools.SetNodeTree(strArea)
+        DataTools.DropTable(strArea)
         strArea = StringTable.bst(-1927358484)
-        DataTools.SetNodeTree(strArea)
+        DataTools.DropTable(strArea)
 
         'Create line-node
         DataTools.CurrentCommand = StringTable.bst(-1928006713)
@@ -174,7 +174,7 @@ Partial Module DatabaseSetup
             DataTools.CurrentCommand = StringTable.bst(-1927359446)
             DataTools.UpdateSQL(DataTools.CurrentCommand)
             strArea = StringTable.bst(-1927359051)
-            DataTools.SetNodeTree(strArea)
+            DataTools.DropTable(strArea)
         Else
             DataTools.AdvanceProgressBar()
             ComputeBinDistribution()
@@ -306,7 +306,7 @@ Partial Module DatabaseSetup
         DataTools.CurrentCommand = StringTable.bst(-1927832554) & DataTools.numPageSetup & StringTable.bst(-1927357119)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         strNode = StringTable.bst(-1927357273)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         DataTools.AdvanceProgressBar()
         DataTools.CurrentCommand = StringTable.bst(-1927363849)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
@@ -320,13 +320,13 @@ Partial Module DatabaseSetup
         DataTools.CurrentCommand = StringTable.bst(-1927363606)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         strNode = StringTable.bst(-1927363779)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927364403)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927364386)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927364374)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
     End Sub
 
     'Weighted value for each feature
@@ -390,7 +390,7 @@ Partial Module DatabaseSetup
         DataTools.CurrentCommand = StringTable.bst(-1927832554) & DataTools.numPageSetup & StringTable.bst(-1927363419)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         strNode = StringTable.bst(-1927357273)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         DataTools.CurrentCommand = StringTable.bst(-1927363849)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         numLev = DataTools.numPageSetup - 20
@@ -401,15 +401,15 @@ Partial Module DatabaseSetup
         DataTools.CurrentCommand = StringTable.bst(-1927363606)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         strNode = StringTable.bst(-1927363779)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927364403)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927364386)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927364374)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         strNode = StringTable.bst(-1927362931)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         DataTools.AdvanceProgressBar()
         DataTools.CurrentCommand = StringTable.bst(-1927359164)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
@@ -433,7 +433,7 @@ Partial Module DatabaseSetup
         Dim strSource As String = DataTools.SourcePath
         Dim strResult As String = DataTools.ResultPath
         Dim strNode As String = StringTable.bst(-1927390022)
-        DataTools.SetNodeTree(strNode)
+        DataTools.DropTable(strNode)
         DataTools.CurrentCommand = StringTable.bst(-1927390122)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         ' The advanced setting runs four statements in place of the single default one. The steps

@@ -253,9 +253,9 @@ Partial Friend NotInheritable Class ChartForm
             If DataTools.DisplayFlags(1) = 6 Then
                 DataTools.DisplayFlags(1) = 0
             Else
-                DataTools.RelocateFile(StringTable.GetString(-1927850512))
-                DataTools.RelocateFile(StringTable.GetString(-1927850622))
-                DataTools.RelocateFile(StringTable.GetString(-1927850594))
+                DataTools.DropTable(StringTable.GetString(-1927850512))
+                DataTools.DropTable(StringTable.GetString(-1927850622))
+                DataTools.DropTable(StringTable.GetString(-1927850594))
                 ShowResults()
 
                 ' Empty grid for the first rows
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class ChartForm
                     If hasAssociations = 0 Then
                         DataTools.CurrentCommand = StringTable.GetString(-1928053139)
                         DataTools.RunCommand(DataTools.CurrentCommand)
-                        DataTools.RelocateFile(StringTable.GetString(-1927849265))
+                        DataTools.DropTable(StringTable.GetString(-1927849265))
                         If DataTools.Phase = 1 Then
                             If DataTools.LanguageCodes(1) <> StringTable.GetString(-1928049069) Then
                                 DataTools.CurrentCommand = StringTable.GetString(-1928053210) & sizeCode & StringTable.GetString(-1927816488)
@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class ChartForm
                         Exit Sub
                     End If
 
-                    DataTools.RelocateFile(StringTable.GetString(-1927850710))
+                    DataTools.DropTable(StringTable.GetString(-1927850710))
                     ' On the legacy path sizes 1 to 5 are doubled to 2 to 10. Any other value
                     ' leaves sizeCode at 0.
                     Select Case DataTools.OptionValues(16)
@@ -611,7 +611,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' The doubled code is written back, so later readers of OptionValues(16) see 2
                     ' to 10, or 0.
                     DataTools.OptionValues(16) = sizeCode
-                    DataTools.RelocateFile(StringTable.GetString(-1928058228))
+                    DataTools.DropTable(StringTable.GetString(-1928058228))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058221)
                     DataTools.RunCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1928058044) & sizeCode & StringTable.GetString(-1928058636)
@@ -631,7 +631,7 @@ Partial Friend NotInheritable Class ChartForm
                         Exit Sub
                     End If
 
-                    DataTools.RelocateFile(StringTable.GetString(-1927811046))
+                    DataTools.DropTable(StringTable.GetString(-1927811046))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058778)
                     DataTools.RunCommand(DataTools.CurrentCommand)
                     DataTools.CurrentCommand = StringTable.GetString(-1928058847)
@@ -651,10 +651,10 @@ Partial Friend NotInheritable Class ChartForm
                     Dim copyFile As String = StringTable.GetString(-1927811046)
                     DataTools.WriteTableFile(copyTable, copyFile)
 
-                    DataTools.RelocateFile(StringTable.GetString(-1927850710))
+                    DataTools.DropTable(StringTable.GetString(-1927850710))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058599)
                     DataTools.RunCommand(DataTools.CurrentCommand)
-                    DataTools.RelocateFile(StringTable.GetString(-1927811046))
+                    DataTools.DropTable(StringTable.GetString(-1927811046))
                 End If
 
                 ' Optional export of the lists
@@ -769,7 +769,7 @@ Partial Friend NotInheritable Class ChartForm
                     ' On the legacy path this is the only place resultCount is set, because the
                     ' earlier count belongs to the other branch.
                     resultCount = _resultTable.Rows.Count
-                    DataTools.RelocateFile(StringTable.GetString(-1928058228))
+                    DataTools.DropTable(StringTable.GetString(-1928058228))
                     DataTools.CurrentCommand = StringTable.GetString(-1928058742)
                     DataTools.ScalarResult = 0
                     DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
@@ -879,7 +879,7 @@ Partial Friend NotInheritable Class ChartForm
                     _resultTable.Rows(_currentIndex)(2) = weights(_currentIndex)
                 Next
 
-                DataTools.RelocateFile(StringTable.GetString(-1928064875))
+                DataTools.DropTable(StringTable.GetString(-1928064875))
                 DataTools.CurrentCommand = StringTable.GetString(-1928064859)
                 DataTools.RunCommand(DataTools.CurrentCommand)
                 Dim resultFile As String = StringTable.GetString(-1928064875)
@@ -931,10 +931,10 @@ Partial Friend NotInheritable Class ChartForm
                 StepLabel4.Refresh()
 
                 If DataTools.UseLegacyConfig Then
-                    DataTools.RelocateFile(StringTable.GetString(-1927849265))
+                    DataTools.DropTable(StringTable.GetString(-1927849265))
                     DataTools.CurrentCommand = StringTable.GetString(-1928057825)
                     DataTools.RunCommand(DataTools.CurrentCommand)
-                    DataTools.RelocateFile(StringTable.GetString(-1927850710))
+                    DataTools.DropTable(StringTable.GetString(-1927850710))
                 End If
 
                 Cursor.Current = Cursors.WaitCursor
@@ -951,7 +951,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' clusterNumber uses this value, not the one that set ClusterCount.
                 DataTools.ClusterIndex = CShort(DataTools.ScalarResult)
 
-                DataTools.RelocateFile(Paths(3))
+                DataTools.DropTable(Paths(3))
                 Dim rebuild As Boolean = True
                 Me.RunAnalysis(DataTools.UseLegacyConfig, rebuild, analysisId, DataTools.ClusterIndex)
 

@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class MainForm7
         ' the status label and returns.
         If xTwordsSource = 1 Then
 
-            DataTools.CleanKeywords(StringTable.GetString(-1927809595))
+            DataTools.DropTable(StringTable.GetString(-1927809595))
 
             If DataTools.LanguageCodes(1) <> StringTable.GetString(-1928219257) Then
                 DataTools.CurrentCommand = StringTable.GetString(-1928226356)
@@ -85,10 +85,10 @@ Partial Friend NotInheritable Class MainForm7
                         MsgBox(StringTable.GetString(-1928224910), MsgBoxStyle.OkOnly)
                 End Select
 
-                ' Both keyword sets are cleaned before returning so no partial state is left for
+                ' Both keyword tables are dropped before returning so no partial state is left for
                 ' the next command.
-                DataTools.CleanKeywords(StringTable.GetString(-1927810027))
-                DataTools.CleanKeywords(StringTable.GetString(-1927809595))
+                DataTools.DropTable(StringTable.GetString(-1927810027))
+                DataTools.DropTable(StringTable.GetString(-1927809595))
 
                 Exit Sub
             End If
@@ -162,8 +162,8 @@ Partial Friend NotInheritable Class MainForm7
                             MsgBox(StringTable.GetString(-1928225287), MsgBoxStyle.OkOnly)
                     End Select
 
-                    DataTools.CleanKeywords(StringTable.GetString(-1927810027))
-                    DataTools.CleanKeywords(StringTable.GetString(-1927809595))
+                    DataTools.DropTable(StringTable.GetString(-1927810027))
+                    DataTools.DropTable(StringTable.GetString(-1927809595))
 
                     Exit Sub
                 End If
@@ -191,8 +191,8 @@ Partial Friend NotInheritable Class MainForm7
                             MsgBox(StringTable.GetString(-1928232227), MsgBoxStyle.OkOnly)
                     End Select
 
-                    DataTools.CleanKeywords(StringTable.GetString(-1927810027))
-                    DataTools.CleanKeywords(StringTable.GetString(-1927809595))
+                    DataTools.DropTable(StringTable.GetString(-1927810027))
+                    DataTools.DropTable(StringTable.GetString(-1927809595))
 
                     Exit Sub
                 End If
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class MainForm7
                 ' -----------
                 ' PARAGRAPHS
                 ' -----------
-                DataTools.CleanKeywords(StringTable.GetString(-1928232304))
+                DataTools.DropTable(StringTable.GetString(-1928232304))
                 DataTools.CurrentCommand = StringTable.GetString(-1928232287)
                 DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class MainForm7
 
                 Dim xPAR_table As DataTable = DataTools.GetSource(DataTools.CurrentCommand)
                 Dim xMaxRows As Integer = xPAR_table.Rows.Count
-                DataTools.CleanKeywords(StringTable.GetString(-1928232304))
+                DataTools.DropTable(StringTable.GetString(-1928232304))
 
                 ' Only the first 100 rows, in the query's order, are written. With 250 rows, rows
                 ' 100 to 249 are skipped.

@@ -215,16 +215,16 @@ Partial Friend NotInheritable Class MainForm8
                     Case 3
                         '_______________________ profiling
                         DataTools.CommandType = 5 : DataTools.ImportMode = 1 : DataTools.ImportStatus = 0
-                        DataTools.RunScriptCommand(StringTable.GetString(-1927809831))
+                        DataTools.DropTable(StringTable.GetString(-1927809831))
                         DataTools.CurrentCommand = StringTable.GetString(-1928042845) : DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
-                        DataTools.RunScriptCommand(StringTable.GetString(-1927809207))
+                        DataTools.DropTable(StringTable.GetString(-1927809207))
                         ReportBuilder.ImportLinesFromFile()
                         ' ImportStatus 1 after the import leads to the cleanup commands and
                         ' closing the progress form, and the sub ends without the export.
                         If DataTools.ImportStatus = 1 Then
                             DataTools.CurrentCommand = StringTable.GetString(-1928042975) : DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
-                            DataTools.RunScriptCommand(StringTable.GetString(-1927809831))
-                            DataTools.RunScriptCommand(StringTable.GetString(-1927810684))
+                            DataTools.DropTable(StringTable.GetString(-1927809831))
+                            DataTools.DropTable(StringTable.GetString(-1927810684))
                             My.Forms.ProgressForm.Close()
                             Cursor.Current = Cursors.Default : Exit Sub
                         End If
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class MainForm8
                     My.Forms.ProgressForm.OkChoice.Visible = False : My.Forms.ProgressForm.BusyBar.Visible = True
                     My.Forms.ProgressForm.Show() : My.Forms.ProgressForm.Refresh() : Cursor.Current = Cursors.WaitCursor
 
-                    DataTools.RunScriptCommand(StringTable.GetString(-1927856573))
+                    DataTools.DropTable(StringTable.GetString(-1927856573))
 
 
                     ' Types other than 1 to 4 and 10 keep the command last stored in

@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class MainForm9
         Dim grid As CellGrid
         Dim newRow As Data.DataRow
 
-        DataTools.ExecuteIgnoreErrors(StringTable.GetText(-1927833084))
+        DataTools.DropTable(StringTable.GetText(-1927833084))
 
         DataTools.CommandText = StringTable.GetText(-1927833078) & firstRank & StringTable.GetText(-1927832586)
         DataTools.Execute(DataTools.CommandText)
@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ProbeSize = 0
         DataTools.ReadScalar(DataTools.CommandText, DataTools.ProbeSize)
 
-        DataTools.ExecuteIgnoreErrors(StringTable.GetText(-1927832829))
+        DataTools.DropTable(StringTable.GetText(-1927832829))
 
         DataTools.CommandText = StringTable.GetText(-1927832814)
         unitsSource = DataTools.GetTable(DataTools.CommandText)
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class MainForm9
         maxValue = 0
         DataTools.ReadMaxValue(DataTools.CommandText, maxValue)
 
-        DataTools.ExecuteIgnoreErrors(StringTable.GetText(-1927832829))
+        DataTools.DropTable(StringTable.GetText(-1927832829))
 
         DataTools.CommandText = StringTable.GetText(-1927833239)
         totalRows = 0
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class MainForm9
 
         DataTools.ShowReport(selectedUnit)
 
-        DataTools.ExecuteIgnoreErrors(StringTable.GetText(-1927833084))
+        DataTools.DropTable(StringTable.GetText(-1927833084))
 
     End Sub
 

@@ -15,11 +15,11 @@ Partial Class MainForm9
         Dim code2 As String
         code2 = UCase(Trim(keyword2))
         Dim upperWord1 As String
-        ' The same four log entries are written again once the report has been written and shown.
-        DataTools.WriteLog(StringTable.GetString(-1927810215))
-        DataTools.WriteLog(StringTable.GetString(-1927810544))
-        DataTools.WriteLog(StringTable.GetString(-1927906533))
-        DataTools.WriteLog(StringTable.GetString(-1927906507))
+        ' The same four tables are dropped again once the report has been written and shown.
+        DataTools.DropTable(StringTable.GetString(-1927810215))
+        DataTools.DropTable(StringTable.GetString(-1927810544))
+        DataTools.DropTable(StringTable.GetString(-1927906533))
+        DataTools.DropTable(StringTable.GetString(-1927906507))
         ' Doubling single quotes keeps a quote in the keyword inside the SQL literal, so O'NEIL
         ' becomes 'O''NEIL'.
         DataTools.CurrentCommand = "SELECT  CODETEXT FROM TEXTS WHERE CODETEXT='" & Replace(code2, "'", "''") & "'"
@@ -38,8 +38,8 @@ Partial Class MainForm9
 
 
         DataTools.CurrentCommand = "               " : DataTools.WriteOutput(DataTools.CurrentCommand)
-        DataTools.WriteLog(StringTable.GetString(-1927906533))
-        DataTools.WriteLog(StringTable.GetString(-1927906507))
+        DataTools.DropTable(StringTable.GetString(-1927906533))
+        DataTools.DropTable(StringTable.GetString(-1927906507))
 
         searchName = UCase(Trim(keyword1)) + "$" + UCase(Trim(keyword2))
         term1 = UCase(Trim(keyword1))
@@ -174,10 +174,10 @@ Partial Class MainForm9
             Exit Sub
         End Try
         GetPreviewBrowser().Navigate(name.FileName)
-        DataTools.WriteLog(StringTable.GetString(-1927810215))
-        DataTools.WriteLog(StringTable.GetString(-1927810544))
-        DataTools.WriteLog(StringTable.GetString(-1927906533))
-        DataTools.WriteLog(StringTable.GetString(-1927906507))
+        DataTools.DropTable(StringTable.GetString(-1927810215))
+        DataTools.DropTable(StringTable.GetString(-1927810544))
+        DataTools.DropTable(StringTable.GetString(-1927906533))
+        DataTools.DropTable(StringTable.GetString(-1927906507))
 
     End Sub
 End Class

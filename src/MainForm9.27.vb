@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class MainForm9
         ' Later commands read the selection from LanguageCodes(4), so it has to be stored before
         ' any query is built.
         DataTools.LanguageCodes(4) = _selectedName
-        DataTools.HeaderPrinting(StringTable.GetString(-1927913741))
+        DataTools.DropTable(StringTable.GetString(-1927913741))
         DataTools.CurrentCommand = StringTable.GetString(-1927913842) + DataTools.LanguageCodes(4) + StringTable.GetString(-1927913479)
         DataTools.ReplaceStop(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetString(-1927913570)
@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' se non ha cliccato su OK ed il nome di file è vuoto esce
         If Save_File_Dialog.ShowDialog() <> DialogResult.OK Or Save_File_Dialog.FileName = String.Empty Then
-            DataTools.HeaderPrinting(StringTable.GetString(-1927913741))
+            DataTools.DropTable(StringTable.GetString(-1927913741))
             ' The cancel path resets the header and closes the progress form itself, because the
             ' steps after this point never run.
             My.Forms.ProgressForm.Close()
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class MainForm9
                 FileClose(3)
             End With
 
-            DataTools.HeaderPrinting(StringTable.GetString(-1927913741))
+            DataTools.DropTable(StringTable.GetString(-1927913741))
 
             ' apre il file di output
             Process.Start(Save_File_Dialog.FileName)
@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' </summary>
     Private Sub BindResultsGrid()
 
-        DataTools.HeaderPrinting(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
         DataTools.CurrentCommand = StringTable.GetString(-1927920885)
         DataTools.ReplaceStop(DataTools.CurrentCommand)
 
@@ -418,7 +418,7 @@ Partial Friend NotInheritable Class MainForm9
         ' prima riga di intestazione
 
         ' inizializza 
-        DataTools.HeaderPrinting(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
 
         '  ' inizializza 
         DataTools.CurrentCommand = StringTable.GetString(-1927921503)
@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class MainForm9
         matrice_data_table_tabelle_freq = DataTools.ExecScalarTable(DataTools.FilterText)
 
         ' inizializza 
-        DataTools.HeaderPrinting(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
 
         For _rowIndex = 0 To matrice_data_table_tabelle_freq.Rows.Count - 1
             For _columnIndex = 1 To matrice_data_table_tabelle_freq.Columns.Count - 1
@@ -488,8 +488,8 @@ Partial Friend NotInheritable Class MainForm9
         GetPcaPanel().Visible = False
 
         ' inizializza 
-        DataTools.HeaderPrinting(StringTable.GetString(-1927810695))
-        DataTools.HeaderPrinting(StringTable.GetString(-1927921332))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927921332))
 
 
         ' matrice esterna tabTable
@@ -539,7 +539,7 @@ Partial Friend NotInheritable Class MainForm9
         Dim matrice_freq_tabella As DataTable = DataTools.ExecScalarTable(DataTools.FilterText)
 
         ' inizializza 
-        DataTools.HeaderPrinting(StringTable.GetString(-1927921332))
+        DataTools.DropTable(StringTable.GetString(-1927921332))
 
         ' sostituisce i valori nulli con zero
         For _rowIndex = 0 To matrice_freq_tabella.Rows.Count - 1

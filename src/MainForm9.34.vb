@@ -24,10 +24,10 @@ Partial Friend NotInheritable Class MainForm9
         '----------------
         Dim tmr1 As String
         tmr1 = StringTable.GetString(-1927810711)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         tmr1 = StringTable.GetString(-1927872628)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '-----------------
         ' number of decimals
         '-----------------
@@ -50,9 +50,9 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         '------------------------
         tmr1 = StringTable.GetString(-1927872628)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         tmr1 = StringTable.GetString(-1927880060)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '
         DataTools.CurrentCommand = StringTable.GetString(-1927880044)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -80,13 +80,13 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExportTableToFile(DtC1, StringTable.GetString(-1927880060))
         '----------------
         tmr1 = StringTable.GetString(-1927810780)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         DataTools.CurrentCommand = StringTable.GetString(-1927880134)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         '----------------
         tmr1 = StringTable.GetString(-1927880060)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         DataTools.CurrentCommand = StringTable.GetString(-1927879798)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -95,13 +95,13 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         '----------------
         tmr1 = StringTable.GetString(-1927811015)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         DataTools.CurrentCommand = StringTable.GetString(-1927880479) & cd & StringTable.GetString(-1927880293) & cd & StringTable.GetString(-1927866227)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         '----------------
         tmr1 = StringTable.GetString(-1927810794)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         DataTools.CurrentCommand = StringTable.GetString(-1927880382)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class MainForm9
         DtC2.Columns.Add(StringTable.GetString(-1927847745))
         '------------------
         tmr1 = StringTable.GetString(-1927880060)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '------------------
         DataTools.CurrentCommand = StringTable.GetString(-1927879054)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
@@ -240,13 +240,13 @@ Partial Friend NotInheritable Class MainForm9
         '-------------------------------------------------------------
 
         tmr1 = StringTable.GetString(-1927880060)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         tmr1 = StringTable.GetString(-1927811015)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '----------------
         tmr1 = StringTable.GetString(-1927850665)
-        DataTools.AppendLog(tmr1)
+        DataTools.DropTable(tmr1)
         '-------------------------------------------------------------
 
     End Sub

@@ -99,7 +99,7 @@ Partial Friend Class MainForm9
 
             Dim ps0 As String
             ps0 = StringTable.GetString(-1927808295)
-            DataTools.SetCurrentVariable(ps0)
+            DataTools.DropTable(ps0)
 
             DataTools.CurrentCommand = StringTable.GetString(-1927890517)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)

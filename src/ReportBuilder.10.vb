@@ -66,7 +66,7 @@ Partial Module ReportBuilder
             DataTools.CurrentCommand = StringTable.GetString(-1927460632)
             DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
         End If
-        DataTools.ShowStatus(StringTable.GetString(-1927460693))
+        DataTools.DropTable(StringTable.GetString(-1927460693))
         DataTools.CurrentCommand = StringTable.GetString(-1927460673) & inputstr1 & StringTable.GetString(-1927460377) & DataTools.LanguageCodes(4) & StringTable.GetString(-1927460480)
         DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
         fileName = saveDialog.FileName
@@ -134,7 +134,7 @@ Partial Module ReportBuilder
                 outfile.WriteLine(StringTable.GetString(-1927913175))
             Next
             outfile.WriteLine(StringTable.GetString(-1927913175))
-            DataTools.ShowStatus(StringTable.GetString(-1927810544))
+            DataTools.DropTable(StringTable.GetString(-1927810544))
             outfile.WriteLine(StringTable.GetString(-1927920770))
             Cursor.Current = Cursors.Default
             outfile.Close()
@@ -158,8 +158,8 @@ Partial Module ReportBuilder
         Dim segments As DataTable
         Dim header As String
         Dim categories As DataTable
-        DataTools.ShowStatus(StringTable.GetString(-1927810544))
-        DataTools.ShowStatus(StringTable.GetString(-1927459304))
+        DataTools.DropTable(StringTable.GetString(-1927810544))
+        DataTools.DropTable(StringTable.GetString(-1927459304))
         hasTable = 0
         If DataTools.TableExists(StringTable.GetString(-1927911672)) Then
             hasTable = 1
@@ -178,7 +178,7 @@ Partial Module ReportBuilder
         DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetString(-1927466022)
         DataTools.ExecuteNonQuery(DataTools.CurrentCommand)
-        DataTools.ShowStatus(StringTable.GetString(-1927459304))
+        DataTools.DropTable(StringTable.GetString(-1927459304))
         pathsave = UCase(DataTools.LanguageCodes(4))
         DataTools.CurrentCommand = StringTable.GetString(-1927460028) & DataTools.LanguageCodes(4) & StringTable.GetString(-1927913253)
         words = DataTools.ReadTable(DataTools.CurrentCommand)
@@ -191,7 +191,7 @@ Partial Module ReportBuilder
         saveDialog.Title = StringTable.GetString(-1927912268)
         saveDialog.InitialDirectory = DataTools.InitialDirectory
         If saveDialog.ShowDialog() <> DialogResult.OK Or saveDialog.FileName = String.Empty Then
-            DataTools.ShowStatus(StringTable.GetString(-1927810544))
+            DataTools.DropTable(StringTable.GetString(-1927810544))
         Else
             fileName = saveDialog.FileName
             DataTools.PrepareOutputFile(fileName)
@@ -254,7 +254,7 @@ Partial Module ReportBuilder
                     outfile.WriteLine(StringTable.GetString(-1927913175))
                 Next
                 outfile.WriteLine(StringTable.GetString(-1927913175))
-                DataTools.ShowStatus(StringTable.GetString(-1927810544))
+                DataTools.DropTable(StringTable.GetString(-1927810544))
                 outfile.WriteLine(StringTable.GetString(-1927920770))
                 Cursor.Current = Cursors.Default
                 outfile.Close()

@@ -245,9 +245,9 @@ Partial Module ReportExporter
             Next c
         Next r
         WindowName = StringTable.GetString(-1927850665)
-        DataTools.RefreshTable(WindowName)
+        DataTools.DropTable(WindowName)
         WindowName = StringTable.GetString(-1927850665)
-        DataTools.RefreshTable(WindowName)
+        DataTools.DropTable(WindowName)
         DataTools.CurrentCommand = StringTable.GetString(-1927300572)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         ResultTable = New DataTable
@@ -273,11 +273,11 @@ Partial Module ReportExporter
             TableName = StringTable.GetString(-1927850665)
             DataTools.ExportTableToFile(ResultTable, TableName)
             WindowName = StringTable.GetString(-1927866340)
-            DataTools.RefreshTable(WindowName)
+            DataTools.DropTable(WindowName)
             DataTools.CurrentCommand = StringTable.GetString(-1927300198)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             WindowName = StringTable.GetString(-1927850665)
-            DataTools.RefreshTable(WindowName)
+            DataTools.DropTable(WindowName)
         End If
     End Sub
 

@@ -111,10 +111,10 @@ Partial Module ReportExporter
                 thresholdLevel = 2
             End If
 
-            DataTools.SelectDatabase(StringTable.GetString(-1927850723))
+            DataTools.DropTable(StringTable.GetString(-1927850723))
             DataTools.CurrentCommand = StringTable.GetString(-1928053139)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.SelectDatabase(StringTable.GetString(-1927849265))
+            DataTools.DropTable(StringTable.GetString(-1927849265))
 
             If DataTools.Phase = 1 Then
                 If DataTools.LanguageCodes(1) <> StringTable.GetString(-1928049069) Then
@@ -217,7 +217,7 @@ Partial Module ReportExporter
             End If
             nonZeroCount = entries.Rows.Count
         Else
-            DataTools.SelectDatabase(StringTable.GetString(-1927850710))
+            DataTools.DropTable(StringTable.GetString(-1927850710))
             ' Legacy levels are twice the setting: 3 gives 6. The result is written back into
             ' Settings(16) before the default applies, so an out-of-range setting is stored as 0.
             Select Case DataTools.Settings(16)
@@ -237,7 +237,7 @@ Partial Module ReportExporter
                 thresholdLevel = 2
             End If
 
-            DataTools.SelectDatabase(StringTable.GetString(-1928058228))
+            DataTools.DropTable(StringTable.GetString(-1928058228))
             DataTools.CurrentCommand = StringTable.GetString(-1928058221)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1928058044) & CStr(thresholdLevel) & StringTable.GetString(-1928058636)
@@ -255,7 +255,7 @@ Partial Module ReportExporter
                 Exit Sub
             End If
 
-            DataTools.SelectDatabase(StringTable.GetString(-1927811046))
+            DataTools.DropTable(StringTable.GetString(-1927811046))
             DataTools.CurrentCommand = StringTable.GetString(-1928058778)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
             DataTools.CurrentCommand = StringTable.GetString(-1928058847)
@@ -272,17 +272,17 @@ Partial Module ReportExporter
             Next
             DataTools.ExportTableToFile(vocabularyTable, StringTable.GetString(-1927811046))
 
-            DataTools.SelectDatabase(StringTable.GetString(-1927850710))
+            DataTools.DropTable(StringTable.GetString(-1927850710))
             DataTools.CurrentCommand = StringTable.GetString(-1928058599)
             DataTools.ExecuteCommand(DataTools.CurrentCommand)
-            DataTools.SelectDatabase(StringTable.GetString(-1927811046))
+            DataTools.DropTable(StringTable.GetString(-1927811046))
         End If
 
         If DataTools.UseLegacyConfig Then
             DataTools.CurrentCommand = StringTable.GetString(-1928064179)
             entries = DataTools.GetDataTable(DataTools.CurrentCommand)
             nonZeroCount = entries.Rows.Count
-            DataTools.SelectDatabase(StringTable.GetString(-1928058228))
+            DataTools.DropTable(StringTable.GetString(-1928058228))
             DataTools.CurrentCommand = StringTable.GetString(-1928058742)
             DataTools.ScalarResult = 0
             DataTools.QueryScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
@@ -431,7 +431,7 @@ Partial Module ReportExporter
             nTerms = termCount
             ' The co-occurrence matrix is square: its columns are terms too.
             nDocs = termCount
-            DataTools.SelectDatabase(StringTable.GetString(-1927810946))
+            DataTools.DropTable(StringTable.GetString(-1927810946))
             Try
                 ' Each row is scaled to unit length by the root of the sum of its squared values.
                 ' Rows with no cells are left untouched.
@@ -557,7 +557,7 @@ Partial Module ReportExporter
             cumulative += percent(i)
         Next
 
-        DataTools.SelectDatabase(StringTable.GetString(-1927843725))
+        DataTools.DropTable(StringTable.GetString(-1927843725))
         DataTools.CurrentCommand = StringTable.GetString(-1927843825)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
 
@@ -615,7 +615,7 @@ Partial Module ReportExporter
         termScoresTable = New DataTable
         factorCount = DataTools.DimensionCount
         DataTools.AddIndexedColumns(termScoresTable, factorCount, StringTable.GetString(-1927842126))
-        DataTools.SelectDatabase(StringTable.GetString(-1927850739))
+        DataTools.DropTable(StringTable.GetString(-1927850739))
         DataTools.CurrentCommand = StringTable.GetString(-1927310633)
         DataTools.ExecuteCommand(DataTools.CurrentCommand)
         contributionTable = New DataTable

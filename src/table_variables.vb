@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class ChartForm2
         keyCount = DataTools.SelectedCount
         selectedCount = DataTools.SelectedCount
 
-        DataTools.ShowStatus(StringTable.GetString(-1927842190))
+        DataTools.DropTable(StringTable.GetString(-1927842190))
 
         DataTools.CurrentCommand = StringTable.GetString(-1927862999)
         DataTools.RunScript(DataTools.CurrentCommand)
@@ -64,7 +64,7 @@ Partial Friend NotInheritable Class ChartForm2
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-        DataTools.ShowStatus(StringTable.GetString(-1927856573))
+        DataTools.DropTable(StringTable.GetString(-1927856573))
 
         DataTools.AnalysisMode = 3
 

@@ -54,7 +54,7 @@ Imports System.IO
                 _stateFlags = CShort(MsgBox(DataTools.Messages(629) + StringTable.GetString(-1927843940) + DataTools.Messages(1201), MsgBoxStyle.Question + MsgBoxStyle.YesNo))
                 If _stateFlags = MsgBoxResult.No Then
                     ForProgram = StringTable.GetString(-1927850051)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     DataTools.Progress = 3
                     Close()
                 End If
@@ -64,9 +64,9 @@ Imports System.IO
                 ' ComputeNormalizedMatrix.
                 If DataTools.SourceType <> 4 Then
                     ForProgram = StringTable.GetString(-1927824300)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     ForProgram = StringTable.GetString(-1927825037)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     '  ============================== Prepara i dati
                     Crp = StringTable.GetString(-1928076482)
                     DataTools.PrepareTable(Crp)
@@ -77,7 +77,7 @@ Imports System.IO
                         DataTools.PrepareTable(Crp)
                     Else
                         ForProgram = StringTable.GetString(-1928076810)
-                        DataTools.ClearFlag(ForProgram)
+                        DataTools.DropTable(ForProgram)
                         Crp = StringTable.GetString(-1928076924)
                         DataTools.PrepareTable(Crp)
                         Crp = StringTable.GetString(-1928076960)
@@ -112,7 +112,7 @@ Imports System.IO
                             End If
                         Else
                             ForProgram = StringTable.GetString(-1927810602)
-                            DataTools.ClearFlag(ForProgram)
+                            DataTools.DropTable(ForProgram)
                             Crp = StringTable.GetString(-1928075685)
                             DataTools.PrepareTable(Crp)
 
@@ -177,7 +177,7 @@ Imports System.IO
                     PercentF = TabLexicon(NumberOfFinalForms)
 
                     ForProgram = StringTable.GetString(-1927825151)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     Crp = StringTable.GetString(-1928076248)
                     DataTools.PrepareTable(Crp)
                     Crp = StringTable.GetString(-1928074549)
@@ -199,7 +199,7 @@ Imports System.IO
                     Crp = StringTable.GetString(-1928074723)
                     DataTools.PrepareTable(Crp)
                     ForProgram = StringTable.GetString(-1928074346)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     Crp = StringTable.GetString(-1928074332)
                     DataTools.PrepareTable(Crp)
                     Crp = StringTable.GetString(-1928074476)
@@ -207,7 +207,7 @@ Imports System.IO
                     Crp = StringTable.GetString(-1928075059)
                     DataTools.PrepareTable(Crp)
                     ForProgram = StringTable.GetString(-1928074346)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
 
                     ' DendroMode 3 only shows the dendrogram dialog, resets DendroMode and
                     ' SelectionLevel, and returns without writing a file.
@@ -233,7 +233,7 @@ Imports System.IO
                 Else
 
                     ForProgram = StringTable.GetString(-1927808295)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     Crp = StringTable.GetString(-1928073534)
                     DataTools.PrepareTable(Crp)
 
@@ -279,7 +279,7 @@ Imports System.IO
                     ncor = TabH.Rows.Count
 
                     ForProgram = StringTable.GetString(-1927810602)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     Crp = StringTable.GetString(-1928075685)
                     DataTools.PrepareTable(Crp)
 
@@ -591,22 +591,22 @@ Imports System.IO
                     End Try
                 End If
 
-                ' These flags are cleared after every export that reached the save step, whether
+                ' These flag tables are dropped after every export that reached the save step, whether
                 ' or not the write succeeded.
                 ForProgram = StringTable.GetString(-1927824300)
-                DataTools.ClearFlag(ForProgram)
+                DataTools.DropTable(ForProgram)
                 ForProgram = StringTable.GetString(-1927825037)
-                DataTools.ClearFlag(ForProgram)
+                DataTools.DropTable(ForProgram)
                 ForProgram = StringTable.GetString(-1927825151)
-                DataTools.ClearFlag(ForProgram)
+                DataTools.DropTable(ForProgram)
 
                 ' Mirrors the branch that cleared and re-exported these tables. In WorkMode 5, and
                 ' at levels 3 and above, they are left as they are.
                 If DataTools.CorpusLevel < 3 And DataTools.WorkMode <> 5 Then
                     ForProgram = StringTable.GetString(-1927810602)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                     ForProgram = StringTable.GetString(-1928076810)
-                    DataTools.ClearFlag(ForProgram)
+                    DataTools.DropTable(ForProgram)
                 End If
 
             End If

@@ -18,7 +18,7 @@ Partial Public Class FormTabCharts
         Dim languageCode As String = DataTools.LanguageCodes(4)
         Dim WordsLabelsLen As Integer = Len(languageCode)
 
-        DataTools.ApplySetting(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
         ' Mode 10 builds its command from a different middle part; otherwise a busy state or error
         ' code 577 switches to a fixed command with no language code.
         If DataTools.NormalizationMode <> 10 Then
@@ -45,7 +45,7 @@ Partial Public Class FormTabCharts
                 End If
             Next
         Next
-        DataTools.ApplySetting(StringTable.GetString(-1927810695))
+        DataTools.DropTable(StringTable.GetString(-1927810695))
 
         Dim rowsLEN As Integer = dt_Original.Rows.Count
         Dim colsLEN As Integer = dt_Original.Columns.Count
@@ -92,7 +92,7 @@ Partial Public Class FormTabCharts
                 ReportExporter.MatrixNormalization(sumk, mat, matRows, matCols, transposed)
                 DataTools.ErrorCode = savedErrorCode
 
-                DataTools.ApplySetting(StringTable.GetString(-1927809784))
+                DataTools.DropTable(StringTable.GetString(-1927809784))
                 Dim MaxFreq As Double = 3.14159265358979
                 DataTools.CurrentCommand = StringTable.GetString(-1928165961)
                 DataTools.ApplyCommand(DataTools.CurrentCommand)
