@@ -322,9 +322,6 @@ Partial Module DataTools
     Public Function LoadTable(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
-    Public Function ExecScalarTable(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
-    End Function
     Public Function SelectData(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
@@ -332,9 +329,6 @@ Partial Module DataTools
         Return GetDataTable(sql)
     End Function
     Public Function GetSource(ByRef sql As String) As DataTable
-        Return GetDataTable(sql)
-    End Function
-    Public Function LeggiFileExcel(ByRef sql As String) As DataTable
         Return GetDataTable(sql)
     End Function
     Public Function csql_DataTable(ByRef sql As String) As DataTable
@@ -411,9 +405,6 @@ Partial Module DataTools
         SaveTable(table, tableName)
     End Sub
     Public Sub WriteTableFile(ByVal table As DataTable, ByRef tableName As String)
-        SaveTable(table, tableName)
-    End Sub
-    Public Sub InvertIndices(ByVal table As DataTable, ByRef tableName As String)
         SaveTable(table, tableName)
     End Sub
     Public Sub StoreTable(ByVal table As DataTable, ByRef tableName As String)
@@ -554,9 +545,6 @@ Partial Module DataTools
     Public Sub BuildQuery(ByRef query As String, ByVal unused As String)
         BuildSelectQuery(query, unused)
     End Sub
-    Public Sub DeleteSymbols(ByRef query As String, ByVal unused As String)
-        BuildSelectQuery(query, unused)
-    End Sub
     Public Sub LoadFilter(ByRef query As String, ByVal unused As String)
         BuildSelectQuery(query, unused)
     End Sub
@@ -564,9 +552,6 @@ Partial Module DataTools
         BuildSelectQuery(query, unused)
     End Sub
     Public Sub PrepareQuery(ByRef query As String, ByVal unused As String)
-        BuildSelectQuery(query, unused)
-    End Sub
-    Public Sub ResolveFilterFile(ByRef query As String, ByVal unused As String)
         BuildSelectQuery(query, unused)
     End Sub
     Public Sub RunQuery(ByRef query As String, ByVal unused As String)
@@ -584,9 +569,6 @@ Partial Module DataTools
         FindInvalidChar(text, badChars, found)
     End Sub
     Public Sub CheckFileName(ByVal text As String, ByRef badChars As String, ByRef found As Boolean)
-        FindInvalidChar(text, badChars, found)
-    End Sub
-    Public Sub CheckEdges(ByVal text As String, ByRef badChars As String, ByRef found As Boolean)
         FindInvalidChar(text, badChars, found)
     End Sub
 
@@ -629,34 +611,13 @@ Partial Module DataTools
     Public Sub ApplyChartSettings(ByVal chart As Object)
         PrepareChart(chart)
     End Sub
-    Public Sub FormSetEventsForColors(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
     Public Sub ResetChart(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
-    Public Sub ResizeChart(ByVal chart As Object)
         PrepareChart(chart)
     End Sub
     Public Sub InitializeChart(ByVal chart As Object)
         PrepareChart(chart)
     End Sub
-    Public Sub SetGridStyle(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
     Public Sub ApplyPreferredColors(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
-    Public Sub CheckPrintSettings(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
-    Public Sub ConvertChart(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
-    Public Sub Select_font_bold_italic(ByVal chart As Object)
-        PrepareChart(chart)
-    End Sub
-    Public Sub MyPOPULATE_POPUP(ByVal chart As Object)
         PrepareChart(chart)
     End Sub
     Public Sub ResetColors(ByVal chart As Object)
@@ -668,13 +629,7 @@ Partial Module DataTools
     Public Sub duv(ByRef text As String)
         CleanText(text)
     End Sub
-    Public Sub EscapeText(ByRef text As String)
-        CleanText(text)
-    End Sub
     Public Sub NormalizeText(ByRef text As String)
-        CleanText(text)
-    End Sub
-    Public Sub FormatMarkup(ByRef text As String)
         CleanText(text)
     End Sub
     Public Sub CleanContextText(ByRef text As String)
@@ -684,9 +639,6 @@ Partial Module DataTools
         CleanText(text)
     End Sub
     Public Sub FnTrim(ByRef text As String)
-        CleanText(text)
-    End Sub
-    Public Sub FormatMarkedText(ByRef text As String)
         CleanText(text)
     End Sub
     Public Sub TextManipulation(ByRef text As String)

@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class MainForm5
                 MsgBox(DataTools.Messages(698), vbOKOnly) : Exit Sub
             End If
             DataTools.EdgeFound = False : DataTools.EdgeMessage = StringTable.GetString(-1927971363)
-            DataTools.CheckEdges(notesTextBox.Text, DataTools.EdgeMessage, DataTools.EdgeFound)
+            DataTools.FindInvalidChar(notesTextBox.Text, DataTools.EdgeMessage, DataTools.EdgeFound)
             If DataTools.EdgeFound Then
                 MsgBox(DataTools.Messages(1338) & StringTable.GetString(-1927850543) & UCase(DataTools.EdgeMessage) & StringTable.GetString(-1927850533))
                 Exit Sub
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class MainForm5
             End If
             startRow = mainGrid.SelectedRows.Item(0).Index : _elapsedTicks = startRow
             DataTools.EdgeFound = False : DataTools.EdgeMessage = StringTable.GetString(-1927971363)
-            DataTools.CheckEdges(notesTextBox.Text, DataTools.EdgeMessage, DataTools.EdgeFound)
+            DataTools.FindInvalidChar(notesTextBox.Text, DataTools.EdgeMessage, DataTools.EdgeFound)
             If DataTools.EdgeFound Then
                 MsgBox(DataTools.Messages(1338) & StringTable.GetString(-1927850543) & UCase(DataTools.EdgeMessage) & StringTable.GetString(-1927850533))
                 Exit Sub

@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class MainForm9
             Dim xl As String = "Y"
             Dim DiscardFlag As Short = 1
 
-            DataTools.SetGridStyle(ProEssentials1)
+            DataTools.PrepareChart(ProEssentials1)
 
             ChartConfigurator.ConfigureGraph(ProEssentials1, _pointLabels, firstAxisX, firstAxisY, freq_iniziale, PointCount, DiscardFlag, xl)
 

@@ -63,7 +63,7 @@ Partial Class MainForm9
 
         PeX.PeUserInterface.Dialog.Modal = False
 
-        DataTools.Select_font_bold_italic(PeX)
+        DataTools.PrepareChart(PeX)
 
         _statusText = UCase(DataTools.LanguageCodes(3))
         ChartConfigurator.ConfigureGraph(PeX, Corpi, X, Y, Perc, PointCount, bj, _statusText)

@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.CurrentCommand = StringTable.GetString(-1927913842) + DataTools.LanguageCodes(4) + StringTable.GetString(-1927913479)
         DataTools.ReplaceStop(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.GetString(-1927913570)
-        Dim matrice_data_table_tabelle_freq As DataTable = DataTools.ExecScalarTable(DataTools.CurrentCommand)
+        Dim matrice_data_table_tabelle_freq As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' Exits before the wait cursor and the save dialog, so an empty result leaves nothing to
         ' undo.
         If matrice_data_table_tabelle_freq.Rows.Count < 1 Then
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.CurrentCommand = StringTable.GetString(-1927911544) + CStr(tableKeyword) + String.Empty
 
                 ' Table's data search query 
-                Dim search_freq_tabella As DataTable = DataTools.ExecScalarTable(DataTools.CurrentCommand)
+                Dim search_freq_tabella As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 Dim nrows_FreqData_table_search_freq As Integer = search_freq_tabella.Rows.Count
 
                 ' flag di replica
@@ -162,7 +162,7 @@ Partial Friend NotInheritable Class MainForm9
                                    StringTable.GetString(-1927920749)
 
                 ' Table's data search query 
-                Dim file_freq_analyzed_data_tabella_search_freq As DataTable = DataTools.ExecScalarTable(DataTools.CurrentCommand)
+                Dim file_freq_analyzed_data_tabella_search_freq As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                 Dim nrows_file_freq_analyzed_data_tabella_search As Integer = file_freq_analyzed_data_tabella_search_freq.Rows.Count
                 Dim found As Integer = 0
 
@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class MainForm9
                 search_freq_tabella.Dispose()
                 file_freq_analyzed_data_tabella_search_freq.Dispose()
 
-                DataTools.FormatMarkedText(textItem)
+                DataTools.CleanText(textItem)
                 ' scrive nella stringa di output
 
                 With O01_FileOutPut
@@ -246,9 +246,9 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ReplaceStop(DataTools.CurrentCommand)
 
         '  ' inizializza 
-        DataTools.DeleteSymbols(DataTools.FilterText, String.Empty)
+        DataTools.BuildSelectQuery(DataTools.FilterText, String.Empty)
 
-        Dim matrice_data_table_tabelle_freq As DataTable = DataTools.ExecScalarTable(DataTools.FilterText)
+        Dim matrice_data_table_tabelle_freq As DataTable = DataTools.GetDataTable(DataTools.FilterText)
 
         ' ------------------------------------------------------------------
         ' sostituisce i valori nulli con zero
@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class MainForm9
         ' prima riga di intestazione
         ' ******************************************************************
 
-        Dim matrice_data_table_tabelle_freq As DataTable = DataTools.ExecScalarTable(DataTools.CurrentCommand)
+        Dim matrice_data_table_tabelle_freq As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         Dim progr As Integer = 1
 
@@ -434,9 +434,9 @@ Partial Friend NotInheritable Class MainForm9
 
         Dim matrice_data_table_tabelle_freq As DataTable
         ' inizializza 
-        DataTools.DeleteSymbols(DataTools.FilterText, Nothing)
+        DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
 
-        matrice_data_table_tabelle_freq = DataTools.ExecScalarTable(DataTools.FilterText)
+        matrice_data_table_tabelle_freq = DataTools.GetDataTable(DataTools.FilterText)
 
         ' inizializza 
         DataTools.DropTable(StringTable.GetString(-1927810695))
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' matrice esterna tabTable
         DataTools.CurrentCommand = StringTable.GetString(-1927921319)
-        Dim matrice_tabTable As DataTable = DataTools.ExecScalarTable(DataTools.CurrentCommand)
+        Dim matrice_tabTable As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
 
         ' inizializza 
@@ -535,8 +535,8 @@ Partial Friend NotInheritable Class MainForm9
         DataTools.ReplaceStop(DataTools.CurrentCommand)
 
         ' Table's data search query 
-        DataTools.DeleteSymbols(DataTools.FilterText, Nothing)
-        Dim matrice_freq_tabella As DataTable = DataTools.ExecScalarTable(DataTools.FilterText)
+        DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
+        Dim matrice_freq_tabella As DataTable = DataTools.GetDataTable(DataTools.FilterText)
 
         ' inizializza 
         DataTools.DropTable(StringTable.GetString(-1927921332))

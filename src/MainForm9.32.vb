@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 DataTools.CurrentCommand = StringTable.GetText(-1927937568)
                 Dim DataTable02 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
-                DataTools.InvertIndices(DataTable02, StringTable.GetText(-1927809637))
+                DataTools.SaveTable(DataTable02, StringTable.GetText(-1927809637))
 
                 DataTools.CurrentCommand = StringTable.GetText(-1927937611)
                 Dim DataTable03 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 DataTools.CurrentCommand = StringTable.GetText(-1927937568)
                 Dim DataTable02 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)
-                DataTools.InvertIndices(DataTable02, StringTable.GetText(-1927809637))
+                DataTools.SaveTable(DataTable02, StringTable.GetText(-1927809637))
 
                 DataTools.CurrentCommand = StringTable.GetText(-1927937611)
                 Dim DataTable03 As DataTable = DataTools.GetTable(DataTools.CurrentCommand)

@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class MainForm9
 
         Me.AxPE1.PeUserInterface.Dialog.Modal = False
 
-        DataTools.CheckPrintSettings(AxPE1)
+        DataTools.PrepareChart(AxPE1)
 
         _statusText = StringTable.GetString(-1927837732)
 

@@ -32,7 +32,7 @@ Partial Public Class FormTabCharts
         End If
         DataTools.ApplyCommand(DataTools.CurrentCommand)
         Dim COOCfile As String = Nothing
-        DataTools.ResolveFilterFile(DataTools.FilterText, COOCfile)
+        DataTools.BuildSelectQuery(DataTools.FilterText, COOCfile)
 
         Dim dt_Original As DataTable = DataTools.LoadTable(DataTools.FilterText)
 

@@ -237,7 +237,7 @@ Partial Public Class FormTabCharts
             ii = ii + 1
         Next
 
-        DataTools.ConvertChart(PegoControl)
+        DataTools.PrepareChart(PegoControl)
 
         ' The default style is applied first so the settings below override it.
         ChartConfigurator.ApplyDefaultStyle(PegoControl)

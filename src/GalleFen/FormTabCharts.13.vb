@@ -234,7 +234,7 @@ Partial Public Class FormTabCharts
         ' The control goes through an Object variable and is stored back with CType. Anything
         ' other than a Pego left in chart would throw InvalidCastException.
         chart = GetPegoControl()
-        DataTools.ResizeChart(chart)
+        DataTools.PrepareChart(chart)
         SetPegoControl(CType(chart, Gigasoft.ProEssentials.Pego))
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
         GetPegoControl().PeFunction.Reinitialize()

@@ -52,7 +52,7 @@ Partial Public Class FormTabCharts
 
         GetPegoControl().Visible = True
         Dim chart As Object = GetPegoControl()
-        DataTools.FormSetEventsForColors(chart)
+        DataTools.PrepareChart(chart)
         SetPegoControl(chart)
 
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
@@ -165,7 +165,7 @@ Partial Public Class FormTabCharts
 
         GetPegoControl().Visible = True
         Dim chart As Object = GetPegoControl()
-        DataTools.FormSetEventsForColors(chart)
+        DataTools.PrepareChart(chart)
         SetPegoControl(chart)
 
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())

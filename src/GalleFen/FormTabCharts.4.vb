@@ -55,7 +55,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeString.SubsetLabels(0) = String.Empty
 
         DataTools.CurrentCommand = StringTable.bst(-1928161862)
-        Dim TabellaMain As DataTable = DataTools.LeggiFileExcel(DataTools.CurrentCommand)
+        Dim TabellaMain As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         ' The sum of the first two cells of the first row is used as every bar's height and as the
         ' Y maximum, so the transparent bars fill the whole plot height.
         Dim SommaFrequenzeEssentialStopWords As Object = TabellaMain.Rows(0).Item(0) + TabellaMain.Rows(0).Item(1)
@@ -63,7 +63,7 @@ Partial Public Class FormTabCharts
         TabellaMain.Dispose()
 
         DataTools.CurrentCommand = StringTable.bst(-1928162024)
-        Dim TabellaFrequenze As DataTable = DataTools.LeggiFileExcel(DataTools.CurrentCommand)
+        Dim TabellaFrequenze As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
         Ac = TabellaFrequenze.Rows.Count
 
         ' Index 0 is unused, so sheet row 0 sits at index 1.
@@ -122,7 +122,7 @@ Partial Public Class FormTabCharts
 
         ' The rows of the table are read from the last to the first
         DataTools.CurrentCommand = StringTable.bst(-1928160544)
-        Dim TabellaOrdine As DataTable = DataTools.LeggiFileExcel(DataTools.CurrentCommand)
+        Dim TabellaOrdine As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         Ar = TabellaOrdine.Rows.Count
         ' This is a reversed copy. With Ar = 3, row 1 takes sheet row 2 and row 3 takes sheet row
@@ -242,7 +242,7 @@ Partial Public Class FormTabCharts
         Me.Text = DataTools.Messages(350) ' "STOPWORDS SELECTION"
 
         DataTools.CurrentCommand = StringTable.bst(-1928160630)
-        Dim TabellaEtichette As DataTable = DataTools.LeggiFileExcel(DataTools.CurrentCommand)
+        Dim TabellaEtichette As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         Dim J1 As Object = 0
         Dim Ar1 As Object = 0
@@ -364,7 +364,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeFunction.Reset()
 
         DataTools.CurrentCommand = StringTable.bst(-1928160737)
-        TabellaValori = DataTools.LeggiFileExcel(DataTools.CurrentCommand)
+        TabellaValori = DataTools.GetDataTable(DataTools.CurrentCommand)
 
         ' Both arrays are 1-based, and each value comes from the second column.
         ReDim NomiRighe(TabellaValori.Rows.Count)

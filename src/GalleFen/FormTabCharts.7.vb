@@ -80,7 +80,7 @@ Partial Public Class FormTabCharts
         ' The control is passed as Object, and whatever popupChart holds after the call is cast
         ' back and stored.
         Dim popupChart As Object = GetPegoControl()
-        DataTools.MyPOPULATE_POPUP(popupChart)
+        DataTools.PrepareChart(popupChart)
         SetPegoControl(CType(popupChart, Gigasoft.ProEssentials.Pego))
         ChartConfigurator.ApplyDefaultStyle(GetPegoControl())
         GetPegoControl().PeFunction.Reinitialize()

@@ -277,7 +277,7 @@ Namespace GalleFen
                                                 _footerText = Strings.Left(_footerText, tCPB - 1) & StringTable.GetString(-1927911467) & Mid(_footerText, tCPB, Len(nTOW1.Rows(NrT)(0))) & StringTable.GetString(-1927911435) & Mid(_footerText, tCPB + Len(nTOW1.Rows(NrT)(0)))
                                             End If
                                         Next
-                                        DataTools.FormatMarkup(_footerText)
+                                        DataTools.CleanText(_footerText)
                                         tassdo = _footerText
                                         tvar = tT1.Rows(_binIndex)(StringTable.GetString(-1927911545))
                                         DataTools.CurrentCommand = StringTable.GetString(-1927911544) & tvar & ""
@@ -497,7 +497,7 @@ Namespace GalleFen
                                         Sr.WriteLine(StringTable.GetString(-1927912225) & Trim(CStr(tT2.Rows(NrT)(StringTable.GetString(-1927820605)))) & StringTable.GetString(-1927912248))
                                     Next
                                 End If
-                                DataTools.FormatMarkup(_footerText)
+                                DataTools.CleanText(_footerText)
                                 tassdo = _footerText
                                 Sr.WriteLine(StringTable.GetString(-1927913175))
                                 Sr.WriteLine(_footerText)
