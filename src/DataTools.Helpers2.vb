@@ -143,9 +143,6 @@ Partial Module DataTools
     Public Sub ExportObjectToFile(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
-    Public Sub CallNodeDBase(ByRef sql As String, ByRef result As Object)
-        ExecuteScalar(sql, result)
-    End Sub
     Public Sub ReadMaxValue(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
@@ -560,9 +557,6 @@ Partial Module DataTools
 
     ' CHK3: characters that do not belong in a name or line (body: FindInvalidChar)
     Public Sub FindInvalidCharacter(ByVal text As String, ByRef badChars As String, ByRef found As Boolean)
-        FindInvalidChar(text, badChars, found)
-    End Sub
-    Public Sub CheckUnicode(ByVal text As String, ByRef badChars As String, ByRef found As Boolean)
         FindInvalidChar(text, badChars, found)
     End Sub
     Public Sub CheckName(ByVal text As String, ByRef badChars As String, ByRef found As Boolean)

@@ -159,7 +159,7 @@ Partial Module DatabaseSetup
         'Create line-node
         DataTools.CurrentCommand = StringTable.bst(-1928006713)
         DataTools.numResults = 0
-        DataTools.CallNodeDBase(DataTools.CurrentCommand, DataTools.numResults)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.numResults)
         'For i sometime numer of items is large
         If DataTools.numResults = 1 Or DataTools.numResults > 500 Then
             DataTools.CurrentCommand = StringTable.bst(-1927832554) & DataTools.numPageSetup & StringTable.bst(-1927358586) & DataTools.numHalfLevels & StringTable.bst(-1927358679)
@@ -230,7 +230,7 @@ Partial Module DatabaseSetup
         numLines = rstTotal.Rows.Count
         DataTools.CurrentCommand = StringTable.bst(-1928006713)
         DataTools.numResults = 0
-        DataTools.CallNodeDBase(DataTools.CurrentCommand, DataTools.numResults)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.numResults)
         numTotalArea = DataTools.numResults
         DataTools.CurrentCommand = StringTable.bst(-1927358206) & DataTools.numHalfLevels & StringTable.bst(-1927356847)
         DataTools.UpdateSQL(DataTools.CurrentCommand)
@@ -295,7 +295,7 @@ Partial Module DatabaseSetup
         DataTools.UpdateSQL(DataTools.CurrentCommand)
         DataTools.CurrentCommand = StringTable.bst(-1927357032)
         DataTools.numResults = 0
-        DataTools.CallNodeDBase(DataTools.CurrentCommand, DataTools.numResults)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.numResults)
         numRows = DataTools.numResults
         ' With fewer than 10 rows the whole application ends here through End, after the message.
         ' Later steps never run.
@@ -354,7 +354,7 @@ Partial Module DatabaseSetup
         Dim strNode As String
         DataTools.CurrentCommand = StringTable.bst(-1928006713)
         DataTools.numResults = 0
-        DataTools.CallNodeDBase(DataTools.CurrentCommand, DataTools.numResults)
+        DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.numResults)
         numTotalArea = DataTools.numResults
         ReDim arrWeight(numMax)
         For i = 0 To numLines - 1

@@ -80,7 +80,7 @@ Public NotInheritable Class LanguageForm
         ' Check name
         DataTools.InvalidChars = "0"
         Dim vString As String = txtCorpusName.Text.Trim
-        DataTools.CheckUnicode(vString, DataTools.InvalidChars, DataTools.warnStart)
+        DataTools.FindInvalidChar(vString, DataTools.InvalidChars, DataTools.warnStart)
 
         'L'analisi va avanti se il nome è valido
         Dim strModif As String = Nothing
@@ -211,7 +211,7 @@ Public NotInheritable Class LanguageForm
         ' left over from an earlier check would otherwise reject a valid name.
         DataTools.warnStart = False
         DataTools.InvalidChars = String.Empty
-        DataTools.CheckUnicode(CorpusName, DataTools.InvalidChars, DataTools.warnStart)
+        DataTools.FindInvalidChar(CorpusName, DataTools.InvalidChars, DataTools.warnStart)
         If DataTools.warnStart Then Return "Invalid characters: '" & DataTools.InvalidChars & "'"
         Return String.Empty
 
@@ -238,12 +238,12 @@ Public NotInheritable Class LanguageForm
 
     End Function
     ''' <summary>
-    ''' This runs on every keystroke. The box stays yellow while CheckUnicode flags the text.
+    ''' This runs on every keystroke. The box stays yellow while FindInvalidChar flags the text.
     ''' </summary>
     Private Sub txtCorpusName_TextChanged(sender As Object, e As EventArgs) Handles txtCorpusName.TextChanged
         DataTools.warnStart = False
         DataTools.InvalidChars = "0"
-        DataTools.CheckUnicode(txtCorpusName.Text, DataTools.InvalidChars, DataTools.warnStart)
+        DataTools.FindInvalidChar(txtCorpusName.Text, DataTools.InvalidChars, DataTools.warnStart)
         Dim strModif As String = DataTools.InvalidChars
 
         If DataTools.warnStart Then

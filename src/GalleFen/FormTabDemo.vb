@@ -536,7 +536,7 @@ Public Class FormTabDemo
 
         InvalidChars = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
         Dim ComprovaNomeCorpus As String = txtCorpusName.Text.Trim
-        CheckUnicode(ComprovaNomeCorpus, InvalidChars, warnStart)
+        FindInvalidChar(ComprovaNomeCorpus, InvalidChars, warnStart)
 
         If warnStart = True Then
             Dim SolaLettura As String = UCase(InvalidChars)
@@ -725,7 +725,7 @@ Public Class FormTabDemo
         warnStart = False
         InvalidChars = String.Empty
 
-        CheckUnicode(NomeCorpus, InvalidChars, warnStart)
+        FindInvalidChar(NomeCorpus, InvalidChars, warnStart)
 
         If warnStart = True Then
 
@@ -764,7 +764,7 @@ Public Class FormTabDemo
         warnStart = False
         InvalidChars = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
 
-        CheckUnicode(txtCorpusName.Text, InvalidChars, warnStart)
+        FindInvalidChar(txtCorpusName.Text, InvalidChars, warnStart)
 
         Dim RTA As String = InvalidChars
 
@@ -873,7 +873,7 @@ Public Class FormTabDemo
 
         InvalidChars = "exists already." & Chr(13) & Chr(13) & "Please, enter a valid NAME."
         Dim ComprovaNomeCorpus As String = txtCorpusName.Text.Trim
-        CheckUnicode(ComprovaNomeCorpus, InvalidChars, warnStart)
+        FindInvalidChar(ComprovaNomeCorpus, InvalidChars, warnStart)
 
         If warnStart = True Then
             Dim SolaLettura As String = UCase(InvalidChars)
