@@ -2,6 +2,14 @@
 ' each member hands on to its family's one body. Names called in more than one form have one
 ' overload per form. pulisci_mt (TBL), QueryHasRows (EXIST) and RunCountQuery (SCAL) are declared in
 ' DataTools.Procedures.vb, handing on to the same bodies.
+' The scrambled names left here (dup, duq, duu, duv) serve licence, registration and trial code,
+' which keeps its calls as they are; so do lnumeric and RegistrationValueExists. Other callers use
+' the bodies' own names or the readable names below. Some names below say something other than
+' their body does where the caller plainly means that other thing (WriteOutput and OpenInOutFile
+' given a message or a file name, InitFile given file names, the FILE names given a file the caller
+' then appends to or has just saved, CopyGridToClipboard, WriteTableFile, CheckFile); they stay.
+' dut(), duo(LicenseKey), dul(name, count), dul(table), dul(mode) and dur have bodies of their own
+' (DataTools.Helpers.vb, DataTools.Procedures.vb).
 Partial Module DataTools
 
     ' EXEC: a statement that returns no rows (body: ExecuteCommand)
