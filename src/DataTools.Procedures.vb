@@ -23,7 +23,7 @@ Partial Module DataTools
     ' ------------------------------------------------------------------ language and start-up
 
     ''' <summary>
-    ''' Fills the message table (Messages, also read as UiTexts, MessageTexts and dom) once the
+    ''' Fills the message table (Messages, also read as UiTexts and MessageTexts) once the
     ''' language is known. The texts are hidden and nothing is decoded: each index gets a
     ''' distinct, non-empty token made from the index itself.
     ''' </summary>

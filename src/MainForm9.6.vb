@@ -186,10 +186,10 @@ Partial Class MainForm9
             CurrentCommand = ChrW(83) & ChrW(69) & ChrW(76) & ChrW(69) & ChrW(67) & ChrW(84) & ChrW(32) & ChrW(39) & ChrW(32) & ChrW(39) & ChrW(32) & ChrW(67) & ChrW(79) & ChrW(85) & ChrW(78) & ChrW(84) & ChrW(95) & ChrW(87) & ChrW(79) & ChrW(82) & ChrW(68) & ChrW(83) & ChrW(44) & ChrW(39) & ChrW(32) & ChrW(39) & ChrW(32) & ChrW(70) & ChrW(82)
 
         Else
-            ' Not binds tighter than And here, so this reads (SelectedCriterion <> 1) And (Phase = 1); fax is
+            ' Not binds tighter than And here, so this reads (SelectedCriterion <> 1) And (Phase = 1); ColumnExists is
             ' called only when both hold.
             If Not SelectedCriterion = 1 And Phase = 1 Then
-                If fax(blank, testo) Then
+                If ColumnExists(blank, testo) Then
                     CurrentCommand = ChrW(83) & ChrW(69) & ChrW(76) & ChrW(69) & ChrW(67) & ChrW(84) & ChrW(32) & ChrW(33) & ChrW(40) & ChrW(41) & ChrW(123) & ChrW(33) & ChrW(125) & ChrW(44) & ChrW(39) & ChrW(32) & ChrW(124) & ChrW(124)
 
                 Else
