@@ -1,9 +1,9 @@
 ' The details dialog of a word or an annotation, also reached as My.Forms.AnnotationDetailsDialog.
 ' The caller puts the request in LanguageCodes(8) (Values(8)) and the item
 ' in LanguageCodes(10) (Values(10)). The box shows the item; OK answers the request:
-' - the notes request of the chart (MainForm9.13) is answered by the marker that makes the caller
+' - the notes request of the chart (MainForm9.PairChart) is answered by the marker that makes the caller
 '   show the annotated results;
-' - the request of MainForm9.30 is answered by ErrorCode 623;
+' - the request of MainForm9.CosineSimilarity is answered by ErrorCode 623;
 ' - otherwise an edited item comes back in LanguageCodes(12) with ErrorCode and ImportCode 622,
 '   which makes the caller reload its grid.
 Partial Friend Class AnnotationDetailsDialog

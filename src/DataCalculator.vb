@@ -1,5 +1,5 @@
 ''' <summary>
-''' The classification that the workbench runs on a reopened session (ChartForm.3, RefreshScreen):
+''' The classification that the workbench runs on a reopened session (ChartForm.SessionSetup, RefreshScreen):
 ''' the text units (categories) are grouped into classes by the words they share. The arrays come
 ''' as RefreshScreen builds them, 1-based: the words of unit k are the rows categoryStart(k) to
 ''' categoryStart(k + 1) - 1, frequencies(r) holds the word number of row r, docCounts(r) its weight

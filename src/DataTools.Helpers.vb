@@ -377,7 +377,7 @@ Partial Module DataTools
     End Sub
 
     ' ------------------------------------------- forms of these names that no family covers
-    ''' <summary>ApplyFilter without arguments (MainForm9.32, which re-applies the filter) builds
+    ''' <summary>ApplyFilter without arguments (MainForm9.ProfileAnalysis, which re-applies the filter) builds
     ''' the query into FilterText, where every other call of the family builds it.</summary>
     Public Sub ApplyFilter()
         BuildSelectQuery(FilterText)

@@ -36,7 +36,7 @@ Partial Module DataTools
 
     ''' <summary>
     ''' The language texts, loaded right after the registry gives LanguageIndex at start-up
-    ''' (MainForm8.2), before the main window reads Messages.
+    ''' (MainForm8.Startup), before the main window reads Messages.
     ''' </summary>
     Public Sub ApplySettings()
         UpdateLanguage()
@@ -44,7 +44,7 @@ Partial Module DataTools
 
     ''' <summary>
     ''' Sets the work folder (dpp and its other names): the program's shared folder, the one
-    ''' MainForm8.2 creates at start-up, ending with a separator so file names can be appended.
+    ''' MainForm8.Startup creates at start-up, ending with a separator so file names can be appended.
     ''' </summary>
     Public Sub LoadPaths()
         Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & StringTable.GetText(-1927963166)
@@ -89,7 +89,7 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>
-    ''' The status display after the record list is reloaded (MainForm8.8).
+    ''' The status display after the record list is reloaded (MainForm8.ImportSequence).
     ''' </summary>
     Public Sub UpdateStatus()
         RefreshState()
@@ -134,7 +134,7 @@ Partial Module DataTools
     ''' <summary>
     ''' Opens the project database named by path through Connection (built by the caller just
     ''' before) and closes it again. StatusCode is 999 when the file is missing or the database
-    ''' cannot be opened (OpenCorpus is this routine under the name MainForm8.7 uses).
+    ''' cannot be opened (OpenCorpus is this routine under the name MainForm8.ProjectFiles uses).
     ''' </summary>
     Public Sub LoadProjectFile(ByVal projectPath As String, ByRef table As DataTable, ByVal projectName As String)
         StatusCode = 0
@@ -178,7 +178,7 @@ Partial Module DataTools
     ''' <summary>
     ''' Keeps the open project's folder as the starting folder of the file dialogs. Under the name
     ''' LoadConfiguration() it is called at the same point when a project is opened again
-    ''' (MainForm8.7).
+    ''' (MainForm8.ProjectFiles).
     ''' </summary>
     Public Sub StoreProjectInfo()
         If ResultPath <> String.Empty Then InitialDirectory = Path.GetDirectoryName(ResultPath)
@@ -362,7 +362,7 @@ Partial Module DataTools
         PrepareChart(chart)
     End Sub
 
-    ' ------------------------------------------------------------------ the import run (MainForm8.8, DatabaseSetup)
+    ' ------------------------------------------------------------------ the import run (MainForm8.ImportSequence, DatabaseSetup)
 
     ''' <summary>
     ''' The step of the import run now in progress (1 before the dataset calculation, 3 before the
@@ -397,7 +397,7 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>
-    ''' The coding of the corpus when it is not split by hand (MainForm8.8): the project stays in
+    ''' The coding of the corpus when it is not split by hand (MainForm8.ImportSequence): the project stays in
     ''' the first phase, as the main window then shows.
     ''' </summary>
     Public Sub CodeFile()
@@ -446,7 +446,7 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>
-    ''' The activation check of a licensed copy (MainForm8.8 timer): the primary licence file is
+    ''' The activation check of a licensed copy (MainForm8.ImportSequence timer): the primary licence file is
     ''' read and its key checked the same way LoadConfiguration checks it. Without the file it
     ''' fails.
     ''' </summary>
@@ -516,8 +516,8 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>
-    ''' The statistics step of ChartForm.27 under the criterion it is given (the same hidden text
-    ''' that ChartForm.2 keeps in pnActiveCriterion): the criterion is kept for the analysis and
+    ''' The statistics step of ChartForm.TableGrid under the criterion it is given (the same hidden text
+    ''' that ChartForm.ClusterRuns keeps in pnActiveCriterion): the criterion is kept for the analysis and
     ''' the owner shows that it is working.
     ''' </summary>
     Public Sub ShowWaitMessage(ByVal criterion As String, ByVal owner As Form)
@@ -535,7 +535,7 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>
-    ''' After the report grid is saved (MainForm9.18), as in the same step of ReportExporter.13:
+    ''' After the report grid is saved (MainForm9.CellGrid), as in the same step of ReportExporter.13:
     ''' the project connection is released.
     ''' </summary>
     Public Sub ShowReport(ByVal unitName As String)
@@ -556,7 +556,7 @@ Partial Module DataTools
     ''' The two counts of the open project that the main window shows after a project is opened,
     ''' segmented or its language changed (GetProjectCounts, GetMatrixSize, CountSegments and
     ''' CountTexts are one routine): its number of units and its number of words, read with the
-    ''' same queries that MainForm8.5 (units, limited to 5000) and MainForm8.6 (words, the size
+    ''' same queries that MainForm8.FourthOption (units, limited to 5000) and MainForm8.FirstOptions (words, the size
     ''' tiers) run on the open project.
     ''' </summary>
     Public Sub CountTexts(ByRef unitCount As Integer, ByRef wordCount As Integer)

@@ -1,12 +1,12 @@
 ' The shared state of the DataTools module: the variables and arrays that the forms and modules
-' read and set as DataTools.X (or cn.X in AnalysisForm.8, or unqualified inside the modules). Each
+' read and set as DataTools.X (or cn.X in AnalysisForm.AxisMap, or unqualified inside the modules). Each
 ' type follows its uses. Where one value stands under several names (the same hidden strings
 ' around it, or one side setting it and the other reading it), the other names are properties
 ' over one storage, so a value set under one name is read under all of them.
 Partial Module DataTools
 
     ' ----------------------------------------------------------------- one value, several names
-    ' The message table: UiTexts (MainForm8.2) and MessageTexts (MainForm8.3, MainForm9.18) read the
+    ' The message table: UiTexts (MainForm8.Startup) and MessageTexts (MainForm8.SectionMenus, MainForm9.CellGrid) read the
     ' same texts by the same indexes as Messages.
     Public ReadOnly Property UiTexts As String()
         Get
@@ -19,8 +19,8 @@ Partial Module DataTools
         End Get
     End Property
     ' One status code: a dialog sets it under one name and its caller reads it under the other
-    ' (LanguageForm sets ImportCode = 999 and MainForm8.6 reads ErrorCode = 999; FormTabDemo sets
-    ' 55, GalleFen/FormTabCharts.2 333 and ChartForm.2 45, all read back as ErrorCode).
+    ' (LanguageForm sets ImportCode = 999 and MainForm8.FirstOptions reads ErrorCode = 999; FormTabDemo sets
+    ' 55, GalleFen/FormTabCharts.2 333 and ChartForm.ClusterRuns 45, all read back as ErrorCode).
     Public Property ErrorCode As Integer
         Get
             Return ImportCode
@@ -29,8 +29,8 @@ Partial Module DataTools
             ImportCode = CShort(value)
         End Set
     End Property
-    ' The connection string parts, set in MainForm8.5 as ProviderString, ExtendedProperties and
-    ' DataSourceString and in MainForm8.7 as ConnectionPrefix, ConnectionOptions and
+    ' The connection string parts, set in MainForm8.FourthOption as ProviderString, ExtendedProperties and
+    ' DataSourceString and in MainForm8.ProjectFiles as ConnectionPrefix, ConnectionOptions and
     ' ConnectionSource (the same hidden strings), read in ReportExporter under the first
     ' names and as ConnectionPrefix, ConnectionDatabase, ConnectionSuffix.
     Public ProviderString As String
@@ -77,7 +77,7 @@ Partial Module DataTools
             Return ProviderString & ExtendedProperties & DataSourceString
         End Get
     End Property
-    ' The database server part: DatabasePath in MainForm8.2 and DatabaseSetup, with the same
+    ' The database server part: DatabasePath in MainForm8.Startup and DatabaseSetup, with the same
     ' hidden strings around it.
     Public DatabasePath As String
     ' The work folder (set by LoadPaths). The same file names (hidden strings) are appended to it
@@ -148,8 +148,8 @@ Partial Module DataTools
             dpp = value
         End Set
     End Property
-    ' The open project's path: ProjectFolder in MainForm8.5, CorpusDirectory in the same steps of
-    ' MainForm8.7.
+    ' The open project's path: ProjectFolder in MainForm8.FourthOption, CorpusDirectory in the same steps of
+    ' MainForm8.ProjectFiles.
     Public ProjectFolder As String
     Public Property CorpusDirectory As String
         Get
@@ -186,8 +186,8 @@ Partial Module DataTools
             AxisInertia = value
         End Set
     End Property
-    ' The values and their count handed to GalleFen.FormTabCharts: ChartForm.27 fills ResultValues
-    ' and SelectedCount, GalleFen/MainForm9.2 ResultValues and ResultCount, GalleFen/MainForm7.2
+    ' The values and their count handed to GalleFen.FormTabCharts: ChartForm.TableGrid fills ResultValues
+    ' and SelectedCount, MainForm9.CellClick ResultValues and ResultCount, MainForm7.TextReports
     ' ChartValues and ChartItemCount; FormTabCharts reads them as ResultValues/ResultCount and as
     ' CategoricalDValues/CatsOnGraph.
     Public ResultValues() As String

@@ -1,4 +1,4 @@
-' The choice between the help document and the text report (ChartForm.28, as My.Forms.ExportDialog).
+' The choice between the help document and the text report (ChartForm.ClusterData, as My.Forms.ExportDialog).
 ' The caller writes the explanation into the five lines OptionButton1-5 and the cancel caption into
 ' InfoLabel. The document answers ErrorCode 1, the report 2, cancel 3.
 Partial Friend Class ExportDialog

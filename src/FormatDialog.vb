@@ -1,7 +1,7 @@
-' The choice dialog reached as My.Forms.FormatDialog. The export of the word matrix (ChartForm.4) shows
+' The choice dialog reached as My.Forms.FormatDialog. The export of the word matrix (ChartForm.BigramExport) shows
 ' its title, its cancel caption and the panel of the four export formats; the choice comes back in
 ' DataTools.dot (1 CSV, 2 XLS, 3 Wordstat text, 4 SPSS text). The empty-words table of MainForm9
-' (MainForm9.17) shows the value box and the confirm button instead; the value comes back in
+' (MainForm9.FrequencyList) shows the value box and the confirm button instead; the value comes back in
 ' DataTools.SelectedValue. Cancel answers 3 in DataTools.ImportCode and DataTools.ErrorCode.
 Partial Friend Class FormatDialog
 

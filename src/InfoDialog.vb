@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Shown by the main window after an activation code has been entered (MainForm8.2): it gives the
+''' Shown by the main window after an activation code has been entered (MainForm8.Startup): it gives the
 ''' key built for this machine, DataTools.EncodedKey, in a read-only box it can be copied from.
 ''' Its title is the activation prompt's title, Messages(1252).
 ''' </summary>

@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class MainForm5
     Public HelpToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CancelGrid As System.Windows.Forms.DataGridView
-    ' The names the handlers reach the controls by (MainForm5.3.vb).
+    ' The names the handlers reach the controls by (MainForm5.Variables.vb).
     Private ReadOnly Property GetVariablesCombo As System.Windows.Forms.ComboBox
         Get
             Return tableList

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class MainForm6
     ''' </summary>
     <DebuggerNonUserCode()>
     Public Sub New()
-        ' The WithEvents fields (MainForm6.2.vb, MainForm6.3.vb) stay Nothing until they are
+        ' The WithEvents fields (MainForm6.Controls.vb, MainForm6.FormLoad.vb) stay Nothing until they are
         ' assigned, so no code in this constructor may use them before this call.
         InitializeLayout()
     End Sub
@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class MainForm6
     Private _savedHeight As Integer
     Private _columnIndex As Integer
 
-    ' The names the handlers reach the controls by (MainForm6.3-6.6.vb).
+    ' The names the handlers reach the controls by (MainForm6.FormLoad.vb to MainForm6.CoOccurrence.vb).
     Private ReadOnly Property GetComboBox1 As System.Windows.Forms.ComboBox
         Get
             Return ComboBox1

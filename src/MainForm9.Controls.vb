@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class MainForm9
     Friend WithEvents New_PEimage_6_1 As Gigasoft.ProEssentials.Pego
 
     ''' <summary>
-    ''' Creates the controls above (and the ones MainForm9.2.vb and MainForm9.11.vb declare):
+    ''' Creates the controls above (and the ones MainForm9.MapControls.vb and MainForm9.WordPair.vb declare):
     ''' the command column in Ta_Panel17, the map options in Ta_Panel26, the charts to the right of
     ''' the left column, where HandleFormResize expects them. InitializeComponent calls it before it
     ''' sizes the form, because the Resize handler already lays these controls out then.
@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class MainForm9
             AdvancedButton, InfoButton, btnStat, cmdFrequency, cbxTabMin, cbxTabMax, ButtonA, ButtonRefresh,
             TextBoxA, TextBoxC, TextBoxD, TextBox1, RichTextBox1, GroupBoxB, GroupBoxC, Cluster_Report})
 
-        ' Map options (MainForm9.2.vb declares them): the two axis/category boxes, the factor box
+        ' Map options (MainForm9.MapControls.vb declares them): the two axis/category boxes, the factor box
         ' and the button that redraws the map with them.
         _primoCombo = New ComboBox With {.Name = "_primoCombo", .Location = New Point(9, 16), .Size = New Size(100, 21)}
         _secondoCombo = New ComboBox With {.Name = "_secondoCombo", .Location = New Point(115, 16), .Size = New Size(100, 21)}
@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class MainForm9
         PictureBox6 = New PictureBox With {.Name = "PictureBox6", .Visible = False}
         PictureBox13 = New PictureBox With {.Name = "PictureBox13", .Visible = False}
 
-        ' Tool buttons (MainForm9.11.vb declares ToolButton1-4) and the chart menus.
+        ' Tool buttons (MainForm9.WordPair.vb declares ToolButton1-4) and the chart menus.
         ToolButton1 = New ToolStripButton With {.Name = "ToolButton1", .Visible = False}
         ToolButton2 = New ToolStripButton With {.Name = "ToolButton2", .Visible = False}
         ToolButton3 = New ToolStripButton With {.Name = "ToolButton3", .Visible = False}
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm9
         cmd_RadarMap.Items.AddRange(New ToolStripItem() {New ToolStripMenuItem(), New ToolStripMenuItem()})
 
         ' The charts, hidden until a job draws on one. The info panel of the two-word comparison
-        ' (MainForm9.11.vb) sits in the same place.
+        ' (MainForm9.WordPair.vb) sits in the same place.
         PeFunction1 = New Gigasoft.ProEssentials.Pesgo With {.Name = "PeFunction1"}
         ScatterChart = New Gigasoft.ProEssentials.Pesgo With {.Name = "ScatterChart"}
         AxPE1 = New Gigasoft.ProEssentials.Pesgo With {.Name = "AxPE1"}
@@ -555,7 +555,7 @@ Partial Friend NotInheritable Class MainForm9
         End Get
     End Property
 
-    ' The two words of the comparison (MainForm9.11.vb): labels Messages(656)/(658).
+    ' The two words of the comparison (MainForm9.WordPair.vb): labels Messages(656)/(658).
     Private ReadOnly Property GetFirstLabel As Label
         Get
             Return FirstWordLabel

@@ -1,5 +1,5 @@
 ' The options dialog of the word maps and tables. OK leaves the marker in DataTools.LanguageCodes(9)
-' that makes the caller refresh its results view (ChartForm.19); cancel answers ErrorCode 35, which
+' that makes the caller refresh its results view (ChartForm.Scatter3D); cancel answers ErrorCode 35, which
 ' the category list (GalleFen MainForm7) reads as "nothing changed".
 Partial Friend Class OptionsDialog
 

@@ -1,4 +1,4 @@
-' The expert choice of the analysis (MainForm8.5): the network mode (1 or 2) and the
+' The expert choice of the analysis (MainForm8.FourthOption): the network mode (1 or 2) and the
 ' classification mode (2 or 3) that the plain mode sets by itself. OK leaves AnalysisResult at 1;
 ' cancel leaves it at 0, so the analysis is not run.
 Partial Friend Class OptionsDialog4

@@ -1,4 +1,4 @@
-' Asks whether the step of MainForm8.6 goes on. Stop answers DataTools.DialogResultCode 4, which
+' Asks whether the step of MainForm8.FirstOptions goes on. Stop answers DataTools.DialogResultCode 4, which
 ' ends the step; going on answers 1.
 Partial Friend Class ProgressDialog
 

@@ -459,7 +459,7 @@ Public Class ChartFormsTests
                End Sub)
     End Sub
 
-    ' The axis limits keep every point inside: the percentage margin (MainForm9.39's map) goes below
+    ' The axis limits keep every point inside: the percentage margin (MainForm9.LexiconChart's map) goes below
     ' a positive minimum, and the 3D scatter reads only its own points, from arrays sized to them.
     <Fact>
     Public Sub ChartAxisLimitsStayAroundThePoints()

@@ -12,7 +12,7 @@ Public Class DialogsTests
         GetType(Control).GetMethod(onEvent, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {args})
     End Sub
 
-    ' AnalysisForm.6's filter choice: a click on its second option answers 2 in both codes.
+    ' AnalysisForm.ResultGrid's filter choice: a click on its second option answers 2 in both codes.
     <Fact>
     Public Sub ChoiceOfTheSharedWindowReturnsItsCode()
         Ui.FreshDatabase()
@@ -60,7 +60,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' MainForm8.6's entry prompt hides the first option and shows three more: its cancel option, the
+    ' MainForm8.FirstOptions's entry prompt hides the first option and shows three more: its cancel option, the
     ' third one shown, answers 3. Escape cancels too; the OK control accepts the first choice.
     <Fact>
     Public Sub CancelOfTheSharedWindowReturns3()
@@ -87,7 +87,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' The wait layout (ChartForm.14, DatabaseSetup.3's counters): the texts and counters the block
+    ' The wait layout (ChartForm.WordScores, DatabaseSetup.3's counters): the texts and counters the block
     ' sets show in the modeless window, and a click there answers nothing.
     <Fact>
     Public Sub WaitBlockShowsItsTextsAndCounters()
@@ -137,7 +137,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' ChartForm.4's format choice (My.Forms.FormatDialog): the format clicked comes back in
+    ' ChartForm.BigramExport's format choice (My.Forms.FormatDialog): the format clicked comes back in
     ' DataTools.dot with the choice code 1.
     <Fact>
     Public Sub FormatDialogPassesTheChosenFormat()
@@ -155,7 +155,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' ChartForm.4 writes its cancel caption (Messages(1255)) into qp1: a click on it answers 3, the
+    ' ChartForm.BigramExport writes its cancel caption (Messages(1255)) into qp1: a click on it answers 3, the
     ' code on which the export stops, and picks no format.
     <Fact>
     Public Sub FormatDialogCancelCaptionReturns3()
@@ -172,7 +172,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' MainForm9.17's empty-words table: the value box of the same dialog comes back in SelectedValue.
+    ' MainForm9.FrequencyList's empty-words table: the value box of the same dialog comes back in SelectedValue.
     <Fact>
     Public Sub FormatDialogValueBoxReturnsTheValue()
         Ui.FreshDatabase()
@@ -191,7 +191,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' MainForm8.6 opens the asset dialog as My.Forms.AssetForm; the mode, full mode and
+    ' MainForm8.FirstOptions opens the asset dialog as My.Forms.AssetForm; the mode, full mode and
     ' subset chosen reach the variables it reads after, with ErrorCode 2. It opens on the last mode.
     <Fact>
     Public Sub AssetFormSettingsReachTheCaller()
@@ -235,7 +235,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' OptionsDialog (ChartForm.19): OK leaves the refresh marker Messages(319) in LanguageCodes(9).
+    ' OptionsDialog (ChartForm.Scatter3D): OK leaves the refresh marker Messages(319) in LanguageCodes(9).
     <Fact>
     Public Sub OptionsDialogOkLeavesTheRefreshMarker()
         Ui.FreshDatabase()
@@ -275,7 +275,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' OptionsDialog3 (MainForm7.6): the fourth kind of run is the export only, AnalysisType 99.
+    ' OptionsDialog3 (MainForm7.RunAnalysis): the fourth kind of run is the export only, AnalysisType 99.
     <Fact>
     Public Sub OptionsDialog3ChoiceSetsTheKindOfRun()
         Ui.Run(Sub()
@@ -291,7 +291,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' OptionsDialog4 (MainForm8.5): opens on the current modes; the chosen ones come back with
+    ' OptionsDialog4 (MainForm8.FourthOption): opens on the current modes; the chosen ones come back with
     ' AnalysisResult 1.
     <Fact>
     Public Sub OptionsDialog4ModesReachTheAnalysis()
@@ -360,7 +360,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' ProgressDialog (MainForm8.6): stop answers DialogResultCode 4, which ends the step.
+    ' ProgressDialog (MainForm8.FirstOptions): stop answers DialogResultCode 4, which ends the step.
     <Fact>
     Public Sub ProgressDialogStopAnswers4()
         Ui.Run(Sub()
@@ -371,7 +371,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' ExportDialog (ChartForm.28, as My.Forms.ExportDialog): the report answers 2, the cancel
+    ' ExportDialog (ChartForm.ClusterData, as My.Forms.ExportDialog): the report answers 2, the cancel
     ' caption (InfoLabel) 3.
     <Fact>
     Public Sub ExportDialogAnswersReportOrCancel()
@@ -386,7 +386,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' DetailsDialog (MainForm7.4): the code typed comes back in LanguageCodes(2).
+    ' DetailsDialog (MainForm7.RetrievalModes): the code typed comes back in LanguageCodes(2).
     <Fact>
     Public Sub DetailsDialogReturnsTheCode()
         Ui.Run(Sub()
@@ -401,7 +401,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' AnnotationDetailsDialog (MainForm9.14's request): shows the item; an edited item comes back in
+    ' AnnotationDetailsDialog (MainForm9.MapCoordinates's request): shows the item; an edited item comes back in
     ' LanguageCodes(12) with code 622, which makes the caller reload its grid.
     <Fact>
     Public Sub AnnotationDetailsDialogReturnsTheEditedItem()
@@ -425,7 +425,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' BrowseDialog (DatabaseSetup.3, MainForm8.6): a folder name lent in LanguageCodes(20) lists its
+    ' BrowseDialog (DatabaseSetup.3, MainForm8.FirstOptions): a folder name lent in LanguageCodes(20) lists its
     ' files; a name relative to the working folder is found there.
     <Fact>
     Public Sub BrowseDialogListsTheFolderLentToIt()
@@ -475,7 +475,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' FormSegmenter (MainForm8.7, action 5): cuts the text into segments of the chosen size and
+    ' FormSegmenter (MainForm8.ProjectFiles, action 5): cuts the text into segments of the chosen size and
     ' hands the written file and the count on.
     <Fact>
     Public Sub SegmenterWritesTheSegments()
@@ -500,7 +500,7 @@ Public Class DialogsTests
         Assert.Equal("w21 w22 w23", lines(2))
     End Sub
 
-    ' FormTabDendro (ExportForm.4): the cut level and the outliers choice reach DataTools.
+    ' FormTabDendro (ExportForm.Clustering): the cut level and the outliers choice reach DataTools.
     <Fact>
     Public Sub DendroWindowSettingsReachTheCaller()
         Ui.Run(Sub()

@@ -141,7 +141,7 @@ Public Class LibrariesTests
         Assert.Equal(StringTable.GetString(-1927840716) & level0 & StringTable.GetString(-1927300930), DataTools.CurrentCommand)
     End Sub
 
-    ' The dendrogram export (ExportForm.4.vb RunLocalCheck -> ExportForm.3.vb RunClusteringAndExport,
+    ' The dendrogram export (ExportForm.Clustering.vb RunLocalCheck -> ExportForm.GraphMaps.vb RunClusteringAndExport,
     ' which hands the proximities to multidendrograms): in analysis mode 3 a missing result table
     ' still goes on, the user is asked, Yes goes on, the leftover work tables are dropped, and the
     ' job stops at the first hidden statement, before the proximity table (hidden name) is read.

@@ -352,7 +352,7 @@ Public Class ModulesTests
 
     ' ---------------------------------------------------------------- ReportExporter and ReportBuilder jobs
 
-    ' ClassifyMatrixIntervals (as ChartForm.28 calls it): seven equal intervals span min to max of
+    ' ClassifyMatrixIntervals (as ChartForm.ClusterData calls it): seven equal intervals span min to max of
     ' the standardized cells, so the smallest cell is class 7 and the largest class 1, also when
     ' the minimum lies further from the mean than the maximum.
     <Fact>

@@ -2,7 +2,7 @@ Imports System.IO
 
 Namespace GalleFen
 
-    ' The text segmenter (MainForm8.7, action 5). It cuts a text file into segments of a chosen
+    ' The text segmenter (MainForm8.ProjectFiles, action 5). It cuts a text file into segments of a chosen
     ' number of words, one segment a line, writes them beside the source as <name>_segments.txt and
     ' hands that file on in DataTools.SelectedFilePath with the count in DataTools.SegmentCount.
     ' Cancel leaves an empty path and a count of 0.

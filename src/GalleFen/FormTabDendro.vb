@@ -1,6 +1,6 @@
 Namespace GalleFen
 
-    ' The dendrogram window of the cluster analyses (ExportForm.4, MainForm9.32). The callers set
+    ' The dendrogram window of the cluster analyses (ExportForm.Clustering, MainForm9.ProfileAnalysis). The callers set
     ' the source (DataTools.ClusterSource, DendroMode, ProfileMode) before it opens and reset them
     ' after. The window lets the user choose the cut level (DataTools.SelectionLevel) and whether
     ' outliers are explained (DataTools.ExplainOutliers).

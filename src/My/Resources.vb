@@ -338,7 +338,7 @@ Namespace My.Resources
         End Property
 
         ''' <summary>
-        ''' The script header of the language-profile page (MainForm9.34); GetProfileLabelNames closes it.
+        ''' The script header of the language-profile page (MainForm9.ProfileReport); GetProfileLabelNames closes it.
         ''' </summary>
         Friend ReadOnly Property GetVersionInfo As String
             Get

@@ -3,25 +3,25 @@ Imports System.IO
 
 ''' <summary>
 ''' Members of the workbench that its parts use and no part declared: four flags of the text-coding
-''' view (ChartForm.25, ChartForm.20), the handler of ComboBox05, the layout routine and the few
+''' view (ChartForm.TextCoding, ChartForm.GroupKeywords), the handler of ComboBox05, the layout routine and the few
 ''' steps named only by their callers.
 ''' </summary>
 Partial Friend NotInheritable Class ChartForm
     Inherits System.Windows.Forms.Form
 
-    ' Set while the text-coding view runs as a correlation (ChartForm.25).
+    ' Set while the text-coding view runs as a correlation (ChartForm.TextCoding).
     Private CorrelationFlag As Boolean
-    ' True only while the multiple filter window is open (ChartForm.25).
+    ' True only while the multiple filter window is open (ChartForm.TextCoding).
     Private MultiFilterActive As Boolean
-    ' The word column handed to the multiple filter as OptionValues(17) (ChartForm.25).
+    ' The word column handed to the multiple filter as OptionValues(17) (ChartForm.TextCoding).
     Private SelectedWordColumn As Integer
-    ' The group count that ConfirmAndReset applies (ChartForm.20).
+    ' The group count that ConfirmAndReset applies (ChartForm.GroupKeywords).
     Private PendingGroupCount As Integer
 
     ''' <summary>
     ''' The mode list changed: the view on the scatter chart is drawn again for the chosen analysis,
     ''' the way a change of that analysis draws it (the text-coding view calls this when the
-    ''' scatter chart is the one shown, ChartForm.25).
+    ''' scatter chart is the one shown, ChartForm.TextCoding).
     ''' </summary>
     Private Sub ComboBox05_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox05.SelectedIndexChanged
         If DataTools.IsReady = False Then Exit Sub

@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class ExportForm
         DataTools.ErrorCode = 0
     End Sub
 
-    ' The gallery's fifth picture: this check sets 5 where ExportForm.4's checks set their export kind; a choice.
+    ' The gallery's fifth picture: this check sets 5 where ExportForm.Clustering's checks set their export kind; a choice.
     Private Sub ValidateAndStart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imageBox5.Click
 
         If DataTools.AnalysisMode = 3 And DataTools.SelectedCriterion <> 0 Then
