@@ -1,4 +1,4 @@
-' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue and ExecuteQuery are procedures (DataTools.Helpers2.vb; QueryValue's 9 variable uses in ReportExporter.4 use ScalarResult); CheckQuery's 4 variable uses in ReportBuilder.7 use QueryText, and its calls call TableExists.
+' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue and ExecuteQuery are procedures (DataTools.Helpers2.vb; QueryValue's 9 variable uses in ReportExporter.DocumentScores use ScalarResult); CheckQuery's 4 variable uses in ReportBuilder.RecordImport use QueryText, and its calls call TableExists.
 '
 ' The helpers the forms and modules call on DataTools under many names. Each kind of
 ' call has its one body here; every other name the callers use for it is a one-line member in
@@ -45,7 +45,7 @@ Partial Module DataTools
         End Try
     End Sub
 
-    ''' <summary>dut, the form without an argument (DataTools.2.vb, after a file format check
+    ''' <summary>dut, the form without an argument (DataTools.FileChecks.vb, after a file format check
     ''' fails), runs the current command, the text most calls of ExecuteCommand pass.</summary>
     Public Sub dut()
         ExecuteCommand(CurrentCommand)
@@ -173,7 +173,7 @@ Partial Module DataTools
         Return "NVARCHAR(4000)"
     End Function
 
-    ''' <summary>dul(name, count) after a table is stored (ReportBuilder.11): its columns 1 to
+    ''' <summary>dul(name, count) after a table is stored (ReportBuilder.ClassStatistics): its columns 1 to
     ''' columnCount, the class columns after the key column, become numbers. The table is read, those
     ''' columns are turned into Double (an empty cell stays empty) and the table is stored again.</summary>
     Public Sub dul(ByRef tableName As String, ByVal columnCount As Integer)
@@ -390,7 +390,7 @@ Partial Module DataTools
         UpdateLog(projectName)
     End Sub
 
-    ''' <summary>dul(table) at the end of a report (ReportBuilder.11, with dpi set to 812 for the
+    ''' <summary>dul(table) at the end of a report (ReportBuilder.ClassStatistics, with dpi set to 812 for the
     ''' call). Nothing its callers do shows what it did, so it does nothing.</summary>
     Public Sub dul(ByVal table As DataTable)
     End Sub
@@ -406,7 +406,7 @@ Partial Module DataTools
         ExecuteCommand(CurrentCommand)
     End Sub
 
-    ''' <summary>PrepareTable(table) (ReportExporter.4) stores the table under CurrentTableName,
+    ''' <summary>PrepareTable(table) (ReportExporter.DocumentScores) stores the table under CurrentTableName,
     ''' which the caller sets just before, as its other saves there do.</summary>
     Public Sub PrepareTable(ByVal table As DataTable)
         SaveTable(table, CurrentTableName)

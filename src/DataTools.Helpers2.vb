@@ -96,7 +96,7 @@ Partial Module DataTools
     End Sub
 
     ' SCAL: a query's first value into the caller's variable (body: ExecuteScalar). dup stays for
-    ' the trial-size check of DataTools.2.vb (DetectFileFormat, under HasFatalError).
+    ' the trial-size check of DataTools.FileChecks.vb (DetectFileFormat, under HasFatalError).
     Public Sub dup(ByRef sql As String, ByRef result As Object)
         ExecuteScalar(sql, result)
     End Sub
@@ -471,7 +471,7 @@ Partial Module DataTools
     End Function
 
     ' FILE: delete the file when it is there (body: DeleteFileIfExists). duq stays for the licence
-    ' and start-up checks of DataTools.vb and DataTools.2.vb and for the LicenseKey file line of
+    ' and start-up checks of DataTools.vb and DataTools.FileChecks.vb and for the LicenseKey file line of
     ' SimilarityAnalyzer.vb.
     Public Sub duq(ByRef filePath As String)
         DeleteFileIfExists(filePath)

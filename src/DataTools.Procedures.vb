@@ -254,7 +254,7 @@ Partial Module DataTools
     End Function
 
     ''' <summary>
-    ''' The two-name test that DatabaseSetup.5 calls CheckFile at the same step.
+    ''' The two-name test that DatabaseSetup.Trigrams calls CheckFile at the same step.
     ''' </summary>
     Public Function ContainsText(ByVal first As String, ByVal second As String) As Boolean
         Return ColumnExists(first, second)
@@ -418,7 +418,7 @@ Partial Module DataTools
 
     ''' <summary>
     ''' A run that stopped with code 991: the same log line, with the code. dur is this routine
-    ''' under the name DatabaseSetup.2 uses.
+    ''' under the name DatabaseSetup.TextUnits uses.
     ''' </summary>
     Public Sub FailLog(ByVal projectName As String)
         WriteRunLog(projectName, ErrorCode.ToString())
@@ -535,7 +535,7 @@ Partial Module DataTools
     End Sub
 
     ''' <summary>
-    ''' After the report grid is saved (MainForm9.CellGrid), as in the same step of ReportExporter.13:
+    ''' After the report grid is saved (MainForm9.CellGrid), as in the same step of ReportExporter.TreeTables:
     ''' the project connection is released.
     ''' </summary>
     Public Sub ShowReport(ByVal unitName As String)

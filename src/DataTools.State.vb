@@ -20,7 +20,7 @@ Partial Module DataTools
     End Property
     ' One status code: a dialog sets it under one name and its caller reads it under the other
     ' (LanguageForm sets ImportCode = 999 and MainForm8.FirstOptions reads ErrorCode = 999; FormTabDemo sets
-    ' 55, GalleFen/FormTabCharts.2 333 and ChartForm.ClusterRuns 45, all read back as ErrorCode).
+    ' 55, GalleFen/FormTabCharts.CrossTabChart 333 and ChartForm.ClusterRuns 45, all read back as ErrorCode).
     Public Property ErrorCode As Integer
         Get
             Return ImportCode

@@ -1,4 +1,4 @@
-' The options of the report run (ReportBuilder.8). Without this dialog the caller stands in
+' The options of the report run (ReportBuilder.AnalysisSetup). Without this dialog the caller stands in
 ' SelectedNumber 10, OptionFlag False, OptionValues(7) 0, an empty LanguageCodes(13) and
 ' ErrorCode 2; the dialog lets the user set the same values. OK answers ErrorCode 2, cancel 3.
 Partial Friend Class OptionsDialog2

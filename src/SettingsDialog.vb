@@ -1,4 +1,4 @@
-' The settings of the report run (table_variables.vb, ReportBuilder.6, ChartForm.ClusterData): how many of
+' The settings of the report run (table_variables.vb, ReportBuilder.SequenceReport, ChartForm.ClusterData): how many of
 ' the DataTools.MatrixRows keys to take. The count comes back in DataTools.SelectedCount; cancel
 ' answers ErrorCode 3.
 Partial Friend Class SettingsDialog

@@ -27,7 +27,7 @@ Public Class DataToolsTests
         Assert.False(DataTools.TableExists("words"))
     End Sub
 
-    ' The z-score colouring (DataTools.3) of a grid bound to a table with an empty (DBNull) cell:
+    ' The z-score colouring (DataTools.TableFiles) of a grid bound to a table with an empty (DBNull) cell:
     ' the cell counts as 0 and the other cells are coloured.
     <Fact>
     Public Sub ZScoreColouringTakesAnEmptyCellAsZero()

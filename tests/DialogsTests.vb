@@ -87,7 +87,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' The wait layout (ChartForm.WordScores, DatabaseSetup.3's counters): the texts and counters the block
+    ' The wait layout (ChartForm.WordScores, DatabaseSetup.SqlWorkspace's counters): the texts and counters the block
     ' sets show in the modeless window, and a click there answers nothing.
     <Fact>
     Public Sub WaitBlockShowsItsTextsAndCounters()
@@ -247,7 +247,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' OptionsDialog2 (ReportBuilder.8) opens on the current values and returns the edited ones.
+    ' OptionsDialog2 (ReportBuilder.AnalysisSetup) opens on the current values and returns the edited ones.
     <Fact>
     Public Sub OptionsDialog2SettingsReachTheReportRun()
         Ui.Run(Sub()
@@ -425,7 +425,7 @@ Public Class DialogsTests
                End Sub)
     End Sub
 
-    ' BrowseDialog (DatabaseSetup.3, MainForm8.FirstOptions): a folder name lent in LanguageCodes(20) lists its
+    ' BrowseDialog (DatabaseSetup.SqlWorkspace, MainForm8.FirstOptions): a folder name lent in LanguageCodes(20) lists its
     ' files; a name relative to the working folder is found there.
     <Fact>
     Public Sub BrowseDialogListsTheFolderLentToIt()

@@ -91,7 +91,7 @@ Public Class LibrariesTests
         End Using
     End Sub
 
-    ' StemWords (DatabaseSetup.6.vb with the two-argument overload of .7.vb) in the English and the
+    ' StemWords (DatabaseSetup.Stemming.vb with the two-argument overload of DatabaseSetup.CsvTables.vb) in the English and the
     ' Italian branch; its caller RunSetup stops at hidden SQL before it, so it is called as RunSetup
     ' calls it, with the language code set to the token each branch compares with.
     <Fact>
@@ -117,7 +117,7 @@ Public Class LibrariesTests
                End Sub)
     End Sub
 
-    ' ComputeCommunities (ReportExporter.12.vb) on two triangles joined by one edge: Louvain's
+    ' ComputeCommunities (ReportExporter.Communities.vb) on two triangles joined by one edge: Louvain's
     ' partition and dendrogram run, the level-0 table left by an earlier run is dropped, and the
     ' job stops at the hidden statement built around that level table's name.
     <Fact>

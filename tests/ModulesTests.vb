@@ -317,7 +317,7 @@ Public Class ModulesTests
         work.Rows.Add("dog", "B", 5)
         DataTools.SaveTable(work, StringTable.bst(-1927810695))
 
-        ' As ReportBuilder.11 calls it: the query is built into FilterText, then read with GetDataTable.
+        ' As ReportBuilder.ClassStatistics calls it: the query is built into FilterText, then read with GetDataTable.
         DataTools.BuildSelectQuery(DataTools.FilterText, Nothing)
         Dim cross As DataTable = DataTools.GetDataTable(DataTools.FilterText)
 

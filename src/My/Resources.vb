@@ -353,7 +353,7 @@ Namespace My.Resources
         End Property
 
         ''' <summary>
-        ''' The script header of the field-report page (ReportExporter.14); fbu closes it.
+        ''' The script header of the field-report page (ReportExporter.NetworkPage); fbu closes it.
         ''' </summary>
         Friend ReadOnly Property ebv As String
             Get

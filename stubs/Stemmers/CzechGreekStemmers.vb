@@ -1,4 +1,4 @@
-' Stands in for the CzechStemmer and GreekStemmer classes that DatabaseSetup.6.vb reaches through
+' Stands in for the CzechStemmer and GreekStemmer classes that DatabaseSetup.Stemming.vb reaches through
 ' its Imports of Iveonik.Stemmers (the CzechStemmer is passed on as an IStemmer). Both hand the word
 ' on to Lucene.Net.Analysis.Common's Czech and Greek stemmers.
 Imports System.Globalization

@@ -1,7 +1,7 @@
 ' The controls of GalleFen.FormBuilder under the names its InitializeComponent
 ' (GalleFen/FormBuilder.Designer.vb) gives them, and the Get... accessors through which the
 ' code reaches them. gvExcel, gvSelNameCol, gvSelCols, lbVars, lbModes, lblFileNameField
-' (FormBuilder.4.vb) and txtOutput (FormBuilder.5.vb) are declared there.
+' (FormBuilder.CorpusEditing.vb) and txtOutput (FormBuilder.ButtonEvents.vb) are declared there.
 Namespace GalleFen
 Partial Class FormBuilder
     Inherits System.Windows.Forms.Form
