@@ -83,14 +83,4 @@ Module Analysis
         DataTools.SaveTable(partition, tableName)
     End Sub
 
-    ''' <summary>The same classification (ReportBuilder, MainForm9).</summary>
-    Public Sub dyu(ByVal rows As Integer, ByVal columns As Integer, ByVal groups As Integer, ByVal distances() As Double)
-        ClusterDistances(rows, columns, groups, distances)
-    End Sub
-
-    ''' <summary>The same classification (ReportExporter's similarity matrix).</summary>
-    Public Sub RunScaling(ByVal rows As Integer, ByVal columns As Integer, ByVal groups As Integer, ByVal distances() As Double)
-        ClusterDistances(rows, columns, groups, distances)
-    End Sub
-
 End Module

@@ -371,7 +371,7 @@ Partial Class MainForm9
                     DataTools.dss = True
                     'usa cluster
 
-                    Analysis.dyu(clusterCount, clusterCount, arg, vect)
+                    Analysis.ClusterDistances(clusterCount, clusterCount, arg, vect)
 
 
                     ' An ErrorCode of 77 after the analysis call turns cluster colouring back off.

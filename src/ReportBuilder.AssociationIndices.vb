@@ -218,7 +218,7 @@ Partial Module ReportBuilder
                 Sel_int2 = DataTools.doz(1)
             End If
             DataTools.dss = False
-            Analysis.dyu(krt1, wrt1, Sel_int2, MVET)
+            Analysis.ClusterDistances(krt1, wrt1, Sel_int2, MVET)
 
             DataTools.DropTable(StringTable.bst(-1928116571))
             DataTools.CurrentCommand = StringTable.bst(-1927374221)

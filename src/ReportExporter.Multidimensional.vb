@@ -166,7 +166,7 @@ Partial Module ReportExporter
         DataTools.Parameters(15) = 2
         DataTools.UseSimilarity = True
 
-        Analysis.RunScaling(itemCount, itemCount, method, distances)
+        Analysis.ClusterDistances(itemCount, itemCount, method, distances)
 
 
     End Sub
