@@ -13,14 +13,6 @@ Friend Module StatisticsCalculator
         Return RegularizedGammaP(degrees / 2, value / 2)
     End Function
 
-    Public Function SafeDivide(ByVal degrees As Double, ByVal value As Double) As Double
-        Return ComputeProbability(degrees, value)
-    End Function
-
-    Public Function fd(ByVal degrees As Double, ByVal value As Double) As Double
-        Return ComputeProbability(degrees, value)
-    End Function
-
     Private Function RegularizedGammaP(ByVal a As Double, ByVal x As Double) As Double
         Dim logPrefix As Double = a * Math.Log(x) - x - LogGamma(a)
         If x < a + 1 Then

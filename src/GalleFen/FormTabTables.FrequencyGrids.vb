@@ -313,7 +313,7 @@ Partial Public Class FormTabTables
             For _rowIndex = 0 To CellCount - 1
                 RTot = Tab3.Rows(_rowIndex).Item(3)
                 TotOsserv = 1
-                Yates = StatisticsCalculator.fd(TotOsserv, RTot)
+                Yates = StatisticsCalculator.ComputeProbability(TotOsserv, RTot)
                 Yates = 1 - Yates
                 Tab3.Rows(_rowIndex).Item(4) = Format(Yates, StringTable.bst(-1927840687))
             Next

@@ -34,9 +34,9 @@ Namespace GalleFen
                         ' Column 4 is converted to Double, so a DBNull cell here raises an error.
                         Livello = CTab.Rows(_rowIndex).Item(4)
                         PercLevel = 1
-                        Percent1 = StatisticsCalculator.fd(PercLevel, Livello)
-                        ' The stored value is the complement of fd(1, Livello). For example, if fd
-                        ' returns 0.25, the cell gets 0.75.
+                        Percent1 = StatisticsCalculator.ComputeProbability(PercLevel, Livello)
+                        ' The stored value is the complement of ComputeProbability(1, Livello). For
+                        ' example, if it returns 0.25, the cell gets 0.75.
                         Percent1 = 1 - Percent1
                         ' The added column has the default String type, so the value is stored as
                         ' already-formatted text.
@@ -64,7 +64,7 @@ Namespace GalleFen
                 For _rowIndex = 0 To Freq - 1
                     Livello = CTab2.Rows(_rowIndex).Item(4)
                     PercLevel = 1
-                    Percent2 = StatisticsCalculator.fd(PercLevel, Livello)
+                    Percent2 = StatisticsCalculator.ComputeProbability(PercLevel, Livello)
                     Percent2 = 1 - Percent2
                     CTab2.Rows(_rowIndex).Item(5) = Format(Percent2, StringTable.bst(-1927840687))
                 Next

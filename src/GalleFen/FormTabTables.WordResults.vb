@@ -149,7 +149,7 @@ Partial Public Class FormTabTables
 
                 TextFrequency = 1
 
-                TextP = StatisticsCalculator.SafeDivide(TextFrequency, TextText)
+                TextP = StatisticsCalculator.ComputeProbability(TextFrequency, TextText)
 
                 TextP = 1 - TextP
                 ' The new column has the default String type, so the value is stored as this
