@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' </summary>
     Private Sub ExportData()
 
-        ' These two values hold only while StringManipulations runs; both are reset right after,
+        ' These two values hold only while SaveWordList runs; both are reset right after,
         ' so later code never sees 877 or source 2.
         DataTools.ErrorCode = 877
         DataTools.CorpusSource = 2
@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class MainForm7
         Dim xNColumns As Integer
         Dim xChi As Integer
 
-        ReportBuilder.StringManipulations(Me.ResultTextBox.Text)
+        ReportBuilder.SaveWordList(Me.ResultTextBox.Text)
 
         DataTools.CorpusSource = 0
         DataTools.ErrorCode = 0

@@ -246,7 +246,7 @@ Partial Friend NotInheritable Class MainForm7
 
         DataTools.ErrorCode = 8
 
-        ReportBuilder.eid(NewCodeTextBox.Text)
+        ReportBuilder.SaveWordList(NewCodeTextBox.Text)
 
         DataTools.ErrorCode = 0
 

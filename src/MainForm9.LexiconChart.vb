@@ -165,7 +165,7 @@ Partial Friend Class MainForm9
                 End If
 
                 heading = StringTable.GetString(-1927890415)
-                ReportBuilder.ShowNotice(heading)
+                DataTools.DropTable(heading)
                 heading = StringTable.GetString(-1927809799)
                 DataTools.DropTable(heading)
                 DataTools.CurrentCommand = StringTable.GetString(-1927890395)

@@ -30,17 +30,10 @@ Partial Module ReportBuilder
     End Sub
 
     ''' <summary>
-    ''' Drops the working table tableName, like the DataTools table calls around its caller.
-    ''' </summary>
-    Public Sub ShowNotice(ByVal tableName As String)
-        DataTools.DropTable(tableName)
-    End Sub
-
-    ''' <summary>
     ''' Chooses how the next scatter chart plots its points: "Point" draws plain points, any other
     ''' style bubbles sized by the percentages.
     ''' </summary>
-    Public Sub PrepareReport(ByVal plotStyle As String)
+    Public Sub SetPlotStyle(ByVal plotStyle As String)
         DataTools.PlotPercent = (UCase(plotStyle) <> "POINT")
     End Sub
 
@@ -49,7 +42,7 @@ Partial Module ReportBuilder
     ''' word, the fields of a line split on ";" as in ImportDataFile (word, category, weight; a
     ''' line without a weight gets 1). Empty text leaves the table absent.
     ''' </summary>
-    Public Sub eid(ByVal listText As String)
+    Public Sub SaveWordList(ByVal listText As String)
         Dim tableName As String = StringTable.GetString(-1927810027)
         DataTools.DropTable(tableName)
         If Trim(listText & "") = String.Empty Then Exit Sub
@@ -72,10 +65,6 @@ Partial Module ReportBuilder
             End If
         Next
         If list.Rows.Count > 0 Then DataTools.SaveTable(list, tableName)
-    End Sub
-
-    Public Sub StringManipulations(ByVal listText As String)
-        eid(listText)
     End Sub
 
 End Module

@@ -229,7 +229,7 @@ Partial Public Class FormTabCharts
     End Sub
 
     Private Sub ReloadCharts()
-        ReportBuilder.PrepareReport("Point")
+        ReportBuilder.SetPlotStyle("Point")
         PopulateChart3()
     End Sub
 
