@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class MainForm9
                                 Dim Ar2(Dta.Rows.Count, Dta.Rows.Count) As Double
                                 Dim Ar3(,) As Double
                                 Call ReportExporter.BuildTermMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar1)
-                                Call ReportExporter.ProjectSecondAxis(AxisX, AxisY, Ar1, Ar2, Ar3)
+                                Call ReportExporter.ComputeSecondOrderSimilarity(AxisX, AxisY, Ar1, Ar2, Ar3)
                                 For _rowIndex = 1 To Dta.Rows.Count
                                     Terms3 = String.Empty
                                     For _columnIndex = 1 To Dta.Rows.Count

@@ -90,7 +90,7 @@ Partial Module ReportBuilder
                             Case 4
                                 SingleChisquare = CDbl(Format((matrice(I2, J2) ^ 2) / (FreqLem(I2) * FreqLem(J2)), StringTable.bst(-1927840687)))
                             Case 5
-                                SingleChisquare = CDbl(Format(matrice(I2, J2) / ReportExporter.edg(FreqLem(I2), FreqLem(J2)), StringTable.bst(-1927840687)))
+                                SingleChisquare = CDbl(Format(matrice(I2, J2) / ReportExporter.SmallerFrequency(FreqLem(I2), FreqLem(J2)), StringTable.bst(-1927840687)))
                             Case 6
                                 ' formula di mutual information
                                 If matrice(I2, J2) > 0 Then
@@ -170,7 +170,7 @@ Partial Module ReportBuilder
                         Case 4
                             SingleChisquare = CDbl(Format((matrice(I3, J3) ^ 2) / (FreqLem(I3) * FreqLem(J3)), StringTable.bst(-1927840687)))
                         Case 5
-                            SingleChisquare = CDbl(Format(matrice(I3, J3) / ReportExporter.edg(FreqLem(I3), FreqLem(J3)), StringTable.bst(-1927840687)))
+                            SingleChisquare = CDbl(Format(matrice(I3, J3) / ReportExporter.SmallerFrequency(FreqLem(I3), FreqLem(J3)), StringTable.bst(-1927840687)))
                         Case 6
                             ' formula di mutual information
                             If matrice(I3, J3) > 0 Then

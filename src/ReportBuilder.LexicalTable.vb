@@ -329,14 +329,14 @@ Module ReportBuilder
                             A = dtD.Columns.Count - 5
                         End If
 
-                        ' ss gets one slot per matrix column, filled by ComputeColumnMeans.
+                        ' ss gets one slot per matrix column, filled by ComputeColumnSums.
                         ReDim ss(d)
                         If A < 0 Then
                             A = 2
                         End If
 
                         ' compute column means
-                        Call ReportExporter.ComputeColumnMeans(d, J, ss, m, A)
+                        Call ReportExporter.ComputeColumnSums(d, J, ss, m, A)
 
                     End If
 

@@ -29,7 +29,7 @@ Partial Module ReportExporter
         SumColumns(columnCount, rowCount, sums, matrix)
     End Sub
 
-    Public Sub ComputeColumnMeans(ByVal columnCount As Integer, ByVal rowCount As Integer, ByRef sums() As Single, ByRef matrix(,) As Single, ByVal extra As Integer)
+    Public Sub ComputeColumnSums(ByVal columnCount As Integer, ByVal rowCount As Integer, ByRef sums() As Single, ByRef matrix(,) As Single, ByVal extra As Integer)
         SumColumns(columnCount, rowCount, sums, matrix)
     End Sub
 
@@ -173,7 +173,7 @@ Partial Module ReportExporter
     ''' Second-order similarity: result(i, j) is the cosine between rows i and j of the first-order
     ''' matrix firstOrder (itemCount items), which is first made symmetric into profiles.
     ''' </summary>
-    Public Sub ProjectSecondAxis(ByVal itemCount As Single, ByVal columnCount As Object, ByRef firstOrder(,) As Double, ByRef result(,) As Double, ByRef profiles(,) As Double)
+    Public Sub ComputeSecondOrderSimilarity(ByVal itemCount As Single, ByVal columnCount As Object, ByRef firstOrder(,) As Double, ByRef result(,) As Double, ByRef profiles(,) As Double)
         Dim items As Integer = CInt(itemCount)
         profiles = New Double(items, items) {}
         For i As Integer = 1 To items
@@ -321,9 +321,10 @@ Partial Module ReportExporter
 
     ''' <summary>
     ''' Denominator of the inclusion index: the smaller of the two frequencies, so that count /
-    ''' edg(fi, fj) is the share of the rarer word's occurrences that it shares with the other.
+    ''' SmallerFrequency(fi, fj) is the share of the rarer word's occurrences that it shares with
+    ''' the other.
     ''' </summary>
-    Public Function edg(ByVal first As Double, ByVal second As Double) As Double
+    Public Function SmallerFrequency(ByVal first As Double, ByVal second As Double) As Double
         Return Math.Min(first, second)
     End Function
 

@@ -89,7 +89,7 @@ Module SimilarityAnalyzer
                         '.....Jaccard 
                         Case 3 : Indice(i, j) = Indice(i, j) / (FM(i) + (FM(j) - Indice(i, j)))
                         Case 4 : Indice(i, j) = (Indice(i, j) ^ 2) / (FM(i) * FM(j))
-                        Case 5 : Indice(i, j) = Indice(i, j) / ReportExporter.edg(CInt(FM(i)), CInt(FM(j)))
+                        Case 5 : Indice(i, j) = Indice(i, j) / ReportExporter.SmallerFrequency(CInt(FM(i)), CInt(FM(j)))
                         '.........mutua informazione
                         Case 6
                             If Indice(i, j) > 0 Then
