@@ -38,7 +38,7 @@ Partial Module DatabaseSetup
             Dim Stemmer As New AffixStripper
             ' This parameterless call runs once before the loop, ahead of the three-argument
             ' overload used for each word.
-            Stemmer.eeh()
+            Stemmer.Prepare()
             Dim HW As String
             Dim HC As Integer
             Dim uu As String
@@ -47,13 +47,14 @@ Partial Module DatabaseSetup
                 HC = Len(HW)
                 uu = String.Empty
                 If Len(S(i)) > 3 Then
-                    Stemmer.eeh(HW, HC, uu)
-                    ' If eeh returns a result as long as the input, uu is cleared and eei is used
-                    ' instead. For example, a six-letter word with a six-letter eeh result goes to
-                    ' eei. The eei output is then taken as it stands, even if it is empty.
+                    Stemmer.StemFirstPass(HW, HC, uu)
+                    ' If StemFirstPass returns a result as long as the input, uu is cleared and
+                    ' StemSecondPass is used instead. For example, a six-letter word with a
+                    ' six-letter first-pass result goes to StemSecondPass. Its output is then taken
+                    ' as it stands, even if it is empty.
                     If Len(HW) = Len(uu) Then
                         uu = String.Empty
-                        Stemmer.eei(HW, HC, uu)
+                        Stemmer.StemSecondPass(HW, HC, uu)
                         St(i) = uu
                     Else
                         St(i) = uu
@@ -189,7 +190,7 @@ Partial Module DatabaseSetup
             Dim Stemmer As New LexicalStemmer
             ' This one-time parameterless call comes before the three-argument calls inside the
             ' loop.
-            Stemmer.egx()
+            Stemmer.Prepare()
             Dim HW As String
             Dim HC As Integer
             Dim uu As String
@@ -198,8 +199,8 @@ Partial Module DatabaseSetup
                 HC = Len(HW)
                 uu = String.Empty
                 If Len(S(i)) > 3 Then
-                    Stemmer.egx(HW, HC, uu)
-                    ' The egx output is stored as returned, with no fallback to the original word
+                    Stemmer.Stem(HW, HC, uu)
+                    ' The Stem output is stored as returned, with no fallback to the original word
                     ' when it is empty.
                     St(i) = uu
                 Else
@@ -252,7 +253,7 @@ Partial Module DatabaseSetup
                     s2 = S(i)
                     ' St(i) reads s2 after the call, so the stem is expected back in s2. Nothing
                     ' here reads s1 afterwards.
-                    ns.egz(s2, s1)
+                    ns.Stem(s2, s1)
                     St(i) = s2
                 Else
                     St(i) = S(i)
@@ -285,8 +286,8 @@ Partial Module DatabaseSetup
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
                     s2 = S(i)
-                    ' As with egz, the stem is taken from s2 after ehc returns.
-                    sp.ehc(s2, s1)
+                    ' As with SegmentStemmer, the stem is taken from s2 after Stem returns.
+                    sp.Stem(s2, s1)
                     St(i) = s2
                 Else
                     St(i) = S(i)
@@ -362,8 +363,8 @@ Partial Module DatabaseSetup
         ElseIf DataTools.LanguageCodes(20) = StringTable.bst(-1928097269) Then
 
             My.Forms.MainForm8.attendere.Text = StringTable.bst(-1927366514)
-            ' ekc runs once before any ekb call in this branch.
-            RootExtractor.ekc()
+            ' Prepare runs once before any ExtractRoot call in this branch.
+            RootExtractor.Prepare()
             Dim s1 As String
             Dim s2 As String
             Dim s3 As String
@@ -371,12 +372,12 @@ Partial Module DatabaseSetup
             For i As Long = 0 To e
                 If Len(S(i)) > 3 Then
                     s4 = S(i)
-                    ' All three outputs are reset before each ekb call, so the variables hold no
-                    ' values from the previous word when ekb runs.
+                    ' All three outputs are reset before each ExtractRoot call, so the variables
+                    ' hold no values from the previous word when ExtractRoot runs.
                     s2 = Nothing
                     s1 = Nothing
                     s3 = Nothing
-                    RootExtractor.ekb(s4, s2, s1, s3)
+                    RootExtractor.ExtractRoot(s4, s2, s1, s3)
                     St(i) = s3.ToString
                     ' An empty root falls back to the original word, as in the Arabic branch.
                     If St(i) = String.Empty Then St(i) = S(i)

@@ -3,21 +3,22 @@
 ' gives every word back as its own stem, through the call shapes StemWords uses.
 
 ''' <summary>
-''' Two-pass stripper: eeh is tried first; when its result is as long as the word, eei is used.
+''' Two-pass stripper: StemFirstPass is tried first; when its result is as long as the word,
+''' StemSecondPass is used.
 ''' </summary>
 Friend NotInheritable Class AffixStripper
 
     ''' <summary>
     ''' Prepares the stripper; it holds no tables.
     ''' </summary>
-    Public Sub eeh()
+    Public Sub Prepare()
     End Sub
 
-    Public Sub eeh(ByVal word As String, ByVal length As Integer, ByRef stem As String)
+    Public Sub StemFirstPass(ByVal word As String, ByVal length As Integer, ByRef stem As String)
         stem = word
     End Sub
 
-    Public Sub eei(ByVal word As String, ByVal length As Integer, ByRef stem As String)
+    Public Sub StemSecondPass(ByVal word As String, ByVal length As Integer, ByRef stem As String)
         stem = word
     End Sub
 
@@ -28,10 +29,10 @@ Friend NotInheritable Class LexicalStemmer
     ''' <summary>
     ''' Prepares the stemmer; it holds no tables.
     ''' </summary>
-    Public Sub egx()
+    Public Sub Prepare()
     End Sub
 
-    Public Sub egx(ByVal word As String, ByVal length As Integer, ByRef stem As String)
+    Public Sub Stem(ByVal word As String, ByVal length As Integer, ByRef stem As String)
         stem = word
     End Sub
 
@@ -42,7 +43,7 @@ End Class
 ''' </summary>
 Friend NotInheritable Class SegmentStemmer
 
-    Public Sub egz(ByRef word As String, ByRef rest As String)
+    Public Sub Stem(ByRef word As String, ByRef rest As String)
         rest = String.Empty
     End Sub
 
@@ -53,25 +54,25 @@ End Class
 ''' </summary>
 Friend NotInheritable Class TokenStemmer
 
-    Public Sub ehc(ByRef word As String, ByRef rest As String)
+    Public Sub Stem(ByRef word As String, ByRef rest As String)
         rest = String.Empty
     End Sub
 
 End Class
 
 ''' <summary>
-''' Root extraction: ekb returns the root of word in root, with what stands before and after it in
-''' prefix and suffix.
+''' Root extraction: ExtractRoot returns the root of word in root, with what stands before and
+''' after it in prefix and suffix.
 ''' </summary>
 Friend Module RootExtractor
 
     ''' <summary>
     ''' Prepares the extractor; it holds no tables.
     ''' </summary>
-    Public Sub ekc()
+    Public Sub Prepare()
     End Sub
 
-    Public Sub ekb(ByVal word As String, ByRef prefix As String, ByRef suffix As String, ByRef root As String)
+    Public Sub ExtractRoot(ByVal word As String, ByRef prefix As String, ByRef suffix As String, ByRef root As String)
         prefix = String.Empty
         suffix = String.Empty
         root = word
