@@ -225,12 +225,12 @@ Partial Friend NotInheritable Class MainForm9
 
     Private Sub RecalculateStatistics(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStat.Click
         Cursor.Current = Cursors.WaitCursor
-        ComputeCovariance()
+        BuildCosineSimilarityTable()
         ReportExporter.ExportSimilarityReport(StringTable.bst(-1927912075))
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub ComputeCovariance()
+    Private Sub BuildCosineSimilarityTable()
         Dim entryCount As Integer
         Dim result As DataTable
         Dim i, k As Integer

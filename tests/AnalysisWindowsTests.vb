@@ -444,12 +444,12 @@ Public Class AnalysisWindowsTests
     End Sub
 
     <Fact>
-    Public Sub CovarianceStopsAtItsFirstStatement()
+    Public Sub CosineSimilarityStopsAtItsFirstStatement()
         Ui.FreshDatabase()
         Ui.Run(Sub()
                    Using f As New MainForm9()
                        Dim ex = StopsAtSql(Sub() Click(f.btnStat))
-                       Assert.Contains("ComputeCovariance", ex.StackTrace)
+                       Assert.Contains("BuildCosineSimilarityTable", ex.StackTrace)
                    End Using
                End Sub)
     End Sub
