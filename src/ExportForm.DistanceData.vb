@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class ExportForm
     ''' Shows the items of the item table that ReloadItems has just rebuilt (the table the analyses
     ''' count before they run): one row of the list view and one line of the item list each.
     ''' </summary>
-    Private Sub bwk()
+    Private Sub ShowItemTable()
         Dim items As DataTable = DataTools.GetDataTable("SELECT * FROM [" & StringTable.bst(-1927850051) & "]")
         ResultsListView.Items.Clear()
         If ResultsListView.Columns.Count = 0 Then ResultsListView.Columns.Add(String.Empty, ResultsListView.ClientSize.Width - 4)

@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class ExportForm
             End If
         End If
 
-        bwk()
+        ShowItemTable()
         ' ErrorCode holds 11 while the items are checked and the status text is set, and is back
         ' to 0 at the end.
         DataTools.ErrorCode = 11

@@ -238,14 +238,14 @@ Partial Friend NotInheritable Class MainForm6
         Select Case v_voce
             Case StringTable.bst(-1927998578) & DataTools.Messages(744) & StringTable.bst(-1927847559)
                 ' The label of Items(1) and dth flip together, so the label always names the other
-                ' state before dax redraws.
+                ' state before RedrawHeatMap redraws.
                 GetContextMenuStrip2().Items(1).Text = StringTable.bst(-1927998578) & DataTools.Messages(953) & StringTable.bst(-1927847559)
                 DataTools.dth = False
-                dax(Me, New EventArgs())
+                RedrawHeatMap(Me, New EventArgs())
             Case StringTable.bst(-1927998578) & DataTools.Messages(953) & StringTable.bst(-1927847559)
                 GetContextMenuStrip2().Items(1).Text = StringTable.bst(-1927998578) & DataTools.Messages(744) & StringTable.bst(-1927847559)
                 DataTools.dth = True
-                dax(Me, New EventArgs())
+                RedrawHeatMap(Me, New EventArgs())
             Case GetContextMenuStrip2().Items(0).Text
                 ' The loop counter here indexes columns. Column 0 keeps its own format and
                 ' alignment.

@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class MainForm6
     ''' Draws the grid again after the heat-map item of the grid menu flips DataTools.dth: with
     ''' dth the cells are coloured by z-score, without it they take the grid's own colour again.
     ''' </summary>
-    Private Sub dax(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RedrawHeatMap(ByVal sender As Object, ByVal e As EventArgs)
         If GetDataGridView1().Rows.Count < 2 Or GetDataGridView1().Columns.Count < 2 Then Exit Sub
         If DataTools.dth Then
             DataTools.ColorGridByZScore(GetDataGridView1())

@@ -93,15 +93,15 @@ Partial Friend NotInheritable Class MainForm9
             Case UCase(DataTools.Messages(578))
                 ' When drm is 1 this takes the same path as the case below.
                 If DataTools.drm = 1 Then
-                    Call ajs()
+                    Call ShowResultsTable()
                     GetMapPanel().Visible = False
                     GetLegendPanel().Visible = False
                 Else
-                    Call akv()
+                    Call ShowSummaryTable()
                 End If
 
             Case UCase(DataTools.Messages(322))
-                Call ajs()
+                Call ShowResultsTable()
                 GetMapPanel().Visible = False
                 GetLegendPanel().Visible = False
 

@@ -857,16 +857,16 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     ' DispatchCommand's two table views, shown in place of the map and its legend.
-    Private Sub ajs()
+    Private Sub ShowResultsTable()
         BindResultsGrid()
     End Sub
 
-    Private Sub akv()
+    Private Sub ShowSummaryTable()
         BindSummaryGrid()
     End Sub
 
     ' Task 5 layout with no results grid to show: the preview takes the whole side panel.
-    Private Sub FnTyx()
+    Private Sub FitPreviewToSidePanel()
         GetPreviewBrowser().SetBounds(0, 0, GetSidePanel().Width, GetSidePanel().Height)
     End Sub
 

@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class MainForm9
 
                     Else
 
-                        If Not Me.ResultsGrid.Visible Then FnTyx()
+                        If Not Me.ResultsGrid.Visible Then FitPreviewToSidePanel()
 
                     End If
 
@@ -314,13 +314,13 @@ Partial Friend NotInheritable Class MainForm9
                 Ta_RootImage8.Location = New Point(StatusPanel.Location.X.ToString, StatusPanel.Top + StatusPanel.Height - 10)
 
                 Ta_RootImage8.Top = TextBox3.Top - Ta_RootImage8.Height - 5
-                ' ShowSummaryGrid or FnTyx runs only with DataTools.ResizeEnabled. Either way the handler returns
+                ' ShowSummaryGrid or FitPreviewToSidePanel runs only with DataTools.ResizeEnabled. Either way the handler returns
                 ' without the shared layout below.
                 If DataTools.ResizeEnabled Then
                     If Me.ResultsGrid.Visible Then
                         ShowSummaryGrid()
                     Else
-                        FnTyx()
+                        FitPreviewToSidePanel()
                     End If
                 End If
                 Exit Sub

@@ -9,7 +9,7 @@ Partial Public Class FormTabCharts
     ''' Builds the pie chart of each category's share of the total, using the categories and counts
     ''' returned by the query.
     ''' </summary>
-    Private Sub est()
+    Private Sub BuildCategoryPieChart()
         Dim y As Integer
         ' Arrays are indexed from 1, so slot 0 stays unused and at most 50 categories fit.
         Dim lbl1(50) As String ' l'etichetta della categoria
@@ -184,7 +184,7 @@ Partial Public Class FormTabCharts
     ''' <summary>
     ''' Builds the bar chart with its table, from the stored matrix or from computed values.
     ''' </summary>
-    Private Sub esu()
+    Private Sub BuildBarChart()
         AggregateButton.Visible = False
         HistogramButton.Visible = True
         PieButton.Visible = True

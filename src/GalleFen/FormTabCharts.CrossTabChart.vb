@@ -26,7 +26,7 @@ Partial Public Class FormTabCharts
             DataTools.ImportCode = 333
             LoadChartData2()
         ElseIf DataTools.LanguageCodes(12) = StringTable.GetString(-1928162231) Then
-            est()
+            BuildCategoryPieChart()
         ElseIf Me.PepcoControl.Visible = True Then
         End If
     End Sub

@@ -259,7 +259,7 @@ Partial Public Class FormTabCharts
         End If
         ' Accepts both the multiplication sign and the letter x.
         If DataTools.LanguageCodes(12) = "7×24" Or DataTools.LanguageCodes(12) = "7x24" Then
-            esu()
+            BuildBarChart()
             Exit Sub
         End If
         If DataTools.LanguageCodes(12) = "26" Then

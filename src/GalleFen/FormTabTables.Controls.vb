@@ -102,7 +102,7 @@ Partial Public Class FormTabTables
     ''' Lays out the two grids LoadTables has just bound (DataGridView2 and DataGridView3, each
     ''' with its proximity column): side by side on the page, numbers right-aligned.
     ''' </summary>
-    Private Sub eyd()
+    Private Sub ArrangeProximityGrids()
         For Each grid As DataGridView In New DataGridView() {DataGridView2, DataGridView3}
             grid.Width = LayoutOffsets(4)
             For Each column As DataGridViewColumn In grid.Columns

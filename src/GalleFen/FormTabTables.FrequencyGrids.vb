@@ -103,7 +103,7 @@ Partial Public Class FormTabTables
                     DataGridView3.DataSource = TabVal
 
                 End If
-                eyd()
+                ArrangeProximityGrids()
 
             Else
 
@@ -140,7 +140,7 @@ Partial Public Class FormTabTables
                     DataGridView3.DataSource = TabVal
                 End If
 
-                eyd()
+                ArrangeProximityGrids()
 
             End If
         End If
