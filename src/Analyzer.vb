@@ -9,7 +9,7 @@ Friend Module Analyzer
     ''' The first commit shows nothing of what this step computes or where it writes it (the
     ''' tables read next are named by hidden texts), so it changes nothing.
     ''' </summary>
-    Public Sub ep(ByVal fieldCount As Long, ByVal rowCount As Long, ByVal contextCount As Long, ByVal fieldNames() As String, ByVal rowCodes() As String, ByVal frequencies(,) As Single, ByVal sampled() As String, ByVal sampledCount As Long, ByVal pairValues() As Single, ByVal firstWords() As Single, ByVal secondWords() As Single, ByVal pairCount As Long)
+    Public Sub AnalyzeTopicTables(ByVal fieldCount As Long, ByVal rowCount As Long, ByVal contextCount As Long, ByVal fieldNames() As String, ByVal rowCodes() As String, ByVal frequencies(,) As Single, ByVal sampled() As String, ByVal sampledCount As Long, ByVal pairValues() As Single, ByVal firstWords() As Single, ByVal secondWords() As Single, ByVal pairCount As Long)
     End Sub
 
 End Module

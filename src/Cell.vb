@@ -2,8 +2,8 @@ Imports System.IO
 
 ''' <summary>
 ''' One node of the tree that CellGrid builds: its number, its label, its weight and the numbers of
-''' its children. scri writes the node and, below it, every child in the order they were added, as
-''' nested {"name", "size", "children"} entries; the same text goes to the file and is appended to
+''' its children. WriteTree writes the node and, below it, every child in the order they were
+''' added, as nested {"name", "size", "children"} entries; the same text goes to the file and is appended to
 ''' DataTools.ExportBuffer, which the callers use as the page body after CellGrid.Save.
 ''' </summary>
 Friend NotInheritable Class Cell
@@ -22,14 +22,14 @@ Friend NotInheritable Class Cell
     ''' <summary>
     ''' Adds cell childId below this one.
     ''' </summary>
-    Sub emme(ByVal childId As Integer)
+    Sub AddChild(ByVal childId As Integer)
         _children.Add(childId)
     End Sub
 
     ''' <summary>
     ''' Writes this cell and its subtree. A child number with no cell in cells is skipped.
     ''' </summary>
-    Sub scri(ByVal writer As StreamWriter, ByVal cells() As Cell)
+    Sub WriteTree(ByVal writer As StreamWriter, ByVal cells() As Cell)
         Emit(writer, "{""name"":""" & Replace(Replace(_label & "", "\", "\\"), """", "\""") & """,""size"":" & _weight.ToString())
         If _children.Count > 0 Then
             Emit(writer, ",""children"":[")
@@ -37,7 +37,7 @@ Friend NotInheritable Class Cell
             For Each childId As Integer In _children
                 If childId >= 0 AndAlso childId <= cells.GetUpperBound(0) AndAlso cells(childId) IsNot Nothing Then
                     If Not first Then Emit(writer, ",")
-                    cells(childId).scri(writer, cells)
+                    cells(childId).WriteTree(writer, cells)
                     first = False
                 End If
             Next

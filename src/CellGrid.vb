@@ -39,7 +39,7 @@ Friend Class CellGrid
     Sub SetValue(ByVal io As Integer, ByVal ipre As Integer)
         If ipre = 0 Then
             chi = io
-        Else : MatriceParallela(ipre).emme(io)
+        Else : MatriceParallela(ipre).AddChild(io)
         End If
     End Sub
     ''' <summary>
@@ -48,7 +48,7 @@ Friend Class CellGrid
     Sub Save(ByVal ff As String)
         Dim fp As New System.IO.StreamWriter(ff)
         Try
-            MatriceParallela(chi).scri(fp, MatriceParallela)
+            MatriceParallela(chi).WriteTree(fp, MatriceParallela)
         Finally
             fp.Close()
         End Try

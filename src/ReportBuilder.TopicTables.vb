@@ -2,7 +2,7 @@ Partial Module ReportBuilder
 
     ''' <summary>
     ''' Builds the co-occurrence and topic tables, then hands codes, frequencies and word pairs to
-    ''' Analyzer.ep. On the size cap, it returns early with ErrorCode 134.
+    ''' Analyzer.AnalyzeTopicTables. On the size cap, it returns early with ErrorCode 134.
     ''' </summary>
     Public Sub BuildReport()
         Dim ltmpb1, ltmy, prom, ltmp4, ltmp2, ltmp8, ltmpb9, ltmpb10, ltmp16, ltmp17, ltmp18, ltmp11 As DataTable
@@ -151,8 +151,8 @@ Partial Module ReportBuilder
         DataTools.ScalarResult = 0 : DataTools.ExecuteScalar(DataTools.CurrentCommand, DataTools.ScalarResult)
 
         ' The cap of 150000 is checked before any arrays are filled. Above it, the form is closed,
-        ' the count is shown, ErrorCode is set to 134 and the Sub exits, so Analyzer.ep never
-        ' runs.
+        ' the count is shown, ErrorCode is set to 134 and the Sub exits, so
+        ' Analyzer.AnalyzeTopicTables never runs.
         If DataTools.ScalarResult > 150000 Then
 
             My.Forms.ProgressForm.Close()
@@ -290,7 +290,7 @@ Partial Module ReportBuilder
 
         ' Every array passed here is filled above. Only the cap at 150000 stops this call from
         ' being reached.
-        Analyzer.ep(ltmyrows1, ltmyrowsc, ltmzrowsc, fld2, recode, freq, t1sampled, To_value_x_col, co1, j, k, kk)
+        Analyzer.AnalyzeTopicTables(ltmyrows1, ltmyrowsc, ltmzrowsc, fld2, recode, freq, t1sampled, To_value_x_col, co1, j, k, kk)
 
         ' TEMPORARY PATCH TO LIMIT THE PROCESSING TO A NUMBER OF RECORDS TOO LARGE
         If ltmyrowsc <= 10000 Then DataTools.Completed = True Else DataTools.Completed = False
