@@ -1,8 +1,8 @@
-' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue and ExecuteQuery are procedures (DataTools.Helpers2.vb; QueryValue's 9 variable uses in ReportExporter.DocumentScores use ScalarResult); CheckQuery's 4 variable uses in ReportBuilder.RecordImport use QueryText, and its calls call TableExists.
+' QueryText is a String variable (DataTools.State.vb; its 7 method-style calls call ExecuteScalar); QueryValue and ExecuteQuery are procedures (DataTools.HelperAliases.vb; QueryValue's 9 variable uses in ReportExporter.DocumentScores use ScalarResult); CheckQuery's 4 variable uses in ReportBuilder.RecordImport use QueryText, and its calls call TableExists.
 '
 ' The helpers the forms and modules call on DataTools under many names. Each kind of
 ' call has its one body here; every other name the callers use for it is a one-line member in
-' DataTools.Helpers2.vb that hands on to the body.
+' DataTools.HelperAliases.vb that hands on to the body.
 ' The SQL runs on DataTools.Connection, the project's System.Data.SqlClient connection (made from
 ' ConnectionString when none is set yet). A failing statement reaches the caller as SqlException,
 ' which is what the callers that guard these calls catch.
