@@ -340,11 +340,11 @@ Partial Friend NotInheritable Class ChartForm
 
             ' Four layout columns are not counted, and the limit is floored at 2. Example: 9
             ' columns give 5, while 5 columns give 1, which is raised to 2. The ReDim also resets
-            ' weights to zeros before ComputeAssociations fills it.
+            ' weights to zeros before ComputeColumnSums fills it.
             columnLimit = layoutTable.Columns.Count - 4
             ReDim weights(wordCount) : If columnLimit < 2 Then columnLimit = 2
 
-            ReportExporter.ComputeAssociations(wordCount, contextTotal, weights, cooccurrence, columnLimit)
+            ReportExporter.ComputeColumnSums(wordCount, contextTotal, weights, cooccurrence, columnLimit)
 
             DataTools.DropTable(StringTable.Lookup(-1928000028))
 

@@ -338,12 +338,12 @@ Partial Friend NotInheritable Class ChartForm
             ' The last four columns are not dimensions, and at least 2 are always used. With 7
             ' columns this gives 3; with 5 columns it gives 1, raised to 2.
             dimensions = markerTable.Columns.Count - 4
-            ' ReDim without Preserve resets disp to zeros before ComputeDispersion fills it.
+            ' ReDim without Preserve resets disp to zeros before ComputeColumnSums fills it.
             ReDim disp(categoryCount)
             If dimensions < 2 Then dimensions = 2
 
 
-            Call ReportExporter.ComputeDispersion(categoryCount, rowCount, disp, matrix, dimensions)
+            Call ReportExporter.ComputeColumnSums(categoryCount, rowCount, disp, matrix, dimensions)
 
             tableName = StringTable.GetText(-1928000028)
             Call DataTools.DropTable(tableName)

@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class MainForm9
                                 DataTools.CurrentCommand = "SELECT DocID FROM TextPreserved;"
                                 Dim Dta As DataTable = DataTools.GetDataTable(DataTools.CurrentCommand)
                                 If Dta.Rows.Count > 5000 Then ReDim Ar(Dta.Rows.Count, Dta.Rows.Count)
-                                Call ReportExporter.BuildTermMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar)
+                                Call ReportExporter.ComputeSimilarityMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar)
                                 Dim ArrDocId(Dta.Rows.Count) As String
                                 For _rowIndex = 0 To Dta.Rows.Count - 1
                                     ArrDocId(_rowIndex + 1) = Dta.Rows(_rowIndex).Item(0)
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class MainForm9
                                 Dim Ar1(Dta.Rows.Count, Dta.Rows.Count) As Double
                                 Dim Ar2(Dta.Rows.Count, Dta.Rows.Count) As Double
                                 Dim Ar3(,) As Double
-                                Call ReportExporter.BuildTermMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar1)
+                                Call ReportExporter.ComputeSimilarityMatrix(UCase(FirstWordBox.Text), AxisX, AxisY, Ar1)
                                 Call ReportExporter.ComputeSecondOrderSimilarity(AxisX, AxisY, Ar1, Ar2, Ar3)
                                 For _rowIndex = 1 To Dta.Rows.Count
                                     Terms3 = String.Empty

@@ -17,14 +17,6 @@ Partial Module ReportExporter
         Next
     End Sub
 
-    Public Sub ComputeDispersion(ByVal columnCount As Integer, ByVal rowCount As Integer, ByRef sums() As Single, ByRef matrix(,) As Single, ByVal extra As Integer)
-        SumColumns(columnCount, rowCount, sums, matrix)
-    End Sub
-
-    Public Sub ComputeAssociations(ByVal columnCount As Integer, ByVal rowCount As Integer, ByRef sums() As Single, ByRef matrix(,) As Single, ByVal extra As Integer)
-        SumColumns(columnCount, rowCount, sums, matrix)
-    End Sub
-
     Public Sub ComputeMarginals(ByVal columnCount As Integer, ByVal rowCount As Integer, ByRef sums() As Single, ByRef matrix(,) As Single, ByVal extra As Integer)
         SumColumns(columnCount, rowCount, sums, matrix)
     End Sub
@@ -159,10 +151,6 @@ Partial Module ReportExporter
         CosineOfRows(items, columns, data, result)
         itemCount = items
         columnCount = columns
-    End Sub
-
-    Public Sub BuildTermMatrix(ByVal measure As String, ByRef itemCount As Single, ByRef columnCount As Object, ByRef result(,) As Double)
-        BuildItemSimilarities(measure, itemCount, columnCount, result)
     End Sub
 
     Public Sub ComputeSimilarityMatrix(ByVal measure As String, ByRef itemCount As Single, ByRef columnCount As Object, ByRef result(,) As Double)
