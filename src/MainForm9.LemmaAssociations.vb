@@ -57,7 +57,7 @@ Partial Friend NotInheritable Class MainForm9
                 DataTools.ErrorCode = 0
             End If
 
-            DataTools.CurrentCommand = StringTable.GetString(-1927908087) & lemma & StringTable.GetString(-1927843274)
+            DataTools.CurrentCommand = StringTable.GetString(-1927908087) & Replace(lemma, "'", "''") & StringTable.GetString(-1927843274)
             DataTools.CountResult = 0
             DataTools.RunScalarQuery(DataTools.CurrentCommand, DataTools.CountResult)
             conta = CInt(DataTools.CountResult)
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class MainForm9
                 InitializeGraph()
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Else
-                DataTools.CurrentCommand = StringTable.GetString(-1927906584) & lemma & StringTable.GetString(-1927906680)
+                DataTools.CurrentCommand = StringTable.GetString(-1927906584) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906680)
                 valoreScalare = 0
                 DataTools.RunDoubleQuery(DataTools.CurrentCommand, valoreScalare)
                 valore = valoreScalare
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class MainForm9
                     DataTools.LanguageCodes(4) = lemma
                 End If
 
-                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & lemma & StringTable.GetString(-1927906787) & lemma & StringTable.GetString(-1927906331) & lemma & StringTable.GetString(-1927906425) & lemma & StringTable.GetString(-1927906397)
+                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906787) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906331) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906425) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906397)
                 DataTools.ScalarResult = 0
                 DataTools.RunScalarQuery(DataTools.CurrentCommand, DataTools.ScalarResult)
                 numCooc = CInt(DataTools.ScalarResult)
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class MainForm9
                 Next
 
                 ' associazioni del lemma
-                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & lemma & StringTable.GetString(-1927906787) & lemma & StringTable.GetString(-1927906384) & lemma & StringTable.GetString(-1927906460) & lemma & StringTable.GetString(-1927906433) & lemma & StringTable.GetString(-1927906397)
+                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906787) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906384) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906460) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906433) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906397)
                 tabAssoc = DataTools.GetDataTable(DataTools.CurrentCommand)
                 numAssoc = tabAssoc.Rows.Count
                 If numAssoc > 20 Then

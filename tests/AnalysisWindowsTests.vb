@@ -306,6 +306,20 @@ Public Class AnalysisWindowsTests
     End Sub
 
     <Fact>
+    Public Sub LemmaAssociationsOfAnApostrophisedWordDoubleItsQuote()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   Using f = WordGrid()
+                       f.dg4.Rows(0).Cells(0).Value = "l'anima"
+                       DataTools.ViewMode = 4
+                       DataTools.ErrorCode = 0
+                       StopsAtSql(Sub() ClickWord(f, 0))
+                       Assert.Equal("S1927908087l''animaS1927843274", DataTools.CurrentCommand)
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExportMenuOnAnEmptyWordListOnlyAsksForMoreRows()
         Ui.FreshDatabase()
         Ui.Run(Sub()
