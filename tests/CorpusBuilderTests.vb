@@ -465,6 +465,21 @@ Public Class CorpusBuilderTests
                End Sub)
     End Sub
 
+    ' The network chart of the term in LanguageCodes(4), drawn again by the pie button.
+    <Fact>
+    Public Sub NetworkChartOfAnApostrophisedTermDoublesItsQuote()
+        Ui.FreshDatabase()
+        Ui.Run(Sub()
+                   DataTools.LanguageCodes(12) = StringTable.GetString(-1927909850)
+                   DataTools.LanguageCodes(4) = "l'anima"
+                   DataTools.ErrorCode = 0
+                   Using c As New GalleFen.FormTabCharts()
+                       Assert.Equal("SqlException", Record.Exception(Sub() c.PieButton.PerformClick()).GetType().Name)
+                       Assert.Equal("S1927906584l''animaS1927906680", DataTools.CurrentCommand)
+                   End Using
+               End Sub)
+    End Sub
+
     ' Shown clears ErrorCode; reloading the items empties the list and stops at the hidden query
     ' that refills it.
     <Fact>
