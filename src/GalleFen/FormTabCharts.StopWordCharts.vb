@@ -210,8 +210,7 @@ Partial Public Class FormTabCharts
         Next
 
         For r = 1 To Ac
-            ' Incrementing before use puts the step labels at indexes 4 * Ac + 1 through 5 * Ac.
-            AnnotationIndex = AnnotationIndex + 1
+            ' The step labels take indexes 4 * Ac through 5 * Ac - 1, so the reference line starts at 5 * Ac.
             GetPegoControl().PeAnnotation.Graph.Show = True
 
             ' The last row has no pair midpoint, so it is labelled at its first position.
@@ -230,6 +229,7 @@ Partial Public Class FormTabCharts
             GetPegoControl().PeAnnotation.Graph.FontSize(AnnotationIndex) = 1.4F
             GetPegoControl().PeAnnotation.Graph.Font(AnnotationIndex) = "Tahoma"
             GetPegoControl().PeAnnotation.Graph.Show = True
+            AnnotationIndex = AnnotationIndex + 1
         Next
 
         GetPegoControl().PeAnnotation.Graph.Show = True
