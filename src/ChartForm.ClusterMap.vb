@@ -137,6 +137,7 @@ Partial Friend NotInheritable Class ChartForm
                 ElseIf ClassificationComboBox.Text = DataTools.Messages(1248) Then
                     tm_months = {StringTable.GetString(-1927855394), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855479), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927852247), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927853029), Trim(TopLevelComboBox.Text), StringTable.GetString(-1927855199), Trim(LowLevelComboBox.Text), StringTable.GetString(-1927852549)}
                     DataTools.CurrentCommand = String.Concat(tm_months)
+                    DataTools.ExecuteCommand(DataTools.CurrentCommand)
                 End If
             End If
 
@@ -508,18 +509,17 @@ Partial Friend NotInheritable Class ChartForm
             PesgoViewer.PeFont.GraphAnnotationTextSize = 90
             PesgoViewer.PeAnnotation.InFront = True
             PesgoViewer.PeUserInterface.Menu.AnnotationControl = True
-            ' These group annotations are indexed from 0 again, which is the same range of slots
-            ' the word notes used.
-            For _currentIndex = 0 To ctG - 1
-                PesgoViewer.PeAnnotation.Graph.X(_currentIndex) = tG.Rows(_currentIndex).Item(2)
-                PesgoViewer.PeAnnotation.Graph.Y(_currentIndex) = tG.Rows(_currentIndex).Item(3)
+            ' These group annotations take the slots after the nr word notes, so both stay shown.
+            For _currentIndex = nr To nr + ctG - 1
+                PesgoViewer.PeAnnotation.Graph.X(_currentIndex) = tG.Rows(_currentIndex - nr).Item(2)
+                PesgoViewer.PeAnnotation.Graph.Y(_currentIndex) = tG.Rows(_currentIndex - nr).Item(3)
                 PesgoViewer.PeAnnotation.Graph.Type(_currentIndex) = 37
-                PesgoViewer.PeAnnotation.Graph.Text(_currentIndex) = tG.Rows(_currentIndex).Item(1)
+                PesgoViewer.PeAnnotation.Graph.Text(_currentIndex) = tG.Rows(_currentIndex - nr).Item(1)
                 PesgoViewer.PeAnnotation.Graph.InFront(_currentIndex) = CType(2, AnnotationInFront)
                 ' Rows whose first column matches this string get red and one font, and all other
                 ' rows get blue and another. The shared text size ends at 130 when any row exists
                 ' and stays at 90 otherwise.
-                If tG.Rows(_currentIndex).Item(0) = StringTable.GetString(-1927842204) Then
+                If tG.Rows(_currentIndex - nr).Item(0) = StringTable.GetString(-1927842204) Then
                     PesgoViewer.PeAnnotation.Graph.Color(_currentIndex) = Color.FromArgb(255, 207, 0, 51)
                     PesgoViewer.PeFont.GraphAnnotationTextSize = 130
                     PesgoViewer.PeAnnotation.Graph.Font(_currentIndex) = StringTable.GetString(-1927846798)
