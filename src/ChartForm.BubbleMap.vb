@@ -203,9 +203,8 @@ Partial Friend NotInheritable Class ChartForm
                 For Me._currentIndex = 1 To DataTools.ColumnNumber
                     If Etichette(_currentIndex) = dburi.Rows(i3).Item(1) Then
                         L1 = L1 + 1
-                        ' The mark goes to the slot of the matching dburi row, not to the slot of
-                        ' the matching label.
-                        ArrayZ(i3 + 1) = 1
+                        ' The mark goes to the slot of the matching label.
+                        ArrayZ(_currentIndex) = 1
                     End If
                 Next
             Next
