@@ -117,6 +117,10 @@ Partial Module ChartConfigurator
         For i = 1 To itemLimit
             visited(i) = 0
         Next
+        ' The order keeps one slot past the items for the 0 the walk writes when it ends on an
+        ' empty link slot.
+        ReDim DataTools.SequenceOrder(DataTools.ItemCount + 1)
+        ReDim DataTools.SequencePosition(DataTools.ItemCount)
         For i = 1 To DataTools.ItemCount
             DataTools.SequenceOrder(i) = 0
         Next
@@ -177,7 +181,7 @@ Partial Module ChartConfigurator
             End If
         Next
 
-        For candidate = 1 To DataTools.ItemCount
+        For candidate = DataTools.ItemCount To 1 Step -1
             found = 0
             For r = 1 To DataTools.ItemCount
                 If DataTools.SequenceOrder(r) = candidate Then
@@ -187,9 +191,12 @@ Partial Module ChartConfigurator
             Next
             If found = 0 Then
                 missing = candidate
-                ' Every missing item is written to that same slot, so only the last missing one
-                ' remains.
+                ' Each missing item takes the last empty slot, which then moves back to the empty
+                ' slot before it, so the missing items fill the empty slots in ascending order.
                 DataTools.SequenceOrder(lastZeroIndex) = missing
+                Do While lastZeroIndex > 0 AndAlso DataTools.SequenceOrder(lastZeroIndex) <> 0
+                    lastZeroIndex -= 1
+                Loop
             End If
         Next
 
