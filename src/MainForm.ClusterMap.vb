@@ -220,6 +220,7 @@ Partial Friend NotInheritable Class MainForm
             If DFr1.Rows.Count > 300 Then ReDim MyNX(DFr1.Rows.Count), MyNY(DFr1.Rows.Count), Mynames(DFr1.Rows.Count) : ReDim Preserve fplo(DFr1.Rows.Count)
 
             r_ord = 1
+            Dim shares() As Double = fplo.Clone()
 
             For _rowIndex = 0 To (DFr1.Rows.Count - 1)
 
@@ -239,7 +240,7 @@ Partial Friend NotInheritable Class MainForm
                     ' A matching row takes the share at position r_ord, which counts matching rows
                     ' so far. Any other row gets 0, so only names with that six-character prefix
                     ' carry a frequency.
-                    fplo(_rowIndex + 1) = fplo(r_ord)
+                    fplo(_rowIndex + 1) = shares(r_ord)
                     r_ord += 1
                 End If
 
@@ -366,9 +367,8 @@ Partial Friend NotInheritable Class MainForm
 
             GraphChart.PeString.MainTitle = FontFamilyCombo.Text
 
-            ' CDbl needs the whole box text to parse as a number, which is stricter than the Val
-            ' check at the top.
-            GraphChart.PeString.SubTitle = StringTable.GetText(-1927848409) + Str(CDbl(LeftCombo.Text)) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(CDbl(LeftCombo.Text))) + StringTable.GetText(-1927855064) + Str(CDbl(MarkerCombo.Text)) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(CDbl(MarkerCombo.Text))) + StringTable.GetText(-1927854651)
+            ' The cluster numbers are read with Val, as in the check at the top.
+            GraphChart.PeString.SubTitle = StringTable.GetText(-1927848409) + Str(Val(Trim(LeftCombo.Text))) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(Val(Trim(LeftCombo.Text)))) + StringTable.GetText(-1927855064) + Str(Val(Trim(MarkerCombo.Text))) + StringTable.GetText(-1927855088) + String.Format(StringTable.GetText(-1927855079), DataTools.ClusterShares(Val(Trim(MarkerCombo.Text)))) + StringTable.GetText(-1927854651)
 
             GraphChart.PeFont.SubTitle.Font = StringTable.GetText(-1927846798)
             GraphChart.PeFont.SubTitle.Bold = False
