@@ -50,7 +50,7 @@ Module SimilarityAnalyzer
                 FC(i + 1) = CStr(myData1.Rows(i)(0))
                 DV(i + 1) = CStr(myData1.Rows(i)(0))
                 For j = 1 To Nc
-                    If i <> j Then
+                    If i + 1 <> j Then
                         ' Column 0 holds the word and columns 1..Nc hold its counts. If a
                         ' conversion fails, the remaining cells stay 0 and processing continues.
                         Indice(i + 1, j) = CSng(myData1.Rows(i)(j))
