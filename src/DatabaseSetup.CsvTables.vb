@@ -62,7 +62,7 @@ Partial Module DatabaseSetup
                 newRow.ItemArray = line.Split(";"c)
                 table.Rows.Add(newRow)
                 rowCount += 1
-            Loop Until line = String.Empty
+            Loop Until line Is Nothing
             reader.Dispose()
         Catch ex As Exception
             If reader IsNot Nothing Then reader.Dispose()
