@@ -37,7 +37,7 @@ Partial Module ReportExporter
         'standardizz. dev.std
         maxValue = -999999
         minValue = 999999
-        For i = 1 To DataTools.VariableCount
+        For i = 1 To valueCount
             deviations(i) = (values(i) - mean) / stdDev
             If deviations(i) > maxValue Then maxValue = deviations(i)
             If deviations(i) < minValue Then minValue = deviations(i)

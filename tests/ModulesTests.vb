@@ -375,4 +375,22 @@ Public Class ModulesTests
         End Try
     End Sub
 
+    ' PrepareClassIntervals standardizes the valueCount values it is given, whatever VariableCount
+    ' the project holds.
+    <Fact>
+    Public Sub ClassIntervalsReadOnlyTheValuesGiven()
+        Dim saved As Integer = DataTools.VariableCount
+        DataTools.VariableCount = 5
+        Try
+            Dim values() As Double = {0, 2, 4, 6}
+            Dim classes(2) As Double
+
+            ReportExporter.PrepareClassIntervals(values, 3, classes, 2)
+
+            Assert.Equal({0.0, 2.0, 2.0}, classes)
+        Finally
+            DataTools.VariableCount = saved
+        End Try
+    End Sub
+
 End Class
