@@ -66,8 +66,7 @@ Partial Public Class FormTabTables
 
             chosenFile = su.FileName : DataTools.DeleteFileIfExists(chosenFile)
 
-            ' The second argument True opens the file for appending, so choosing an existing file
-            ' adds the report after its current content instead of replacing it.
+            ' The chosen file was deleted just above, so the appending writer starts a new file.
             Using writer As New System.IO.StreamWriter(su.FileName, True)
                 DataTools.DropTable(StringTable.bst(-1927998975))
                 DataTools.CurrentCommand = StringTable.bst(-1928048702) : DataTools.ExecuteCommand(DataTools.CurrentCommand)
