@@ -482,16 +482,11 @@ Partial Class MainForm4
 
     Private Sub DoSorting(ByVal mitten As Object, ByVal elf As EventArgs) Handles DataGrid.Sorted
         Dim eh1 As Short
-        If DialogFlag = True Then
-            DialogFlag = False
-        Else
-            DialogFlag = True
-        End If
         eh1 = 0
         CaricaGriglia(eh1)
     End Sub
 
-    Private Sub Schedazione(ByVal mittente As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGrid.CellClick
+    Private Sub Schedazione(ByVal mittente As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGrid.CellContentClick
         Dim eh As Short
         Dim weq As String
 
@@ -501,7 +496,7 @@ Partial Class MainForm4
         If e.ColumnIndex = 0 Then
             weq = DataGrid.Rows(e.RowIndex).Cells(1).Value
 
-            If DataGrid.Rows(e.RowIndex).Cells(0).Value = True Then
+            If DataGrid.Rows(e.RowIndex).Cells(0).EditedFormattedValue = True Then
 
                 CurrentCommand = StringTable.bst(-1928183674) + weq + StringTable.bst(-1927837004)
                 ExecuteCommand(CurrentCommand)

@@ -407,6 +407,53 @@ Public Class MainFormsTests
                End Sub)
     End Sub
 
+    ' The item grid as CaricaGriglia builds it (tick column, item, count, id, stored mark), for one item.
+    Private Shared Sub FillItemGrid(ByVal f As MainForm4)
+        Dim items As DataTable = Table("ITEM", "N", "ID", "SEL")
+        items.Rows.Add("cat", "1", "1", "0")
+        f.DataGrid.Columns.Add(New DataGridViewCheckBoxColumn())
+        f.DataGrid.DataSource = items
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub MainForm4TickingAnItemRunsTheTickStatement()
+        Ui.Run(Sub()
+                   Ui.FreshDatabase()
+                   DataTools.DialogFlag = False : DataTools.DialogMode = 1
+                   Using f As New MainForm4()
+                       Open(f)
+                       FillItemGrid(f)
+                       Dim box As Drawing.Rectangle = f.DataGrid.GetCellDisplayRectangle(0, 0, False)
+                       Dim at As New MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width \ 2, box.Y + box.Height \ 2, 0)
+                       Dim stopped As Exception = Nothing
+                       For Each handler As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                           Dim failed As Exception = Record.Exception(Sub() GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.DataGrid, New Object() {at}))
+                           If stopped Is Nothing AndAlso failed IsNot Nothing Then stopped = failed.InnerException
+                       Next
+                       ' The unticked item becomes ticked: the tick statement runs (and stops, being hidden).
+                       Assert.IsType(SqlError, stopped)
+                       Assert.Contains("S1928183674", stopped.Message)
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MainForm4SortingTheGridKeepsItsMode()
+        Ui.Run(Sub()
+                   Ui.FreshDatabase()
+                   DataTools.DialogFlag = False : DataTools.DialogMode = 1
+                   Using f As New MainForm4()
+                       Open(f)
+                       FillItemGrid(f)
+                       ' The reload after the sort stops at the hidden item query of the same mode.
+                       Dim stopped = Assert.Throws(SqlError, Sub() f.DataGrid.Sort(f.DataGrid.Columns(1), System.ComponentModel.ListSortDirection.Descending))
+                       Assert.Contains("S1928182977", stopped.Message)
+                       Assert.False(DataTools.DialogFlag)
+                   End Using
+               End Sub)
+    End Sub
+
     ' ------------------------------------------------------------------------------ MainForm5
 
     <Fact>
