@@ -968,6 +968,7 @@ Public NotInheritable Class VariableManagerForm
             xmlw.WriteEndDocument()
             xmlw.Close()
         Catch exp As Exception
+            MessageBox.Show("Error while saving the scheme: " & exp.Message)
         End Try
 
     End Sub

@@ -351,6 +351,23 @@ Public Class CorpusBuilderTests
     End Sub
 
     <Fact>
+    Public Sub VariableManagerSaysSoWhenTheSchemeCannotBeWritten()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "cbtest-" & Guid.NewGuid().ToString("N") & ".dicxml")
+        Ui.Run(Sub()
+                   Using fb As New GalleFen.FormBuilder(), f As New VariableManagerForm(fb), locked As New FileStream(file, FileMode.Create, FileAccess.Write, FileShare.None)
+                       Dim scheme As New DataTable
+                       scheme.Columns.Add("Sector")
+                       scheme.Rows.Add("Farm")
+                       f.GetType().GetField("m_ExcelTableTemp", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, scheme)
+                       CType(Member(f, "saveFileDialog1"), SaveFileDialog).FileName = file
+                       Dim said As List(Of String) = Ui.CloseDialogs(Sub() f.GetType().GetMethod("saveFileDialog1_FileOk", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f, New System.ComponentModel.CancelEventArgs()}))
+                       Assert.Equal(1, said.Count)
+                   End Using
+               End Sub)
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
     Public Sub WorkingWindowShowsTheExportProgressAndRaisesTheCancelFlag()
         Ui.FreshDatabase()
         Ui.Run(Sub()
