@@ -4,8 +4,8 @@ Partial Module DataTools
         Implements IEqualityComparer(Of T0())
 
         Public Overloads Function Equals(ByVal x As T0(), ByVal y As T0()) As Boolean Implements IEqualityComparer(Of T0()).Equals
-            ' Only x's length is walked; this assert checks equal lengths in debug builds only.
-            Debug.Assert(x.Length = y.Length)
+            ' Only x's length is walked, so arrays of different lengths are told apart first.
+            If x.Length <> y.Length Then Return False
             For i As Integer = 0 To x.Length - 1
                 If Not _elementComparer.Equals(x(i), y(i)) Then
                     Return False

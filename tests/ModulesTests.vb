@@ -274,6 +274,14 @@ Public Class ModulesTests
     ' ---------------------------------------------------------- rules of the DataTools helpers
 
     <Fact>
+    Public Sub TheArrayComparerTellsArraysOfDifferentLengthsApart()
+        Dim comparer As New DataTools.ArrayComparer(Of String)()
+        Assert.True(comparer.Equals({"the", "cat"}, {"the", "cat"}))
+        Assert.False(comparer.Equals({"the", "cat"}, {"the", "cat", "ran"}))
+        Assert.False(comparer.Equals({"the", "cat", "ran"}, {"the", "cat"}))
+    End Sub
+
+    <Fact>
     Public Sub DroppingAMissingTableIsNoError()
         Ui.FreshDatabase()
         DataTools.DropTable("never_made")
