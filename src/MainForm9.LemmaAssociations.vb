@@ -91,7 +91,8 @@ Partial Friend NotInheritable Class MainForm9
                     DataTools.LanguageCodes(4) = lemma
                 End If
 
-                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906787) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906331) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906425) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906397)
+                Dim quotedLemma As String = Replace(lemma, "'", "''")
+                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & quotedLemma & StringTable.GetString(-1927906787) & quotedLemma & StringTable.GetString(-1927906331) & quotedLemma & StringTable.GetString(-1927906425) & quotedLemma & StringTable.GetString(-1927906397)
                 DataTools.ScalarResult = 0
                 DataTools.RunScalarQuery(DataTools.CurrentCommand, DataTools.ScalarResult)
                 numCooc = CInt(DataTools.ScalarResult)
@@ -105,7 +106,7 @@ Partial Friend NotInheritable Class MainForm9
                 Next
 
                 ' associazioni del lemma
-                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906787) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906384) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906460) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906433) & Replace(lemma, "'", "''") & StringTable.GetString(-1927906397)
+                DataTools.CurrentCommand = StringTable.GetString(-1927906717) & quotedLemma & StringTable.GetString(-1927906787) & quotedLemma & StringTable.GetString(-1927906384) & quotedLemma & StringTable.GetString(-1927906460) & quotedLemma & StringTable.GetString(-1927906433) & quotedLemma & StringTable.GetString(-1927906397)
                 tabAssoc = DataTools.GetDataTable(DataTools.CurrentCommand)
                 numAssoc = tabAssoc.Rows.Count
                 If numAssoc > 20 Then

@@ -55,7 +55,8 @@ Partial Public Class FormTabCharts
         Next
         'EVENTUALE CORREZIONE
         If DataTools.LanguageCodes(4) = String.Empty Then DataTools.LanguageCodes(4) = LIN
-        DataTools.CurrentCommand = StringTable.GetString(-1927906717) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906787) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906331) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906425) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906397)
+        Dim quotedLin As String = Replace(LIN, "'", "''")
+        DataTools.CurrentCommand = StringTable.GetString(-1927906717) & quotedLin & StringTable.GetString(-1927906787) & quotedLin & StringTable.GetString(-1927906331) & quotedLin & StringTable.GetString(-1927906425) & quotedLin & StringTable.GetString(-1927906397)
         DataTools.ScalarResult = 0
         DataTools.QueryCount(DataTools.CurrentCommand, DataTools.ScalarResult)
         Dim NUM_LINK As Integer = CInt(DataTools.ScalarResult)
@@ -66,7 +67,7 @@ Partial Public Class FormTabCharts
         For i4 = 1 To 300
             stringa(i4) = String.Empty
         Next
-        DataTools.CurrentCommand = StringTable.GetString(-1927906717) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906787) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906384) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906460) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906433) & Replace(LIN, "'", "''") & StringTable.GetString(-1927906397)
+        DataTools.CurrentCommand = StringTable.GetString(-1927906717) & quotedLin & StringTable.GetString(-1927906787) & quotedLin & StringTable.GetString(-1927906384) & quotedLin & StringTable.GetString(-1927906460) & quotedLin & StringTable.GetString(-1927906433) & quotedLin & StringTable.GetString(-1927906397)
         Dim TABSIM1 As DataTable = DataTools.QueryTable(DataTools.CurrentCommand)
         n_lbs = TABSIM1.Rows.Count
         If n_lbs > 20 Then n_lbs = 20
