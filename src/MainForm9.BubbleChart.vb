@@ -89,8 +89,8 @@ Partial Friend NotInheritable Class MainForm9
         query = StringTable.GetText(-1927850051)
         If DataTools.TableExists(query) Then multiFlag = 1
 
-        ' Index 0 is unused and items go in slots 1 to 300. A result with more than 300 rows does
-        ' not fit these arrays.
+        ' Index 0 is unused and items go in slots 1 to 300. A result with more than 300 rows
+        ' widens the arrays once its row count is known.
         ReDim xValues(300), yValues(300), labels(300), sizes(300)
         For _rowIndex = 1 To 300
             _pointLabels(_rowIndex) = String.Empty
@@ -103,6 +103,8 @@ Partial Friend NotInheritable Class MainForm9
         table = DataTools.GetTable(DataTools.CurrentCommand)
         itemCount = table.Rows.Count 'item counts
         DataTools.ItemRowCount = itemCount
+        If itemCount > 300 Then ReDim xValues(itemCount), yValues(itemCount), labels(itemCount), sizes(itemCount)
+        If _pointLabels.Length <= itemCount Then ReDim Preserve _pointLabels(itemCount)
         sumX = 0
         sumY = 0
         maxShare = -999999
