@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class MainForm5
             Case 2 : dgv = GetResultsGrid()
         End Select
 
-        Dim jump As String = CStr(dgv.CurrentRow.Cells(1).Value)
+        Dim jump As String = CStr(dgv.CurrentRow?.Cells(1).Value)
 
         ' almeno 10 righe
         If dgv.RowCount < 10 Then MsgBox(StringTable.GetString(-1927827437)) : Exit Sub

@@ -560,6 +560,18 @@ Public Class MainFormsTests
                End Sub)
     End Sub
 
+    ' A Tools item clicked over the empty first grid (no current row) only says that rows are missing.
+    <Fact>
+    Public Sub MainForm5ToolsItemOnAnEmptyGridAsksForMoreRows()
+        Ui.Run(Sub()
+                   Using f As New MainForm5()
+                       Dim said As New List(Of String)
+                       Ui.CloseDialogs(Sub() ClickItem(f.toolsMenu, f.toolsMenu.Items(0)), Sub(d) said.Add(MessageOf(d)))
+                       Assert.Equal({"S1927827437"}, said)
+                   End Using
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub MainWindowOpensMainForm5ForAnOpenProject()
         Ui.Run(Sub()
