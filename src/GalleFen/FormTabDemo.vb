@@ -71,17 +71,17 @@ Public Class FormTabDemo
             ' "DEST FOLDER" becomes "Dest Folder".
             Dest.Text = myTI.ToTitleCase(LCase(Messages(248)))
 
-            lblSelectLang.Text = callResErr("Elimina", "FormBuilder")
-            lblCorpusName.Text = callResErr("Elimina", "FormBuilder")
-            gbLang.Text = callResErr("Elimina", "FormBuilder")
-            btnCancel.Text = callResErr("Elimina", "FormBuilder")
+            lblSelectLang.Text = callResErr("ROBOT_SELECTLANG", "FormBuilder")
+            lblCorpusName.Text = callResErr("ROBOT_CORPUS", "FormBuilder")
+            gbLang.Text = callResErr("LANGUAGE", "FormBuilder")
+            btnCancel.Text = callResErr("BUT_Cancel", "FormBuilder")
 
-            rbENG.Text = callResErr("Elimina", "FormBuilder")
-            rbITA.Text = callResErr("Elimina", "FormBuilder")
-            rbFRA.Text = callResErr("Elimina", "FormBuilder")
-            rbESP.Text = callResErr("Elimina", "FormBuilder")
-            rbPOR.Text = callResErr("Elimina", "FormBuilder")
-            rbDEU.Text = callResErr("Elimina", "FormBuilder")
+            rbENG.Text = callResErr("ROBOT_ENG_BUTTON", "FormBuilder")
+            rbITA.Text = callResErr("ROBOT_ITA_BUTTON", "FormBuilder")
+            rbFRA.Text = callResErr("ROBOT_FRA_BUTTON", "FormBuilder")
+            rbESP.Text = callResErr("ROBOT_ESP_BUTTON", "FormBuilder")
+            rbPOR.Text = callResErr("ROBOT_POR_BUTTON", "FormBuilder")
+            rbDEU.Text = callResErr("ROBOT_DEU_BUTTON", "FormBuilder")
 
             Select Case LanguageIndex
                 Case 1
@@ -125,7 +125,7 @@ Public Class FormTabDemo
             Me.Text = UCase(filtro)
             ' For LanguageIndex 2 this gives "RTF - RTF_DocRich".
             LabFileTypes.Text = LabFileTypes.Text & " - " & suffixText
-            rbOTHER.Text = callResErr("Elimina", "FormBuilder")
+            rbOTHER.Text = callResErr("ROBOT_OTHER_BUTTON", "FormBuilder")
 
         Else
             Panel2.Visible = False
