@@ -466,9 +466,9 @@ Partial Module ReportBuilder
 
             Next
 
-            ' This needs at least one row in tbFrequencies1. After the loop, contacolonne equals
-            ' the index of the last row.
-            DataTools.ExportBuffer = DataTools.ExportBuffer & StringTable.GetString(-1927872829) & StringTable.GetString(-1927808203) & UCase(tbFrequencies1.Rows(contacolonne).Item(1)) & Chr(34) & StringTable.GetString(-1927303169) & Chr(34) & Str(tbFrequencies1.Rows(contacolonne).Item(2)) & Chr(34) & StringTable.GetString(-1927846071) & StringTable.GetString(-1927841309)
+            ' After the loop, contacolonne equals the index of the last row. A file with no
+            ' frequency rows has no last row, and its group is closed with no words in it.
+            If tbFrequencies1.Rows.Count > 0 Then DataTools.ExportBuffer = DataTools.ExportBuffer & StringTable.GetString(-1927872829) & StringTable.GetString(-1927808203) & UCase(tbFrequencies1.Rows(contacolonne).Item(1)) & Chr(34) & StringTable.GetString(-1927303169) & Chr(34) & Str(tbFrequencies1.Rows(contacolonne).Item(2)) & Chr(34) & StringTable.GetString(-1927846071) & StringTable.GetString(-1927841309)
 
             DataTools.ExportBuffer &= StringTable.GetString(-1927365297)
             DataTools.ExportBuffer &= StringTable.GetString(-1927913051)
