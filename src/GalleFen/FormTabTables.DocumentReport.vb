@@ -220,10 +220,10 @@ Partial Public Class FormTabTables
                         ' variant follows the layout actually saved.
                         If firstCaption = StringTable.bst(-1927842226) Then DataTools.CurrentCommand = StringTable.bst(-1928026781) & docCode & StringTable.bst(-1928025404) Else DataTools.CurrentCommand = StringTable.bst(-1928025375) & docCode & StringTable.bst(-1927842978)
                         labelTable = DataTools.GetDataTable(DataTools.CurrentCommand)
-                        ' The label comes from column 1 of the last row. An empty result makes
-                        ' lastIndex -1, and Rows(-1) throws. When tableExists is 0, lastLabel
-                        ' keeps whatever it held before, which is Nothing on the first pass.
-                        lastIndex = labelTable.Rows.Count - 1 : lastLabel = labelTable.Rows(lastIndex).Item(1)
+                        ' The label comes from column 1 of the last row. When the query returns
+                        ' no rows, or tableExists is 0, lastLabel keeps whatever it held before,
+                        ' which is Nothing on the first pass.
+                        lastIndex = labelTable.Rows.Count - 1 : If lastIndex >= 0 Then lastLabel = labelTable.Rows(lastIndex).Item(1)
 
                     End If
 
@@ -639,12 +639,12 @@ Partial Public Class FormTabTables
                         If _rowIndex < 10 Then docCode = StringTable.bst(-1927862557) & Format(Trim(Str(_rowIndex)), "") Else docCode = Format(Trim(Str(_rowIndex)), "")
                         If firstCaption = StringTable.bst(-1927842226) Then DataTools.CurrentCommand = StringTable.bst(-1928032247) & docCode & StringTable.bst(-1928031768) Else DataTools.CurrentCommand = StringTable.bst(-1928031849) & docCode & StringTable.bst(-1928031881)
                         labelTable = DataTools.GetDataTable(DataTools.CurrentCommand)
-                        lastIndex = labelTable.Rows.Count - 1 : lastLabel = labelTable.Rows(lastIndex).Item(1)
+                        lastIndex = labelTable.Rows.Count - 1 : If lastIndex >= 0 Then lastLabel = labelTable.Rows(lastIndex).Item(1)
 
                     End If
 
-                    ' lastLabel comes from the lookup above; with no stored table it is still
-                    ' Nothing.
+                    ' lastLabel comes from the lookup above; with no stored table, or no label
+                    ' row for the document, it is still Nothing.
                     writer.WriteLine(StringTable.bst(-1928025413) & Str(_rowIndex) & StringTable.bst(-1928025492) & NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.bst(-1927843999), New Object() {lastLabel}, Nothing, Nothing, Nothing) & StringTable.bst(-1928025585))
                     writer.WriteLine(StringTable.bst(-1927914015))
 
