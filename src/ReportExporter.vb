@@ -186,13 +186,15 @@ Partial Module ReportExporter
         n = 0
         For j1 As Integer = 0 To rows - 1
             For i As Integer = 0 To cols - 1
+                matrix(j1, i) = CSng(values(n))
                 n += 1
             Next
         Next
 
         For i As Integer = 0 To rows - 1
             For j As Integer = 0 To cols - 1
-                matrix(i, j) = matrix(i, j) / (Math.Sqrt(CDbl(matrix(i, i))) * Math.Sqrt(CDbl(matrix(j, j))))
+                ' The diagonal entries are read from the copy, as the matrix's own are divided in turn.
+                matrix(i, j) = matrix(i, j) / (Math.Sqrt(values(i * cols + i)) * Math.Sqrt(values(j * cols + j)))
             Next
         Next
     End Sub

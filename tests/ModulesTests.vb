@@ -170,6 +170,19 @@ Public Class ModulesTests
         Assert.Equal(0.0, similarity(2, 1))
     End Sub
 
+    ' NormalizeByDiagonal turns the 1-based matrix it is given into a 0-based one whose entries are
+    ' divided by the square roots of their row's and column's diagonal entries.
+    <Fact>
+    Public Sub NormalizeByDiagonalDividesByTheGivenDiagonal()
+        Dim matrix(2, 2) As Single
+        matrix(1, 1) = 4 : matrix(1, 2) = 2
+        matrix(2, 1) = 2 : matrix(2, 2) = 9
+
+        ReportExporter.NormalizeByDiagonal(2, 2, matrix)
+
+        Assert.Equal({1.0F, 1.0F / 3.0F, 1.0F / 3.0F, 1.0F}, {matrix(0, 0), matrix(0, 1), matrix(1, 0), matrix(1, 1)})
+    End Sub
+
     <Fact>
     Public Sub ScalingKeepsItsFinalStressWithItsDecimals()
         Dim distances(3, 3) As Single
