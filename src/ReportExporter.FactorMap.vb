@@ -403,7 +403,8 @@ Partial Module ReportExporter
     End Sub
 
     ''' <summary>
-    ''' Centra ogni colonna della matrice sulla sua media; le colonne costanti vanno a zero
+    ''' Centra ogni colonna della matrice sulla sua media; le colonne costanti vanno a zero.
+    ''' result is the nCols by nCols covariance matrix of the centred columns.
     ''' </summary>
     Public Sub ProjectMatrixRows(ByVal data(,) As Double, ByVal nRows As Integer, ByVal nCols As Integer, ByRef result(,) As Double)
         Dim i As Integer = 0, j As Integer, k As Integer = 0
@@ -455,6 +456,14 @@ Partial Module ReportExporter
                 For k = 0 To nCols - 1
                     ' Constant columns are set to exact zero, which removes that rounding residue.
                     If IsConstant(k) Then data(i, k) = 0
+                Next
+            Next
+            ' result gets the covariance of the centred columns: the summed products divided by nRows - 1.
+            For j = 0 To nCols - 1
+                For k = 0 To nCols - 1
+                    For i = 0 To nRows - 1
+                        result(j, k) = result(j, k) + data(i, j) * data(i, k) / (nRows - 1)
+                    Next
                 Next
             Next
         End If

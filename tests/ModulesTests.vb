@@ -396,6 +396,17 @@ Public Class ModulesTests
         End Try
     End Sub
 
+    ' ProjectMatrixRows gives the covariance matrix of the columns of the rows it is given.
+    <Fact>
+    Public Sub ProjectMatrixRowsGivesTheCovarianceOfTheColumns()
+        Dim data(,) As Double = {{1, 2, 5}, {3, 6, 5}}
+        Dim result(,) As Double = Nothing
+
+        ReportExporter.ProjectMatrixRows(data, 2, 3, result)
+
+        Assert.Equal({2.0, 4.0, 0.0, 4.0, 8.0, 0.0, 0.0, 0.0, 0.0}, result.Cast(Of Double)().ToArray())
+    End Sub
+
     ' PrepareClassIntervals standardizes the valueCount values it is given, whatever VariableCount
     ' the project holds.
     <Fact>
