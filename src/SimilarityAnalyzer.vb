@@ -134,11 +134,12 @@ Module SimilarityAnalyzer
                 If j = Nc Then Exit For
                 For k = j + 1 To Nc
                     For i = 1 To Nc
-                        ' Only the upper triangle (j < k) is filled here. The lower triangle
-                        ' copied below stays 0 until the later symmetric copy restores it from the
-                        ' upper triangle.
+                        ' The upper triangle (j < k) is summed here and mirrored below it after
+                        ' the sum, so the similarities and dissimilarities copied below are
+                        ' symmetric.
                         Indice_3(j, k) += Indice_1_2(j, i) * Indice_1_2(k, i)
                     Next
+                    Indice_3(k, j) = Indice_3(j, k)
                 Next
             Next
             For i = 1 To Nc
@@ -275,8 +276,8 @@ Module SimilarityAnalyzer
         DropTable(StringTable.bst(-1927809320))
         '......frequenze delle parole di colonna
         Dim Freq_col(Nc) As Single
-        For i = 1 To Nc - 1
-            For j = 1 To Nc - 1
+        For i = 1 To Nc
+            For j = 1 To Nc
                 If i <> j Then Freq_col(i) = Freq_col(i) + Indice(i, j)
             Next
         Next
