@@ -62,7 +62,8 @@ Partial Friend NotInheritable Class ChartForm
             ' Carica i dati dal data base
             For _currentIndex = 1 To ItemCount
                 ' Only rows whose third column has text are read. Comparing a string with Nothing
-                ' in VB also matches an empty string.
+                ' in VB also matches an empty string. Any other row leaves its slot at 0, not at
+                ' a value from an earlier load.
                 If Not TableXY.Rows.Item(_currentIndex - 1).Item(2).ToString = Nothing Then
                     _firstColumn(_currentIndex) = CSng(TableXY.Rows.Item(_currentIndex - 1).Item(2))
                     Coordinates(_currentIndex) = CSng(TableXY.Rows.Item(_currentIndex - 1).Item(3))
@@ -71,7 +72,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' leading space, so 7 becomes " 7".
                         PesgoViewer.PeString.PointLabels(_currentIndex - 1) = Str(Val(TableXY.Rows.Item(_currentIndex - 1).Item(0)))
                     End If
-                    ' An exact zero is stored as 0.001, so no plotted X or Y value is exactly
+                    ' An exact zero is stored as 0.001, so no value read from a row is exactly
                     ' zero.
                     If _firstColumn(_currentIndex) = 0 Then
                         _firstColumn(_currentIndex) = 0.001F
@@ -79,6 +80,9 @@ Partial Friend NotInheritable Class ChartForm
                     If Coordinates(_currentIndex) = 0 Then
                         Coordinates(_currentIndex) = 0.001F
                     End If
+                Else
+                    _firstColumn(_currentIndex) = 0
+                    Coordinates(_currentIndex) = 0
                 End If
             Next
         Else
