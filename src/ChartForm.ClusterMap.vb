@@ -331,8 +331,9 @@ Partial Friend NotInheritable Class ChartForm
 
                     ' Maps the value onto a font size from 1.2 (smallest) to 5.0 (largest). For
                     ' example, with min 2, max 10 and value 6: (6-2)/(10-2)*3.8+1.2 = 3.1. When
-                    ' every value is equal, the divisor is zero.
-                    Dim T_size1 As Double = ((tbv2.Rows(xt).Item(4) - text_max) / (text_min - text_max)) * 3.8 + 1.2
+                    ' every value is equal, such as a single word, the size stays 1.2.
+                    Dim T_size1 As Double = 1.2
+                    If text_min <> text_max Then T_size1 = ((tbv2.Rows(xt).Item(4) - text_max) / (text_min - text_max)) * 3.8 + 1.2
 
                     PesgoViewer.PeAnnotation.Graph.Type(nr) = 37
                     PesgoViewer.PeAnnotation.Graph.Text(nr) = CStr(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.GetString(-1927843999), New Object() {tbv2.Rows(xt).Item(1)}, Nothing, Nothing, Nothing))
