@@ -220,6 +220,33 @@ Public Class CorpusBuilderTests
                End Sub)
     End Sub
 
+    ' After an export, with registration shown, the builder saves its table before its last step; a
+    ' save that fails (the workbook held open elsewhere) keeps the builder open, even with ImportCode
+    ' 999 from before.
+    <Fact>
+    Public Sub ExitWithAFailedSaveKeepsTheBuilderOpen()
+        Ui.FreshDatabase()
+        Dim file As String = MakeWorkbook()
+        Ui.Run(Sub()
+                   Dim fb As GalleFen.FormBuilder = OpenBuilderOn(file)
+                   fb.gvSelCols.Rows(0).Cells(1).Value = "Doc_Label"
+                   Ui.CloseDialogs(Sub() fb.btnExportExcel.PerformClick())
+                   Using locked As New FileStream(Path.Combine(Path.GetDirectoryName(file), "data_builder.xlsx"), FileMode.Create, FileAccess.Write, FileShare.None)
+                       DataTools.RegistrationShown = True
+                       DataTools.ImportCode = 999
+                       Try
+                           Dim said As List(Of String) = Ui.CloseDialogs(Sub() fb.ClearButton.PerformClick())
+                           Assert.Equal(1, said.Count)
+                           Assert.False(fb.IsDisposed)
+                       Finally
+                           DataTools.RegistrationShown = False
+                           DataTools.ImportCode = 0
+                       End Try
+                   End Using
+                   fb.Close()
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub ExportWritesANumericColumnAsEachRecordsVariable()
         Ui.FreshDatabase()

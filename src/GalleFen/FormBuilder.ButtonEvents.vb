@@ -115,6 +115,7 @@ Partial Public Class FormBuilder
                 CloseBuilder()
             Else
                 MessageBox.Show(Me.GetLocalizedText("OA_030", "Impossibile salvare le modifiche effettuate"), "adjustments")
+                Exit Sub
             End If
         Else
             CloseBuilder()
@@ -122,7 +123,7 @@ Partial Public Class FormBuilder
                 Me.Close()
             End If
         End If
-        ' The form closes whenever ImportCode is 999, after either branch.
+        ' The form closes whenever ImportCode is 999, unless the save above failed.
         If (DataTools.ImportCode = 999) Then
             Me.Close()
         End If
